@@ -1,0 +1,70 @@
+Partial Class W_NewCompany
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnlMain As FMergeControl.FMerge_Panel
+    Friend WithEvents pbLogo As System.Windows.Forms.PictureBox
+
+    Friend WithEvents pnlGroup As FMergeControl.FMerge_Panel
+    Friend WithEvents grpbCompanyInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents txtCompanyName As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents pbCompanyInfo As System.Windows.Forms.PictureBox
+    Friend WithEvents lblCompanyHeader As System.Windows.Forms.Label
+    Friend WithEvents txtCompanyRegNo As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents lblCoRegNo As System.Windows.Forms.Label
+
+    Friend WithEvents btnCompanyInfoBack As System.Windows.Forms.Button
+    Friend WithEvents btnCompanyInfoNext As System.Windows.Forms.Button
+    Friend WithEvents btnYesDefPeriodBack As System.Windows.Forms.Button
+    Friend WithEvents btnYesDefPeriodNext As System.Windows.Forms.Button
+    Friend WithEvents lblPeriodHeader1 As System.Windows.Forms.Label
+    Friend WithEvents pbYesDefPeriod As System.Windows.Forms.PictureBox
+    Friend WithEvents grpbYesDefPeriod As System.Windows.Forms.GroupBox
+    Friend WithEvents dtpPrevEndDate As FMergeControl.FMerge_DatePickerThm
+    Friend WithEvents dtpPrevStartDate As FMergeControl.FMerge_DatePickerThm
+    Friend WithEvents grpbNonDeductPDTemplate As System.Windows.Forms.GroupBox
+    Friend WithEvents btnNonDeductPDBack As System.Windows.Forms.Button
+    Friend WithEvents btnNonDeductPDNext As System.Windows.Forms.Button
+    Friend WithEvents lblAccCodeHeader As System.Windows.Forms.Label
+    Friend WithEvents pbDataTemplate As System.Windows.Forms.PictureBox
+    Friend WithEvents grpbWelcome As System.Windows.Forms.GroupBox
+    Friend WithEvents lblWelcomeHeader2 As System.Windows.Forms.Label
+    Friend WithEvents btnWelcomeCancel As System.Windows.Forms.Button
+    Friend WithEvents btnWelcomeNext As System.Windows.Forms.Button
+    Friend WithEvents lblWelcomeHeader1 As System.Windows.Forms.Label
+    Friend WithEvents pbWelcome As System.Windows.Forms.PictureBox
+    Friend WithEvents grpbProgress As System.Windows.Forms.GroupBox
+    Friend WithEvents btnProgressBack As System.Windows.Forms.Button
+    Friend WithEvents btnProgressNext As System.Windows.Forms.Button
+    Friend WithEvents lblProgressHeader As System.Windows.Forms.Label
+    Friend WithEvents pbProgress As System.Windows.Forms.PictureBox
+    Friend WithEvents ProgressBarSetup As System.Windows.Forms.ProgressBar
+    Friend WithEvents grpbFinish As System.Windows.Forms.GroupBox
+    Friend WithEvents btnFinish As System.Windows.Forms.Button
+    Friend WithEvents lblFinishHeader As System.Windows.Forms.Label
+    Friend WithEvents pbFinish As System.Windows.Forms.PictureBox
+    Friend WithEvents cmbSystemType As FMergeControl.FMerge_ComboBoxThm
+    Friend WithEvents lblSysParameter As System.Windows.Forms.Label
+    Friend WithEvents lblPeriodHeader2 As System.Windows.Forms.Label
+    Friend WithEvents dtpCurrentEndDate As FMergeControl.FMerge_DatePickerThm
+    Friend WithEvents dtpCurrentStartDate As FMergeControl.FMerge_DatePickerThm
+    Friend WithEvents txtCurrentFiscalYear As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents txtPrevFiscalYear As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents dgvNonDeductPD As FMergeControl.FMerge_DataGridView
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents lblCoName As System.Windows.Forms.Label
+    Friend WithEvents ErrorProvider As System.Windows.Forms.ErrorProvider
+    Friend WithEvents grpbPrevTaxRate As System.Windows.Forms.GroupBox
+    Friend WithEvents txtPrevAverageTaxRate As FMergeControl.FMerge_NumberBoxThm
+    Friend WithEvents txtPrevAboveTaxRate As FMergeControl.FMerge_NumberBoxThm
+    Friend WithEvents txtPrevAboveCI As FMergeControl.FMerge_NumberBoxThm
+    Friend WithEvents txtPrevFromTaxRate As FMergeControl.FMerge_NumberBoxThm
+    Friend WithEvents txtPrevToCI As FMergeControl.FMerge_NumberBoxThm
+    Friend WithEvents txtPrevFrmCI As FMergeControl.FMerge_NumberBoxThm
+    Friend WithEvents lblStatutoryTaxRate As System.Windows.Forms.Label
+    Friend WithEvents btnPrevTaxRateBack As System.Windows.Forms.Button
+    Friend WithEvents btnPrevTaxRateNext As System.Windows.Forms.Button
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents grpbTaxRate As System.Windows.Forms.GroupBox
+    Friend WithEvents txtFrmCI As FMergeControl.FMerge_NumberBoxThm
+    Friend WithEvents btnTaxRateBack As System.Windows.Forms.Button
+End Class

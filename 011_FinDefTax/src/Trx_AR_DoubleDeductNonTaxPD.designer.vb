@@ -1,0 +1,410 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Trx_AR_DoubleDeductNonTaxPD
+    Inherits bsForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblRuleLine = New System.Windows.Forms.Label
+        Me.lblRule = New System.Windows.Forms.Label
+        Me.cboItem = New DrateTix.FMerge_LookUp
+        Me.lblAccCode = New System.Windows.Forms.Label
+        Me.pnlData = New System.Windows.Forms.Panel
+        Me.lblAmt = New System.Windows.Forms.Label
+        Me.txtAmt = New DrateTix.FMerge_NumberBox
+        Me.cboDepartment = New DrateTix.FMerge_LookUp
+        Me.lblDepartment = New System.Windows.Forms.Label
+        Me.cboLocation = New DrateTix.FMerge_LookUp
+        Me.lblLocation = New System.Windows.Forms.Label
+        Me.cboBizSource = New DrateTix.FMerge_LookUp
+        Me.lblBizSource = New System.Windows.Forms.Label
+        Me.txtYear = New DrateTix.FMerge_TextBox
+        Me.cboPeriod = New DrateTix.FMerge_LookUp
+        Me.lblPeriod = New System.Windows.Forms.Label
+        Me.lblFinancialYear = New System.Windows.Forms.Label
+        Me.tabInfomation.SuspendLayout()
+        Me.tabpSummary.SuspendLayout()
+        Me.tabpDetails.SuspendLayout()
+        Me.bpnlTabPage.SuspendLayout()
+        Me.bpnlBsForm.SuspendLayout()
+        Me.pnlData.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'tabInfomation
+        '
+        Me.tabInfomation.Size = New System.Drawing.Size(774, 312)
+        '
+        'tabpSummary
+        '
+        Me.tabpSummary.Size = New System.Drawing.Size(766, 286)
+        '
+        'tabpDetails
+        '
+        Me.tabpDetails.Size = New System.Drawing.Size(766, 286)
+        '
+        'bpnlTabPage
+        '
+        Me.bpnlTabPage.Controls.Add(Me.cboItem)
+        Me.bpnlTabPage.Controls.Add(Me.lblAccCode)
+        Me.bpnlTabPage.Controls.Add(Me.pnlData)
+        Me.bpnlTabPage.Controls.Add(Me.cboDepartment)
+        Me.bpnlTabPage.Controls.Add(Me.lblDepartment)
+        Me.bpnlTabPage.Controls.Add(Me.cboLocation)
+        Me.bpnlTabPage.Controls.Add(Me.lblLocation)
+        Me.bpnlTabPage.Controls.Add(Me.cboBizSource)
+        Me.bpnlTabPage.Controls.Add(Me.lblBizSource)
+        Me.bpnlTabPage.Controls.Add(Me.txtYear)
+        Me.bpnlTabPage.Controls.Add(Me.cboPeriod)
+        Me.bpnlTabPage.Controls.Add(Me.lblPeriod)
+        Me.bpnlTabPage.Controls.Add(Me.lblFinancialYear)
+        Me.bpnlTabPage.Controls.Add(Me.lblRuleLine)
+        Me.bpnlTabPage.Controls.Add(Me.lblRule)
+        Me.bpnlTabPage.Size = New System.Drawing.Size(760, 280)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.tlbBsForm, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblRule, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblRuleLine, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblFinancialYear, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblPeriod, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboPeriod, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.txtYear, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblBizSource, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboBizSource, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblLocation, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboLocation, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblDepartment, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboDepartment, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.pnlData, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblAccCode, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboItem, 0)
+        '
+        'tlbBsForm
+        '
+        Me.tlbBsForm.Size = New System.Drawing.Size(760, 25)
+        Me.tlbBsForm.TabIndex = 16
+        '
+        'bpnlBsForm
+        '
+        Me.bpnlBsForm.Size = New System.Drawing.Size(774, 312)
+        '
+        'dgvSummary
+        '
+        Me.dgvSummary.AddFormDescription = "Double Deduction/ Tax Exempt Income/ Other Deduction (Permanent Difference)"
+        Me.dgvSummary.AddFormName = "Double Deduction/ Tax Exempt Income/ Other Deduction (Permanent Difference)"
+        Me.dgvSummary.DGVTitle = "Double Deduction/ Tax Exempt Income/ Other Deduction (Permanent Difference)"
+        Me.dgvSummary.Size = New System.Drawing.Size(760, 280)
+        '
+        'lblRuleLine
+        '
+        Me.lblRuleLine.AutoSize = True
+        Me.lblRuleLine.ForeColor = System.Drawing.Color.DimGray
+        Me.lblRuleLine.Location = New System.Drawing.Point(536, 36)
+        Me.lblRuleLine.Name = "lblRuleLine"
+        Me.lblRuleLine.Size = New System.Drawing.Size(205, 13)
+        Me.lblRuleLine.TabIndex = 2
+        Me.lblRuleLine.Text = "_________________________________"
+        '
+        'lblRule
+        '
+        Me.lblRule.AutoSize = True
+        Me.lblRule.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblRule.ForeColor = System.Drawing.Color.MidnightBlue
+        Me.lblRule.Location = New System.Drawing.Point(8, 36)
+        Me.lblRule.Name = "lblRule"
+        Me.lblRule.Size = New System.Drawing.Size(522, 15)
+        Me.lblRule.TabIndex = 1
+        Me.lblRule.Text = "Double Deduction/ Tax Exempt Income/ Other Deduction (Permanent Difference)"
+        '
+        'cboItem
+        '
+        Me.cboItem.AddFormDescription = Nothing
+        Me.cboItem.AddFormName = Nothing
+        Me.cboItem.AllowTextValidating = True
+        Me.cboItem.assemblyName = Nothing
+        Me.cboItem.BackColor = System.Drawing.Color.Transparent
+        Me.cboItem.ConnectionString = Nothing
+        Me.cboItem.DataType = CType(0, DrateTix.FMerge_LookUp.intDataType)
+        Me.cboItem.DecimalPoint = 0
+        Me.cboItem.IncludeField = Nothing
+        Me.cboItem.IncludeID = False
+        Me.cboItem.Location = New System.Drawing.Point(231, 113)
+        Me.cboItem.LookupDataBinding = Nothing
+        Me.cboItem.MaxLength = Nothing
+        Me.cboItem.Name = "cboItem"
+        Me.cboItem.OrderBy = Nothing
+        Me.cboItem.QuerryType = CType(0, DrateTix.FMerge_LookUp.intQuerryType)
+        Me.cboItem.ReturnValue = Nothing
+        Me.cboItem.RowsPerPage = 0
+        Me.cboItem.SetQuerry = Nothing
+        Me.cboItem.Size = New System.Drawing.Size(350, 21)
+        Me.cboItem.StarRankingField = Nothing
+        Me.cboItem.TabIndex = 8
+        Me.cboItem.Tag = ""
+        Me.cboItem.WhereClause = Nothing
+        '
+        'lblAccCode
+        '
+        Me.lblAccCode.AutoSize = True
+        Me.lblAccCode.BackColor = System.Drawing.Color.Transparent
+        Me.lblAccCode.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblAccCode.Location = New System.Drawing.Point(61, 115)
+        Me.lblAccCode.Name = "lblAccCode"
+        Me.lblAccCode.Size = New System.Drawing.Size(96, 15)
+        Me.lblAccCode.TabIndex = 7
+        Me.lblAccCode.Text = "Item Description"
+        '
+        'pnlData
+        '
+        Me.pnlData.Controls.Add(Me.lblAmt)
+        Me.pnlData.Controls.Add(Me.txtAmt)
+        Me.pnlData.Location = New System.Drawing.Point(33, 216)
+        Me.pnlData.Name = "pnlData"
+        Me.pnlData.Size = New System.Drawing.Size(552, 47)
+        Me.pnlData.TabIndex = 15
+        '
+        'lblAmt
+        '
+        Me.lblAmt.AutoSize = True
+        Me.lblAmt.BackColor = System.Drawing.Color.Transparent
+        Me.lblAmt.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblAmt.Location = New System.Drawing.Point(28, 10)
+        Me.lblAmt.Name = "lblAmt"
+        Me.lblAmt.Size = New System.Drawing.Size(49, 15)
+        Me.lblAmt.TabIndex = 1
+        Me.lblAmt.Text = "Amount"
+        '
+        'txtAmt
+        '
+        Me.txtAmt.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeNumberNotAllow
+        Me.txtAmt.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtAmt.DecimalPoint = 0
+        Me.txtAmt.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtAmt.Location = New System.Drawing.Point(196, 7)
+        Me.txtAmt.Name = "txtAmt"
+        Me.txtAmt.Size = New System.Drawing.Size(232, 21)
+        Me.txtAmt.TabIndex = 2
+        Me.txtAmt.Text = "0"
+        Me.txtAmt.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'cboDepartment
+        '
+        Me.cboDepartment.AddFormDescription = Nothing
+        Me.cboDepartment.AddFormName = Nothing
+        Me.cboDepartment.AllowTextValidating = True
+        Me.cboDepartment.assemblyName = Nothing
+        Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
+        Me.cboDepartment.ConnectionString = Nothing
+        Me.cboDepartment.DataType = CType(0, DrateTix.FMerge_LookUp.intDataType)
+        Me.cboDepartment.DecimalPoint = 0
+        Me.cboDepartment.IncludeField = Nothing
+        Me.cboDepartment.IncludeID = False
+        Me.cboDepartment.Location = New System.Drawing.Point(231, 191)
+        Me.cboDepartment.LookupDataBinding = Nothing
+        Me.cboDepartment.MaxLength = Nothing
+        Me.cboDepartment.Name = "cboDepartment"
+        Me.cboDepartment.OrderBy = Nothing
+        Me.cboDepartment.QuerryType = CType(0, DrateTix.FMerge_LookUp.intQuerryType)
+        Me.cboDepartment.ReturnValue = Nothing
+        Me.cboDepartment.RowsPerPage = 0
+        Me.cboDepartment.SetQuerry = Nothing
+        Me.cboDepartment.Size = New System.Drawing.Size(350, 21)
+        Me.cboDepartment.StarRankingField = Nothing
+        Me.cboDepartment.TabIndex = 14
+        Me.cboDepartment.Tag = ""
+        Me.cboDepartment.WhereClause = Nothing
+        '
+        'lblDepartment
+        '
+        Me.lblDepartment.AutoSize = True
+        Me.lblDepartment.BackColor = System.Drawing.Color.Transparent
+        Me.lblDepartment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblDepartment.Location = New System.Drawing.Point(61, 194)
+        Me.lblDepartment.Name = "lblDepartment"
+        Me.lblDepartment.Size = New System.Drawing.Size(72, 15)
+        Me.lblDepartment.TabIndex = 13
+        Me.lblDepartment.Text = "Department"
+        '
+        'cboLocation
+        '
+        Me.cboLocation.AddFormDescription = Nothing
+        Me.cboLocation.AddFormName = Nothing
+        Me.cboLocation.AllowTextValidating = True
+        Me.cboLocation.assemblyName = Nothing
+        Me.cboLocation.BackColor = System.Drawing.Color.Transparent
+        Me.cboLocation.ConnectionString = Nothing
+        Me.cboLocation.DataType = CType(0, DrateTix.FMerge_LookUp.intDataType)
+        Me.cboLocation.DecimalPoint = 0
+        Me.cboLocation.IncludeField = Nothing
+        Me.cboLocation.IncludeID = False
+        Me.cboLocation.Location = New System.Drawing.Point(231, 165)
+        Me.cboLocation.LookupDataBinding = Nothing
+        Me.cboLocation.MaxLength = Nothing
+        Me.cboLocation.Name = "cboLocation"
+        Me.cboLocation.OrderBy = Nothing
+        Me.cboLocation.QuerryType = CType(0, DrateTix.FMerge_LookUp.intQuerryType)
+        Me.cboLocation.ReturnValue = Nothing
+        Me.cboLocation.RowsPerPage = 0
+        Me.cboLocation.SetQuerry = Nothing
+        Me.cboLocation.Size = New System.Drawing.Size(350, 21)
+        Me.cboLocation.StarRankingField = Nothing
+        Me.cboLocation.TabIndex = 12
+        Me.cboLocation.Tag = ""
+        Me.cboLocation.WhereClause = Nothing
+        '
+        'lblLocation
+        '
+        Me.lblLocation.AutoSize = True
+        Me.lblLocation.BackColor = System.Drawing.Color.Transparent
+        Me.lblLocation.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblLocation.Location = New System.Drawing.Point(61, 168)
+        Me.lblLocation.Name = "lblLocation"
+        Me.lblLocation.Size = New System.Drawing.Size(54, 15)
+        Me.lblLocation.TabIndex = 11
+        Me.lblLocation.Text = "Location"
+        '
+        'cboBizSource
+        '
+        Me.cboBizSource.AddFormDescription = Nothing
+        Me.cboBizSource.AddFormName = Nothing
+        Me.cboBizSource.AllowTextValidating = True
+        Me.cboBizSource.assemblyName = Nothing
+        Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
+        Me.cboBizSource.ConnectionString = Nothing
+        Me.cboBizSource.DataType = CType(0, DrateTix.FMerge_LookUp.intDataType)
+        Me.cboBizSource.DecimalPoint = 0
+        Me.cboBizSource.IncludeField = Nothing
+        Me.cboBizSource.IncludeID = False
+        Me.cboBizSource.Location = New System.Drawing.Point(231, 139)
+        Me.cboBizSource.LookupDataBinding = Nothing
+        Me.cboBizSource.MaxLength = Nothing
+        Me.cboBizSource.Name = "cboBizSource"
+        Me.cboBizSource.OrderBy = Nothing
+        Me.cboBizSource.QuerryType = CType(0, DrateTix.FMerge_LookUp.intQuerryType)
+        Me.cboBizSource.ReturnValue = Nothing
+        Me.cboBizSource.RowsPerPage = 0
+        Me.cboBizSource.SetQuerry = Nothing
+        Me.cboBizSource.Size = New System.Drawing.Size(350, 21)
+        Me.cboBizSource.StarRankingField = Nothing
+        Me.cboBizSource.TabIndex = 10
+        Me.cboBizSource.Tag = ""
+        Me.cboBizSource.WhereClause = Nothing
+        '
+        'lblBizSource
+        '
+        Me.lblBizSource.AutoSize = True
+        Me.lblBizSource.BackColor = System.Drawing.Color.Transparent
+        Me.lblBizSource.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblBizSource.Location = New System.Drawing.Point(61, 142)
+        Me.lblBizSource.Name = "lblBizSource"
+        Me.lblBizSource.Size = New System.Drawing.Size(99, 15)
+        Me.lblBizSource.TabIndex = 9
+        Me.lblBizSource.Text = "Business Source"
+        '
+        'txtYear
+        '
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Others
+        Me.txtYear.Enabled = False
+        Me.txtYear.Location = New System.Drawing.Point(231, 62)
+        Me.txtYear.Name = "txtYear"
+        Me.txtYear.ReadOnly = True
+        Me.txtYear.Size = New System.Drawing.Size(232, 20)
+        Me.txtYear.TabIndex = 4
+        '
+        'cboPeriod
+        '
+        Me.cboPeriod.AddFormDescription = Nothing
+        Me.cboPeriod.AddFormName = Nothing
+        Me.cboPeriod.AllowTextValidating = True
+        Me.cboPeriod.assemblyName = Nothing
+        Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
+        Me.cboPeriod.ConnectionString = Nothing
+        Me.cboPeriod.DataType = CType(0, DrateTix.FMerge_LookUp.intDataType)
+        Me.cboPeriod.DecimalPoint = 0
+        Me.cboPeriod.IncludeField = Nothing
+        Me.cboPeriod.IncludeID = False
+        Me.cboPeriod.Location = New System.Drawing.Point(231, 87)
+        Me.cboPeriod.LookupDataBinding = Nothing
+        Me.cboPeriod.MaxLength = Nothing
+        Me.cboPeriod.Name = "cboPeriod"
+        Me.cboPeriod.OrderBy = Nothing
+        Me.cboPeriod.QuerryType = CType(0, DrateTix.FMerge_LookUp.intQuerryType)
+        Me.cboPeriod.ReturnValue = Nothing
+        Me.cboPeriod.RowsPerPage = 0
+        Me.cboPeriod.SetQuerry = Nothing
+        Me.cboPeriod.Size = New System.Drawing.Size(232, 21)
+        Me.cboPeriod.StarRankingField = Nothing
+        Me.cboPeriod.TabIndex = 6
+        Me.cboPeriod.WhereClause = Nothing
+        '
+        'lblPeriod
+        '
+        Me.lblPeriod.AutoSize = True
+        Me.lblPeriod.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblPeriod.Location = New System.Drawing.Point(61, 90)
+        Me.lblPeriod.Name = "lblPeriod"
+        Me.lblPeriod.Size = New System.Drawing.Size(96, 15)
+        Me.lblPeriod.TabIndex = 5
+        Me.lblPeriod.Text = "Financial Period"
+        '
+        'lblFinancialYear
+        '
+        Me.lblFinancialYear.AutoSize = True
+        Me.lblFinancialYear.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblFinancialYear.Location = New System.Drawing.Point(61, 64)
+        Me.lblFinancialYear.Name = "lblFinancialYear"
+        Me.lblFinancialYear.Size = New System.Drawing.Size(85, 15)
+        Me.lblFinancialYear.TabIndex = 3
+        Me.lblFinancialYear.Text = "Financial Year"
+        '
+        'Trx_AR_DoubleDeductNonTaxPD
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(774, 312)
+        Me.Name = "Trx_AR_DoubleDeductNonTaxPD"
+        Me.Text = "Trx_AR_DoubleDeductNonTaxPD"
+        Me.tabInfomation.ResumeLayout(False)
+        Me.tabpSummary.ResumeLayout(False)
+        Me.tabpDetails.ResumeLayout(False)
+        Me.bpnlTabPage.ResumeLayout(False)
+        Me.bpnlTabPage.PerformLayout()
+        Me.bpnlBsForm.ResumeLayout(False)
+        Me.pnlData.ResumeLayout(False)
+        Me.pnlData.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lblRuleLine As System.Windows.Forms.Label
+    Friend WithEvents lblRule As System.Windows.Forms.Label
+    Friend WithEvents cboItem As DrateTix.FMerge_LookUp
+    Friend WithEvents lblAccCode As System.Windows.Forms.Label
+    Friend WithEvents pnlData As System.Windows.Forms.Panel
+    Friend WithEvents lblAmt As System.Windows.Forms.Label
+    Friend WithEvents txtAmt As DrateTix.FMerge_NumberBox
+    Friend WithEvents cboDepartment As DrateTix.FMerge_LookUp
+    Friend WithEvents lblDepartment As System.Windows.Forms.Label
+    Friend WithEvents cboLocation As DrateTix.FMerge_LookUp
+    Friend WithEvents lblLocation As System.Windows.Forms.Label
+    Friend WithEvents cboBizSource As DrateTix.FMerge_LookUp
+    Friend WithEvents lblBizSource As System.Windows.Forms.Label
+    Friend WithEvents txtYear As DrateTix.FMerge_TextBox
+    Friend WithEvents cboPeriod As DrateTix.FMerge_LookUp
+    Friend WithEvents lblPeriod As System.Windows.Forms.Label
+    Friend WithEvents lblFinancialYear As System.Windows.Forms.Label
+End Class

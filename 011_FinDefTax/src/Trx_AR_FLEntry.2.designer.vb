@@ -1,0 +1,60 @@
+Partial Class Trx_AR_FLEntry
+    Inherits bsForm
+
+    Friend WithEvents lblRuleLine As System.Windows.Forms.Label
+    Friend WithEvents lblRule As System.Windows.Forms.Label
+    Friend WithEvents txtYear As DrateTix.FMerge_TextBox
+    Friend WithEvents chkFilterOption As System.Windows.Forms.CheckBox
+    Friend WithEvents cboAssetItem As DrateTix.FMerge_LookUp
+    Friend WithEvents cboSubCat As DrateTix.FMerge_LookUp
+    Friend WithEvents cboMainCat As DrateTix.FMerge_LookUp
+    Friend WithEvents cboAssetType As DrateTix.FMerge_LookUp
+    Friend WithEvents cboPeriod As DrateTix.FMerge_LookUp
+    Friend WithEvents lblSubCat As System.Windows.Forms.Label
+    Friend WithEvents lblAssetType As System.Windows.Forms.Label
+    Friend WithEvents lblItem As System.Windows.Forms.Label
+    Friend WithEvents lblMainCat As System.Windows.Forms.Label
+    Friend WithEvents lblPeriod As System.Windows.Forms.Label
+    Friend WithEvents lblFinancialYear As System.Windows.Forms.Label
+    Friend WithEvents TabControlDetail As System.Windows.Forms.TabControl
+    Friend WithEvents tabpPrincipal As System.Windows.Forms.TabPage
+    Friend WithEvents txtPrincipleTotalBalCF As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleTotalSettlement As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleNonQualifyingBalCF As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleNonQualifyingSettlement As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleQualifyingAddition As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleNonQualifyingAddition As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleTotalAddition As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleTotalRepayment As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleQualifyingSettlement As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleQualifyingBalCF As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleNonQualifyingRepayment As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleQualifyingBalBF As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleTotalHistAdj As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleNonQualifyingHistAdj As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleQualifyingHistAdj As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleTotalBalBF As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleNonQualifyingBalBF As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtPrincipleQualifyingRepayment As DrateTix.FMerge_NumberBox
+    Friend WithEvents lblPrincipleTotal As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleNonQualifying As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleQualifying As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleSettlement As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleBalCf As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleAddition As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleBalBf As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleRepayment As System.Windows.Forms.Label
+    Friend WithEvents lblPrincipleHistAdj As System.Windows.Forms.Label
+    Friend WithEvents tabpInterest As System.Windows.Forms.TabPage
+    Friend WithEvents txtInterestTotalSettlement As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestTotalRepayment As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestNonQualifyingSettlement As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestNonQualifyingRepayment As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestQualifyingAddition As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestNonQualifyingAddition As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestTotalAddition As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestQualifyingRepayment As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestQualifyingSettlement As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtInterestQualifingBalBF As DrateTix.FMerge_NumberBox
+
+End Class

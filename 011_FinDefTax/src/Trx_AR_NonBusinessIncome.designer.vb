@@ -1,0 +1,614 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Trx_AR_NonBusinessIncome
+    Inherits FinDefTax.bsForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblRuleLine = New System.Windows.Forms.Label
+        Me.lblRule = New System.Windows.Forms.Label
+        Me.cboItem = New DrateTix.FMerge_LookUp
+        Me.lblAccCode = New System.Windows.Forms.Label
+        Me.pnlData = New System.Windows.Forms.Panel
+        Me.lblTaxable = New System.Windows.Forms.Label
+        Me.txtBFCurrent = New DrateTix.FMerge_NumberBox
+        Me.txtCurrent = New DrateTix.FMerge_NumberBox
+        Me.txtCurrentTotal = New DrateTix.FMerge_NumberBox
+        Me.lblTotal = New System.Windows.Forms.Label
+        Me.lblBF = New System.Windows.Forms.Label
+        Me.lblCurrent = New System.Windows.Forms.Label
+        Me.lblClosingBalance = New System.Windows.Forms.Label
+        Me.txtTaxable = New DrateTix.FMerge_NumberBox
+        Me.lblIncome = New System.Windows.Forms.Label
+        Me.txtClosingBalance = New DrateTix.FMerge_NumberBox
+        Me.lblBalanceBF = New System.Windows.Forms.Label
+        Me.txtBalanceBF = New DrateTix.FMerge_NumberBox
+        Me.lblHistoricalAdjustment = New System.Windows.Forms.Label
+        Me.txtHistoricalAdjustment = New DrateTix.FMerge_NumberBox
+        Me.cboDepartment = New DrateTix.FMerge_LookUp
+        Me.lblDepartment = New System.Windows.Forms.Label
+        Me.cboLocation = New DrateTix.FMerge_LookUp
+        Me.lblLocation = New System.Windows.Forms.Label
+        Me.cboBizSource = New DrateTix.FMerge_LookUp
+        Me.lblBizSource = New System.Windows.Forms.Label
+        Me.txtYear = New DrateTix.FMerge_TextBox
+        Me.cboPeriod = New DrateTix.FMerge_LookUp
+        Me.lblPeriod = New System.Windows.Forms.Label
+        Me.lblFinancialYear = New System.Windows.Forms.Label
+        Me.tabInfomation.SuspendLayout()
+        Me.tabpSummary.SuspendLayout()
+        Me.tabpDetails.SuspendLayout()
+        Me.bpnlTabPage.SuspendLayout()
+        Me.bpnlBsForm.SuspendLayout()
+        Me.pnlData.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'tabInfomation
+        '
+        Me.tabInfomation.Size = New System.Drawing.Size(774, 462)
+        '
+        'tabpSummary
+        '
+        Me.tabpSummary.Size = New System.Drawing.Size(766, 436)
+        '
+        'tabpDetails
+        '
+        Me.tabpDetails.Size = New System.Drawing.Size(766, 436)
+        '
+        'bpnlTabPage
+        '
+        Me.bpnlTabPage.Controls.Add(Me.cboItem)
+        Me.bpnlTabPage.Controls.Add(Me.lblAccCode)
+        Me.bpnlTabPage.Controls.Add(Me.pnlData)
+        Me.bpnlTabPage.Controls.Add(Me.cboDepartment)
+        Me.bpnlTabPage.Controls.Add(Me.lblDepartment)
+        Me.bpnlTabPage.Controls.Add(Me.cboLocation)
+        Me.bpnlTabPage.Controls.Add(Me.lblLocation)
+        Me.bpnlTabPage.Controls.Add(Me.cboBizSource)
+        Me.bpnlTabPage.Controls.Add(Me.lblBizSource)
+        Me.bpnlTabPage.Controls.Add(Me.txtYear)
+        Me.bpnlTabPage.Controls.Add(Me.cboPeriod)
+        Me.bpnlTabPage.Controls.Add(Me.lblPeriod)
+        Me.bpnlTabPage.Controls.Add(Me.lblFinancialYear)
+        Me.bpnlTabPage.Controls.Add(Me.lblRuleLine)
+        Me.bpnlTabPage.Controls.Add(Me.lblRule)
+        Me.bpnlTabPage.Size = New System.Drawing.Size(760, 430)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.tlbBsForm, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblRule, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblRuleLine, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblFinancialYear, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblPeriod, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboPeriod, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.txtYear, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblBizSource, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboBizSource, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblLocation, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboLocation, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblDepartment, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboDepartment, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.pnlData, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.lblAccCode, 0)
+        Me.bpnlTabPage.Controls.SetChildIndex(Me.cboItem, 0)
+        '
+        'tlbBsForm
+        '
+        Me.tlbBsForm.Size = New System.Drawing.Size(760, 25)
+        '
+        'bpnlBsForm
+        '
+        Me.bpnlBsForm.Size = New System.Drawing.Size(774, 462)
+        '
+        'dgvSummary
+        '
+        Me.dgvSummary.AddFormDescription = "Non-Business Income"
+        Me.dgvSummary.AddFormName = "Non-Business Income"
+        Me.dgvSummary.DGVTitle = "Non-Business Income"
+        Me.dgvSummary.Size = New System.Drawing.Size(760, 430)
+        '
+        'lblRuleLine
+        '
+        Me.lblRuleLine.AutoSize = True
+        Me.lblRuleLine.ForeColor = System.Drawing.Color.DarkGray
+        Me.lblRuleLine.Location = New System.Drawing.Point(163, 36)
+        Me.lblRuleLine.Name = "lblRuleLine"
+        Me.lblRuleLine.Size = New System.Drawing.Size(577, 13)
+        Me.lblRuleLine.TabIndex = 2
+        Me.lblRuleLine.Text = "_______________________________________________________________________________________________"
+        '
+        'lblRule
+        '
+        Me.lblRule.AutoSize = True
+        Me.lblRule.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblRule.ForeColor = System.Drawing.Color.MidnightBlue
+        Me.lblRule.Location = New System.Drawing.Point(8, 36)
+        Me.lblRule.Name = "lblRule"
+        Me.lblRule.Size = New System.Drawing.Size(147, 15)
+        Me.lblRule.TabIndex = 1
+        Me.lblRule.Text = "Non-Business Income"
+        '
+        'cboItem
+        '
+        Me.cboItem.AddFormDescription = Nothing
+        Me.cboItem.AddFormName = Nothing
+        Me.cboItem.AllowTextValidating = True
+        Me.cboItem.assemblyName = Nothing
+        Me.cboItem.BackColor = System.Drawing.Color.Transparent
+        Me.cboItem.ConnectionString = Nothing
+        Me.cboItem.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboItem.DecimalPoint = 0
+        Me.cboItem.IncludeField = Nothing
+        Me.cboItem.IncludeID = False
+        Me.cboItem.Location = New System.Drawing.Point(218, 110)
+        Me.cboItem.LookupDataBinding = Nothing
+        Me.cboItem.MaxLength = Nothing
+        Me.cboItem.Name = "cboItem"
+        Me.cboItem.OrderBy = Nothing
+        Me.cboItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboItem.ReturnValue = Nothing
+        Me.cboItem.RowsPerPage = 0
+        Me.cboItem.SetQuerry = Nothing
+        Me.cboItem.Size = New System.Drawing.Size(350, 21)
+        Me.cboItem.StarRankingField = Nothing
+        Me.cboItem.TabIndex = 21
+        Me.cboItem.Tag = ""
+        Me.cboItem.WhereClause = Nothing
+        '
+        'lblAccCode
+        '
+        Me.lblAccCode.AutoSize = True
+        Me.lblAccCode.BackColor = System.Drawing.Color.Transparent
+        Me.lblAccCode.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblAccCode.Location = New System.Drawing.Point(48, 112)
+        Me.lblAccCode.Name = "lblAccCode"
+        Me.lblAccCode.Size = New System.Drawing.Size(96, 15)
+        Me.lblAccCode.TabIndex = 20
+        Me.lblAccCode.Text = "Item Description"
+        '
+        'pnlData
+        '
+        Me.pnlData.Controls.Add(Me.lblTaxable)
+        Me.pnlData.Controls.Add(Me.txtBFCurrent)
+        Me.pnlData.Controls.Add(Me.txtCurrent)
+        Me.pnlData.Controls.Add(Me.txtCurrentTotal)
+        Me.pnlData.Controls.Add(Me.lblTotal)
+        Me.pnlData.Controls.Add(Me.lblBF)
+        Me.pnlData.Controls.Add(Me.lblCurrent)
+        Me.pnlData.Controls.Add(Me.lblClosingBalance)
+        Me.pnlData.Controls.Add(Me.txtTaxable)
+        Me.pnlData.Controls.Add(Me.lblIncome)
+        Me.pnlData.Controls.Add(Me.txtClosingBalance)
+        Me.pnlData.Controls.Add(Me.lblBalanceBF)
+        Me.pnlData.Controls.Add(Me.txtBalanceBF)
+        Me.pnlData.Controls.Add(Me.lblHistoricalAdjustment)
+        Me.pnlData.Controls.Add(Me.txtHistoricalAdjustment)
+        Me.pnlData.Location = New System.Drawing.Point(20, 213)
+        Me.pnlData.Name = "pnlData"
+        Me.pnlData.Size = New System.Drawing.Size(686, 200)
+        Me.pnlData.TabIndex = 28
+        '
+        'lblTaxable
+        '
+        Me.lblTaxable.AutoSize = True
+        Me.lblTaxable.BackColor = System.Drawing.Color.Transparent
+        Me.lblTaxable.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblTaxable.Location = New System.Drawing.Point(28, 149)
+        Me.lblTaxable.Name = "lblTaxable"
+        Me.lblTaxable.Size = New System.Drawing.Size(190, 15)
+        Me.lblTaxable.TabIndex = 14
+        Me.lblTaxable.Text = "Taxable Income For Year To Date"
+        '
+        'txtBFCurrent
+        '
+        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
+        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtBFCurrent.DecimalPoint = 0
+        Me.txtBFCurrent.Enabled = False
+        Me.txtBFCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtBFCurrent.Location = New System.Drawing.Point(254, 92)
+        Me.txtBFCurrent.Name = "txtBFCurrent"
+        Me.txtBFCurrent.ReadOnly = True
+        Me.txtBFCurrent.Size = New System.Drawing.Size(130, 21)
+        Me.txtBFCurrent.TabIndex = 9
+        Me.txtBFCurrent.Text = "0"
+        Me.txtBFCurrent.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'txtCurrent
+        '
+        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
+        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtCurrent.DecimalPoint = 0
+        Me.txtCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtCurrent.Location = New System.Drawing.Point(397, 92)
+        Me.txtCurrent.Name = "txtCurrent"
+        Me.txtCurrent.Size = New System.Drawing.Size(130, 21)
+        Me.txtCurrent.TabIndex = 10
+        Me.txtCurrent.Text = "0"
+        Me.txtCurrent.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'txtCurrentTotal
+        '
+        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
+        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtCurrentTotal.DecimalPoint = 0
+        Me.txtCurrentTotal.Enabled = False
+        Me.txtCurrentTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtCurrentTotal.Location = New System.Drawing.Point(540, 92)
+        Me.txtCurrentTotal.Name = "txtCurrentTotal"
+        Me.txtCurrentTotal.ReadOnly = True
+        Me.txtCurrentTotal.Size = New System.Drawing.Size(130, 21)
+        Me.txtCurrentTotal.TabIndex = 11
+        Me.txtCurrentTotal.Text = "0"
+        Me.txtCurrentTotal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'lblTotal
+        '
+        Me.lblTotal.BackColor = System.Drawing.Color.RoyalBlue
+        Me.lblTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTotal.ForeColor = System.Drawing.SystemColors.ButtonFace
+        Me.lblTotal.Location = New System.Drawing.Point(540, 61)
+        Me.lblTotal.Name = "lblTotal"
+        Me.lblTotal.Size = New System.Drawing.Size(130, 25)
+        Me.lblTotal.TabIndex = 7
+        Me.lblTotal.Text = "Total"
+        Me.lblTotal.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblBF
+        '
+        Me.lblBF.BackColor = System.Drawing.Color.RoyalBlue
+        Me.lblBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblBF.ForeColor = System.Drawing.SystemColors.ButtonFace
+        Me.lblBF.Location = New System.Drawing.Point(254, 61)
+        Me.lblBF.Name = "lblBF"
+        Me.lblBF.Size = New System.Drawing.Size(130, 25)
+        Me.lblBF.TabIndex = 5
+        Me.lblBF.Text = "B/F"
+        Me.lblBF.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblCurrent
+        '
+        Me.lblCurrent.BackColor = System.Drawing.Color.RoyalBlue
+        Me.lblCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblCurrent.ForeColor = System.Drawing.SystemColors.ButtonFace
+        Me.lblCurrent.Location = New System.Drawing.Point(397, 61)
+        Me.lblCurrent.Name = "lblCurrent"
+        Me.lblCurrent.Size = New System.Drawing.Size(130, 25)
+        Me.lblCurrent.TabIndex = 6
+        Me.lblCurrent.Text = "Current"
+        Me.lblCurrent.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblClosingBalance
+        '
+        Me.lblClosingBalance.AutoSize = True
+        Me.lblClosingBalance.BackColor = System.Drawing.Color.Transparent
+        Me.lblClosingBalance.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblClosingBalance.Location = New System.Drawing.Point(28, 122)
+        Me.lblClosingBalance.Name = "lblClosingBalance"
+        Me.lblClosingBalance.Size = New System.Drawing.Size(135, 15)
+        Me.lblClosingBalance.TabIndex = 12
+        Me.lblClosingBalance.Text = "Closing Balance Dr/(Cr)"
+        '
+        'txtTaxable
+        '
+        Me.txtTaxable.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
+        Me.txtTaxable.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtTaxable.DecimalPoint = 0
+        Me.txtTaxable.Enabled = False
+        Me.txtTaxable.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtTaxable.Location = New System.Drawing.Point(540, 146)
+        Me.txtTaxable.Name = "txtTaxable"
+        Me.txtTaxable.ReadOnly = True
+        Me.txtTaxable.Size = New System.Drawing.Size(130, 21)
+        Me.txtTaxable.TabIndex = 15
+        Me.txtTaxable.Text = "0"
+        Me.txtTaxable.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'lblIncome
+        '
+        Me.lblIncome.AutoSize = True
+        Me.lblIncome.BackColor = System.Drawing.Color.Transparent
+        Me.lblIncome.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblIncome.Location = New System.Drawing.Point(28, 95)
+        Me.lblIncome.Name = "lblIncome"
+        Me.lblIncome.Size = New System.Drawing.Size(151, 15)
+        Me.lblIncome.TabIndex = 8
+        Me.lblIncome.Text = "Income For Current Period"
+        '
+        'txtClosingBalance
+        '
+        Me.txtClosingBalance.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
+        Me.txtClosingBalance.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtClosingBalance.DecimalPoint = 0
+        Me.txtClosingBalance.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtClosingBalance.Location = New System.Drawing.Point(540, 119)
+        Me.txtClosingBalance.Name = "txtClosingBalance"
+        Me.txtClosingBalance.Size = New System.Drawing.Size(130, 21)
+        Me.txtClosingBalance.TabIndex = 13
+        Me.txtClosingBalance.Text = "0"
+        Me.txtClosingBalance.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'lblBalanceBF
+        '
+        Me.lblBalanceBF.AutoSize = True
+        Me.lblBalanceBF.BackColor = System.Drawing.Color.Transparent
+        Me.lblBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblBalanceBF.Location = New System.Drawing.Point(28, 37)
+        Me.lblBalanceBF.Name = "lblBalanceBF"
+        Me.lblBalanceBF.Size = New System.Drawing.Size(73, 15)
+        Me.lblBalanceBF.TabIndex = 3
+        Me.lblBalanceBF.Text = "Balance B/F"
+        '
+        'txtBalanceBF
+        '
+        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
+        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtBalanceBF.DecimalPoint = 0
+        Me.txtBalanceBF.Enabled = False
+        Me.txtBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtBalanceBF.Location = New System.Drawing.Point(540, 34)
+        Me.txtBalanceBF.Name = "txtBalanceBF"
+        Me.txtBalanceBF.ReadOnly = True
+        Me.txtBalanceBF.Size = New System.Drawing.Size(130, 21)
+        Me.txtBalanceBF.TabIndex = 4
+        Me.txtBalanceBF.Text = "0"
+        Me.txtBalanceBF.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'lblHistoricalAdjustment
+        '
+        Me.lblHistoricalAdjustment.AutoSize = True
+        Me.lblHistoricalAdjustment.BackColor = System.Drawing.Color.Transparent
+        Me.lblHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblHistoricalAdjustment.Location = New System.Drawing.Point(28, 11)
+        Me.lblHistoricalAdjustment.Name = "lblHistoricalAdjustment"
+        Me.lblHistoricalAdjustment.Size = New System.Drawing.Size(119, 15)
+        Me.lblHistoricalAdjustment.TabIndex = 1
+        Me.lblHistoricalAdjustment.Text = "HistoricalAdjustment"
+        '
+        'txtHistoricalAdjustment
+        '
+        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
+        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtHistoricalAdjustment.DecimalPoint = 0
+        Me.txtHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtHistoricalAdjustment.Location = New System.Drawing.Point(540, 7)
+        Me.txtHistoricalAdjustment.Name = "txtHistoricalAdjustment"
+        Me.txtHistoricalAdjustment.Size = New System.Drawing.Size(130, 21)
+        Me.txtHistoricalAdjustment.TabIndex = 2
+        Me.txtHistoricalAdjustment.Text = "0"
+        Me.txtHistoricalAdjustment.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'cboDepartment
+        '
+        Me.cboDepartment.AddFormDescription = Nothing
+        Me.cboDepartment.AddFormName = Nothing
+        Me.cboDepartment.AllowTextValidating = True
+        Me.cboDepartment.assemblyName = Nothing
+        Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
+        Me.cboDepartment.ConnectionString = Nothing
+        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboDepartment.DecimalPoint = 0
+        Me.cboDepartment.IncludeField = Nothing
+        Me.cboDepartment.IncludeID = False
+        Me.cboDepartment.Location = New System.Drawing.Point(218, 188)
+        Me.cboDepartment.LookupDataBinding = Nothing
+        Me.cboDepartment.MaxLength = Nothing
+        Me.cboDepartment.Name = "cboDepartment"
+        Me.cboDepartment.OrderBy = Nothing
+        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboDepartment.ReturnValue = Nothing
+        Me.cboDepartment.RowsPerPage = 0
+        Me.cboDepartment.SetQuerry = Nothing
+        Me.cboDepartment.Size = New System.Drawing.Size(350, 21)
+        Me.cboDepartment.StarRankingField = Nothing
+        Me.cboDepartment.TabIndex = 27
+        Me.cboDepartment.Tag = ""
+        Me.cboDepartment.WhereClause = Nothing
+        '
+        'lblDepartment
+        '
+        Me.lblDepartment.AutoSize = True
+        Me.lblDepartment.BackColor = System.Drawing.Color.Transparent
+        Me.lblDepartment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblDepartment.Location = New System.Drawing.Point(48, 191)
+        Me.lblDepartment.Name = "lblDepartment"
+        Me.lblDepartment.Size = New System.Drawing.Size(72, 15)
+        Me.lblDepartment.TabIndex = 26
+        Me.lblDepartment.Text = "Department"
+        '
+        'cboLocation
+        '
+        Me.cboLocation.AddFormDescription = Nothing
+        Me.cboLocation.AddFormName = Nothing
+        Me.cboLocation.AllowTextValidating = True
+        Me.cboLocation.assemblyName = Nothing
+        Me.cboLocation.BackColor = System.Drawing.Color.Transparent
+        Me.cboLocation.ConnectionString = Nothing
+        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboLocation.DecimalPoint = 0
+        Me.cboLocation.IncludeField = Nothing
+        Me.cboLocation.IncludeID = False
+        Me.cboLocation.Location = New System.Drawing.Point(218, 162)
+        Me.cboLocation.LookupDataBinding = Nothing
+        Me.cboLocation.MaxLength = Nothing
+        Me.cboLocation.Name = "cboLocation"
+        Me.cboLocation.OrderBy = Nothing
+        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboLocation.ReturnValue = Nothing
+        Me.cboLocation.RowsPerPage = 0
+        Me.cboLocation.SetQuerry = Nothing
+        Me.cboLocation.Size = New System.Drawing.Size(350, 21)
+        Me.cboLocation.StarRankingField = Nothing
+        Me.cboLocation.TabIndex = 25
+        Me.cboLocation.Tag = ""
+        Me.cboLocation.WhereClause = Nothing
+        '
+        'lblLocation
+        '
+        Me.lblLocation.AutoSize = True
+        Me.lblLocation.BackColor = System.Drawing.Color.Transparent
+        Me.lblLocation.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblLocation.Location = New System.Drawing.Point(48, 165)
+        Me.lblLocation.Name = "lblLocation"
+        Me.lblLocation.Size = New System.Drawing.Size(54, 15)
+        Me.lblLocation.TabIndex = 24
+        Me.lblLocation.Text = "Location"
+        '
+        'cboBizSource
+        '
+        Me.cboBizSource.AddFormDescription = Nothing
+        Me.cboBizSource.AddFormName = Nothing
+        Me.cboBizSource.AllowTextValidating = True
+        Me.cboBizSource.assemblyName = Nothing
+        Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
+        Me.cboBizSource.ConnectionString = Nothing
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboBizSource.DecimalPoint = 0
+        Me.cboBizSource.IncludeField = Nothing
+        Me.cboBizSource.IncludeID = False
+        Me.cboBizSource.Location = New System.Drawing.Point(218, 136)
+        Me.cboBizSource.LookupDataBinding = Nothing
+        Me.cboBizSource.MaxLength = Nothing
+        Me.cboBizSource.Name = "cboBizSource"
+        Me.cboBizSource.OrderBy = Nothing
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboBizSource.ReturnValue = Nothing
+        Me.cboBizSource.RowsPerPage = 0
+        Me.cboBizSource.SetQuerry = Nothing
+        Me.cboBizSource.Size = New System.Drawing.Size(350, 21)
+        Me.cboBizSource.StarRankingField = Nothing
+        Me.cboBizSource.TabIndex = 23
+        Me.cboBizSource.Tag = ""
+        Me.cboBizSource.WhereClause = Nothing
+        '
+        'lblBizSource
+        '
+        Me.lblBizSource.AutoSize = True
+        Me.lblBizSource.BackColor = System.Drawing.Color.Transparent
+        Me.lblBizSource.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblBizSource.Location = New System.Drawing.Point(48, 139)
+        Me.lblBizSource.Name = "lblBizSource"
+        Me.lblBizSource.Size = New System.Drawing.Size(99, 15)
+        Me.lblBizSource.TabIndex = 22
+        Me.lblBizSource.Text = "Business Source"
+        '
+        'txtYear
+        '
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtYear.Enabled = False
+        Me.txtYear.Location = New System.Drawing.Point(218, 59)
+        Me.txtYear.Name = "txtYear"
+        Me.txtYear.ReadOnly = True
+        Me.txtYear.Size = New System.Drawing.Size(232, 20)
+        Me.txtYear.TabIndex = 17
+        '
+        'cboPeriod
+        '
+        Me.cboPeriod.AddFormDescription = Nothing
+        Me.cboPeriod.AddFormName = Nothing
+        Me.cboPeriod.AllowTextValidating = True
+        Me.cboPeriod.assemblyName = Nothing
+        Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
+        Me.cboPeriod.ConnectionString = Nothing
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboPeriod.DecimalPoint = 0
+        Me.cboPeriod.IncludeField = Nothing
+        Me.cboPeriod.IncludeID = False
+        Me.cboPeriod.Location = New System.Drawing.Point(218, 84)
+        Me.cboPeriod.LookupDataBinding = Nothing
+        Me.cboPeriod.MaxLength = Nothing
+        Me.cboPeriod.Name = "cboPeriod"
+        Me.cboPeriod.OrderBy = Nothing
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboPeriod.ReturnValue = Nothing
+        Me.cboPeriod.RowsPerPage = 0
+        Me.cboPeriod.SetQuerry = Nothing
+        Me.cboPeriod.Size = New System.Drawing.Size(232, 21)
+        Me.cboPeriod.StarRankingField = Nothing
+        Me.cboPeriod.TabIndex = 19
+        Me.cboPeriod.WhereClause = Nothing
+        '
+        'lblPeriod
+        '
+        Me.lblPeriod.AutoSize = True
+        Me.lblPeriod.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblPeriod.Location = New System.Drawing.Point(48, 87)
+        Me.lblPeriod.Name = "lblPeriod"
+        Me.lblPeriod.Size = New System.Drawing.Size(96, 15)
+        Me.lblPeriod.TabIndex = 18
+        Me.lblPeriod.Text = "Financial Period"
+        '
+        'lblFinancialYear
+        '
+        Me.lblFinancialYear.AutoSize = True
+        Me.lblFinancialYear.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblFinancialYear.Location = New System.Drawing.Point(48, 61)
+        Me.lblFinancialYear.Name = "lblFinancialYear"
+        Me.lblFinancialYear.Size = New System.Drawing.Size(85, 15)
+        Me.lblFinancialYear.TabIndex = 16
+        Me.lblFinancialYear.Text = "Financial Year"
+        '
+        'Trx_AR_NonBusinessIncome
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(774, 462)
+        Me.Name = "Trx_AR_NonBusinessIncome"
+        Me.Text = "Trx_AR_NonBusinessIncome"
+        Me.tabInfomation.ResumeLayout(False)
+        Me.tabpSummary.ResumeLayout(False)
+        Me.tabpDetails.ResumeLayout(False)
+        Me.bpnlTabPage.ResumeLayout(False)
+        Me.bpnlTabPage.PerformLayout()
+        Me.bpnlBsForm.ResumeLayout(False)
+        Me.pnlData.ResumeLayout(False)
+        Me.pnlData.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lblRuleLine As System.Windows.Forms.Label
+    Friend WithEvents lblRule As System.Windows.Forms.Label
+    Friend WithEvents cboItem As DrateTix.FMerge_LookUp
+    Friend WithEvents lblAccCode As System.Windows.Forms.Label
+    Friend WithEvents pnlData As System.Windows.Forms.Panel
+    Friend WithEvents lblClosingBalance As System.Windows.Forms.Label
+    Friend WithEvents txtTaxable As DrateTix.FMerge_NumberBox
+    Friend WithEvents lblIncome As System.Windows.Forms.Label
+    Friend WithEvents txtClosingBalance As DrateTix.FMerge_NumberBox
+    Friend WithEvents lblBalanceBF As System.Windows.Forms.Label
+    Friend WithEvents txtBalanceBF As DrateTix.FMerge_NumberBox
+    Friend WithEvents lblHistoricalAdjustment As System.Windows.Forms.Label
+    Friend WithEvents txtHistoricalAdjustment As DrateTix.FMerge_NumberBox
+    Friend WithEvents cboDepartment As DrateTix.FMerge_LookUp
+    Friend WithEvents lblDepartment As System.Windows.Forms.Label
+    Friend WithEvents cboLocation As DrateTix.FMerge_LookUp
+    Friend WithEvents lblLocation As System.Windows.Forms.Label
+    Friend WithEvents cboBizSource As DrateTix.FMerge_LookUp
+    Friend WithEvents lblBizSource As System.Windows.Forms.Label
+    Friend WithEvents txtYear As DrateTix.FMerge_TextBox
+    Friend WithEvents cboPeriod As DrateTix.FMerge_LookUp
+    Friend WithEvents lblPeriod As System.Windows.Forms.Label
+    Friend WithEvents lblFinancialYear As System.Windows.Forms.Label
+    Friend WithEvents lblTaxable As System.Windows.Forms.Label
+    Friend WithEvents txtBFCurrent As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtCurrent As DrateTix.FMerge_NumberBox
+    Friend WithEvents txtCurrentTotal As DrateTix.FMerge_NumberBox
+    Friend WithEvents lblTotal As System.Windows.Forms.Label
+    Friend WithEvents lblBF As System.Windows.Forms.Label
+    Friend WithEvents lblCurrent As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,54 @@
+Partial Class Trx_BalancingAllowanceCharges
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblDateOfAcquisition As System.Windows.Forms.Label
+    Friend WithEvents lblItemDesc As System.Windows.Forms.Label
+    Friend WithEvents lblCatOfAsset As System.Windows.Forms.Label
+    Friend WithEvents dtDateOfAcquisition As FMergeControl.FMerge_DatePicker
+    Friend WithEvents chkClawback As FMergeControl.FMerge_CheckBox
+    Friend WithEvents dgBalancingAllowanceCharges As FMergeControl.FMerge_DataGridView
+    Friend WithEvents cmbPeriod As FMergeControl.FMerge_ComboBox
+    Friend WithEvents cmbFinancialYear As FMergeControl.FMerge_ComboBox
+    Friend WithEvents lblPeriod As System.Windows.Forms.Label
+    Friend WithEvents lblFinancialYear As System.Windows.Forms.Label
+    Friend WithEvents cmbCatOfAsset As FMergeControl.FMerge_ComboBox
+    Friend WithEvents tsBalAllChanges As System.Windows.Forms.ToolStrip
+    Friend WithEvents NewToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DeleteToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CloseToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tabpSummary As System.Windows.Forms.TabPage
+    Friend WithEvents tabpNewBABC As System.Windows.Forms.TabPage
+    Friend WithEvents txtQualiTWDV As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiTWDV As System.Windows.Forms.Label
+    Friend WithEvents txtQualiGainLoss As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiGainLoss As System.Windows.Forms.Label
+    Friend WithEvents txtQualiNetCarryingAmount As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiNetCarryingAmt As System.Windows.Forms.Label
+    Friend WithEvents lblQualiAccDepreciation As System.Windows.Forms.Label
+    Friend WithEvents txtQualiCost As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiCost As System.Windows.Forms.Label
+    Friend WithEvents txtQualiDisposal As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiDisposal As System.Windows.Forms.Label
+    Friend WithEvents txtQualiCapitalAllowance As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiCapitalAllowance As System.Windows.Forms.Label
+    Friend WithEvents txtQualiNotional As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiNotional As System.Windows.Forms.Label
+    Friend WithEvents txtBABC As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblQualiBABC As System.Windows.Forms.Label
+    Friend WithEvents lblNonQualifying As System.Windows.Forms.Label
+    Friend WithEvents lblQualifying As System.Windows.Forms.Label
+    Friend WithEvents lblDetails As System.Windows.Forms.Label
+    Friend WithEvents txtNonQualiBABC As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblNonQualiBABC As System.Windows.Forms.Label
+    Friend WithEvents txtNonQualiCapitalAllowance As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblNonQualiCapitalAllowance As System.Windows.Forms.Label
+    Friend WithEvents txtNonQualiNotional As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblNonQualiNotional As System.Windows.Forms.Label
+    Friend WithEvents txtNonQualiTWDV As FMergeControl.FMerge_NumberBox
+    Friend WithEvents lblNonQualiTWDV As System.Windows.Forms.Label
+    Friend WithEvents txtNonQualiGainLoss As FMergeControl.FMerge_NumberBox
+End Class
