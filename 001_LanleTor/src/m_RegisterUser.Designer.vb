@@ -19,7 +19,7 @@ Partial Class m_RegisterUser
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.DralaNor_Panel = New DralaNorControl.DralaNor_Panel
+        Me.DralaNor_Panel = New FMergeControl.FMerge_Panel
         Me.pnlUserInformation = New System.Windows.Forms.Panel
         Me.GrpCompleteDemo = New System.Windows.Forms.GroupBox
         Me.Label9 = New System.Windows.Forms.Label
@@ -29,10 +29,10 @@ Partial Class m_RegisterUser
         Me.Label8 = New System.Windows.Forms.Label
         Me.BtnGrpActivationOptionBack = New System.Windows.Forms.Button
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
-        Me.chkDemo = New DralaNorControl.DralaNor_CheckBoxThm
-        Me.chkSupport = New DralaNorControl.DralaNor_CheckBoxThm
-        Me.chkWeb = New DralaNorControl.DralaNor_CheckBoxThm
-        Me.chkOnline = New DralaNorControl.DralaNor_CheckBoxThm
+        Me.chkDemo = New FMergeControl.FMerge_CheckBoxThm
+        Me.chkSupport = New FMergeControl.FMerge_CheckBoxThm
+        Me.chkWeb = New FMergeControl.FMerge_CheckBoxThm
+        Me.chkOnline = New FMergeControl.FMerge_CheckBoxThm
         Me.lblSelection = New System.Windows.Forms.Label
         Me.btnActivationNext = New System.Windows.Forms.Button
         Me.GrpConfirmation = New System.Windows.Forms.GroupBox
@@ -56,11 +56,11 @@ Partial Class m_RegisterUser
         Me.btnUserback = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.btnUserNext = New System.Windows.Forms.Button
-        Me.txtUniqueKey = New DralaNorControl.DralaNor_TextboxThm
-        Me.txtUserEmail = New DralaNorControl.DralaNor_TextboxThm
-        Me.txtUserName = New DralaNorControl.DralaNor_TextboxThm
-        Me.txtCompanyRegister = New DralaNorControl.DralaNor_TextboxThm
-        Me.txtCompanyName = New DralaNorControl.DralaNor_TextboxThm
+        Me.txtUniqueKey = New FMergeControl.FMerge_TextboxThm
+        Me.txtUserEmail = New FMergeControl.FMerge_TextboxThm
+        Me.txtUserName = New FMergeControl.FMerge_TextboxThm
+        Me.txtCompanyRegister = New FMergeControl.FMerge_TextboxThm
+        Me.txtCompanyName = New FMergeControl.FMerge_TextboxThm
         Me.PictureSide = New System.Windows.Forms.PictureBox
         Me.GrpComplete = New System.Windows.Forms.GroupBox
         Me.Label11 = New System.Windows.Forms.Label
@@ -218,7 +218,7 @@ Partial Class m_RegisterUser
         '
         Me.chkDemo.BackColor = System.Drawing.Color.Empty
         Me.chkDemo.BackColor2 = System.Drawing.Color.Empty
-        Me.chkDemo.CheckAlign = DralaNorControl.DralaNor_CheckBoxThm.Align.MiddleLeft
+        Me.chkDemo.CheckAlign = FMergeControl.FMerge_CheckBoxThm.Align.MiddleLeft
         Me.chkDemo.Checked = False
         Me.chkDemo.LabelText = "No I don't want to activate the product"
         Me.chkDemo.Location = New System.Drawing.Point(158, 84)
@@ -231,7 +231,7 @@ Partial Class m_RegisterUser
         '
         Me.chkSupport.BackColor = System.Drawing.Color.Empty
         Me.chkSupport.BackColor2 = System.Drawing.Color.Empty
-        Me.chkSupport.CheckAlign = DralaNorControl.DralaNor_CheckBoxThm.Align.MiddleLeft
+        Me.chkSupport.CheckAlign = FMergeControl.FMerge_CheckBoxThm.Align.MiddleLeft
         Me.chkSupport.Checked = False
         Me.chkSupport.LabelText = "Yes, I want to telephone a customer service  (555-0100 0000)"
         Me.chkSupport.Location = New System.Drawing.Point(158, 51)
@@ -244,7 +244,7 @@ Partial Class m_RegisterUser
         '
         Me.chkWeb.BackColor = System.Drawing.Color.Empty
         Me.chkWeb.BackColor2 = System.Drawing.Color.Empty
-        Me.chkWeb.CheckAlign = DralaNorControl.DralaNor_CheckBoxThm.Align.MiddleLeft
+        Me.chkWeb.CheckAlign = FMergeControl.FMerge_CheckBoxThm.Align.MiddleLeft
         Me.chkWeb.Checked = False
         Me.chkWeb.LabelText = "Web register (Internet connection must be available)"
         Me.chkWeb.Location = New System.Drawing.Point(158, 146)
@@ -258,7 +258,7 @@ Partial Class m_RegisterUser
         '
         Me.chkOnline.BackColor = System.Drawing.Color.Empty
         Me.chkOnline.BackColor2 = System.Drawing.Color.Empty
-        Me.chkOnline.CheckAlign = DralaNorControl.DralaNor_CheckBoxThm.Align.MiddleLeft
+        Me.chkOnline.CheckAlign = FMergeControl.FMerge_CheckBoxThm.Align.MiddleLeft
         Me.chkOnline.Checked = False
         Me.chkOnline.LabelText = "Online Activation (Internet connection must be available)"
         Me.chkOnline.Location = New System.Drawing.Point(158, 113)
@@ -741,24 +741,24 @@ Partial Class m_RegisterUser
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents DralaNor_Panel As DralaNorControl.DralaNor_Panel
+    Friend WithEvents DralaNor_Panel As FMergeControl.FMerge_Panel
     Friend WithEvents PictureTop As System.Windows.Forms.PictureBox
     Friend WithEvents pnlUserInformation As System.Windows.Forms.Panel
     Friend WithEvents GrpActivationOption As System.Windows.Forms.GroupBox
     Friend WithEvents btnActivationNext As System.Windows.Forms.Button
     Friend WithEvents GrpUserInfo As System.Windows.Forms.GroupBox
     Friend WithEvents btnUserNext As System.Windows.Forms.Button
-    Friend WithEvents txtUniqueKey As DralaNorControl.DralaNor_TextboxThm
-    Friend WithEvents txtUserEmail As DralaNorControl.DralaNor_TextboxThm
-    Friend WithEvents txtUserName As DralaNorControl.DralaNor_TextboxThm
-    Friend WithEvents txtCompanyRegister As DralaNorControl.DralaNor_TextboxThm
-    Friend WithEvents txtCompanyName As DralaNorControl.DralaNor_TextboxThm
+    Friend WithEvents txtUniqueKey As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents txtUserEmail As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents txtUserName As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents txtCompanyRegister As FMergeControl.FMerge_TextboxThm
+    Friend WithEvents txtCompanyName As FMergeControl.FMerge_TextboxThm
     Friend WithEvents PictureSide As System.Windows.Forms.PictureBox
-    Friend WithEvents chkOnline As DralaNorControl.DralaNor_CheckBoxThm
+    Friend WithEvents chkOnline As FMergeControl.FMerge_CheckBoxThm
     Friend WithEvents lblSelection As System.Windows.Forms.Label
-    Friend WithEvents chkSupport As DralaNorControl.DralaNor_CheckBoxThm
-    Friend WithEvents chkWeb As DralaNorControl.DralaNor_CheckBoxThm
-    Friend WithEvents chkDemo As DralaNorControl.DralaNor_CheckBoxThm
+    Friend WithEvents chkSupport As FMergeControl.FMerge_CheckBoxThm
+    Friend WithEvents chkWeb As FMergeControl.FMerge_CheckBoxThm
+    Friend WithEvents chkDemo As FMergeControl.FMerge_CheckBoxThm
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents btnUserback As System.Windows.Forms.Button
     Friend WithEvents GrpComplete As System.Windows.Forms.GroupBox
