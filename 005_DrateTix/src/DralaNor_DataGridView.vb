@@ -5,7 +5,7 @@ Imports Microsoft.VisualBasic.PowerPacks
 Imports Microsoft.VisualBasic.PowerPacks.Printing
 
 
-Public Class DralaNor_DataGridView
+Public Class FMerge_DataGridView
 
     Inherits System.Windows.Forms.DataGridView
 

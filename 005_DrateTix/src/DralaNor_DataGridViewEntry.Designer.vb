@@ -1,4 +1,4 @@
-Partial Class DralaNor_DataGridViewEntry
+Partial Class FMerge_DataGridViewEntry
     Inherits System.Windows.Forms.DataGridView
 
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -26,7 +26,7 @@ Partial Class DralaNor_DataGridViewEntry
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(DralaNor_DataGridViewEntry))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FMerge_DataGridViewEntry))
         Me.GridOption = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ToolDeleteRow = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolDeleteAll = New System.Windows.Forms.ToolStripMenuItem

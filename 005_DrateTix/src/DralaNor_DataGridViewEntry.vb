@@ -9,7 +9,7 @@ Imports System.Threading
 ''' and number-box settings are held in Shared fields, so all instances and columns in the process
 ''' use the values set last.
 ''' </summary>
-Public Class DralaNor_DataGridViewEntry
+Public Class FMerge_DataGridViewEntry
 
 #Region "variable declaration"
     ''' <summary>
@@ -1301,7 +1301,7 @@ Public Class DralaNor_DataGridViewEntry
         ''' stucLookup, so every lookup column in every grid uses the last AddLookupData call.
         ''' </summary>
         Public Class LookupEditingControl
-            Inherits DralaNor_LookUp
+            Inherits FMerge_LookUp
             Implements IDataGridViewEditingControl
             Public Sub New()
                 Me.valueChanged = False
@@ -1336,16 +1336,16 @@ Public Class DralaNor_DataGridViewEntry
                             If Not Me.Text Is Nothing AndAlso Me.Text <> "" Then
                                 If frmLookUpDGV.dgvLookUp.Rows(0).Cells.Item(stucLookup.columnName).Tag IsNot Nothing Then
                                     Me.dataGridView.CurrentCell.Value = ReturnID(CStr(frmLookUpDGV.dgvLookUp.Rows(0).Cells.Item(stucLookup.columnName).Tag), stucLookup.columnName)
-                                ElseIf Me.Text = Me.dataGridView.CurrentCell.Value And Not Me.Item(stucLookup.columnName) = Me.dataGridView.CurrentCell.Tag Then
+                                ElseIf Me.Text = Me.dataGridView.CurrentCell.Value And Not Me.Text(stucLookup.columnName) = Me.dataGridView.CurrentCell.Tag Then
                                     Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.dataGridView.CurrentCell.Tag), stucLookup.columnName)
                                 Else
-                                    Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.Item(stucLookup.columnName)), stucLookup.columnName)
+                                    Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.Text(stucLookup.columnName)), stucLookup.columnName)
                                 End If
                             End If
                         End Try
                         ' OnCellEndEdit copies this into the Tag of the next cell that ends an
                         ' edit, so it has to be set before editing ends.
-                        stucLookup.dgvCellTag = Me.Item(stucLookup.columnName)
+                        stucLookup.dgvCellTag = Me.Text(stucLookup.columnName)
                         If frmLookUpDGV.drHidden Is Nothing Then
                             frmLookUpDGV.drHidden = frmLookUpDGV.drWithText
                         End If
@@ -1353,7 +1353,7 @@ Public Class DralaNor_DataGridViewEntry
                     ' This overwrites any value set above; after this line the cell Value is
                     ' always the control text.
                     Me.dataGridView.CurrentCell.Value = Me.Text
-                    Me.dataGridView.CurrentCell.Tag = Me.Item(stucLookup.columnName)
+                    Me.dataGridView.CurrentCell.Tag = Me.Text(stucLookup.columnName)
                 Catch ex As Exception
                 End Try
             End Sub
@@ -1381,20 +1381,20 @@ Public Class DralaNor_DataGridViewEntry
                             If Not Me.Text Is Nothing AndAlso Me.Text <> "" Then
                                 If frmLookUpDGV.dgvLookUp.Rows(0).Cells.Item(stucLookup.columnName).Tag IsNot Nothing Then
                                     Me.dataGridView.CurrentCell.Value = ReturnID(CStr(frmLookUpDGV.dgvLookUp.Rows(0).Cells.Item(stucLookup.columnName).Tag), stucLookup.columnName)
-                                ElseIf Me.Text = Me.dataGridView.CurrentCell.Value And Not Me.Item(stucLookup.columnName) = Me.dataGridView.CurrentCell.Tag Then
+                                ElseIf Me.Text = Me.dataGridView.CurrentCell.Value And Not Me.Text(stucLookup.columnName) = Me.dataGridView.CurrentCell.Tag Then
                                     Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.dataGridView.CurrentCell.Tag), stucLookup.columnName)
                                 Else
-                                    Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.Item(stucLookup.columnName)), stucLookup.columnName)
+                                    Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.Text(stucLookup.columnName)), stucLookup.columnName)
                                 End If
                             End If
                         End Try
-                        stucLookup.dgvCellTag = Me.Item(stucLookup.columnName)
+                        stucLookup.dgvCellTag = Me.Text(stucLookup.columnName)
                         If frmLookUpDGV.drHidden Is Nothing Then
                             frmLookUpDGV.drHidden = frmLookUpDGV.drWithText
                         End If
                     End If
                     Me.dataGridView.CurrentCell.Value = Me.Text
-                    Me.dataGridView.CurrentCell.Tag = Me.Item(stucLookup.columnName)
+                    Me.dataGridView.CurrentCell.Tag = Me.Text(stucLookup.columnName)
                 Catch ex As Exception
                 End Try
             End Sub
@@ -1970,7 +1970,7 @@ Public Class DralaNor_DataGridViewEntry
 #End Region
 
 #Region " NumberBox Column "
-    Public Class DralaNor_NumberBox
+    Public Class FMerge_NumberBox
         Inherits DataGridViewColumn
         Public Sub New()
             MyBase.New(New FnumberboxCell())
@@ -2001,7 +2001,7 @@ Public Class DralaNor_DataGridViewEntry
             Dim ctl As FNumberBoxEditingControl = _
             CType(Me.DataGridView.EditingControl, FNumberBoxEditingControl)
 
-            ctl.DataType = DralaNor_NumberBox_ext.intDataType.Decimal
+            ctl.DataType = FMerge_NumberBox_ext.intDataType.Decimal
             ctl.DecimalPoint = stucNumberBox.DecimalPoint
             ' An integer compared with Nothing is compared with 0, so the default Maxlength of 0
             ' keeps the control's own MaxLength.
@@ -2009,9 +2009,9 @@ Public Class DralaNor_DataGridViewEntry
                 ctl.MaxLength = stucNumberBox.Maxlength
             End If
             If stucNumberBox.AllowNegative = True Then
-                ctl.AllowNegative = DralaNor_NumberBox_ext.intNegative.Yes
+                ctl.AllowNegative = FMerge_NumberBox_ext.intNegative.Yes
             Else
-                ctl.AllowNegative = DralaNor_NumberBox_ext.intNegative.No
+                ctl.AllowNegative = FMerge_NumberBox_ext.intNegative.No
             End If
             If Not IsDBNull(Me.Value) Then
                 ctl.Text = CStr(Me.Value)
@@ -2030,7 +2030,7 @@ Public Class DralaNor_DataGridViewEntry
         End Property
 
         Public Class FNumberBoxEditingControl
-            Inherits DralaNor_NumberBox_ext
+            Inherits FMerge_NumberBox_ext
             Implements IDataGridViewEditingControl
             Private valueChanged As Boolean
             Private rowIndex As Integer
@@ -2129,12 +2129,12 @@ Public Class DralaNor_DataGridViewEntry
             ''' </summary>
             Public Sub PrepareEditingControlForEdit(ByVal selectAll As Boolean) Implements _
           IDataGridViewEditingControl.PrepareEditingControlForEdit
-                Me.DataType = DralaNor_NumberBox_ext.intDataType.Decimal
+                Me.DataType = FMerge_NumberBox_ext.intDataType.Decimal
                 Me.DecimalPoint = stucNumberBox.DecimalPoint
                 If stucNumberBox.AllowNegative = True Then
-                    Me.AllowNegative = DralaNor_NumberBox_ext.intNegative.Yes
+                    Me.AllowNegative = FMerge_NumberBox_ext.intNegative.Yes
                 Else
-                    Me.AllowNegative = DralaNor_NumberBox_ext.intNegative.No
+                    Me.AllowNegative = FMerge_NumberBox_ext.intNegative.No
                 End If
             End Sub
             ReadOnly Property RepositionEditingControlOnValueChange() As Boolean _
@@ -2294,7 +2294,7 @@ Public Class DralaNor_DataGridViewEntry
 #End Region
 
 #Region "Textbox Column"
-    Public Class DralaNor_TextBox
+    Public Class FMerge_TextBox
         Inherits DataGridViewColumn
         Public Sub New()
             MyBase.New(New Ftextboxcell())
@@ -2344,7 +2344,7 @@ Public Class DralaNor_DataGridViewEntry
         End Property
 
         Public Class FTextBoxEditingControl
-            Inherits DrateTix.DralaNor_TextBox
+            Inherits DrateTix.FMerge_TextBox
             Implements IDataGridViewEditingControl
             Private valueChanged As Boolean
             Private rowIndex As Integer

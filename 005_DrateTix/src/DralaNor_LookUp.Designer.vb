@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class DralaNor_LookUp
+Partial Class FMerge_LookUp
   Inherits System.Windows.Forms.UserControl
 
   'UserControl overrides dispose to clean up the component list.

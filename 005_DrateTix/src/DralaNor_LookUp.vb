@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Imports DrateTix.DralaNor_LookUpDGV
+Imports DrateTix.FMerge_LookUpDGV
 Imports DrateTix.clsError
 Imports System.ComponentModel
 Imports System.Reflection
@@ -10,7 +10,7 @@ Imports System.CodeDom.Compiler
 ''' every open, and the query runs again on each open.
 ''' </summary>
 <ToolboxItemFilter("DralaNorControlV2Components", ToolboxItemFilterType.Custom), ToolboxItemAttribute(True)> _
-Public Class DralaNor_LookUp
+Public Class FMerge_LookUp
 
   Dim strMaxLength As String
   Dim intLength As Integer
@@ -27,7 +27,7 @@ Public Class DralaNor_LookUp
   Dim strIncludeField As String
   Dim strRankingField As String
   Public blnStop As Boolean = False
-  Public frmLookUpDGV As New DralaNor_LookUpDGV
+  Public frmLookUpDGV As New FMerge_LookUpDGV
   Dim intFrmWidth As Integer
   Dim gclsError As New clsError
   Dim strOrderBy As String

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class DralaNor_NumberBox
+Partial Class FMerge_NumberBox
     Inherits System.Windows.Forms.TextBox
 
     <System.Diagnostics.DebuggerNonUserCode()> _

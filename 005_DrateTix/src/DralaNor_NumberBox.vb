@@ -5,7 +5,7 @@ Imports System.ComponentModel
 ''' Validated. A negative value is shown red in parentheses while the box is not focused, and
 ''' GotFocus uses the red colour to undo that.
 ''' </summary>
-Public Class DralaNor_NumberBox
+Public Class FMerge_NumberBox
     Inherits TextBox
     ''' <summary>
     ''' Backing fields are Integers holding enum values, so a new box starts as Integer data,

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class DralaNor_NumberBox_ext
+Partial Class FMerge_NumberBox_ext
     Inherits System.Windows.Forms.UserControl
 
     'UserControl overrides dispose to clean up the component list.

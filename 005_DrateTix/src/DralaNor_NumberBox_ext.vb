@@ -5,7 +5,7 @@ Imports System.ComponentModel
 ''' red-parentheses display as DralaNor_NumberBox. The digit limit here is the MaxLength property,
 ''' and Text returns a reformatted value.
 ''' </summary>
-Public Class DralaNor_NumberBox_ext
+Public Class FMerge_NumberBox_ext
 #Region " ENUMS "
     Private intText As Decimal
     Enum intDataType

@@ -1,4 +1,4 @@
-Partial Class DralaNor_TextBox
+Partial Class FMerge_TextBox
     Inherits System.Windows.Forms.TextBox
 
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -4,7 +4,7 @@ Imports System.ComponentModel
 ''' TextBox that selects all its text on focus and turns Enter into a Tab, so focus moves to the
 ''' next field.
 ''' </summary>
-Public Class DralaNor_TextBox
+Public Class FMerge_TextBox
     Inherits TextBox
 #Region "ENUM"
     Enum intDataType

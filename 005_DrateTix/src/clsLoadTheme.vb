@@ -69,10 +69,10 @@ Public Class clsLoadTheme
 #Region "Function Control Object Theme"
     Public Sub ControlTheme(ByRef inForm As Form, Optional ByVal inCtrl As Control = Nothing)
 
-        Dim pnlMain As FMerge_Panel
+        Dim pnlMain As FMergeControl.FMerge_Panel
         ' The form's first child must have a first child, or this throws to the caller, because it
         ' sits outside the Try. Item by name gives Nothing when no pnlFormBG exists.
-        pnlMain = CType(inForm.Controls.Item(0).Controls.Item(0).Controls.Item("pnlFormBG"), FMerge_Panel)
+        pnlMain = CType(inForm.Controls.Item(0).Controls.Item(0).Controls.Item("pnlFormBG"), FMergeControl.FMerge_Panel)
         If Not IsNothing(pnlMain) Then
             pnlMain.Visible = False
         End If
@@ -103,9 +103,9 @@ Public Class clsLoadTheme
                         LK = CType(ctrl, DrateTix.FMerge_LookUp)
                         LK.BackColor = myTheme.TextBackColor
                         LK.Refresh()
-                    Case TypeOf (ctrl) Is DrateTix.FMerge_Panel
-                        Dim pnl As DrateTix.FMerge_Panel
-                        pnl = CType(ctrl, DrateTix.FMerge_Panel)
+                    Case TypeOf (ctrl) Is FMergeControl.FMerge_Panel
+                        Dim pnl As FMergeControl.FMerge_Panel
+                        pnl = CType(ctrl, FMergeControl.FMerge_Panel)
                         pnl.GradientMode = myTheme.Gradient
                         pnl.BackColor = myTheme.PanelColor
                         pnl.Refresh()
@@ -165,9 +165,9 @@ Public Class clsLoadTheme
                         LK = CType(inCtrl.Controls.Item(idx), DrateTix.FMerge_LookUp)
                         LK.BackColor = myTheme.TextBackColor
                         LK.Refresh()
-                    Case TypeOf (inCtrl.Controls.Item(idx)) Is DrateTix.FMerge_Panel
-                        Dim pnl As DrateTix.FMerge_Panel
-                        pnl = CType(inCtrl.Controls.Item(idx), DrateTix.FMerge_Panel)
+                    Case TypeOf (inCtrl.Controls.Item(idx)) Is FMergeControl.FMerge_Panel
+                        Dim pnl As FMergeControl.FMerge_Panel
+                        pnl = CType(inCtrl.Controls.Item(idx), FMergeControl.FMerge_Panel)
                         pnl.GradientMode = myTheme.Gradient
                         pnl.BackColor = myTheme.PanelColor
                         pnl.Refresh()
