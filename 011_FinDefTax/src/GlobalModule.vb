@@ -22,7 +22,7 @@ Module globalModule
     Public gActivationKey As String
     Public gclsLogin As clsLogin
     Public gclsCloseButtonRemove As clsCloseButtonRemove
-    Public gclsTheme As FMergeControl.clsLoadTheme
+    Public gclsTheme As DrateTix.clsLoadTheme
     Public gclsSecurity As LanleTor.clsSecurity
     Public gclsHistoricalAdjPeriod As clsHistoricalAdjPeriod
     Public gclsMasterDetails As ClsMasterDetails
@@ -45,7 +45,7 @@ Module globalModule
             gclsHistoricalAdjPeriod = New clsHistoricalAdjPeriod
             gclsMasterDetails = New ClsMasterDetails
             gclsCloseButtonRemove = New clsCloseButtonRemove
-            gclsTheme = New FMergeControl.clsLoadTheme
+            gclsTheme = New DrateTix.clsLoadTheme
             gclsSecurity = New LanleTor.clsSecurity
             gclsSecurity.myclsTheme = gclsTheme
             gclsTheme.LoadTheme()

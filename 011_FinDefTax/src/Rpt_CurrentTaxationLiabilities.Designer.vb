@@ -26,7 +26,7 @@ Partial Class Rpt_CurrentTaxationLiabilities
         Me.CloseStripButton = New System.Windows.Forms.ToolStripButton
         Me.toolStripSeparator = New System.Windows.Forms.ToolStripSeparator
         Me.HelpToolStripButton = New System.Windows.Forms.ToolStripButton
-        Me.cmbFromPeriod = New DralaNorControl.DralaNor_ComboBox
+        Me.cmbFromPeriod = New FMergeControl.FMerge_ComboBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.ToolStrip1.SuspendLayout()
@@ -133,7 +133,7 @@ Partial Class Rpt_CurrentTaxationLiabilities
     Friend WithEvents CloseStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents cmbFromPeriod As DralaNorControl.DralaNor_ComboBox
+    Friend WithEvents cmbFromPeriod As FMergeControl.FMerge_ComboBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
 End Class

@@ -24,7 +24,7 @@ Public Class clsMARCAClass
     Public Overrides Function gf_Validate() As Boolean
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef dgvSummary As DralaNor_DataGridView_Ext) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef dgvSummary As FMerge_DataGridView_Ext) As Boolean
         Dim dsTemp As DataSet
         Dim sSQL As String
         Try
@@ -46,7 +46,7 @@ Public Class clsMARCAClass
         End Try
     End Function
 
-    Public Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, ByRef txtCode As DrateTix.DralaNor_TextBox, ByRef txtDescription As DrateTix.DralaNor_TextBox, ByRef txtIARate As DrateTix.DralaNor_NumberBox, ByRef txtAARate As DrateTix.DralaNor_NumberBox, ByRef sFinCode As String) As Boolean
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, ByRef txtCode As DrateTix.FMerge_TextBox, ByRef txtDescription As DrateTix.FMerge_TextBox, ByRef txtIARate As DrateTix.FMerge_NumberBox, ByRef txtAARate As DrateTix.FMerge_NumberBox, ByRef sFinCode As String) As Boolean
         Dim sCode As String
         Try
             gf_Validate = True
@@ -91,7 +91,7 @@ Public Class clsMARCAClass
         End Try
     End Function
 
-    Private Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, ByRef iType As Integer, ByRef txtValidatedObj As DrateTix.DralaNor_TextBox, ByRef sFinCode As String) As Boolean
+    Private Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, ByRef iType As Integer, ByRef txtValidatedObj As DrateTix.FMerge_TextBox, ByRef sFinCode As String) As Boolean
         Dim dsTemp As DataSet
         Dim sSQL As String
         Dim sValidated As String
@@ -178,7 +178,7 @@ Public Class clsMARCAClass
 
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef txtCode As DrateTix.DralaNor_TextBox, ByRef txtDescription As DrateTix.DralaNor_TextBox, ByRef txtIARate As DrateTix.DralaNor_NumberBox, ByRef txtAARate As DrateTix.DralaNor_NumberBox, ByRef sFinCode As String, ByRef sFormName As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef txtCode As DrateTix.FMerge_TextBox, ByRef txtDescription As DrateTix.FMerge_TextBox, ByRef txtIARate As DrateTix.FMerge_NumberBox, ByRef txtAARate As DrateTix.FMerge_NumberBox, ByRef sFinCode As String, ByRef sFormName As String) As Boolean
         Dim pCompanyID As SqlParameter
         Dim pCode As SqlParameter
         Dim pDescription As SqlParameter
@@ -300,7 +300,7 @@ Public Class clsMARCAClass
         End Try
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef sClassID As String, ByRef txtCode As DrateTix.DralaNor_TextBox, ByRef txtDescription As DrateTix.DralaNor_TextBox, ByRef txtIARate As DrateTix.DralaNor_NumberBox, ByRef txtAARate As DrateTix.DralaNor_NumberBox) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef sClassID As String, ByRef txtCode As DrateTix.FMerge_TextBox, ByRef txtDescription As DrateTix.FMerge_TextBox, ByRef txtIARate As DrateTix.FMerge_NumberBox, ByRef txtAARate As DrateTix.FMerge_NumberBox) As Boolean
         Dim dsTemp As DataSet
         Dim sSQL As String
         Try
