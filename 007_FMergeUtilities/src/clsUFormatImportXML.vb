@@ -72,6 +72,7 @@ Public Class clsUFormatImportXML
 
                 If ReformatXMLDataColumn(ProgressBar, DS_XML, True) Then
                     DS_XML.WriteXml(inForm.txtLocation.Text, XmlWriteMode.WriteSchema)
+                    If inForm.chkSetPassword.Checked = True Then Encrypt(inForm.txtLocation.Text, inForm.txtPassword.Text)
                 End If
                 ImportData = True
 
