@@ -274,29 +274,16 @@ Namespace FinDefTax.OleDb
         ''' </summary>
         Private Shared Function CellValue(ByVal oCell As ICell, ByVal oEvaluator As IFormulaEvaluator) As Object
             If oCell Is Nothing Then Return DBNull.Value
-            Dim eType As CellType = oCell.CellType
-            If eType = CellType.Formula Then
-                Dim oResult As CellValue = oEvaluator.Evaluate(oCell)
-                Select Case oResult.CellType
-                    Case CellType.Numeric
-                        If DateUtil.IsCellDateFormatted(oCell) Then Return DateUtil.GetJavaDate(oResult.NumberValue)
-                        Return oResult.NumberValue
-                    Case CellType.Boolean
-                        Return oResult.BooleanValue
-                    Case CellType.String
-                        Return If(oResult.StringValue = "", CObj(DBNull.Value), oResult.StringValue)
-                    Case Else
-                        Return DBNull.Value
-                End Select
-            End If
-            Select Case eType
+            Dim oResult As CellValue = oEvaluator.Evaluate(oCell)
+            If oResult Is Nothing Then Return DBNull.Value
+            Select Case oResult.CellType
                 Case CellType.Numeric
-                    If DateUtil.IsCellDateFormatted(oCell) Then Return oCell.DateCellValue
-                    Return oCell.NumericCellValue
+                    If DateUtil.IsCellDateFormatted(oCell) Then Return DateUtil.GetJavaDate(oResult.NumberValue)
+                    Return oResult.NumberValue
                 Case CellType.Boolean
-                    Return oCell.BooleanCellValue
+                    Return oResult.BooleanValue
                 Case CellType.String
-                    Return If(oCell.StringCellValue = "", CObj(DBNull.Value), oCell.StringCellValue)
+                    Return If(oResult.StringValue = "", CObj(DBNull.Value), oResult.StringValue)
                 Case Else
                     Return DBNull.Value
             End Select
