@@ -1,6 +1,7 @@
 Imports System.IO
 
 Public Class clsFinDeferTaxPatch
+    Inherits clsExtended
     ''' <summary>
     ''' Filled from one M_SecurityInformation row while the licence is read, then used to build the
     ''' replacement row for an extended trial.
@@ -1154,6 +1155,20 @@ Public Class clsFinDeferTaxPatch
                 Exit Function
             End If
 
+            ' The asset register patch follows: its tables, then the column, key and index changes,
+            ' then its stored procedures, which are written against the changed tables.
+            Dim pclsTable As New clsFinDeferTaxPatch_Table
+            Dim pclsStoreProcedure As New clsFinDeferTaxPatch_StoreProcedure
+            If pclsTable.gf_CreateNewTable(inForm) = False OrElse pclsTable.gf_CreateNewColumn(inForm) = False OrElse _
+               pclsTable.gf_AlterTableColumn(inForm) = False OrElse pclsTable.gf_DropCONSTRAINTAlterTableColumnAddCONSTRAINT(inForm) = False OrElse _
+               pclsTable.gf_DropAddCONSTRAINT(inForm) = False OrElse pclsTable.gf_DropIndexSTATISTICS(inForm) = False OrElse _
+               pclsTable.gf_dropColumn(inForm) = False OrElse pclsStoreProcedure.gf_M_StoreProcedure(inForm) = False OrElse _
+               pclsStoreProcedure.gf_Trx_StoreProcedure(inForm) = False OrElse pclsStoreProcedure.gf_Movement_StoreProcedure(inForm) = False OrElse _
+               pclsStoreProcedure.gf_Other_StoreProcedure(inForm) = False OrElse pclsStoreProcedure.gf_DropUnwantedStoreProcedure(inForm) = False Then
+                UpdateDatabase = False
+                Exit Function
+            End If
+
 
         Catch ex As Exception
             UpdateDatabase = False
@@ -1180,11 +1195,11 @@ Public Class clsFinDeferTaxPatch
             File.WriteAllBytes(inForm.txtLocation.Text & "\FinDefTax.exe", My.Resources.FinDefTax)
             File.WriteAllBytes(inForm.txtLocation.Text & "\FMergerReport.dll", My.Resources.FMergerReport)
             File.WriteAllBytes(inForm.txtLocation.Text & "\FinDeferTax.chm", My.Resources.FinDeferTax)
-            File.WriteAllBytes(inForm.txtLocation.Text & "\DralaNorControl.dll", My.Resources.DralaNorControl)
-            File.WriteAllBytes(inForm.txtLocation.Text & "\DralaNorWizard.dll", My.Resources.DralaNorWizard)
+            File.WriteAllBytes(inForm.txtLocation.Text & "\FMergeControl.dll", My.Resources.FMergeControl)
+            File.WriteAllBytes(inForm.txtLocation.Text & "\FMergeWizard.dll", My.Resources.FMergeWizard)
             File.WriteAllBytes(inForm.txtLocation.Text & "\LanleTor.dll", My.Resources.LanleTor)
             File.WriteAllBytes(inForm.txtLocation.Text & "\Fin_WorkFlow.dll", My.Resources.Fin_WorkFlow)
-            File.WriteAllBytes(inForm.txtLocation.Text & "\DralaNorUtilities.dll", My.Resources.DralaNorUtilities)
+            File.WriteAllBytes(inForm.txtLocation.Text & "\FMergeUtilities.dll", My.Resources.FMergeUtilities)
             File.WriteAllBytes(inForm.txtLocation.Text & "\DATDefaultValue.xml", My.Resources.DATDefaultValue)
             ' These two writes need the Template subfolder, which CheckFolderExists creates before
             ' this function runs.
@@ -1686,99 +1701,6 @@ Public Class clsFinDeferTaxPatch
 
         Catch ex As Exception
             CreateNewColumn = False
-            gclsError.gf_ErrorHandler(ex, True)
-        End Try
-    End Function
-#End Region
-
-#Region "Check Is New Column Exits"
-    ''' <summary>
-    ''' Check Is New Column Exits
-    ''' </summary>
-    ''' <param name="sTableName">Table Name</param>
-    ''' <param name="sColumnName">Column Name</param>
-    ''' <returns>Boolean Value</returns>
-    ''' <remarks></remarks>
-    Private Function CheckIsNewColumnExits(ByRef sTableName As String, ByRef sColumnName As String) As Boolean
-        ' Matches the table name in any schema, because INFORMATION_SCHEMA.COLUMNS is not filtered
-        ' by TABLE_SCHEMA. A failed query reports False, so the caller goes on to the ALTER TABLE.
-        Try
-            Dim sSQL As String
-            sSQL = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = '" & sTableName & "' AND COLUMN_NAME = '" & sColumnName & "'"
-
-            Dim dsCheck As New DataSet
-            dsCheck = clsConnection.gf_ExecuteDataset(sSQL)
-
-            If dsCheck.Tables(0).Rows.Count > 0 Then
-                CheckIsNewColumnExits = True
-            Else
-                CheckIsNewColumnExits = False
-            End If
-
-        Catch ex As Exception
-            CheckIsNewColumnExits = False
-            gclsError.gf_ErrorHandler(ex, True)
-        End Try
-
-    End Function
-#End Region
-
-#Region "Check Is New Store Proc Exits"
-    ''' <summary>
-    ''' Check Is New Store Procedure Exits
-    ''' </summary>
-    ''' <param name="sStoredProcName">Stored Procedure Name</param>
-    ''' <returns>Boolean Value</returns>
-    ''' <remarks></remarks>
-    Private Function CheckIsNewStoredProcExits(ByRef sStoredProcName As String) As Boolean
-        ' OBJECT_ID resolves the name against the connection's default schema. The ISPROCEDURE
-        ' test makes a view or function with the same name count as absent. A failed query reports
-        ' False, so the caller runs the _Create script.
-        Try
-            Dim sSQL As String
-            sSQL = "SELECT * FROM DBO.SYSOBJECTS WHERE ID = OBJECT_ID('" & sStoredProcName & "') AND OBJECTPROPERTY(ID,'ISPROCEDURE')= 1"
-
-            Dim dsCheck As New DataSet
-            dsCheck = clsConnection.gf_ExecuteDataset(sSQL)
-
-            If dsCheck.Tables(0).Rows.Count > 0 Then
-                CheckIsNewStoredProcExits = True
-            Else
-                CheckIsNewStoredProcExits = False
-            End If
-
-        Catch ex As Exception
-            CheckIsNewStoredProcExits = False
-            gclsError.gf_ErrorHandler(ex, True)
-        End Try
-    End Function
-#End Region
-
-#Region "Check Is New Table Exits"
-    ''' <summary>
-    ''' Check Is New Table Exits
-    ''' </summary>
-    ''' <param name="sTableName">Table Name</param>
-    ''' <returns>Boolean Value</returns>
-    ''' <remarks></remarks>
-    Private Function CheckIsNewTableExits(ByRef sTableName As String) As Boolean
-        ' sys.tables lists tables only, in any schema; a view with the same name counts as absent.
-        ' A failed query reports False, so the caller tries the CREATE TABLE.
-        Try
-            Dim sSQL As String
-            sSQL = "SELECT * FROM sys.tables Where Name='" & sTableName & "'"
-
-            Dim dsCheck As New DataSet
-            dsCheck = clsConnection.gf_ExecuteDataset(sSQL)
-
-            If dsCheck.Tables(0).Rows.Count > 0 Then
-                CheckIsNewTableExits = True
-            Else
-                CheckIsNewTableExits = False
-            End If
-
-        Catch ex As Exception
-            CheckIsNewTableExits = False
             gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Function

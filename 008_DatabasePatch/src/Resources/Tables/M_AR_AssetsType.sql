@@ -1,0 +1,7 @@
+CREATE TABLE M_AR_AssetsType (
+    Fin_AR_AssetType_Code int IDENTITY(1,1) NOT NULL,
+    CompanyID int NOT NULL,
+    Code nvarchar(20) NULL,
+    Description nvarchar(100) NULL,
+    CONSTRAINT PK_M_AR_AssetsType PRIMARY KEY (Fin_AR_AssetType_Code)
+)

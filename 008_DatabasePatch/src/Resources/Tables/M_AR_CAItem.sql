@@ -1,0 +1,13 @@
+CREATE TABLE M_AR_CAItem (
+    Fin_AR_CAItem_Code int IDENTITY(1,1) NOT NULL,
+    CompanyID int NOT NULL,
+    Code nvarchar(20) NULL,
+    Description nvarchar(100) NULL,
+    Fin_AR_Item_Code int NULL,
+    DateOfPurchase datetime NULL,
+    Fin_Class_Code int NULL,
+    AnnualAllowanceRateFactor bit NULL,
+    Fin_AR_SubCategory_Code int NULL,
+    TypeOfFinancingCode nvarchar(50) NULL,
+    CONSTRAINT PK_M_AR_CAItem PRIMARY KEY (Fin_AR_CAItem_Code)
+)

@@ -1,0 +1,21 @@
+CREATE TABLE Sys_Audit_Trial (
+    AuditTrialID int IDENTITY(1,1) NOT NULL,
+    CompanyID int NOT NULL,
+    UserName nvarchar(255) NULL,
+    FormName nvarchar(255) NULL,
+    FormCriteria1 nvarchar(255) NULL,
+    FormCriteria2 nvarchar(255) NULL,
+    FormCriteria3 nvarchar(255) NULL,
+    FormCriteria4 nvarchar(255) NULL,
+    FormCriteria5 nvarchar(255) NULL,
+    TrxCode nvarchar(150) NULL,
+    TrxName nvarchar(150) NULL,
+    TrxCode2 nvarchar(150) NULL,
+    TrxName2 nvarchar(150) NULL,
+    FinancialYear nvarchar(50) NULL,
+    FinancialPeriod nvarchar(50) NULL,
+    Remarks nvarchar(500) NULL,
+    FormAction nvarchar(50) NULL,
+    TrxDate datetime NULL DEFAULT (GETDATE()),
+    CONSTRAINT PK_Sys_Audit_Trial PRIMARY KEY (AuditTrialID)
+)

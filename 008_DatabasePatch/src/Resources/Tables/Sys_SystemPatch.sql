@@ -1,0 +1,3 @@
+CREATE TABLE Sys_SystemPatch (
+    UserSecurities bit NULL
+)

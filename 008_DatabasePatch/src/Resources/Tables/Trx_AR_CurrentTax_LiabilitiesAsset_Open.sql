@@ -1,0 +1,9 @@
+CREATE TABLE Trx_AR_CurrentTax_LiabilitiesAsset_Open (
+    Fin_AR_CurrentTax_LiabilitiesAsset_Open_Code int IDENTITY(1,1) NOT NULL,
+    CompanyID int NOT NULL,
+    FiscalYear nvarchar(20) NOT NULL,
+    FiscalMonth nvarchar(20) NOT NULL,
+    Fin_AR_BizSource_Code int NULL,
+    Amount numeric(22, 7) NULL,
+    CONSTRAINT PK_Trx_AR_CurrentTax_LiabilitiesAsset_Open PRIMARY KEY (Fin_AR_CurrentTax_LiabilitiesAsset_Open_Code)
+)

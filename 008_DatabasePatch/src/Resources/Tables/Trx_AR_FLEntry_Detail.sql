@@ -1,0 +1,7 @@
+CREATE TABLE Trx_AR_FLEntry_Detail (
+    Fin_AR_FLEntry_Code int NULL,
+    DataType nvarchar(20) NULL,
+    CodeType nvarchar(20) NULL,
+    HistoricalAdjustment numeric(22, 7) NULL,
+    Addition numeric(22, 7) NULL
+)

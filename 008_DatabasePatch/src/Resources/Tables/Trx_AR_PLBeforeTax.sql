@@ -1,0 +1,11 @@
+CREATE TABLE Trx_AR_PLBeforeTax (
+    Fin_AR_PLBeforeTax_Code int IDENTITY(1,1) NOT NULL,
+    CompanyID int NOT NULL,
+    FiscalYear nvarchar(20) NOT NULL,
+    FiscalMonth nvarchar(20) NOT NULL,
+    Fin_AR_BizSource_Code int NULL,
+    Fin_AR_Location_Code int NULL,
+    Fin_AR_Department_Code int NULL,
+    Amount numeric(22, 7) NULL,
+    CONSTRAINT PK_Trx_AR_PLBeforeTax PRIMARY KEY (Fin_AR_PLBeforeTax_Code)
+)

@@ -1,0 +1,10 @@
+CREATE TABLE Trx_AR_PioneerLoss (
+    Fin_AR_PioneerLoss_Code int IDENTITY(1,1) NOT NULL,
+    CompanyID int NOT NULL,
+    FiscalYear nvarchar(20) NOT NULL,
+    FiscalMonth nvarchar(20) NOT NULL,
+    Fin_AR_BizSource_Code int NULL,
+    HistoricalAdjustment numeric(22, 7) NULL,
+    Forfeited numeric(22, 7) NULL,
+    CONSTRAINT PK_Trx_AR_PioneerLoss PRIMARY KEY (Fin_AR_PioneerLoss_Code)
+)

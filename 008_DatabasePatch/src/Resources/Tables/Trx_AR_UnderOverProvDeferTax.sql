@@ -1,0 +1,10 @@
+CREATE TABLE Trx_AR_UnderOverProvDeferTax (
+    Fin_AR_UnderOverProvDeferTax_Code int IDENTITY(1,1) NOT NULL,
+    CompanyID int NOT NULL,
+    FiscalYear nvarchar(20) NOT NULL,
+    FiscalMonth nvarchar(20) NOT NULL,
+    Fin_AR_BizSource_Code int NULL,
+    Description nvarchar(500) NULL,
+    Amount numeric(22, 7) NULL,
+    CONSTRAINT PK_Trx_AR_UnderOverProvDeferTax PRIMARY KEY (Fin_AR_UnderOverProvDeferTax_Code)
+)
