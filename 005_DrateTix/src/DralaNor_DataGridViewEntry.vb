@@ -1251,7 +1251,7 @@ Public Class FMerge_DataGridViewEntry
     End Class
 
     Public Class LookupCell
-        Inherits DataGridViewTextBoxCell
+        Inherits FMerge_EditingTextBoxCell
         Public Sub New()
             Me.Style.ForeColor = Color.Black
         End Sub
@@ -1561,7 +1561,7 @@ Public Class FMerge_DataGridViewEntry
     End Class
 
     Public Class CalendarCell
-        Inherits DataGridViewTextBoxCell
+        Inherits FMerge_EditingTextBoxCell
 
         Public Sub New()
             ' Set the format. 
@@ -1848,7 +1848,7 @@ Public Class FMerge_DataGridViewEntry
 
     End Class
     Public Class MaskedTextCell
-        Inherits DataGridViewTextBoxCell
+        Inherits FMerge_EditingTextBoxCell
         Public Sub New()
             Me.Style.ForeColor = Color.RoyalBlue
         End Sub
@@ -1990,7 +1990,7 @@ Public Class FMerge_DataGridViewEntry
     End Class
 
     Public Class FnumberboxCell
-        Inherits DataGridViewTextBoxCell
+        Inherits FMerge_EditingTextBoxCell
 
         Public Sub New()
             Me.Style.ForeColor = Color.Black
@@ -2169,7 +2169,7 @@ Public Class FMerge_DataGridViewEntry
     End Class
 
     Public Class LinkLabelCell
-        Inherits DataGridViewTextBoxCell
+        Inherits FMerge_EditingTextBoxCell
 
         Public Sub New()
             Me.Style.ForeColor = Color.Black
@@ -2314,7 +2314,7 @@ Public Class FMerge_DataGridViewEntry
     End Class
 
     Public Class Ftextboxcell
-        Inherits DataGridViewTextBoxCell
+        Inherits FMerge_EditingTextBoxCell
 
         Public Sub New()
             Me.Style.ForeColor = Color.Black
