@@ -19,10 +19,6 @@ Public Class clsNewCompanyWizard
             clsError.resourcesError.InitializeResources()
 
             dsTransType = clsConnection.gf_ExecuteDataset("Select ParameterID, Description From M_SystemParameter WHERE ParameterType ='TRANSTYPE' ORDER BY Description DESC")
-            inForm.cmbSystemType.DropDownStyle = FMerge_ComboBoxThm.DropDwonStyle.DropDownList
-            inForm.cmbSystemType.DataSource = dsTransType.Tables(0)
-            inForm.cmbSystemType.DisplayMember = dsTransType.Tables(0).Columns(1).ToString
-            inForm.cmbSystemType.ValueMember = dsTransType.Tables(0).Columns(0).ToString
 
             inForm.txtPrevFrmCI.Text = 0
             inForm.txtPrevToCI.Text = "500000.00"
@@ -58,6 +54,13 @@ Public Class clsNewCompanyWizard
 
             dsTransType.ReadXml(FsDefaultValue)
             FsDefaultValue.Close()
+
+            ' Bound after the defaults are read into the same DataSet: under Mono that read resets the
+            ' combo's selection.
+            inForm.cmbSystemType.DropDownStyle = FMerge_ComboBoxThm.DropDwonStyle.DropDownList
+            inForm.cmbSystemType.DataSource = dsTransType.Tables(0)
+            inForm.cmbSystemType.DisplayMember = dsTransType.Tables(0).Columns(1).ToString
+            inForm.cmbSystemType.ValueMember = dsTransType.Tables(0).Columns(0).ToString
 
             For count = 0 To dsTransType.Tables.Count - 1
                 Select Case dsTransType.Tables(count).TableName
