@@ -9,7 +9,7 @@ Partial Public Class Engine
 
     Public Interface IResultSink
         Sub SendResult(ByVal cols As List(Of ResultColumn), ByVal rows As List(Of Object()))
-        Sub SendDone(ByVal inProc As Boolean, ByVal count As Long, ByVal hasCount As Boolean)
+        Sub SendDone(ByVal inProc As Boolean, ByVal count As Long, ByVal hasCount As Boolean, ByVal curCmd As Integer)
         Sub SendError(ByVal number As Integer, ByVal severity As Integer, ByVal message As String, ByVal proc As String, ByVal line As Integer)
         Sub SendEnvChange(ByVal type As Integer, ByVal newValue As Byte(), ByVal oldValue As Byte())
         Sub SendDatabaseChange(ByVal newDb As String, ByVal oldDb As String)
@@ -21,7 +21,7 @@ Partial Public Class Engine
         Public Errors As New List(Of String)
         Public Sub SendResult(ByVal cols As List(Of ResultColumn), ByVal rows As List(Of Object())) Implements IResultSink.SendResult
         End Sub
-        Public Sub SendDone(ByVal inProc As Boolean, ByVal count As Long, ByVal hasCount As Boolean) Implements IResultSink.SendDone
+        Public Sub SendDone(ByVal inProc As Boolean, ByVal count As Long, ByVal hasCount As Boolean, ByVal curCmd As Integer) Implements IResultSink.SendDone
         End Sub
         Public Sub SendError(ByVal number As Integer, ByVal severity As Integer, ByVal message As String, ByVal proc As String, ByVal line As Integer) Implements IResultSink.SendError
             If severity > 10 Then Errors.Add(message)

@@ -120,23 +120,17 @@ Partial Public Class Engine
         Dim cols As New List(Of ResultColumn) From {
             New ResultColumn With {.Name = "colid", .Type = New ColType("int", 4)},
             New ResultColumn With {.Name = "name", .Type = New ColType("nvarchar", 128)},
-            New ResultColumn With {.Name = "tds_collation_28", .Type = New ColType("varbinary")},
-            New ResultColumn With {.Name = "tds_collation_90", .Type = New ColType("varbinary")},
             New ResultColumn With {.Name = "tds_collation_100", .Type = New ColType("varbinary")},
-            New ResultColumn With {.Name = "collation_28", .Type = New ColType("nvarchar", 128)},
-            New ResultColumn With {.Name = "collation_90", .Type = New ColType("nvarchar", 128)},
             New ResultColumn With {.Name = "collation_100", .Type = New ColType("nvarchar", 128)}}
         Dim rows As New List(Of Object())
         Dim i = 0
         For Each c In t.Columns
             i += 1
             Dim isChar = c.PgType.StartsWith("character") OrElse c.PgType = "text"
-            Dim coll As Object = If(isChar, CObj(TdsWriter.Collation), DBNull.Value)
-            Dim collName As Object = If(isChar, CObj("SQL_Latin1_General_CP1_CI_AS"), DBNull.Value)
-            rows.Add(New Object() {i, c.Name, coll, coll, coll, collName, collName, collName})
+            rows.Add(New Object() {i, c.Name, If(isChar, CObj(TdsWriter.Collation), DBNull.Value), If(isChar, CObj("SQL_Latin1_General_CP1_CI_AS"), DBNull.Value)})
         Next
         s.Sink.SendResult(cols, rows)
-        s.Sink.SendDone(True, rows.Count, True)
+        s.Sink.SendDone(True, rows.Count, True, CmdSelect)
     End Sub
 
     ''' <summary>"INSERT BULK t (cols)" names the target of the bulk load that follows.</summary>
@@ -160,7 +154,7 @@ Partial Public Class Engine
         Dim n = InsertRows(s, s.BulkTarget, cols, rows)
         AfterInsert(s, s.BulkTarget, cols.Any(Function(c) s.BulkTarget.IdentityColumn IsNot Nothing AndAlso String.Equals(c, s.BulkTarget.IdentityColumn.Name, StringComparison.OrdinalIgnoreCase)), n)
         s.BulkTarget = Nothing
-        s.Sink.SendDone(False, n, True)
+        s.Sink.SendDone(False, n, True, CmdInsert)
     End Sub
 
     ' ---------- the database file ----------

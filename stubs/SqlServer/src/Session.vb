@@ -193,6 +193,7 @@ Partial Public Class Engine
             End If
             Try
                 Dim res As New QueryResult
+                Catalog.AllTables(Conn, Db) ' loaded before the reader is open: the spelling of result columns comes from it
                 Using cmd As New NpgsqlCommand(tr.Sql, Conn)
                     For Each p In tr.Params
                         cmd.Parameters.Add(p)
@@ -269,6 +270,10 @@ Partial Public Class Engine
                 Dim attnum = If(c.ColumnAttributeNumber.HasValue, CInt(c.ColumnAttributeNumber.Value), 0)
                 Dim col As New ResultColumn
                 col.Name = ColumnSpelling(pgName, tableOid, attnum, tr)
+                If tableOid <> 0 Then
+                    Dim bt = Catalog.TableByOid(Conn, Db, tableOid)
+                    col.IsIdentity = bt IsNot Nothing AndAlso bt.Columns.Any(Function(x) x.AttNum = attnum AndAlso x.IsIdentity)
+                End If
                 col.Type = ResultType(rdr.GetDataTypeName(i), c, rows, i, tableOid <> 0)
                 cols.Add(col)
             Next

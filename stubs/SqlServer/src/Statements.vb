@@ -14,10 +14,13 @@ Partial Public Class Engine
         Return sb.ToString()
     End Function
 
-    Private Shared Sub Done(ByVal s As Session, ByVal f As Frame, ByVal count As Integer)
+    ' TDS command codes of DONE tokens: a SELECT's count is not a count of rows affected.
+    Public Const CmdSelect = &HC1, CmdInsert = &HC3, CmdDelete = &HC4, CmdUpdate = &HC5
+
+    Private Shared Sub Done(ByVal s As Session, ByVal f As Frame, ByVal count As Integer, ByVal cmd As Integer)
         s.RowCount = count
         s.LastError = 0
-        s.Sink.SendDone(f.InProc, count, Not s.NoCount)
+        s.Sink.SendDone(f.InProc, count, Not s.NoCount, cmd)
     End Sub
 
     Public Shared Function Execute(ByVal s As Session, ByVal st As TSqlStatement, ByVal f As Frame) As Flow
@@ -287,12 +290,12 @@ Partial Public Class Engine
         Dim res = s.RunPg(tr2)
         If st.Into IsNot Nothing Then
             Catalog.Invalidate(s.Db)
-            Done(s, f, res.Affected)
+            Done(s, f, res.Affected, CmdInsert)
             Return
         End If
         For Each rs In res.Sets
             s.Sink.SendResult(rs.Item1, If(s.FmtOnly, New List(Of Object()), rs.Item2))
-            If Not s.FmtOnly Then Done(s, f, rs.Item2.Count)
+            If Not s.FmtOnly Then Done(s, f, rs.Item2.Count, CmdSelect)
         Next
     End Sub
 
@@ -318,7 +321,7 @@ Partial Public Class Engine
             Dim cols = If(spec.Columns.Count > 0, spec.Columns.Select(Function(c) c.MultiPartIdentifier.Identifiers.Last().Value).ToList(),
                           table.Columns.Where(Function(c) Not c.IsIdentity).Select(Function(c) c.Name).ToList())
             Dim n = InsertRows(s, table, cols, cap.Rows)
-            Done(s, f, n)
+            Done(s, f, n, CmdInsert)
             Return
         End If
         Dim identityInsert = table IsNot Nothing AndAlso s.IdentityInsert IsNot Nothing AndAlso
@@ -338,7 +341,7 @@ Partial Public Class Engine
         End If
         Dim res = s.RunPg(tr)
         AfterInsert(s, table, identityInsert, res.Affected)
-        Done(s, f, res.Affected)
+        Done(s, f, res.Affected, CmdInsert)
     End Sub
 
     Public Shared Sub AfterInsert(ByVal s As Session, ByVal table As TableInfo, ByVal identityInsert As Boolean, ByVal affected As Integer)
@@ -443,7 +446,7 @@ Partial Public Class Engine
                                                      Return sql
                                                  End Function)
         Dim res = s.RunPg(tr)
-        Done(s, f, res.Affected)
+        Done(s, f, res.Affected, CmdUpdate)
     End Sub
 
     Private Shared Sub ExecDelete(ByVal s As Session, ByVal st As DeleteStatement, ByVal f As Frame)
@@ -464,7 +467,7 @@ Partial Public Class Engine
                                                      Return sql
                                                  End Function)
         Dim res = s.RunPg(tr)
-        Done(s, f, res.Affected)
+        Done(s, f, res.Affected, CmdDelete)
     End Sub
 
     ' ---------- EXEC ----------

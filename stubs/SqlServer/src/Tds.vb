@@ -29,6 +29,7 @@ End Class
 Public Class ResultColumn
     Public Name As String
     Public Type As ColType
+    Public IsIdentity As Boolean
 End Class
 
 ''' <summary>Writes one TDS message, split into packets.</summary>
@@ -144,7 +145,7 @@ Public Class TdsWriter
     Public Sub ColMetadata(ByVal cols As List(Of ResultColumn))
         B(&H81) : U16(cols.Count)
         For Each c In cols
-            I32(0) : U16(1) ' user type, flags: nullable
+            I32(0) : U16(If(c.IsIdentity, &H11, 1)) ' user type, flags: nullable, identity
             TypeInfo(c.Type)
             BVarChar(c.Name)
         Next

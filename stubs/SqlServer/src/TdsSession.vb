@@ -239,6 +239,7 @@ Public Class TdsSession
     End Sub
 
     Private Sub BulkLoad(ByVal data As Byte())
+        If Environment.GetEnvironmentVariable("STANDIN_TRACE") = "1" Then Console.Error.WriteLine("BULK " & BitConverter.ToString(data))
         Dim r As New TdsReader(data)
         Dim rows As New List(Of Object())
         Dim types As New List(Of TypeInfoDesc)
@@ -267,7 +268,7 @@ Public Class TdsSession
                     Next
                     rows.Add(row)
                 Case &HFD, &HFE, &HFF
-                    r.Take(12)
+                    Exit While
                 Case Else
                     Exit While
             End Select
@@ -289,8 +290,8 @@ Public Class TdsSession
         Next
     End Sub
 
-    Public Sub SendDone(ByVal inProc As Boolean, ByVal count As Long, ByVal hasCount As Boolean) Implements Engine.IResultSink.SendDone
-        w.Done(If(inProc, &HFF, &HFD), 1 Or If(hasCount, &H10, 0), &HC1, count)
+    Public Sub SendDone(ByVal inProc As Boolean, ByVal count As Long, ByVal hasCount As Boolean, ByVal curCmd As Integer) Implements Engine.IResultSink.SendDone
+        w.Done(If(inProc, &HFF, &HFD), 1 Or If(hasCount, &H10, 0), curCmd, count)
     End Sub
 
     Public Sub SendError(ByVal number As Integer, ByVal severity As Integer, ByVal message As String, ByVal proc As String, ByVal line As Integer) Implements Engine.IResultSink.SendError
