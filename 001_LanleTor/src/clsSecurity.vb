@@ -17,7 +17,6 @@ Public Class clsSecurity
     Public myclsTheme As Object
 
     Public Function gf_LoadSecurity(ByVal inForm As Form) As Boolean
-        Dim blnTrialOver As Boolean = False
         Try
             ExportPath = Application.StartupPath & "\LanleTor.lic"
             sUniqueKey = gf_LoadUniqueKey()
@@ -42,7 +41,6 @@ Public Class clsSecurity
                             If IsDate(.ActivationKey) AndAlso Now < DateAdd(DateInterval.Day, TrialDays, CDate(.ActivationKey)) Then
                                 Return True
                             End If
-                            blnTrialOver = True
                         Else
                             sActivationKey = .ActivationKey
                             If clsEncryption.SimpleHash.VerifyHash(myApplicationProfile.ApplicationCode & .ActivationKey & sUniqueKey, "MD5", .ProductID) Then
@@ -55,9 +53,7 @@ Public Class clsSecurity
             Next
 
             ' No licence for this machine, or its trial is over: the product must be registered.
-            Dim myRegForm As New m_RegisterUser
-            If blnTrialOver Then myRegForm.chkDemo.Enabled = False
-            pf_ShowForm(myRegForm, inForm)
+            pf_ShowForm(New m_RegisterUser, inForm)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, myApplicationProfile.CompanyName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -10,6 +10,8 @@ Public Class m_RegisterUser
         GrpUserInfo.BackColor = Color.Transparent
         GrpUserInfo.Dock = DockStyle.Fill
         txtUniqueKey.Text = sActivationKey
+        ' A trial begins once on this machine: with its trial row there is no second Demo.
+        chkDemo.Enabled = Not myLicenseStructure.TrialVersion
     End Sub
 
     Private Sub btnUserNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUserNext.Click

@@ -12,6 +12,12 @@ Public Class LicenceTests
     Private ReadOnly sProgramFolder As String
     Private ReadOnly sLicenceFile As String
 
+    Shared Sub New()
+        ' Holds a connection to the display while the tests run: Xvfb resets, and refuses
+        ' connections meanwhile, each time its last client leaves.
+        Dim rctScreen As Drawing.Rectangle = Windows.Forms.SystemInformation.WorkingArea
+    End Sub
+
     Public Sub New()
         sProgramFolder = Path.Combine(Path.GetTempPath, "LanleTor.Tests." & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(sProgramFolder)
@@ -33,11 +39,14 @@ Public Class LicenceTests
         psiRun.WorkingDirectory = sProgramFolder
         psiRun.UseShellExecute = False
         psiRun.RedirectStandardOutput = True
+        psiRun.RedirectStandardError = True
         psiRun.EnvironmentVariables("MONO_IOMAP") = "all"
         Dim lstSeen As New List(Of KeyValuePair(Of String, String))
         Using prcRun As Process = Process.Start(psiRun)
+            Dim tskError = prcRun.StandardError.ReadToEndAsync
             Dim sOutput As String = prcRun.StandardOutput.ReadToEnd
             Assert.True(prcRun.WaitForExit(120000), "the program did not end")
+            Assert.True(prcRun.ExitCode = 0, "the program ended with " & prcRun.ExitCode & ": " & sOutput & tskError.Result)
             For Each sLine As String In sOutput.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
                 Dim intEquals As Integer = sLine.IndexOf("="c)
                 If intEquals > 0 Then lstSeen.Add(New KeyValuePair(Of String, String)(sLine.Substring(0, intEquals), sLine.Substring(intEquals + 1).TrimEnd))
