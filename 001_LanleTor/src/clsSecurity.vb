@@ -24,7 +24,7 @@ Public Class clsSecurity
             pf_LoadLicenceFile()
 
             For Each drRow As DataRow In drSecurity.Rows
-                If drRow.RowState <> DataRowState.Deleted AndAlso drRow("RegisterUnique").ToString = sUniqueKey Then
+                If drRow("RegisterUnique").ToString = sUniqueKey Then
                     With myLicenseStructure
                         .CompanyName = drRow("CompanyName").ToString
                         .CompanyRegister = drRow("CompanyRegister").ToString
