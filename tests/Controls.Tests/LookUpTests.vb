@@ -95,4 +95,27 @@ Public Class LookUpTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LookupColumnOfTheEntryGridFindsTheKeyOfTheShownDescription()
+        RunWithin(AddressOf LookupColumn)
+    End Sub
+
+    Private Sub LookupColumn()
+        Using frm As New Form()
+            Dim grid As New DrateTix.FMerge_DataGridViewEntry()
+            grid.Dock = DockStyle.Fill
+            grid.Columns.Add(New DrateTix.FMerge_DataGridViewEntry.LookupColumn() With {.Name = "Item"})
+            grid.Rows.Add("Motor vehicle")
+            frm.Controls.Add(grid)
+            grid.AddLookupData("Code", strConnection, "SELECT Code, Description FROM M_Item", "", "Description")
+            frm.Show()
+
+            grid.CurrentCell = grid.Rows(0).Cells("Item")
+            Assert.True(grid.BeginEdit(True))
+            Dim ctl = Assert.IsType(Of DrateTix.FMerge_DataGridViewEntry.LookupCell.LookupEditingControl)(grid.EditingControl)
+            Assert.Equal("Motor vehicle", ctl.Text)
+            Assert.Equal("A002", ctl.Text("Code"))
+        End Using
+    End Sub
+
 End Class
