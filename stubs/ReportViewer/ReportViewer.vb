@@ -107,6 +107,7 @@ Namespace Microsoft.Reporting.WinForms
             dgvData.ReadOnly = True
             dgvData.AllowUserToAddRows = False
             dgvData.AllowUserToDeleteRows = False
+            dgvData.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
             dgvData.DataSource = oSource.Value
             Return dgvData
         End Function
