@@ -187,7 +187,11 @@ Namespace FinDefTax.OleDb
         ''' reads them.
         ''' </summary>
         Private Shared Function ReadRange(ByVal oConnection As OleDbConnection, ByVal sSheet As String, ByVal sRange As String) As DataTable
-            Dim oSheet As ISheet = oConnection.Book.GetSheet(sSheet)
+            ' Sheet names match in any letter case, as in Excel.
+            Dim oSheet As ISheet = Nothing
+            For i As Integer = 0 To oConnection.Book.NumberOfSheets - 1
+                If String.Equals(oConnection.Book.GetSheetName(i), sSheet, StringComparison.OrdinalIgnoreCase) Then oSheet = oConnection.Book.GetSheetAt(i)
+            Next
             If oSheet Is Nothing Then Throw New InvalidOperationException("The workbook has no sheet '" & sSheet & "$'.")
 
             Dim iFirstRow, iFirstColumn, iLastRow, iLastColumn As Integer
@@ -201,7 +205,7 @@ Namespace FinDefTax.OleDb
             Next
             If sRange = "" Then
                 iFirstRow = oSheet.FirstRowNum
-                iLastRow = oSheet.LastRowNum
+                iLastRow = If(oSheet.PhysicalNumberOfRows = 0, iFirstRow - 1, oSheet.LastRowNum)
                 iFirstColumn = If(iUsedLastColumn < 0, 0, iUsedFirstColumn)
                 iLastColumn = iUsedLastColumn
             Else
