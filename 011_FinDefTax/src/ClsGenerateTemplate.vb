@@ -29,7 +29,7 @@ Public Class clsGenerateTemplate
     End Function
 
 
-    Public Function gf_IntializeForm(ByRef inform As FinDefTax.T_GenerateTemplate) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inform As FinDefTax.T_GenerateTemplate) As Boolean
 
     End Function
 

@@ -35,7 +35,7 @@ Public Class clsGroupRelief
     ''' Returns False if the company is blank or the amount is negative. Both checks always run, so
     ''' both errors can show at once. Zero passes.
     ''' </summary>
-    Public Function gf_Validate(ByRef inForm As FinDefTax.Trx_GroupRelief) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As FinDefTax.Trx_GroupRelief) As Boolean
 
         Try
             gf_Validate = True
@@ -63,7 +63,7 @@ Public Class clsGroupRelief
     ''' Fills the grid with entries for gCompanyID and gCurrentYear, binds the year and type lists,
     ''' then shows the adjusted income or loss.
     ''' </summary>
-    Public Function gf_IntializeForm(ByRef inForm As FinDefTax.Trx_GroupRelief) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As FinDefTax.Trx_GroupRelief) As Boolean
 
         Dim dsCommon As System.Data.DataSet
         Dim sSelect As String
@@ -131,7 +131,7 @@ Public Class clsGroupRelief
     ''' Loads one entry by code into the fields. If no row matches, the fields keep their previous
     ''' values. The adjusted figure is recomputed either way.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef inForm As FinDefTax.Trx_GroupRelief, ByRef Code As Integer) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As FinDefTax.Trx_GroupRelief, ByRef Code As Integer) As Boolean
 
         Dim ds As System.Data.DataSet
         Dim sSQL As String
@@ -153,7 +153,7 @@ Public Class clsGroupRelief
                 inForm.txtCompany.Text = dt.Rows(0)("Description")
                 ' Rounded to no decimals, e.g. 1234.56 shows as 1,235 where the regional setting
                 ' groups digits with commas.
-                inForm.txtAmount.Text = FormatNumber(dt.Rows(0)("Amount"), 0, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)  'In UD format - no decimal.
+                inForm.txtAmount.Text = Strings.FormatNumber(dt.Rows(0)("Amount"), 0, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)  'In UD format - no decimal.
 
             End If
 
@@ -171,7 +171,7 @@ Public Class clsGroupRelief
     ''' sCode "0" means a new entry and calls the insert procedure. Any other code updates that
     ''' entry.
     ''' </summary>
-    Public Function gf_SaveRecord(ByRef inForm As FinDefTax.Trx_GroupRelief, ByRef sCode As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As FinDefTax.Trx_GroupRelief, ByRef sCode As String) As Boolean
 
         Dim sAction As String
         Dim sQuerySP As String
@@ -269,7 +269,7 @@ Public Class clsGroupRelief
     ''' The audit row is written before the delete. If the audit insert fails, the delete procedure
     ''' is not called.
     ''' </summary>
-    Public Function gf_DeleteRecord(ByRef inForm As FinDefTax.Trx_GroupRelief, ByRef sFYear As String, ByVal Code As Integer) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As FinDefTax.Trx_GroupRelief, ByRef sFYear As String, ByVal Code As Integer) As Boolean
 
         Dim sQuerySP As String
         Dim sDescription As String = ""

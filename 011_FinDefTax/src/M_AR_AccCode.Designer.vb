@@ -149,7 +149,7 @@ Partial Class M_AR_AccCode
         'txtCode
         '
         Me.txtCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtCode.DataType = DrateTix.FMerge_TextBox.intDataType.Alphanumeric
+        Me.txtCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtCode.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCode.Location = New System.Drawing.Point(195, 62)
         Me.txtCode.MaxLength = 20
@@ -166,7 +166,7 @@ Partial Class M_AR_AccCode
         Me.cboType.assemblyName = ""
         Me.cboType.BackColor = System.Drawing.Color.Transparent
         Me.cboType.ConnectionString = Nothing
-        Me.cboType.DataType = DrateTix.FMerge_LookUp.intDataType.Alphanumeric
+        Me.cboType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboType.DecimalPoint = 0
         Me.cboType.IncludeField = Nothing
         Me.cboType.IncludeID = False
@@ -175,7 +175,7 @@ Partial Class M_AR_AccCode
         Me.cboType.MaxLength = Nothing
         Me.cboType.Name = "cboType"
         Me.cboType.OrderBy = Nothing
-        Me.cboType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SetQuerry
+        Me.cboType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboType.ReturnValue = Nothing
         Me.cboType.RowsPerPage = 0
         Me.cboType.SetQuerry = Nothing
@@ -231,7 +231,7 @@ Partial Class M_AR_AccCode
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.Alphanumeric
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(195, 92)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"
@@ -286,8 +286,8 @@ Partial Class M_AR_AccCode
         '
         'txtNonDeductExpPercentageOffset
         '
-        Me.txtNonDeductExpPercentageOffset.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive
-        Me.txtNonDeductExpPercentageOffset.DataType = DrateTix.FMerge_NumberBox.intDataType.Numeric
+        Me.txtNonDeductExpPercentageOffset.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtNonDeductExpPercentageOffset.DataType = DrateTix.FMerge_NumberBox.intDataType.[Decimal]
         Me.txtNonDeductExpPercentageOffset.DecimalPoint = 2
         Me.txtNonDeductExpPercentageOffset.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtNonDeductExpPercentageOffset.Location = New System.Drawing.Point(172, 108)
@@ -326,7 +326,7 @@ Partial Class M_AR_AccCode
         Me.cboBizIncome.assemblyName = ""
         Me.cboBizIncome.BackColor = System.Drawing.Color.Transparent
         Me.cboBizIncome.ConnectionString = Nothing
-        Me.cboBizIncome.DataType = DrateTix.FMerge_LookUp.intDataType.Alphanumeric
+        Me.cboBizIncome.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizIncome.DecimalPoint = 0
         Me.cboBizIncome.IncludeField = Nothing
         Me.cboBizIncome.IncludeID = False
@@ -335,7 +335,7 @@ Partial Class M_AR_AccCode
         Me.cboBizIncome.MaxLength = Nothing
         Me.cboBizIncome.Name = "cboBizIncome"
         Me.cboBizIncome.OrderBy = Nothing
-        Me.cboBizIncome.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SetQuerry
+        Me.cboBizIncome.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizIncome.ReturnValue = Nothing
         Me.cboBizIncome.RowsPerPage = 0
         Me.cboBizIncome.SetQuerry = Nothing

@@ -171,7 +171,7 @@ Partial Class M_AR_AssetRegister
         'txtAssetCode
         '
         Me.txtAssetCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtAssetCode.DataType = DrateTix.FMerge_TextBox.intDataType.Alphabet_Numeric_underscore
+        Me.txtAssetCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtAssetCode.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txtAssetCode.Location = New System.Drawing.Point(218, 138)
         Me.txtAssetCode.MaxLength = 20
@@ -214,7 +214,7 @@ Partial Class M_AR_AssetRegister
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.Alphabet_Numeric_underscore
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(218, 164)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"
@@ -300,7 +300,7 @@ Partial Class M_AR_AssetRegister
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -309,7 +309,7 @@ Partial Class M_AR_AssetRegister
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -326,7 +326,7 @@ Partial Class M_AR_AssetRegister
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.IncludeField = Nothing
         Me.cboMainCat.IncludeID = False
@@ -335,7 +335,7 @@ Partial Class M_AR_AssetRegister
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -352,7 +352,7 @@ Partial Class M_AR_AssetRegister
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.IncludeField = Nothing
         Me.cboSubCat.IncludeID = False
@@ -361,7 +361,7 @@ Partial Class M_AR_AssetRegister
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -378,7 +378,7 @@ Partial Class M_AR_AssetRegister
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -387,7 +387,7 @@ Partial Class M_AR_AssetRegister
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -404,7 +404,7 @@ Partial Class M_AR_AssetRegister
         Me.cboLocation.assemblyName = Nothing
         Me.cboLocation.BackColor = System.Drawing.Color.Transparent
         Me.cboLocation.ConnectionString = Nothing
-        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboLocation.DecimalPoint = 0
         Me.cboLocation.IncludeField = Nothing
         Me.cboLocation.IncludeID = False
@@ -413,7 +413,7 @@ Partial Class M_AR_AssetRegister
         Me.cboLocation.MaxLength = Nothing
         Me.cboLocation.Name = "cboLocation"
         Me.cboLocation.OrderBy = Nothing
-        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboLocation.ReturnValue = Nothing
         Me.cboLocation.RowsPerPage = 0
         Me.cboLocation.SetQuerry = Nothing
@@ -430,7 +430,7 @@ Partial Class M_AR_AssetRegister
         Me.cboDepartment.assemblyName = Nothing
         Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
         Me.cboDepartment.ConnectionString = Nothing
-        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboDepartment.DecimalPoint = 0
         Me.cboDepartment.IncludeField = Nothing
         Me.cboDepartment.IncludeID = False
@@ -439,7 +439,7 @@ Partial Class M_AR_AssetRegister
         Me.cboDepartment.MaxLength = Nothing
         Me.cboDepartment.Name = "cboDepartment"
         Me.cboDepartment.OrderBy = Nothing
-        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboDepartment.ReturnValue = Nothing
         Me.cboDepartment.RowsPerPage = 0
         Me.cboDepartment.SetQuerry = Nothing
@@ -491,8 +491,8 @@ Partial Class M_AR_AssetRegister
         '
         'txtDenominator
         '
-        Me.txtDenominator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Disable
-        Me.txtDenominator.DataType = DrateTix.FMerge_NumberBox.intDataType.value
+        Me.txtDenominator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtDenominator.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtDenominator.DecimalPoint = 0
         Me.txtDenominator.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDenominator.Location = New System.Drawing.Point(252, 298)
@@ -504,8 +504,8 @@ Partial Class M_AR_AssetRegister
         '
         'txtNumerator
         '
-        Me.txtNumerator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Disable
-        Me.txtNumerator.DataType = DrateTix.FMerge_NumberBox.intDataType.value
+        Me.txtNumerator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtNumerator.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNumerator.DecimalPoint = 0
         Me.txtNumerator.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtNumerator.Location = New System.Drawing.Point(371, 298)
@@ -517,8 +517,8 @@ Partial Class M_AR_AssetRegister
         '
         'txtDepreciationRate
         '
-        Me.txtDepreciationRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Disable
-        Me.txtDepreciationRate.DataType = DrateTix.FMerge_NumberBox.intDataType.Percentage
+        Me.txtDepreciationRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtDepreciationRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Decimal]
         Me.txtDepreciationRate.DecimalPoint = 2
         Me.txtDepreciationRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDepreciationRate.Location = New System.Drawing.Point(252, 271)
@@ -530,8 +530,8 @@ Partial Class M_AR_AssetRegister
         '
         'txtThreshold
         '
-        Me.txtThreshold.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Enable
-        Me.txtThreshold.DataType = DrateTix.FMerge_NumberBox.intDataType.value
+        Me.txtThreshold.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtThreshold.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtThreshold.DecimalPoint = 0
         Me.txtThreshold.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtThreshold.Location = New System.Drawing.Point(218, 352)
@@ -559,7 +559,7 @@ Partial Class M_AR_AssetRegister
         Me.cboTypeofFinance.assemblyName = Nothing
         Me.cboTypeofFinance.BackColor = System.Drawing.Color.Transparent
         Me.cboTypeofFinance.ConnectionString = Nothing
-        Me.cboTypeofFinance.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboTypeofFinance.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboTypeofFinance.DecimalPoint = 0
         Me.cboTypeofFinance.IncludeField = Nothing
         Me.cboTypeofFinance.IncludeID = False
@@ -568,7 +568,7 @@ Partial Class M_AR_AssetRegister
         Me.cboTypeofFinance.MaxLength = Nothing
         Me.cboTypeofFinance.Name = "cboTypeofFinance"
         Me.cboTypeofFinance.OrderBy = Nothing
-        Me.cboTypeofFinance.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboTypeofFinance.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboTypeofFinance.ReturnValue = Nothing
         Me.cboTypeofFinance.RowsPerPage = 0
         Me.cboTypeofFinance.SetQuerry = Nothing
@@ -639,7 +639,7 @@ Partial Class M_AR_AssetRegister
         Me.cboNetBookValueRestriction.assemblyName = Nothing
         Me.cboNetBookValueRestriction.BackColor = System.Drawing.Color.Transparent
         Me.cboNetBookValueRestriction.ConnectionString = Nothing
-        Me.cboNetBookValueRestriction.DataType = DrateTix.FMerge_LookUp.intDataType.Alphabet_Numeric
+        Me.cboNetBookValueRestriction.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboNetBookValueRestriction.DecimalPoint = 0
         Me.cboNetBookValueRestriction.IncludeField = Nothing
         Me.cboNetBookValueRestriction.IncludeID = False
@@ -648,7 +648,7 @@ Partial Class M_AR_AssetRegister
         Me.cboNetBookValueRestriction.MaxLength = Nothing
         Me.cboNetBookValueRestriction.Name = "cboNetBookValueRestriction"
         Me.cboNetBookValueRestriction.OrderBy = Nothing
-        Me.cboNetBookValueRestriction.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboNetBookValueRestriction.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboNetBookValueRestriction.ReturnValue = Nothing
         Me.cboNetBookValueRestriction.RowsPerPage = 0
         Me.cboNetBookValueRestriction.SetQuerry = Nothing
@@ -660,8 +660,8 @@ Partial Class M_AR_AssetRegister
         '
         'numNetBookValueRestriction
         '
-        Me.numNetBookValueRestriction.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Disable
-        Me.numNetBookValueRestriction.DataType = DrateTix.FMerge_NumberBox.intDataType.value
+        Me.numNetBookValueRestriction.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.numNetBookValueRestriction.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.numNetBookValueRestriction.DecimalPoint = 0
         Me.numNetBookValueRestriction.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.numNetBookValueRestriction.Location = New System.Drawing.Point(357, 476)

@@ -87,7 +87,7 @@ Partial Class M_AR_AssetType
         'txtMainCategoryCode
         '
         Me.txtMainCategoryCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.text
+        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtMainCategoryCode.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txtMainCategoryCode.Location = New System.Drawing.Point(168, 75)
         Me.txtMainCategoryCode.MaxLength = 20
@@ -141,7 +141,7 @@ Partial Class M_AR_AssetType
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.text
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(168, 113)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"

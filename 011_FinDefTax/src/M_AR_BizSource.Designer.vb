@@ -90,7 +90,7 @@ Partial Class M_AR_BizSource
         'txtMainCategoryCode
         '
         Me.txtMainCategoryCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.Text_Data
+        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtMainCategoryCode.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txtMainCategoryCode.Location = New System.Drawing.Point(178, 75)
         Me.txtMainCategoryCode.MaxLength = 20
@@ -144,7 +144,7 @@ Partial Class M_AR_BizSource
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.Text_Data
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(178, 113)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"

@@ -120,7 +120,7 @@ Partial Class M_AR_CAClass
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.CHR
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(177, 108)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"
@@ -160,8 +160,8 @@ Partial Class M_AR_CAClass
         '
         'txtIARate
         '
-        Me.txtIARate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtIARate.DataType = DrateTix.FMerge_NumberBox.intDataType.NUM
+        Me.txtIARate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtIARate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtIARate.DecimalPoint = 0
         Me.txtIARate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtIARate.Location = New System.Drawing.Point(177, 144)
@@ -173,8 +173,8 @@ Partial Class M_AR_CAClass
         '
         'txtAARate
         '
-        Me.txtAARate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtAARate.DataType = DrateTix.FMerge_NumberBox.intDataType.NUM
+        Me.txtAARate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtAARate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAARate.DecimalPoint = 0
         Me.txtAARate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtAARate.Location = New System.Drawing.Point(177, 181)
@@ -209,7 +209,7 @@ Partial Class M_AR_CAClass
         'txtCode
         '
         Me.txtCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtCode.DataType = DrateTix.FMerge_TextBox.intDataType.CHR
+        Me.txtCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtCode.Location = New System.Drawing.Point(177, 77)
         Me.txtCode.MaxLength = 20
         Me.txtCode.Name = "txtCode"

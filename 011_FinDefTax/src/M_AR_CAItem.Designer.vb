@@ -147,7 +147,7 @@ Partial Class M_AR_CAItem
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(190, 190)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"
@@ -168,7 +168,7 @@ Partial Class M_AR_CAItem
         'txtCAItemCode
         '
         Me.txtCAItemCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtCAItemCode.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtCAItemCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtCAItemCode.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txtCAItemCode.Location = New System.Drawing.Point(190, 166)
         Me.txtCAItemCode.MaxLength = 20
@@ -206,7 +206,7 @@ Partial Class M_AR_CAItem
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = False
         Me.cboAssetItem.IncludeField = Nothing
@@ -216,7 +216,7 @@ Partial Class M_AR_CAItem
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ViewIntelligentType
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -233,7 +233,7 @@ Partial Class M_AR_CAItem
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = False
         Me.cboSubCat.IncludeField = Nothing
@@ -243,7 +243,7 @@ Partial Class M_AR_CAItem
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ViewIntelligentType
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -260,7 +260,7 @@ Partial Class M_AR_CAItem
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = False
         Me.cboMainCat.IncludeField = Nothing
@@ -270,7 +270,7 @@ Partial Class M_AR_CAItem
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ViewIntelligentType
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -287,7 +287,7 @@ Partial Class M_AR_CAItem
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -296,7 +296,7 @@ Partial Class M_AR_CAItem
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ViewIntelligentType
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -373,7 +373,7 @@ Partial Class M_AR_CAItem
         Me.cboCAClass.assemblyName = Nothing
         Me.cboCAClass.BackColor = System.Drawing.Color.Transparent
         Me.cboCAClass.ConnectionString = Nothing
-        Me.cboCAClass.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboCAClass.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboCAClass.DecimalPoint = 0
         Me.cboCAClass.IncludeField = Nothing
         Me.cboCAClass.IncludeID = False
@@ -382,7 +382,7 @@ Partial Class M_AR_CAItem
         Me.cboCAClass.MaxLength = Nothing
         Me.cboCAClass.Name = "cboCAClass"
         Me.cboCAClass.OrderBy = Nothing
-        Me.cboCAClass.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ViewIntelligentType
+        Me.cboCAClass.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboCAClass.ReturnValue = Nothing
         Me.cboCAClass.RowsPerPage = 0
         Me.cboCAClass.SetQuerry = Nothing

@@ -87,7 +87,7 @@ Partial Class M_AR_Department
         'txtMainCategoryCode
         '
         Me.txtMainCategoryCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterType
+        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtMainCategoryCode.ForeColor = System.Drawing.SystemColors.WindowText
         resources.ApplyResources(Me.txtMainCategoryCode, "txtMainCategoryCode")
         Me.txtMainCategoryCode.Name = "txtMainCategoryCode"
@@ -119,7 +119,7 @@ Partial Class M_AR_Department
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterType
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         resources.ApplyResources(Me.txtDescription, "txtDescription")
         Me.txtDescription.Name = "txtDescription"
         Me.txtDescription.Tag = ""

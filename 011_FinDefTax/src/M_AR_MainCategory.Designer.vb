@@ -93,7 +93,7 @@ Partial Class M_AR_MainCategory
         'txtMainCategoryCode
         '
         Me.txtMainCategoryCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.String_Type
+        Me.txtMainCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtMainCategoryCode.ForeColor = System.Drawing.SystemColors.WindowText
         Me.txtMainCategoryCode.Location = New System.Drawing.Point(168, 75)
         Me.txtMainCategoryCode.MaxLength = 20
@@ -147,7 +147,7 @@ Partial Class M_AR_MainCategory
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.String_Type
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(168, 109)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"
@@ -194,7 +194,7 @@ Partial Class M_AR_MainCategory
         Me.cboType.assemblyName = ""
         Me.cboType.BackColor = System.Drawing.Color.Transparent
         Me.cboType.ConnectionString = Nothing
-        Me.cboType.DataType = DrateTix.FMerge_LookUp.intDataType.NotSet_Type
+        Me.cboType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboType.DecimalPoint = 0
         Me.cboType.IncludeField = Nothing
         Me.cboType.IncludeID = False
@@ -203,7 +203,7 @@ Partial Class M_AR_MainCategory
         Me.cboType.MaxLength = Nothing
         Me.cboType.Name = "cboType"
         Me.cboType.OrderBy = Nothing
-        Me.cboType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table_View
+        Me.cboType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboType.ReturnValue = Nothing
         Me.cboType.RowsPerPage = 0
         Me.cboType.SetQuerry = Nothing

@@ -64,7 +64,7 @@ Partial Class M_AR_Percent
         'txtNumerator
         '
         Me.txtNumerator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtNumerator.DataType = DrateTix.FMerge_NumberBox.intDataType.Whole_Number
+        Me.txtNumerator.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNumerator.DecimalPoint = 0
         Me.txtNumerator.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtNumerator.Location = New System.Drawing.Point(286, 34)
@@ -77,7 +77,7 @@ Partial Class M_AR_Percent
         'txtDenominator
         '
         Me.txtDenominator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtDenominator.DataType = DrateTix.FMerge_NumberBox.intDataType.Whole_Number
+        Me.txtDenominator.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtDenominator.DecimalPoint = 0
         Me.txtDenominator.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDenominator.Location = New System.Drawing.Point(172, 34)

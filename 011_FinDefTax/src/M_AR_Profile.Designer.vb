@@ -140,7 +140,7 @@ Partial Class M_AR_Profile
         '
         'txtGroupName
         '
-        Me.txtGroupName.DataType = DrateTix.FMerge_TextBox.intDataType.GeneralCharacter
+        Me.txtGroupName.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtGroupName.Location = New System.Drawing.Point(195, 58)
         Me.txtGroupName.Name = "txtGroupName"
         Me.txtGroupName.Size = New System.Drawing.Size(400, 20)
@@ -216,7 +216,7 @@ Partial Class M_AR_Profile
         Me.cboDepartment.assemblyName = Nothing
         Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
         Me.cboDepartment.ConnectionString = Nothing
-        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.GeneralCharacter
+        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboDepartment.DecimalPoint = 0
         Me.cboDepartment.IncludeField = Nothing
         Me.cboDepartment.IncludeID = False
@@ -225,7 +225,7 @@ Partial Class M_AR_Profile
         Me.cboDepartment.MaxLength = Nothing
         Me.cboDepartment.Name = "cboDepartment"
         Me.cboDepartment.OrderBy = Nothing
-        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboDepartment.ReturnValue = Nothing
         Me.cboDepartment.RowsPerPage = 0
         Me.cboDepartment.SetQuerry = Nothing
@@ -254,7 +254,7 @@ Partial Class M_AR_Profile
         Me.cboLocation.assemblyName = Nothing
         Me.cboLocation.BackColor = System.Drawing.Color.Transparent
         Me.cboLocation.ConnectionString = Nothing
-        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.GeneralCharacter
+        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboLocation.DecimalPoint = 0
         Me.cboLocation.IncludeField = Nothing
         Me.cboLocation.IncludeID = False
@@ -263,7 +263,7 @@ Partial Class M_AR_Profile
         Me.cboLocation.MaxLength = Nothing
         Me.cboLocation.Name = "cboLocation"
         Me.cboLocation.OrderBy = Nothing
-        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboLocation.ReturnValue = Nothing
         Me.cboLocation.RowsPerPage = 0
         Me.cboLocation.SetQuerry = Nothing
@@ -292,7 +292,7 @@ Partial Class M_AR_Profile
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.GeneralCharacter
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -301,7 +301,7 @@ Partial Class M_AR_Profile
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing

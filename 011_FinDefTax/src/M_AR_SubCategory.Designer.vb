@@ -118,7 +118,7 @@ Partial Class M_AR_SubCategory
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.LightYellow
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.DataHeader
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(195, 97)
         Me.txtDescription.MaxLength = 100
         Me.txtDescription.Name = "txtDescription"
@@ -196,7 +196,7 @@ Partial Class M_AR_SubCategory
         Me.cboMainCategory.assemblyName = ""
         Me.cboMainCategory.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCategory.ConnectionString = Nothing
-        Me.cboMainCategory.DataType = DrateTix.FMerge_LookUp.intDataType.DataHeader
+        Me.cboMainCategory.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCategory.DecimalPoint = 0
         Me.cboMainCategory.IncludeField = Nothing
         Me.cboMainCategory.IncludeID = False
@@ -205,7 +205,7 @@ Partial Class M_AR_SubCategory
         Me.cboMainCategory.MaxLength = Nothing
         Me.cboMainCategory.Name = "cboMainCategory"
         Me.cboMainCategory.OrderBy = Nothing
-        Me.cboMainCategory.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboMainCategory.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCategory.ReturnValue = Nothing
         Me.cboMainCategory.RowsPerPage = 0
         Me.cboMainCategory.SetQuerry = Nothing
@@ -218,7 +218,7 @@ Partial Class M_AR_SubCategory
         'txtSubCategoryCode
         '
         Me.txtSubCategoryCode.BackColor = System.Drawing.Color.LightYellow
-        Me.txtSubCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.DataHeader
+        Me.txtSubCategoryCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtSubCategoryCode.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtSubCategoryCode.Location = New System.Drawing.Point(195, 67)
         Me.txtSubCategoryCode.MaxLength = 20

@@ -42,12 +42,12 @@ Public Class M_CompanySelection
             sCompanyID = dgCoSelection.CurrentRow.Cells(0).Value
             gCompanyID = dgCoSelection.CurrentRow.Cells(0).Value
             ' Column 4 opens the company with its menu and profile; column 5 only loads the record
-            ' and hides this form.
+            ' and closes this dialog.
             If e.ColumnIndex = 4 Then
                 If pclsCompanySelection.gf_Validate(sCompanyID) Then
 
                     pclsCompanySelection.gf_RetrieveRecord(Me, sCompanyID)
-                    Me.Hide()
+                    Me.Close()
 
                     ' The same menu instance is reused for each company opened, so old tabs are
                     ' cleared before CreateMenu rebuilds them.
@@ -64,7 +64,7 @@ Public Class M_CompanySelection
             ElseIf e.ColumnIndex = 5 Then
                 If pclsCompanySelection.gf_Validate(sCompanyID) Then
                     pclsCompanySelection.gf_RetrieveRecord(Me, sCompanyID)
-                    Me.Hide()
+                    Me.Close()
 
                 End If
             End If
@@ -82,7 +82,7 @@ Public Class M_CompanySelection
             sCompanyID = dgCoSelection.CurrentRow.Cells(0).Value
             gCompanyID = dgCoSelection.CurrentRow.Cells(0).Value
             pclsCompanySelection.gf_RetrieveRecord(Me, sCompanyID)
-            Me.Hide()
+            Me.Close()
 
         End If
 

@@ -148,8 +148,8 @@ Partial Class M_Percent
         '
         'txtNumerator
         '
-        Me.txtNumerator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allowed
-        Me.txtNumerator.DataType = DrateTix.FMerge_NumberBox.intDataType.Numeric
+        Me.txtNumerator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtNumerator.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNumerator.DecimalPoint = System.Byte.Parse("0")
         Me.txtNumerator.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtNumerator.Location = New System.Drawing.Point(286, 34)
@@ -161,8 +161,8 @@ Partial Class M_Percent
         '
         'txtDenominator
         '
-        Me.txtDenominator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allowed
-        Me.txtDenominator.DataType = DrateTix.FMerge_NumberBox.intDataType.Numeric
+        Me.txtDenominator.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtDenominator.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtDenominator.DecimalPoint = System.Byte.Parse("0")
         Me.txtDenominator.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDenominator.Location = New System.Drawing.Point(172, 34)

@@ -165,7 +165,7 @@ Partial Class M_UserGroup
         'txtDescription
         '
         Me.txtDescription.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.All
+        Me.txtDescription.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDescription.Location = New System.Drawing.Point(146, 116)
         Me.txtDescription.Name = "txtDescription"
         Me.txtDescription.Size = New System.Drawing.Size(185, 20)
@@ -175,7 +175,7 @@ Partial Class M_UserGroup
         'txtGroupName
         '
         Me.txtGroupName.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtGroupName.DataType = DrateTix.FMerge_TextBox.intDataType.All
+        Me.txtGroupName.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtGroupName.Location = New System.Drawing.Point(146, 88)
         Me.txtGroupName.Name = "txtGroupName"
         Me.txtGroupName.Size = New System.Drawing.Size(147, 20)

@@ -74,7 +74,7 @@ Partial Class Rpt_AR_BalancingAllowanceCharges
         Me.cboToAssetItem.assemblyName = Nothing
         Me.cboToAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboToAssetItem.ConnectionString = Nothing
-        Me.cboToAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.CharcterType
+        Me.cboToAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboToAssetItem.DecimalPoint = 0
         Me.cboToAssetItem.IncludeField = Nothing
         Me.cboToAssetItem.IncludeID = False
@@ -83,7 +83,7 @@ Partial Class Rpt_AR_BalancingAllowanceCharges
         Me.cboToAssetItem.MaxLength = Nothing
         Me.cboToAssetItem.Name = "cboToAssetItem"
         Me.cboToAssetItem.OrderBy = Nothing
-        Me.cboToAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProcedure
+        Me.cboToAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboToAssetItem.ReturnValue = Nothing
         Me.cboToAssetItem.RowsPerPage = 0
         Me.cboToAssetItem.SetQuerry = Nothing
@@ -111,7 +111,7 @@ Partial Class Rpt_AR_BalancingAllowanceCharges
         Me.cboFromAssetItem.assemblyName = Nothing
         Me.cboFromAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboFromAssetItem.ConnectionString = Nothing
-        Me.cboFromAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.CharcterType
+        Me.cboFromAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboFromAssetItem.DecimalPoint = 0
         Me.cboFromAssetItem.IncludeField = Nothing
         Me.cboFromAssetItem.IncludeID = False
@@ -120,7 +120,7 @@ Partial Class Rpt_AR_BalancingAllowanceCharges
         Me.cboFromAssetItem.MaxLength = Nothing
         Me.cboFromAssetItem.Name = "cboFromAssetItem"
         Me.cboFromAssetItem.OrderBy = Nothing
-        Me.cboFromAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProcedure
+        Me.cboFromAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboFromAssetItem.ReturnValue = Nothing
         Me.cboFromAssetItem.RowsPerPage = 0
         Me.cboFromAssetItem.SetQuerry = Nothing
@@ -183,7 +183,7 @@ Partial Class Rpt_AR_BalancingAllowanceCharges
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.CharcterType
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -192,7 +192,7 @@ Partial Class Rpt_AR_BalancingAllowanceCharges
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProcedure
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

@@ -83,7 +83,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.VarChar
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -92,7 +92,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProdure
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -143,7 +143,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.VarChar
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -152,7 +152,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProdure
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -180,7 +180,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.VarChar
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -189,7 +189,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProdure
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -217,7 +217,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboMainCategory.assemblyName = Nothing
         Me.cboMainCategory.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCategory.ConnectionString = Nothing
-        Me.cboMainCategory.DataType = DrateTix.FMerge_LookUp.intDataType.VarChar
+        Me.cboMainCategory.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCategory.DecimalPoint = 0
         Me.cboMainCategory.IncludeField = Nothing
         Me.cboMainCategory.IncludeID = False
@@ -226,7 +226,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboMainCategory.MaxLength = Nothing
         Me.cboMainCategory.Name = "cboMainCategory"
         Me.cboMainCategory.OrderBy = Nothing
-        Me.cboMainCategory.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProdure
+        Me.cboMainCategory.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboMainCategory.ReturnValue = Nothing
         Me.cboMainCategory.RowsPerPage = 0
         Me.cboMainCategory.SetQuerry = Nothing
@@ -254,7 +254,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboSubCategory.assemblyName = Nothing
         Me.cboSubCategory.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCategory.ConnectionString = Nothing
-        Me.cboSubCategory.DataType = DrateTix.FMerge_LookUp.intDataType.VarChar
+        Me.cboSubCategory.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCategory.DecimalPoint = 0
         Me.cboSubCategory.IncludeField = Nothing
         Me.cboSubCategory.IncludeID = False
@@ -263,7 +263,7 @@ Partial Class Rpt_AR_CapitalAllowance
         Me.cboSubCategory.MaxLength = Nothing
         Me.cboSubCategory.Name = "cboSubCategory"
         Me.cboSubCategory.OrderBy = Nothing
-        Me.cboSubCategory.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoreProdure
+        Me.cboSubCategory.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
         Me.cboSubCategory.ReturnValue = Nothing
         Me.cboSubCategory.RowsPerPage = 0
         Me.cboSubCategory.SetQuerry = Nothing

@@ -64,7 +64,7 @@ Partial Class Rpt_AR_ChargeableIncome
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -73,7 +73,7 @@ Partial Class Rpt_AR_ChargeableIncome
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SearchWithMultiSourcingFromDB
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -125,7 +125,7 @@ Partial Class Rpt_AR_ChargeableIncome
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -134,7 +134,7 @@ Partial Class Rpt_AR_ChargeableIncome
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SearchWithMultiSourcingFromDB
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

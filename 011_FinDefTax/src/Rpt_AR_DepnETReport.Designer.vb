@@ -65,7 +65,7 @@ Partial Class Rpt_AR_DepnETReport
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.STRING
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -74,7 +74,7 @@ Partial Class Rpt_AR_DepnETReport
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.FREE_QUERRY
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

@@ -62,7 +62,7 @@ Partial Class Rpt_Reports_AuditTrial
         Me.cboUser.assemblyName = Nothing
         Me.cboUser.BackColor = System.Drawing.Color.Transparent
         Me.cboUser.ConnectionString = Nothing
-        Me.cboUser.DataType = DrateTix.FMerge_LookUp.intDataType.GlCashflowFormula
+        Me.cboUser.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboUser.DecimalPoint = 0
         Me.cboUser.IncludeField = Nothing
         Me.cboUser.IncludeID = False
@@ -71,7 +71,7 @@ Partial Class Rpt_Reports_AuditTrial
         Me.cboUser.MaxLength = Nothing
         Me.cboUser.Name = "cboUser"
         Me.cboUser.OrderBy = Nothing
-        Me.cboUser.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.GlCashFlowDetail
+        Me.cboUser.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboUser.ReturnValue = Nothing
         Me.cboUser.RowsPerPage = 0
         Me.cboUser.SetQuerry = Nothing
@@ -99,7 +99,7 @@ Partial Class Rpt_Reports_AuditTrial
         Me.cboFormDesc.assemblyName = Nothing
         Me.cboFormDesc.BackColor = System.Drawing.Color.Transparent
         Me.cboFormDesc.ConnectionString = Nothing
-        Me.cboFormDesc.DataType = DrateTix.FMerge_LookUp.intDataType.GlCashflowFormula
+        Me.cboFormDesc.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboFormDesc.DecimalPoint = 0
         Me.cboFormDesc.IncludeField = Nothing
         Me.cboFormDesc.IncludeID = False
@@ -108,7 +108,7 @@ Partial Class Rpt_Reports_AuditTrial
         Me.cboFormDesc.MaxLength = Nothing
         Me.cboFormDesc.Name = "cboFormDesc"
         Me.cboFormDesc.OrderBy = Nothing
-        Me.cboFormDesc.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ConsolElimDetail
+        Me.cboFormDesc.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboFormDesc.ReturnValue = Nothing
         Me.cboFormDesc.RowsPerPage = 0
         Me.cboFormDesc.SetQuerry = Nothing

@@ -156,7 +156,7 @@ Partial Class T_AR_Automation_AREntry
         'txtDefaultLoc
         '
         Me.txtDefaultLoc.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.VarChar
+        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDefaultLoc.Enabled = False
         Me.txtDefaultLoc.Location = New System.Drawing.Point(122, 57)
         Me.txtDefaultLoc.Name = "txtDefaultLoc"
@@ -183,7 +183,7 @@ Partial Class T_AR_Automation_AREntry
         '
         'txtFileName
         '
-        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.VarChar
+        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtFileName.Location = New System.Drawing.Point(122, 133)
         Me.txtFileName.Name = "txtFileName"
         Me.txtFileName.Size = New System.Drawing.Size(326, 20)
@@ -233,7 +233,7 @@ Partial Class T_AR_Automation_AREntry
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.VarChar
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(122, 82)
         Me.txtYear.Name = "txtYear"
@@ -249,7 +249,7 @@ Partial Class T_AR_Automation_AREntry
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.VarChar
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -258,7 +258,7 @@ Partial Class T_AR_Automation_AREntry
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Normal
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

@@ -70,7 +70,7 @@ Public Class T_AR_Automation_AREntry
     Private Sub T_AR_Automation_AREntry_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         ' If the user group lacks view permission, the form closes once it is shown.
-        If gf_ValidateAllowViewForm("MultiTranx", UserGroupId) = False Then
+        If gf_ValidateAllowViewForm("MultiTranx", UserGroupId, False) = False Then
             Me.Close()
         End If
 

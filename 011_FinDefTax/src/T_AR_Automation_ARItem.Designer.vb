@@ -131,7 +131,7 @@ Partial Class T_AR_Automation_ARItem
         'txtDefaultLoc
         '
         Me.txtDefaultLoc.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.txtString
+        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDefaultLoc.Enabled = False
         Me.txtDefaultLoc.Location = New System.Drawing.Point(122, 57)
         Me.txtDefaultLoc.Name = "txtDefaultLoc"
@@ -184,7 +184,7 @@ Partial Class T_AR_Automation_ARItem
         '
         'txtFileName
         '
-        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.txtString
+        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtFileName.Location = New System.Drawing.Point(122, 85)
         Me.txtFileName.Name = "txtFileName"
         Me.txtFileName.Size = New System.Drawing.Size(326, 20)

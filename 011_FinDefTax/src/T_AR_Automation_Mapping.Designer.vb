@@ -132,7 +132,7 @@ Partial Class T_AR_Automation_Mapping
         'txtDefaultLoc
         '
         Me.txtDefaultLoc.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.Char
+        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDefaultLoc.Enabled = False
         Me.txtDefaultLoc.Location = New System.Drawing.Point(122, 57)
         Me.txtDefaultLoc.Name = "txtDefaultLoc"
@@ -159,7 +159,7 @@ Partial Class T_AR_Automation_Mapping
         '
         'txtFileName
         '
-        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.Char
+        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtFileName.Location = New System.Drawing.Point(124, 85)
         Me.txtFileName.Name = "txtFileName"
         Me.txtFileName.Size = New System.Drawing.Size(326, 20)

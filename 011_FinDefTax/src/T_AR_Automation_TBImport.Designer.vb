@@ -146,7 +146,7 @@ Partial Class T_AR_Automation_TBImport
         'txtDefaultLoc
         '
         Me.txtDefaultLoc.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.VarChar
+        Me.txtDefaultLoc.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDefaultLoc.Enabled = False
         Me.txtDefaultLoc.Location = New System.Drawing.Point(120, 104)
         Me.txtDefaultLoc.Name = "txtDefaultLoc"
@@ -173,7 +173,7 @@ Partial Class T_AR_Automation_TBImport
         '
         'txtFileName
         '
-        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.VarChar
+        Me.txtFileName.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtFileName.Location = New System.Drawing.Point(120, 131)
         Me.txtFileName.Name = "txtFileName"
         Me.txtFileName.Size = New System.Drawing.Size(326, 20)
@@ -223,7 +223,7 @@ Partial Class T_AR_Automation_TBImport
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.VarChar
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(120, 53)
         Me.txtYear.Name = "txtYear"
@@ -248,7 +248,7 @@ Partial Class T_AR_Automation_TBImport
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

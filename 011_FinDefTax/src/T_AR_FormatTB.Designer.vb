@@ -200,7 +200,7 @@ Partial Class T_AR_FormatTB
         '
         'txtPrefix
         '
-        Me.txtPrefix.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterString
+        Me.txtPrefix.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtPrefix.Location = New System.Drawing.Point(125, 173)
         Me.txtPrefix.MaxLength = 20
         Me.txtPrefix.Name = "txtPrefix"
@@ -226,7 +226,7 @@ Partial Class T_AR_FormatTB
         Me.cboBatch.assemblyName = Nothing
         Me.cboBatch.BackColor = System.Drawing.Color.Transparent
         Me.cboBatch.ConnectionString = Nothing
-        Me.cboBatch.DataType = DrateTix.FMerge_LookUp.intDataType.CharacterString
+        Me.cboBatch.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBatch.DecimalPoint = 0
         Me.cboBatch.IncludeField = Nothing
         Me.cboBatch.IncludeID = False
@@ -235,7 +235,7 @@ Partial Class T_AR_FormatTB
         Me.cboBatch.MaxLength = Nothing
         Me.cboBatch.Name = "cboBatch"
         Me.cboBatch.OrderBy = Nothing
-        Me.cboBatch.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.None
+        Me.cboBatch.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBatch.ReturnValue = Nothing
         Me.cboBatch.RowsPerPage = 0
         Me.cboBatch.SetQuerry = Nothing
@@ -278,7 +278,7 @@ Partial Class T_AR_FormatTB
         'txtExportLocation
         '
         Me.txtExportLocation.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtExportLocation.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterString
+        Me.txtExportLocation.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtExportLocation.Location = New System.Drawing.Point(124, 80)
         Me.txtExportLocation.Name = "txtExportLocation"
         Me.txtExportLocation.ReadOnly = True
@@ -296,8 +296,8 @@ Partial Class T_AR_FormatTB
         '
         'txtStartRow
         '
-        Me.txtStartRow.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeNumberNotAllowed
-        Me.txtStartRow.DataType = DrateTix.FMerge_NumberBox.intDataType.WholeNumber
+        Me.txtStartRow.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtStartRow.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtStartRow.DecimalPoint = 0
         Me.txtStartRow.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtStartRow.Location = New System.Drawing.Point(125, 125)
@@ -332,7 +332,7 @@ Partial Class T_AR_FormatTB
         '
         'txtCr
         '
-        Me.txtCr.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterString
+        Me.txtCr.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtCr.Location = New System.Drawing.Point(462, 150)
         Me.txtCr.MaxLength = 1
         Me.txtCr.Name = "txtCr"
@@ -352,7 +352,7 @@ Partial Class T_AR_FormatTB
         '
         'txtDr
         '
-        Me.txtDr.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterString
+        Me.txtDr.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDr.Location = New System.Drawing.Point(355, 150)
         Me.txtDr.MaxLength = 1
         Me.txtDr.Name = "txtDr"
@@ -372,7 +372,7 @@ Partial Class T_AR_FormatTB
         '
         'txtDesc
         '
-        Me.txtDesc.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterString
+        Me.txtDesc.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDesc.Location = New System.Drawing.Point(252, 149)
         Me.txtDesc.MaxLength = 1
         Me.txtDesc.Name = "txtDesc"
@@ -449,7 +449,7 @@ Partial Class T_AR_FormatTB
         '
         'txtAccCode
         '
-        Me.txtAccCode.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterString
+        Me.txtAccCode.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtAccCode.Location = New System.Drawing.Point(125, 149)
         Me.txtAccCode.MaxLength = 1
         Me.txtAccCode.Name = "txtAccCode"
@@ -490,7 +490,7 @@ Partial Class T_AR_FormatTB
         'txtImportLocation
         '
         Me.txtImportLocation.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.txtImportLocation.DataType = DrateTix.FMerge_TextBox.intDataType.CharacterString
+        Me.txtImportLocation.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtImportLocation.Location = New System.Drawing.Point(124, 55)
         Me.txtImportLocation.Name = "txtImportLocation"
         Me.txtImportLocation.ReadOnly = True

@@ -167,7 +167,7 @@ Partial Class Trx_AR_CAEntry
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.TYPE_TEXT
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(163, 51)
         Me.txtYear.Name = "txtYear"
@@ -177,7 +177,7 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAClass
         '
-        Me.txtCAClass.DataType = DrateTix.FMerge_TextBox.intDataType.TYPE_TEXT
+        Me.txtCAClass.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtCAClass.Enabled = False
         Me.txtCAClass.Location = New System.Drawing.Point(163, 194)
         Me.txtCAClass.Name = "txtCAClass"
@@ -187,8 +187,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtAA
         '
-        Me.txtAA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtAA.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtAA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtAA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAA.DecimalPoint = 0
         Me.txtAA.Enabled = False
         Me.txtAA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -202,8 +202,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtIA
         '
-        Me.txtIA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtIA.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtIA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtIA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtIA.DecimalPoint = 0
         Me.txtIA.Enabled = False
         Me.txtIA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -264,7 +264,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.TYPE_TEXT
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = False
         Me.cboAssetItem.IncludeField = Nothing
@@ -274,7 +274,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ACTIVE_ONLY
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -291,7 +291,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.TYPE_TEXT
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = False
         Me.cboSubCat.IncludeField = Nothing
@@ -301,7 +301,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ACTIVE_ONLY
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -318,7 +318,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.TYPE_TEXT
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = False
         Me.cboMainCat.IncludeField = Nothing
@@ -328,7 +328,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ACTIVE_ONLY
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -345,7 +345,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.TYPE_TEXT
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -354,7 +354,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ACTIVE_ONLY
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -371,7 +371,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.TYPE_TEXT
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -380,7 +380,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ACTIVE_ONLY
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -478,7 +478,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboCAItem.assemblyName = Nothing
         Me.cboCAItem.BackColor = System.Drawing.Color.Transparent
         Me.cboCAItem.ConnectionString = Nothing
-        Me.cboCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.TYPE_TEXT
+        Me.cboCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboCAItem.DecimalPoint = 0
         Me.cboCAItem.Enabled = False
         Me.cboCAItem.IncludeField = Nothing
@@ -488,7 +488,7 @@ Partial Class Trx_AR_CAEntry
         Me.cboCAItem.MaxLength = Nothing
         Me.cboCAItem.Name = "cboCAItem"
         Me.cboCAItem.OrderBy = Nothing
-        Me.cboCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.ACTIVE_ONLY
+        Me.cboCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboCAItem.ReturnValue = Nothing
         Me.cboCAItem.RowsPerPage = 0
         Me.cboCAItem.SetQuerry = Nothing
@@ -542,8 +542,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAAA
         '
-        Me.txtCAAA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAAA.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAAA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAAA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAAA.DecimalPoint = 0
         Me.txtCAAA.Enabled = False
         Me.txtCAAA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -557,8 +557,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAIA
         '
-        Me.txtCAIA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAIA.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAIA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAIA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAIA.DecimalPoint = 0
         Me.txtCAIA.Enabled = False
         Me.txtCAIA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -572,8 +572,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAExpenditureAddition
         '
-        Me.txtCAExpenditureAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_and_Negative
-        Me.txtCAExpenditureAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAExpenditureAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCAExpenditureAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAExpenditureAddition.DecimalPoint = 0
         Me.txtCAExpenditureAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCAExpenditureAddition.Location = New System.Drawing.Point(249, 95)
@@ -585,8 +585,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAResidualTransfer
         '
-        Me.txtCAResidualTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAResidualTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAResidualTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAResidualTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAResidualTransfer.DecimalPoint = 0
         Me.txtCAResidualTransfer.Enabled = False
         Me.txtCAResidualTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -600,8 +600,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAResidualDisp
         '
-        Me.txtCAResidualDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAResidualDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAResidualDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAResidualDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAResidualDisp.DecimalPoint = 0
         Me.txtCAResidualDisp.Enabled = False
         Me.txtCAResidualDisp.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -615,8 +615,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAResidualAdj
         '
-        Me.txtCAResidualAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAResidualAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAResidualAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAResidualAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAResidualAdj.DecimalPoint = 0
         Me.txtCAResidualAdj.Enabled = False
         Me.txtCAResidualAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -630,8 +630,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAResidualAddition
         '
-        Me.txtCAResidualAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAResidualAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAResidualAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAResidualAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAResidualAddition.DecimalPoint = 0
         Me.txtCAResidualAddition.Enabled = False
         Me.txtCAResidualAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -645,8 +645,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAResidualHPInstall
         '
-        Me.txtCAResidualHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAResidualHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAResidualHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAResidualHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAResidualHPInstall.DecimalPoint = 0
         Me.txtCAResidualHPInstall.Enabled = False
         Me.txtCAResidualHPInstall.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -660,8 +660,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAExpenditureAdj
         '
-        Me.txtCAExpenditureAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAExpenditureAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAExpenditureAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAExpenditureAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAExpenditureAdj.DecimalPoint = 0
         Me.txtCAExpenditureAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCAExpenditureAdj.Location = New System.Drawing.Point(249, 195)
@@ -673,8 +673,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAExpenditureDisp
         '
-        Me.txtCAExpenditureDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAExpenditureDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAExpenditureDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAExpenditureDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAExpenditureDisp.DecimalPoint = 0
         Me.txtCAExpenditureDisp.Enabled = False
         Me.txtCAExpenditureDisp.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -688,8 +688,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAExpenditureTransfer
         '
-        Me.txtCAExpenditureTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAExpenditureTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAExpenditureTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAExpenditureTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAExpenditureTransfer.DecimalPoint = 0
         Me.txtCAExpenditureTransfer.Enabled = False
         Me.txtCAExpenditureTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -703,8 +703,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAExpenditureHPInstall
         '
-        Me.txtCAExpenditureHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAExpenditureHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAExpenditureHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAExpenditureHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAExpenditureHPInstall.DecimalPoint = 0
         Me.txtCAExpenditureHPInstall.Enabled = False
         Me.txtCAExpenditureHPInstall.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -718,8 +718,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAResidualBalBf
         '
-        Me.txtCAResidualBalBf.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAResidualBalBf.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAResidualBalBf.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAResidualBalBf.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAResidualBalBf.DecimalPoint = 0
         Me.txtCAResidualBalBf.Enabled = False
         Me.txtCAResidualBalBf.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -733,8 +733,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAExpdentireBalBf
         '
-        Me.txtCAExpdentireBalBf.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAExpdentireBalBf.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAExpdentireBalBf.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAExpdentireBalBf.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAExpdentireBalBf.DecimalPoint = 0
         Me.txtCAExpdentireBalBf.Enabled = False
         Me.txtCAExpdentireBalBf.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -748,8 +748,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAResidualHistAdj
         '
-        Me.txtCAResidualHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAResidualHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAResidualHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAResidualHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAResidualHistAdj.DecimalPoint = 0
         Me.txtCAResidualHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCAResidualHistAdj.Location = New System.Drawing.Point(405, 45)
@@ -761,8 +761,8 @@ Partial Class Trx_AR_CAEntry
         '
         'txtCAExpenditureHistAdj
         '
-        Me.txtCAExpenditureHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive_Only
-        Me.txtCAExpenditureHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.TYPE_INTEGER
+        Me.txtCAExpenditureHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCAExpenditureHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCAExpenditureHistAdj.DecimalPoint = 0
         Me.txtCAExpenditureHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCAExpenditureHistAdj.Location = New System.Drawing.Point(249, 45)

@@ -174,8 +174,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtUnderProvision
         '
-        Me.txtUnderProvision.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtUnderProvision.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtUnderProvision.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtUnderProvision.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtUnderProvision.DecimalPoint = 0
         Me.txtUnderProvision.Enabled = False
         Me.txtUnderProvision.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -189,8 +189,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtCurrentYrProvision
         '
-        Me.txtCurrentYrProvision.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtCurrentYrProvision.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtCurrentYrProvision.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrentYrProvision.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentYrProvision.DecimalPoint = 0
         Me.txtCurrentYrProvision.Enabled = False
         Me.txtCurrentYrProvision.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -270,8 +270,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtBalCF
         '
-        Me.txtBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalCF.DecimalPoint = 0
         Me.txtBalCF.Enabled = False
         Me.txtBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -285,8 +285,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtPaymentRecovery
         '
-        Me.txtPaymentRecovery.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtPaymentRecovery.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtPaymentRecovery.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPaymentRecovery.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPaymentRecovery.DecimalPoint = 0
         Me.txtPaymentRecovery.Enabled = False
         Me.txtPaymentRecovery.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -300,8 +300,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtTaxDeducted
         '
-        Me.txtTaxDeducted.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtTaxDeducted.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtTaxDeducted.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTaxDeducted.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTaxDeducted.DecimalPoint = 0
         Me.txtTaxDeducted.Enabled = False
         Me.txtTaxDeducted.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -315,8 +315,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtTotal
         '
-        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal.DecimalPoint = 0
         Me.txtTotal.Enabled = False
         Me.txtTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -330,8 +330,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtHistAdj
         '
-        Me.txtHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistAdj.DecimalPoint = 0
         Me.txtHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistAdj.Location = New System.Drawing.Point(411, 8)
@@ -343,8 +343,8 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtBF
         '
-        Me.txtBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.PositiveOnly
-        Me.txtBF.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBF.DecimalPoint = 0
         Me.txtBF.Enabled = False
         Me.txtBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -364,7 +364,7 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.StringType
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.Enabled = False
         Me.cboBizSource.IncludeField = Nothing
@@ -374,7 +374,7 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TimeAttendanceGroup
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -397,7 +397,7 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.StringType
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(195, 62)
         Me.txtYear.Name = "txtYear"
@@ -413,7 +413,7 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.StringType
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -422,7 +422,7 @@ Partial Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TimeAttendanceGroup
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

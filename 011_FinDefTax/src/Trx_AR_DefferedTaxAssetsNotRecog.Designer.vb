@@ -133,7 +133,7 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.dt_Char
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.Enabled = False
         Me.cboBizSource.IncludeField = Nothing
@@ -143,7 +143,7 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qt_SystemMaintenance
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -166,7 +166,7 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.dt_Char
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(208, 62)
         Me.txtYear.Name = "txtYear"
@@ -182,7 +182,7 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.dt_Char
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -191,7 +191,7 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qt_SystemMaintenance
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -255,8 +255,8 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtBFCurrent
         '
-        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive
-        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.dt_Integer
+        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCurrent.DecimalPoint = 0
         Me.txtBFCurrent.Enabled = False
         Me.txtBFCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -270,8 +270,8 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtCurrent
         '
-        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive
-        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.dt_Integer
+        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrent.DecimalPoint = 0
         Me.txtCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrent.Location = New System.Drawing.Point(397, 115)
@@ -283,8 +283,8 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtCurrentTotal
         '
-        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive
-        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.dt_Integer
+        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentTotal.DecimalPoint = 0
         Me.txtCurrentTotal.Enabled = False
         Me.txtCurrentTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -345,8 +345,8 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtTotal
         '
-        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive
-        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.dt_Integer
+        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal.DecimalPoint = 0
         Me.txtTotal.Enabled = False
         Me.txtTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -371,8 +371,8 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtBalanceCF
         '
-        Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.dt_Integer
+        Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceCF.DecimalPoint = 0
         Me.txtBalanceCF.Enabled = False
         Me.txtBalanceCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -397,8 +397,8 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtBalanceBF
         '
-        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive
-        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.dt_Integer
+        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceBF.DecimalPoint = 0
         Me.txtBalanceBF.Enabled = False
         Me.txtBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -423,8 +423,8 @@ Partial Class Trx_AR_DefferedTaxAssetsNotRecog
         '
         'txtHistoricalAdjustment
         '
-        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Positive
-        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.dt_Integer
+        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistoricalAdjustment.DecimalPoint = 0
         Me.txtHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistoricalAdjustment.Location = New System.Drawing.Point(540, 7)

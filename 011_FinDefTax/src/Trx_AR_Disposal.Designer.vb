@@ -194,7 +194,7 @@ Partial Class Trx_AR_Disposal
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.dtText
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(154, 50)
         Me.txtYear.Name = "txtYear"
@@ -221,7 +221,7 @@ Partial Class Trx_AR_Disposal
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.dtText
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = False
         Me.cboAssetItem.IncludeField = Nothing
@@ -231,7 +231,7 @@ Partial Class Trx_AR_Disposal
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtEmpty
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -248,7 +248,7 @@ Partial Class Trx_AR_Disposal
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.dtText
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = False
         Me.cboSubCat.IncludeField = Nothing
@@ -258,7 +258,7 @@ Partial Class Trx_AR_Disposal
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtEmpty
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -275,7 +275,7 @@ Partial Class Trx_AR_Disposal
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.dtText
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = False
         Me.cboMainCat.IncludeField = Nothing
@@ -285,7 +285,7 @@ Partial Class Trx_AR_Disposal
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtEmpty
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -302,7 +302,7 @@ Partial Class Trx_AR_Disposal
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.dtText
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -311,7 +311,7 @@ Partial Class Trx_AR_Disposal
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtEmpty
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -328,7 +328,7 @@ Partial Class Trx_AR_Disposal
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.dtText
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -337,7 +337,7 @@ Partial Class Trx_AR_Disposal
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtEmpty
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -408,7 +408,7 @@ Partial Class Trx_AR_Disposal
         '
         'txtTypeFinance
         '
-        Me.txtTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.dtText
+        Me.txtTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtTypeFinance.Enabled = False
         Me.txtTypeFinance.Location = New System.Drawing.Point(529, 73)
         Me.txtTypeFinance.Name = "txtTypeFinance"
@@ -428,7 +428,7 @@ Partial Class Trx_AR_Disposal
         '
         'txtDatePurchase
         '
-        Me.txtDatePurchase.DataType = DrateTix.FMerge_TextBox.intDataType.dtText
+        Me.txtDatePurchase.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtDatePurchase.Enabled = False
         Me.txtDatePurchase.Location = New System.Drawing.Point(529, 97)
         Me.txtDatePurchase.Name = "txtDatePurchase"
@@ -535,8 +535,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtFLCALessNetCarry
         '
-        Me.txtFLCALessNetCarry.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtFLCALessNetCarry.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtFLCALessNetCarry.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtFLCALessNetCarry.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtFLCALessNetCarry.DecimalPoint = 0
         Me.txtFLCALessNetCarry.Enabled = False
         Me.txtFLCALessNetCarry.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -550,8 +550,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtFLCreditor
         '
-        Me.txtFLCreditor.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtFLCreditor.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtFLCreditor.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtFLCreditor.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtFLCreditor.DecimalPoint = 0
         Me.txtFLCreditor.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtFLCreditor.Location = New System.Drawing.Point(255, 6)
@@ -647,8 +647,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtBABC
         '
-        Me.txtBABC.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtBABC.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtBABC.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBABC.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBABC.DecimalPoint = 0
         Me.txtBABC.Enabled = False
         Me.txtBABC.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -662,8 +662,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtCapitalAllowanceClaimed
         '
-        Me.txtCapitalAllowanceClaimed.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtCapitalAllowanceClaimed.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtCapitalAllowanceClaimed.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCapitalAllowanceClaimed.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCapitalAllowanceClaimed.DecimalPoint = 0
         Me.txtCapitalAllowanceClaimed.Enabled = False
         Me.txtCapitalAllowanceClaimed.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -677,8 +677,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtNotionalAllowance
         '
-        Me.txtNotionalAllowance.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtNotionalAllowance.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtNotionalAllowance.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtNotionalAllowance.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNotionalAllowance.DecimalPoint = 0
         Me.txtNotionalAllowance.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtNotionalAllowance.Location = New System.Drawing.Point(255, 32)
@@ -690,8 +690,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtTWDV
         '
-        Me.txtTWDV.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtTWDV.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtTWDV.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTWDV.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTWDV.DecimalPoint = 0
         Me.txtTWDV.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtTWDV.Location = New System.Drawing.Point(255, 6)
@@ -743,8 +743,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtGainLossDispTotal
         '
-        Me.txtGainLossDispTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtGainLossDispTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtGainLossDispTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtGainLossDispTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtGainLossDispTotal.DecimalPoint = 0
         Me.txtGainLossDispTotal.Enabled = False
         Me.txtGainLossDispTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -758,8 +758,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtGainLossDispNonQualifying
         '
-        Me.txtGainLossDispNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtGainLossDispNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtGainLossDispNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtGainLossDispNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtGainLossDispNonQualifying.DecimalPoint = 0
         Me.txtGainLossDispNonQualifying.Enabled = False
         Me.txtGainLossDispNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -783,8 +783,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtGainLossDispQualifying
         '
-        Me.txtGainLossDispQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtGainLossDispQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtGainLossDispQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtGainLossDispQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtGainLossDispQualifying.DecimalPoint = 0
         Me.txtGainLossDispQualifying.Enabled = False
         Me.txtGainLossDispQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -798,8 +798,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtNetCarryAmountTotal
         '
-        Me.txtNetCarryAmountTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtNetCarryAmountTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtNetCarryAmountTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtNetCarryAmountTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNetCarryAmountTotal.DecimalPoint = 0
         Me.txtNetCarryAmountTotal.Enabled = False
         Me.txtNetCarryAmountTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -813,8 +813,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtNetCarryAmountNonQualifying
         '
-        Me.txtNetCarryAmountNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtNetCarryAmountNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtNetCarryAmountNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtNetCarryAmountNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNetCarryAmountNonQualifying.DecimalPoint = 0
         Me.txtNetCarryAmountNonQualifying.Enabled = False
         Me.txtNetCarryAmountNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -828,8 +828,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtADTotal
         '
-        Me.txtADTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtADTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtADTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotal.DecimalPoint = 0
         Me.txtADTotal.Enabled = False
         Me.txtADTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -843,8 +843,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtADNonQualifying
         '
-        Me.txtADNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeNotAllowed
-        Me.txtADNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtADNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtADNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifying.DecimalPoint = 0
         Me.txtADNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADNonQualifying.Location = New System.Drawing.Point(440, 86)
@@ -856,8 +856,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtCostTotal
         '
-        Me.txtCostTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtCostTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtCostTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCostTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCostTotal.DecimalPoint = 0
         Me.txtCostTotal.Enabled = False
         Me.txtCostTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -871,8 +871,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtDisposalProceedTotal
         '
-        Me.txtDisposalProceedTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtDisposalProceedTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtDisposalProceedTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtDisposalProceedTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtDisposalProceedTotal.DecimalPoint = 0
         Me.txtDisposalProceedTotal.Enabled = False
         Me.txtDisposalProceedTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -910,8 +910,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtDisposalProceedQualifying
         '
-        Me.txtDisposalProceedQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtDisposalProceedQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtDisposalProceedQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtDisposalProceedQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtDisposalProceedQualifying.DecimalPoint = 0
         Me.txtDisposalProceedQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDisposalProceedQualifying.Location = New System.Drawing.Point(267, 32)
@@ -933,8 +933,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtDisposalProceedNonQualifying
         '
-        Me.txtDisposalProceedNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtDisposalProceedNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtDisposalProceedNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtDisposalProceedNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtDisposalProceedNonQualifying.DecimalPoint = 0
         Me.txtDisposalProceedNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDisposalProceedNonQualifying.Location = New System.Drawing.Point(440, 32)
@@ -956,8 +956,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtCostQualifying
         '
-        Me.txtCostQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtCostQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtCostQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCostQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCostQualifying.DecimalPoint = 0
         Me.txtCostQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCostQualifying.Location = New System.Drawing.Point(267, 59)
@@ -979,8 +979,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtCostNonQualifying
         '
-        Me.txtCostNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeNotAllowed
-        Me.txtCostNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtCostNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCostNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCostNonQualifying.DecimalPoint = 0
         Me.txtCostNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCostNonQualifying.Location = New System.Drawing.Point(440, 59)
@@ -1002,8 +1002,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtADQualifying
         '
-        Me.txtADQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtADQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtADQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifying.DecimalPoint = 0
         Me.txtADQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADQualifying.Location = New System.Drawing.Point(267, 86)
@@ -1015,8 +1015,8 @@ Partial Class Trx_AR_Disposal
         '
         'txtNetCarryAmountQualifying
         '
-        Me.txtNetCarryAmountQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeInRed
-        Me.txtNetCarryAmountQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.dtNumber
+        Me.txtNetCarryAmountQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtNetCarryAmountQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNetCarryAmountQualifying.DecimalPoint = 0
         Me.txtNetCarryAmountQualifying.Enabled = False
         Me.txtNetCarryAmountQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1030,7 +1030,7 @@ Partial Class Trx_AR_Disposal
         '
         'txtRemarks
         '
-        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.dtText
+        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtRemarks.Location = New System.Drawing.Point(83, 482)
         Me.txtRemarks.MaxLength = 500
@@ -1058,7 +1058,7 @@ Partial Class Trx_AR_Disposal
         Me.cboCAItem.assemblyName = Nothing
         Me.cboCAItem.BackColor = System.Drawing.Color.Transparent
         Me.cboCAItem.ConnectionString = Nothing
-        Me.cboCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.dtText
+        Me.cboCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboCAItem.DecimalPoint = 0
         Me.cboCAItem.Enabled = False
         Me.cboCAItem.IncludeField = Nothing
@@ -1068,7 +1068,7 @@ Partial Class Trx_AR_Disposal
         Me.cboCAItem.MaxLength = Nothing
         Me.cboCAItem.Name = "cboCAItem"
         Me.cboCAItem.OrderBy = Nothing
-        Me.cboCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtEmpty
+        Me.cboCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboCAItem.ReturnValue = Nothing
         Me.cboCAItem.RowsPerPage = 0
         Me.cboCAItem.SetQuerry = Nothing

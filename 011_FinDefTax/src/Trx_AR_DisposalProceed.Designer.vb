@@ -87,8 +87,8 @@ Partial Class Trx_AR_DisposalProceed
         '
         'txtDisposalProceed
         '
-        Me.txtDisposalProceed.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allowed
-        Me.txtDisposalProceed.DataType = DrateTix.FMerge_NumberBox.intDataType.Text_Number
+        Me.txtDisposalProceed.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtDisposalProceed.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtDisposalProceed.DecimalPoint = 0
         Me.txtDisposalProceed.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtDisposalProceed.Location = New System.Drawing.Point(171, 9)

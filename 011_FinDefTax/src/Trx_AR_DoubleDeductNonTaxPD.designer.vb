@@ -191,8 +191,8 @@ Partial Class Trx_AR_DoubleDeductNonTaxPD
         '
         'txtAmt
         '
-        Me.txtAmt.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NegativeNumberNotAllow
-        Me.txtAmt.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtAmt.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtAmt.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAmt.DecimalPoint = 0
         Me.txtAmt.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtAmt.Location = New System.Drawing.Point(196, 7)
@@ -318,7 +318,7 @@ Partial Class Trx_AR_DoubleDeductNonTaxPD
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Others
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(231, 62)
         Me.txtYear.Name = "txtYear"

@@ -265,8 +265,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalBalCF
         '
-        Me.txtACVTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalBalCF.DecimalPoint = 0
         Me.txtACVTotalBalCF.Enabled = False
         Me.txtACVTotalBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -280,8 +280,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalAdjImpair
         '
-        Me.txtACVTotalAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalAdjImpair.DecimalPoint = 0
         Me.txtACVTotalAdjImpair.Enabled = False
         Me.txtACVTotalAdjImpair.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -295,8 +295,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalDisp
         '
-        Me.txtACVTotalDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalDisp.DecimalPoint = 0
         Me.txtACVTotalDisp.Enabled = False
         Me.txtACVTotalDisp.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -310,8 +310,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalTransfer
         '
-        Me.txtACVTotalTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalTransfer.DecimalPoint = 0
         Me.txtACVTotalTransfer.Enabled = False
         Me.txtACVTotalTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -325,8 +325,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingBalCF
         '
-        Me.txtACVNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingBalCF.DecimalPoint = 0
         Me.txtACVNonQualifyingBalCF.Enabled = False
         Me.txtACVNonQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -340,8 +340,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingAdjImpair
         '
-        Me.txtACVNonQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVNonQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVNonQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingAdjImpair.DecimalPoint = 0
         Me.txtACVNonQualifyingAdjImpair.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtACVNonQualifyingAdjImpair.Location = New System.Drawing.Point(411, 230)
@@ -353,8 +353,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingDisp
         '
-        Me.txtACVNonQualifyingDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVNonQualifyingDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVNonQualifyingDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingDisp.DecimalPoint = 0
         Me.txtACVNonQualifyingDisp.Enabled = False
         Me.txtACVNonQualifyingDisp.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -368,8 +368,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingTransfer
         '
-        Me.txtACVNonQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVNonQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVNonQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingTransfer.DecimalPoint = 0
         Me.txtACVNonQualifyingTransfer.Enabled = False
         Me.txtACVNonQualifyingTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -383,8 +383,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingBalCF
         '
-        Me.txtACVQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingBalCF.DecimalPoint = 0
         Me.txtACVQualifyingBalCF.Enabled = False
         Me.txtACVQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -398,8 +398,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingAddition
         '
-        Me.txtACVQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Plus
-        Me.txtACVQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtACVQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingAddition.DecimalPoint = 0
         Me.txtACVQualifyingAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtACVQualifyingAddition.Location = New System.Drawing.Point(244, 126)
@@ -411,8 +411,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingAddition
         '
-        Me.txtACVNonQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Plus
-        Me.txtACVNonQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtACVNonQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingAddition.DecimalPoint = 0
         Me.txtACVNonQualifyingAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtACVNonQualifyingAddition.Location = New System.Drawing.Point(411, 126)
@@ -424,8 +424,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalAddition
         '
-        Me.txtACVTotalAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalAddition.DecimalPoint = 0
         Me.txtACVTotalAddition.Enabled = False
         Me.txtACVTotalAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -439,8 +439,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalHPInstall
         '
-        Me.txtACVTotalHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalHPInstall.DecimalPoint = 0
         Me.txtACVTotalHPInstall.Enabled = False
         Me.txtACVTotalHPInstall.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -454,8 +454,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingTransfer
         '
-        Me.txtACVQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingTransfer.DecimalPoint = 0
         Me.txtACVQualifyingTransfer.Enabled = False
         Me.txtACVQualifyingTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -469,8 +469,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingDisp
         '
-        Me.txtACVQualifyingDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVQualifyingDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingDisp.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVQualifyingDisp.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingDisp.DecimalPoint = 0
         Me.txtACVQualifyingDisp.Enabled = False
         Me.txtACVQualifyingDisp.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -484,8 +484,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingAdjImpair
         '
-        Me.txtACVQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingAdjImpair.DecimalPoint = 0
         Me.txtACVQualifyingAdjImpair.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtACVQualifyingAdjImpair.Location = New System.Drawing.Point(244, 230)
@@ -497,8 +497,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingHPInstall
         '
-        Me.txtACVNonQualifyingHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVNonQualifyingHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVNonQualifyingHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingHPInstall.DecimalPoint = 0
         Me.txtACVNonQualifyingHPInstall.Enabled = False
         Me.txtACVNonQualifyingHPInstall.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -512,8 +512,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingBalBF
         '
-        Me.txtACVQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingBalBF.DecimalPoint = 0
         Me.txtACVQualifyingBalBF.Enabled = False
         Me.txtACVQualifyingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -527,8 +527,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalHistAdj
         '
-        Me.txtACVTotalHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalHistAdj.DecimalPoint = 0
         Me.txtACVTotalHistAdj.Enabled = False
         Me.txtACVTotalHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -542,8 +542,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingHistAdj
         '
-        Me.txtACVNonQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVNonQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVNonQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingHistAdj.DecimalPoint = 0
         Me.txtACVNonQualifyingHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtACVNonQualifyingHistAdj.Location = New System.Drawing.Point(411, 74)
@@ -555,8 +555,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingHistAdj
         '
-        Me.txtACVQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingHistAdj.DecimalPoint = 0
         Me.txtACVQualifyingHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtACVQualifyingHistAdj.Location = New System.Drawing.Point(244, 74)
@@ -568,8 +568,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVTotalBalBF
         '
-        Me.txtACVTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVTotalBalBF.DecimalPoint = 0
         Me.txtACVTotalBalBF.Enabled = False
         Me.txtACVTotalBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -583,8 +583,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVNonQualifyingBalBF
         '
-        Me.txtACVNonQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVNonQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVNonQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVNonQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVNonQualifyingBalBF.DecimalPoint = 0
         Me.txtACVNonQualifyingBalBF.Enabled = False
         Me.txtACVNonQualifyingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -598,8 +598,8 @@ Partial Class Trx_AR_Entry
         '
         'txtACVQualifyingHPInstall
         '
-        Me.txtACVQualifyingHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtACVQualifyingHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtACVQualifyingHPInstall.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtACVQualifyingHPInstall.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtACVQualifyingHPInstall.DecimalPoint = 0
         Me.txtACVQualifyingHPInstall.Enabled = False
         Me.txtACVQualifyingHPInstall.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -782,8 +782,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADTotalBalCF
         '
-        Me.txtADTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotalBalCF.DecimalPoint = 0
         Me.txtADTotalBalCF.Enabled = False
         Me.txtADTotalBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -797,8 +797,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADTotalAdjImpair
         '
-        Me.txtADTotalAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADTotalAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADTotalAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotalAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotalAdjImpair.DecimalPoint = 0
         Me.txtADTotalAdjImpair.Enabled = False
         Me.txtADTotalAdjImpair.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -812,8 +812,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADTotalDisposal
         '
-        Me.txtADTotalDisposal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADTotalDisposal.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADTotalDisposal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotalDisposal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotalDisposal.DecimalPoint = 0
         Me.txtADTotalDisposal.Enabled = False
         Me.txtADTotalDisposal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -827,8 +827,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADTotalTransfer
         '
-        Me.txtADTotalTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADTotalTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADTotalTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotalTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotalTransfer.DecimalPoint = 0
         Me.txtADTotalTransfer.Enabled = False
         Me.txtADTotalTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -842,8 +842,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADNonQualifyingBalCF
         '
-        Me.txtADNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifyingBalCF.DecimalPoint = 0
         Me.txtADNonQualifyingBalCF.Enabled = False
         Me.txtADNonQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -857,8 +857,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADNonQualifyingAdjImpair
         '
-        Me.txtADNonQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADNonQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADNonQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADNonQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifyingAdjImpair.DecimalPoint = 0
         Me.txtADNonQualifyingAdjImpair.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADNonQualifyingAdjImpair.Location = New System.Drawing.Point(411, 204)
@@ -870,8 +870,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADNonQualifyingDisposal
         '
-        Me.txtADNonQualifyingDisposal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADNonQualifyingDisposal.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADNonQualifyingDisposal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADNonQualifyingDisposal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifyingDisposal.DecimalPoint = 0
         Me.txtADNonQualifyingDisposal.Enabled = False
         Me.txtADNonQualifyingDisposal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -885,8 +885,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADNonQualifyingTransfer
         '
-        Me.txtADNonQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADNonQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADNonQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADNonQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifyingTransfer.DecimalPoint = 0
         Me.txtADNonQualifyingTransfer.Enabled = False
         Me.txtADNonQualifyingTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -900,8 +900,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADQualifyingBalCF
         '
-        Me.txtADQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifyingBalCF.DecimalPoint = 0
         Me.txtADQualifyingBalCF.Enabled = False
         Me.txtADQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -915,8 +915,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADQualifyingCharrgePeriod
         '
-        Me.txtADQualifyingCharrgePeriod.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Plus
-        Me.txtADQualifyingCharrgePeriod.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADQualifyingCharrgePeriod.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtADQualifyingCharrgePeriod.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifyingCharrgePeriod.DecimalPoint = 0
         Me.txtADQualifyingCharrgePeriod.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADQualifyingCharrgePeriod.Location = New System.Drawing.Point(244, 126)
@@ -928,8 +928,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADNonQualifyingCharrgePeriod
         '
-        Me.txtADNonQualifyingCharrgePeriod.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Plus
-        Me.txtADNonQualifyingCharrgePeriod.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADNonQualifyingCharrgePeriod.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtADNonQualifyingCharrgePeriod.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifyingCharrgePeriod.DecimalPoint = 0
         Me.txtADNonQualifyingCharrgePeriod.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADNonQualifyingCharrgePeriod.Location = New System.Drawing.Point(411, 126)
@@ -941,8 +941,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADTotalCharrgePeriod
         '
-        Me.txtADTotalCharrgePeriod.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADTotalCharrgePeriod.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADTotalCharrgePeriod.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotalCharrgePeriod.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotalCharrgePeriod.DecimalPoint = 0
         Me.txtADTotalCharrgePeriod.Enabled = False
         Me.txtADTotalCharrgePeriod.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -956,8 +956,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADQualifyingTransfer
         '
-        Me.txtADQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADQualifyingTransfer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifyingTransfer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifyingTransfer.DecimalPoint = 0
         Me.txtADQualifyingTransfer.Enabled = False
         Me.txtADQualifyingTransfer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -971,8 +971,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADQualifyingDisposal
         '
-        Me.txtADQualifyingDisposal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADQualifyingDisposal.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADQualifyingDisposal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifyingDisposal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifyingDisposal.DecimalPoint = 0
         Me.txtADQualifyingDisposal.Enabled = False
         Me.txtADQualifyingDisposal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -986,8 +986,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADQualifyingAdjImpair
         '
-        Me.txtADQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADQualifyingAdjImpair.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifyingAdjImpair.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifyingAdjImpair.DecimalPoint = 0
         Me.txtADQualifyingAdjImpair.Enabled = False
         Me.txtADQualifyingAdjImpair.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1001,8 +1001,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADQualifingBalBF
         '
-        Me.txtADQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifingBalBF.DecimalPoint = 0
         Me.txtADQualifingBalBF.Enabled = False
         Me.txtADQualifingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1016,8 +1016,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADTotalHisAdj
         '
-        Me.txtADTotalHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADTotalHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADTotalHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotalHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotalHisAdj.DecimalPoint = 0
         Me.txtADTotalHisAdj.Enabled = False
         Me.txtADTotalHisAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1031,8 +1031,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADNonQualifyingHisAdj
         '
-        Me.txtADNonQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADNonQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADNonQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADNonQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifyingHisAdj.DecimalPoint = 0
         Me.txtADNonQualifyingHisAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADNonQualifyingHisAdj.Location = New System.Drawing.Point(411, 74)
@@ -1044,8 +1044,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADQualifyingHisAdj
         '
-        Me.txtADQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifyingHisAdj.DecimalPoint = 0
         Me.txtADQualifyingHisAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADQualifyingHisAdj.Location = New System.Drawing.Point(244, 74)
@@ -1057,8 +1057,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADTotalBalBF
         '
-        Me.txtADTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADTotalBalBF.DecimalPoint = 0
         Me.txtADTotalBalBF.Enabled = False
         Me.txtADTotalBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1072,8 +1072,8 @@ Partial Class Trx_AR_Entry
         '
         'txtADNonQualifingBalBF
         '
-        Me.txtADNonQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Minus
-        Me.txtADNonQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.int
+        Me.txtADNonQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADNonQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifingBalBF.DecimalPoint = 0
         Me.txtADNonQualifingBalBF.Enabled = False
         Me.txtADNonQualifingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1200,7 +1200,7 @@ Partial Class Trx_AR_Entry
         '
         'txtTypeFinance
         '
-        Me.txtTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtTypeFinance.Enabled = False
         Me.txtTypeFinance.Location = New System.Drawing.Point(128, 100)
         Me.txtTypeFinance.Name = "txtTypeFinance"
@@ -1216,7 +1216,7 @@ Partial Class Trx_AR_Entry
         Me.cboDepartment.assemblyName = Nothing
         Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
         Me.cboDepartment.ConnectionString = Nothing
-        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboDepartment.DecimalPoint = 0
         Me.cboDepartment.Enabled = False
         Me.cboDepartment.IncludeField = Nothing
@@ -1226,7 +1226,7 @@ Partial Class Trx_AR_Entry
         Me.cboDepartment.MaxLength = Nothing
         Me.cboDepartment.Name = "cboDepartment"
         Me.cboDepartment.OrderBy = Nothing
-        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboDepartment.ReturnValue = Nothing
         Me.cboDepartment.RowsPerPage = 0
         Me.cboDepartment.SetQuerry = Nothing
@@ -1243,7 +1243,7 @@ Partial Class Trx_AR_Entry
         Me.cboLocation.assemblyName = Nothing
         Me.cboLocation.BackColor = System.Drawing.Color.Transparent
         Me.cboLocation.ConnectionString = Nothing
-        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboLocation.DecimalPoint = 0
         Me.cboLocation.Enabled = False
         Me.cboLocation.IncludeField = Nothing
@@ -1253,7 +1253,7 @@ Partial Class Trx_AR_Entry
         Me.cboLocation.MaxLength = Nothing
         Me.cboLocation.Name = "cboLocation"
         Me.cboLocation.OrderBy = Nothing
-        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboLocation.ReturnValue = Nothing
         Me.cboLocation.RowsPerPage = 0
         Me.cboLocation.SetQuerry = Nothing
@@ -1270,7 +1270,7 @@ Partial Class Trx_AR_Entry
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.Enabled = False
         Me.cboBizSource.IncludeField = Nothing
@@ -1280,7 +1280,7 @@ Partial Class Trx_AR_Entry
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -1397,7 +1397,7 @@ Partial Class Trx_AR_Entry
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -1406,7 +1406,7 @@ Partial Class Trx_AR_Entry
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -1423,7 +1423,7 @@ Partial Class Trx_AR_Entry
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -1432,7 +1432,7 @@ Partial Class Trx_AR_Entry
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -1449,7 +1449,7 @@ Partial Class Trx_AR_Entry
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = False
         Me.cboMainCat.IncludeField = Nothing
@@ -1459,7 +1459,7 @@ Partial Class Trx_AR_Entry
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -1476,7 +1476,7 @@ Partial Class Trx_AR_Entry
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = False
         Me.cboSubCat.IncludeField = Nothing
@@ -1486,7 +1486,7 @@ Partial Class Trx_AR_Entry
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -1503,7 +1503,7 @@ Partial Class Trx_AR_Entry
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = False
         Me.cboAssetItem.IncludeField = Nothing
@@ -1513,7 +1513,7 @@ Partial Class Trx_AR_Entry
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TableView
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -1535,7 +1535,7 @@ Partial Class Trx_AR_Entry
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(138, 52)
         Me.txtYear.Name = "txtYear"

@@ -167,7 +167,7 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.stStandard
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(202, 56)
         Me.txtYear.Name = "txtYear"
@@ -194,7 +194,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.stStandard
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = False
         Me.cboAssetItem.IncludeField = Nothing
@@ -204,7 +204,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtIndividualDefine
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -221,7 +221,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.stStandard
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = False
         Me.cboSubCat.IncludeField = Nothing
@@ -231,7 +231,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtIndividualDefine
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -248,7 +248,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.stStandard
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = False
         Me.cboMainCat.IncludeField = Nothing
@@ -258,7 +258,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtIndividualDefine
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -275,7 +275,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.stStandard
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -284,7 +284,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtIndividualDefine
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -301,7 +301,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.stStandard
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -310,7 +310,7 @@ Partial Class Trx_AR_EquityComponent
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.qtIndividualDefine
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -455,8 +455,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtCurrent
         '
-        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrent.DecimalPoint = 0
         Me.txtCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrent.Location = New System.Drawing.Point(344, 208)
@@ -468,8 +468,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtBFCurrent
         '
-        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCurrent.DecimalPoint = 0
         Me.txtBFCurrent.Enabled = False
         Me.txtBFCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -483,8 +483,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtEquityComLiabilities
         '
-        Me.txtEquityComLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtEquityComLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtEquityComLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtEquityComLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtEquityComLiabilities.DecimalPoint = 0
         Me.txtEquityComLiabilities.Enabled = False
         Me.txtEquityComLiabilities.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -509,8 +509,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtEquityComTempDiff
         '
-        Me.txtEquityComTempDiff.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtEquityComTempDiff.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtEquityComTempDiff.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtEquityComTempDiff.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtEquityComTempDiff.DecimalPoint = 0
         Me.txtEquityComTempDiff.Enabled = False
         Me.txtEquityComTempDiff.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -524,8 +524,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtChgTaxRate
         '
-        Me.txtChgTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtChgTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtChgTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtChgTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtChgTaxRate.DecimalPoint = 0
         Me.txtChgTaxRate.Enabled = False
         Me.txtChgTaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -550,8 +550,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtIncomeComTaxRateDiff
         '
-        Me.txtIncomeComTaxRateDiff.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtIncomeComTaxRateDiff.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtIncomeComTaxRateDiff.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtIncomeComTaxRateDiff.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtIncomeComTaxRateDiff.DecimalPoint = 0
         Me.txtIncomeComTaxRateDiff.Enabled = False
         Me.txtIncomeComTaxRateDiff.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -565,8 +565,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtIncomeComLiabilities
         '
-        Me.txtIncomeComLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtIncomeComLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtIncomeComLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtIncomeComLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtIncomeComLiabilities.DecimalPoint = 0
         Me.txtIncomeComLiabilities.Enabled = False
         Me.txtIncomeComLiabilities.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -592,8 +592,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtIncomeComTaxRate
         '
-        Me.txtIncomeComTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtIncomeComTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtIncomeComTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtIncomeComTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtIncomeComTaxRate.DecimalPoint = 0
         Me.txtIncomeComTaxRate.Enabled = False
         Me.txtIncomeComTaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -618,8 +618,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtCurIncomeCom
         '
-        Me.txtCurIncomeCom.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtCurIncomeCom.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtCurIncomeCom.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCurIncomeCom.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurIncomeCom.DecimalPoint = 0
         Me.txtCurIncomeCom.Enabled = False
         Me.txtCurIncomeCom.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -633,8 +633,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtMovementLiabilities
         '
-        Me.txtMovementLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtMovementLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtMovementLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtMovementLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtMovementLiabilities.DecimalPoint = 0
         Me.txtMovementLiabilities.Enabled = False
         Me.txtMovementLiabilities.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -659,8 +659,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtMovementTempDiff
         '
-        Me.txtMovementTempDiff.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtMovementTempDiff.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtMovementTempDiff.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtMovementTempDiff.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtMovementTempDiff.DecimalPoint = 0
         Me.txtMovementTempDiff.Enabled = False
         Me.txtMovementTempDiff.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -674,8 +674,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtCFLiabilities
         '
-        Me.txtCFLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtCFLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtCFLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCFLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCFLiabilities.DecimalPoint = 0
         Me.txtCFLiabilities.Enabled = False
         Me.txtCFLiabilities.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -701,8 +701,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtCFTaxRate
         '
-        Me.txtCFTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtCFTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtCFTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCFTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCFTaxRate.DecimalPoint = 0
         Me.txtCFTaxRate.Enabled = False
         Me.txtCFTaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -727,8 +727,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtCFCarryAmount
         '
-        Me.txtCFCarryAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtCFCarryAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtCFCarryAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCFCarryAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCFCarryAmount.DecimalPoint = 0
         Me.txtCFCarryAmount.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCFCarryAmount.Location = New System.Drawing.Point(452, 154)
@@ -740,8 +740,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtBFLiabilities
         '
-        Me.txtBFLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtBFLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtBFLiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBFLiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFLiabilities.DecimalPoint = 0
         Me.txtBFLiabilities.Enabled = False
         Me.txtBFLiabilities.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -767,8 +767,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtBFTaxRate
         '
-        Me.txtBFTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtBFTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtBFTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBFTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFTaxRate.DecimalPoint = 0
         Me.txtBFTaxRate.Enabled = False
         Me.txtBFTaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -793,8 +793,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtBFCarryingAmount
         '
-        Me.txtBFCarryingAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtBFCarryingAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtBFCarryingAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBFCarryingAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCarryingAmount.DecimalPoint = 0
         Me.txtBFCarryingAmount.Enabled = False
         Me.txtBFCarryingAmount.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -808,8 +808,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtHALiabilities
         '
-        Me.txtHALiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtHALiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtHALiabilities.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtHALiabilities.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHALiabilities.DecimalPoint = 0
         Me.txtHALiabilities.Enabled = False
         Me.txtHALiabilities.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -835,8 +835,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtHATaxRate
         '
-        Me.txtHATaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtHATaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtHATaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtHATaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHATaxRate.DecimalPoint = 0
         Me.txtHATaxRate.Enabled = False
         Me.txtHATaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -923,8 +923,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtCurrentTaxRate
         '
-        Me.txtCurrentTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stNotAllowNegative
-        Me.txtCurrentTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stRate
+        Me.txtCurrentTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrentTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Decimal]
         Me.txtCurrentTaxRate.DecimalPoint = 2
         Me.txtCurrentTaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrentTaxRate.Location = New System.Drawing.Point(198, 31)
@@ -936,8 +936,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtPrevTaxRate
         '
-        Me.txtPrevTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stNotAllowNegative
-        Me.txtPrevTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stRate
+        Me.txtPrevTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrevTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Decimal]
         Me.txtPrevTaxRate.DecimalPoint = 2
         Me.txtPrevTaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPrevTaxRate.Location = New System.Drawing.Point(198, 7)
@@ -980,8 +980,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtHACarryingAmount
         '
-        Me.txtHACarryingAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtHACarryingAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtHACarryingAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtHACarryingAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHACarryingAmount.DecimalPoint = 0
         Me.txtHACarryingAmount.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHACarryingAmount.Location = New System.Drawing.Point(452, 100)
@@ -1004,8 +1004,8 @@ Partial Class Trx_AR_EquityComponent
         '
         'txtStatutoryTaxRate
         '
-        Me.txtStatutoryTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.stAllowNegative
-        Me.txtStatutoryTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.stStandard
+        Me.txtStatutoryTaxRate.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtStatutoryTaxRate.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtStatutoryTaxRate.DecimalPoint = 0
         Me.txtStatutoryTaxRate.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtStatutoryTaxRate.Location = New System.Drawing.Point(577, 124)

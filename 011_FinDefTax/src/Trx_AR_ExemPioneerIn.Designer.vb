@@ -182,8 +182,8 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtExemptedPioneerIncome
         '
-        Me.txtExemptedPioneerIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.DisAllow
-        Me.txtExemptedPioneerIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.Amount
+        Me.txtExemptedPioneerIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtExemptedPioneerIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtExemptedPioneerIncome.DecimalPoint = 0
         Me.txtExemptedPioneerIncome.Enabled = False
         Me.txtExemptedPioneerIncome.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -197,8 +197,8 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtPercentageExempted
         '
-        Me.txtPercentageExempted.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtPercentageExempted.DataType = DrateTix.FMerge_NumberBox.intDataType.Percentage
+        Me.txtPercentageExempted.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPercentageExempted.DataType = DrateTix.FMerge_NumberBox.intDataType.[Decimal]
         Me.txtPercentageExempted.DecimalPoint = 2
         Me.txtPercentageExempted.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPercentageExempted.Location = New System.Drawing.Point(419, 33)
@@ -233,8 +233,8 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtStatutoryPioneerIncome
         '
-        Me.txtStatutoryPioneerIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.DisAllow
-        Me.txtStatutoryPioneerIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.Amount
+        Me.txtStatutoryPioneerIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtStatutoryPioneerIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtStatutoryPioneerIncome.DecimalPoint = 0
         Me.txtStatutoryPioneerIncome.Enabled = False
         Me.txtStatutoryPioneerIncome.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -259,8 +259,8 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtAdjIncomeNonPioneerBizTotal
         '
-        Me.txtAdjIncomeNonPioneerBizTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.DisAllow
-        Me.txtAdjIncomeNonPioneerBizTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Amount
+        Me.txtAdjIncomeNonPioneerBizTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtAdjIncomeNonPioneerBizTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAdjIncomeNonPioneerBizTotal.DecimalPoint = 0
         Me.txtAdjIncomeNonPioneerBizTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtAdjIncomeNonPioneerBizTotal.Location = New System.Drawing.Point(419, 139)
@@ -283,8 +283,8 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtUtilisationPioneerTotal
         '
-        Me.txtUtilisationPioneerTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.DisAllow
-        Me.txtUtilisationPioneerTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Amount
+        Me.txtUtilisationPioneerTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtUtilisationPioneerTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtUtilisationPioneerTotal.DecimalPoint = 0
         Me.txtUtilisationPioneerTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtUtilisationPioneerTotal.Location = New System.Drawing.Point(418, 113)
@@ -307,8 +307,8 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtAdjustedIncome
         '
-        Me.txtAdjustedIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.DisAllow
-        Me.txtAdjustedIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.Amount
+        Me.txtAdjustedIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtAdjustedIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAdjustedIncome.DecimalPoint = 0
         Me.txtAdjustedIncome.Enabled = False
         Me.txtAdjustedIncome.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -339,7 +339,7 @@ Partial Class Trx_AR_ExemPioneerIn
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -348,7 +348,7 @@ Partial Class Trx_AR_ExemPioneerIn
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Text
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -371,7 +371,7 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.GlCode
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(215, 59)
         Me.txtYear.Name = "txtYear"
@@ -387,7 +387,7 @@ Partial Class Trx_AR_ExemPioneerIn
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -396,7 +396,7 @@ Partial Class Trx_AR_ExemPioneerIn
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Text
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

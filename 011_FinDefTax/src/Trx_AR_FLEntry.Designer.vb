@@ -176,7 +176,7 @@ Partial Class Trx_AR_FLEntry
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(138, 52)
         Me.txtYear.Name = "txtYear"
@@ -203,7 +203,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = False
         Me.cboAssetItem.IncludeField = Nothing
@@ -213,7 +213,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Standard
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -230,7 +230,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = False
         Me.cboSubCat.IncludeField = Nothing
@@ -240,7 +240,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Standard
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -257,7 +257,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = False
         Me.cboMainCat.IncludeField = Nothing
@@ -267,7 +267,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Standard
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -284,7 +284,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -293,7 +293,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Standard
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -310,7 +310,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -319,7 +319,7 @@ Partial Class Trx_AR_FLEntry
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Standard
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -437,8 +437,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleTotalBalCF
         '
-        Me.txtPrincipleTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleTotalBalCF.DecimalPoint = 0
         Me.txtPrincipleTotalBalCF.Enabled = False
         Me.txtPrincipleTotalBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -452,8 +452,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleTotalSettlement
         '
-        Me.txtPrincipleTotalSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleTotalSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleTotalSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleTotalSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleTotalSettlement.DecimalPoint = 0
         Me.txtPrincipleTotalSettlement.Enabled = False
         Me.txtPrincipleTotalSettlement.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -467,8 +467,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleNonQualifyingBalCF
         '
-        Me.txtPrincipleNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifyingBalCF.DecimalPoint = 0
         Me.txtPrincipleNonQualifyingBalCF.Enabled = False
         Me.txtPrincipleNonQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -482,8 +482,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleNonQualifyingSettlement
         '
-        Me.txtPrincipleNonQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleNonQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleNonQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleNonQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifyingSettlement.DecimalPoint = 0
         Me.txtPrincipleNonQualifyingSettlement.Enabled = False
         Me.txtPrincipleNonQualifyingSettlement.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -497,8 +497,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleQualifyingAddition
         '
-        Me.txtPrincipleQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Allow
-        Me.txtPrincipleQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPrincipleQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifyingAddition.DecimalPoint = 0
         Me.txtPrincipleQualifyingAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPrincipleQualifyingAddition.Location = New System.Drawing.Point(244, 126)
@@ -510,8 +510,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleNonQualifyingAddition
         '
-        Me.txtPrincipleNonQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Allow
-        Me.txtPrincipleNonQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleNonQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPrincipleNonQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifyingAddition.DecimalPoint = 0
         Me.txtPrincipleNonQualifyingAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPrincipleNonQualifyingAddition.Location = New System.Drawing.Point(411, 126)
@@ -523,8 +523,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleTotalAddition
         '
-        Me.txtPrincipleTotalAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleTotalAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleTotalAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleTotalAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleTotalAddition.DecimalPoint = 0
         Me.txtPrincipleTotalAddition.Enabled = False
         Me.txtPrincipleTotalAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -538,8 +538,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleTotalRepayment
         '
-        Me.txtPrincipleTotalRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleTotalRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleTotalRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleTotalRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleTotalRepayment.DecimalPoint = 0
         Me.txtPrincipleTotalRepayment.Enabled = False
         Me.txtPrincipleTotalRepayment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -553,8 +553,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleQualifyingSettlement
         '
-        Me.txtPrincipleQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifyingSettlement.DecimalPoint = 0
         Me.txtPrincipleQualifyingSettlement.Enabled = False
         Me.txtPrincipleQualifyingSettlement.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -568,8 +568,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleQualifyingBalCF
         '
-        Me.txtPrincipleQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifyingBalCF.DecimalPoint = 0
         Me.txtPrincipleQualifyingBalCF.Enabled = False
         Me.txtPrincipleQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -583,8 +583,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleNonQualifyingRepayment
         '
-        Me.txtPrincipleNonQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleNonQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleNonQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleNonQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifyingRepayment.DecimalPoint = 0
         Me.txtPrincipleNonQualifyingRepayment.Enabled = False
         Me.txtPrincipleNonQualifyingRepayment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -598,8 +598,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleQualifyingBalBF
         '
-        Me.txtPrincipleQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifyingBalBF.DecimalPoint = 0
         Me.txtPrincipleQualifyingBalBF.Enabled = False
         Me.txtPrincipleQualifyingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -613,8 +613,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleTotalHistAdj
         '
-        Me.txtPrincipleTotalHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleTotalHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleTotalHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleTotalHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleTotalHistAdj.DecimalPoint = 0
         Me.txtPrincipleTotalHistAdj.Enabled = False
         Me.txtPrincipleTotalHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -628,8 +628,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleNonQualifyingHistAdj
         '
-        Me.txtPrincipleNonQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleNonQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleNonQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleNonQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifyingHistAdj.DecimalPoint = 0
         Me.txtPrincipleNonQualifyingHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPrincipleNonQualifyingHistAdj.Location = New System.Drawing.Point(411, 74)
@@ -641,8 +641,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleQualifyingHistAdj
         '
-        Me.txtPrincipleQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleQualifyingHistAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleQualifyingHistAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifyingHistAdj.DecimalPoint = 0
         Me.txtPrincipleQualifyingHistAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPrincipleQualifyingHistAdj.Location = New System.Drawing.Point(244, 74)
@@ -654,8 +654,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleTotalBalBF
         '
-        Me.txtPrincipleTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleTotalBalBF.DecimalPoint = 0
         Me.txtPrincipleTotalBalBF.Enabled = False
         Me.txtPrincipleTotalBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -669,8 +669,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleNonQualifyingBalBF
         '
-        Me.txtPrincipleNonQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleNonQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleNonQualifyingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleNonQualifyingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifyingBalBF.DecimalPoint = 0
         Me.txtPrincipleNonQualifyingBalBF.Enabled = False
         Me.txtPrincipleNonQualifyingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -684,8 +684,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtPrincipleQualifyingRepayment
         '
-        Me.txtPrincipleQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtPrincipleQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPrincipleQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifyingRepayment.DecimalPoint = 0
         Me.txtPrincipleQualifyingRepayment.Enabled = False
         Me.txtPrincipleQualifyingRepayment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -832,8 +832,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestTotalBalCF
         '
-        Me.txtInterestTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestTotalBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestTotalBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestTotalBalCF.DecimalPoint = 0
         Me.txtInterestTotalBalCF.Enabled = False
         Me.txtInterestTotalBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -847,8 +847,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestTotalSettlement
         '
-        Me.txtInterestTotalSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestTotalSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestTotalSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestTotalSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestTotalSettlement.DecimalPoint = 0
         Me.txtInterestTotalSettlement.Enabled = False
         Me.txtInterestTotalSettlement.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -862,8 +862,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestTotalRepayment
         '
-        Me.txtInterestTotalRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestTotalRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestTotalRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestTotalRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestTotalRepayment.DecimalPoint = 0
         Me.txtInterestTotalRepayment.Enabled = False
         Me.txtInterestTotalRepayment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -877,8 +877,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestNonQualifyingBalCF
         '
-        Me.txtInterestNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestNonQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestNonQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestNonQualifyingBalCF.DecimalPoint = 0
         Me.txtInterestNonQualifyingBalCF.Enabled = False
         Me.txtInterestNonQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -892,8 +892,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestNonQualifyingSettlement
         '
-        Me.txtInterestNonQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestNonQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestNonQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestNonQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestNonQualifyingSettlement.DecimalPoint = 0
         Me.txtInterestNonQualifyingSettlement.Enabled = False
         Me.txtInterestNonQualifyingSettlement.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -907,8 +907,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestNonQualifyingRepayment
         '
-        Me.txtInterestNonQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestNonQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestNonQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestNonQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestNonQualifyingRepayment.DecimalPoint = 0
         Me.txtInterestNonQualifyingRepayment.Enabled = False
         Me.txtInterestNonQualifyingRepayment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -922,8 +922,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestQualifyingAddition
         '
-        Me.txtInterestQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Allow
-        Me.txtInterestQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtInterestQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestQualifyingAddition.DecimalPoint = 0
         Me.txtInterestQualifyingAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtInterestQualifyingAddition.Location = New System.Drawing.Point(244, 126)
@@ -935,8 +935,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestNonQualifyingAddition
         '
-        Me.txtInterestNonQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Allow
-        Me.txtInterestNonQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestNonQualifyingAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtInterestNonQualifyingAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestNonQualifyingAddition.DecimalPoint = 0
         Me.txtInterestNonQualifyingAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtInterestNonQualifyingAddition.Location = New System.Drawing.Point(411, 126)
@@ -948,8 +948,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestTotalAddition
         '
-        Me.txtInterestTotalAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestTotalAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestTotalAddition.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestTotalAddition.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestTotalAddition.DecimalPoint = 0
         Me.txtInterestTotalAddition.Enabled = False
         Me.txtInterestTotalAddition.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -963,8 +963,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestQualifyingRepayment
         '
-        Me.txtInterestQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestQualifyingRepayment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestQualifyingRepayment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestQualifyingRepayment.DecimalPoint = 0
         Me.txtInterestQualifyingRepayment.Enabled = False
         Me.txtInterestQualifyingRepayment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -978,8 +978,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestQualifyingSettlement
         '
-        Me.txtInterestQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestQualifyingSettlement.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestQualifyingSettlement.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestQualifyingSettlement.DecimalPoint = 0
         Me.txtInterestQualifyingSettlement.Enabled = False
         Me.txtInterestQualifyingSettlement.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -993,8 +993,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestQualifyingBalCF
         '
-        Me.txtInterestQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestQualifyingBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestQualifyingBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestQualifyingBalCF.DecimalPoint = 0
         Me.txtInterestQualifyingBalCF.Enabled = False
         Me.txtInterestQualifyingBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1008,8 +1008,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestQualifingBalBF
         '
-        Me.txtInterestQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestQualifingBalBF.DecimalPoint = 0
         Me.txtInterestQualifingBalBF.Enabled = False
         Me.txtInterestQualifingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1023,8 +1023,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestTotalHisAdj
         '
-        Me.txtInterestTotalHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestTotalHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestTotalHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestTotalHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestTotalHisAdj.DecimalPoint = 0
         Me.txtInterestTotalHisAdj.Enabled = False
         Me.txtInterestTotalHisAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1038,8 +1038,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestNonQualifyingHisAdj
         '
-        Me.txtInterestNonQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestNonQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestNonQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestNonQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestNonQualifyingHisAdj.DecimalPoint = 0
         Me.txtInterestNonQualifyingHisAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtInterestNonQualifyingHisAdj.Location = New System.Drawing.Point(411, 74)
@@ -1051,8 +1051,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestQualifyingHisAdj
         '
-        Me.txtInterestQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestQualifyingHisAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestQualifyingHisAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestQualifyingHisAdj.DecimalPoint = 0
         Me.txtInterestQualifyingHisAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtInterestQualifyingHisAdj.Location = New System.Drawing.Point(244, 74)
@@ -1064,8 +1064,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestTotalBalBF
         '
-        Me.txtInterestTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestTotalBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestTotalBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestTotalBalBF.DecimalPoint = 0
         Me.txtInterestTotalBalBF.Enabled = False
         Me.txtInterestTotalBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1079,8 +1079,8 @@ Partial Class Trx_AR_FLEntry
         '
         'txtInterestNonQualifingBalBF
         '
-        Me.txtInterestNonQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative_Not_Allow
-        Me.txtInterestNonQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtInterestNonQualifingBalBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestNonQualifingBalBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestNonQualifingBalBF.DecimalPoint = 0
         Me.txtInterestNonQualifingBalBF.Enabled = False
         Me.txtInterestNonQualifingBalBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

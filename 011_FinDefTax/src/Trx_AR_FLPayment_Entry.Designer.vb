@@ -155,7 +155,7 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.All
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(194, 58)
         Me.txtYear.Name = "txtYear"
@@ -182,7 +182,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.All
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = False
         Me.cboAssetItem.IncludeField = Nothing
@@ -192,7 +192,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -209,7 +209,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.All
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = False
         Me.cboSubCat.IncludeField = Nothing
@@ -219,7 +219,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -236,7 +236,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.All
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = False
         Me.cboMainCat.IncludeField = Nothing
@@ -246,7 +246,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -263,7 +263,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.All
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = False
@@ -272,7 +272,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -289,7 +289,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.All
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -298,7 +298,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -375,7 +375,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboTypeOfPayment.assemblyName = Nothing
         Me.cboTypeOfPayment.BackColor = System.Drawing.Color.Transparent
         Me.cboTypeOfPayment.ConnectionString = Nothing
-        Me.cboTypeOfPayment.DataType = DrateTix.FMerge_LookUp.intDataType.All
+        Me.cboTypeOfPayment.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboTypeOfPayment.DecimalPoint = 0
         Me.cboTypeOfPayment.IncludeField = Nothing
         Me.cboTypeOfPayment.IncludeID = False
@@ -384,7 +384,7 @@ Partial Class Trx_AR_FLPayment_Entry
         Me.cboTypeOfPayment.MaxLength = Nothing
         Me.cboTypeOfPayment.Name = "cboTypeOfPayment"
         Me.cboTypeOfPayment.OrderBy = Nothing
-        Me.cboTypeOfPayment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboTypeOfPayment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboTypeOfPayment.ReturnValue = Nothing
         Me.cboTypeOfPayment.RowsPerPage = 0
         Me.cboTypeOfPayment.SetQuerry = Nothing
@@ -437,8 +437,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtTotal
         '
-        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal.DecimalPoint = 0
         Me.txtTotal.Enabled = False
         Me.txtTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -452,8 +452,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtTotalPrinciple
         '
-        Me.txtTotalPrinciple.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtTotalPrinciple.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtTotalPrinciple.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotalPrinciple.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalPrinciple.DecimalPoint = 0
         Me.txtTotalPrinciple.Enabled = False
         Me.txtTotalPrinciple.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -467,8 +467,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtTotalInterest
         '
-        Me.txtTotalInterest.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtTotalInterest.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtTotalInterest.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotalInterest.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalInterest.DecimalPoint = 0
         Me.txtTotalInterest.Enabled = False
         Me.txtTotalInterest.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -494,8 +494,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtTotalQualifying
         '
-        Me.txtTotalQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtTotalQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtTotalQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotalQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalQualifying.DecimalPoint = 0
         Me.txtTotalQualifying.Enabled = False
         Me.txtTotalQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -509,8 +509,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtTotalNonQualifying
         '
-        Me.txtTotalNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtTotalNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtTotalNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotalNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalNonQualifying.DecimalPoint = 0
         Me.txtTotalNonQualifying.Enabled = False
         Me.txtTotalNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -548,8 +548,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtPrincipleQualifying
         '
-        Me.txtPrincipleQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtPrincipleQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtPrincipleQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPrincipleQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifying.DecimalPoint = 0
         Me.txtPrincipleQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPrincipleQualifying.Location = New System.Drawing.Point(220, 38)
@@ -561,8 +561,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtInterestQualifying
         '
-        Me.txtInterestQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtInterestQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtInterestQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtInterestQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestQualifying.DecimalPoint = 0
         Me.txtInterestQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtInterestQualifying.Location = New System.Drawing.Point(394, 38)
@@ -574,8 +574,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtPrincipleNonQualifying
         '
-        Me.txtPrincipleNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtPrincipleNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtPrincipleNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPrincipleNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifying.DecimalPoint = 0
         Me.txtPrincipleNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPrincipleNonQualifying.Location = New System.Drawing.Point(220, 65)
@@ -597,8 +597,8 @@ Partial Class Trx_AR_FLPayment_Entry
         '
         'txtInterestNonQualifying
         '
-        Me.txtInterestNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtInterestNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.All
+        Me.txtInterestNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtInterestNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestNonQualifying.DecimalPoint = 0
         Me.txtInterestNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtInterestNonQualifying.Location = New System.Drawing.Point(394, 65)

@@ -163,7 +163,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboCAItem.assemblyName = Nothing
         Me.cboCAItem.BackColor = System.Drawing.Color.Transparent
         Me.cboCAItem.ConnectionString = Nothing
-        Me.cboCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.character
+        Me.cboCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboCAItem.DecimalPoint = 0
         Me.cboCAItem.Enabled = false
         Me.cboCAItem.IncludeField = Nothing
@@ -173,7 +173,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboCAItem.MaxLength = Nothing
         Me.cboCAItem.Name = "cboCAItem"
         Me.cboCAItem.OrderBy = Nothing
-        Me.cboCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Normal
+        Me.cboCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboCAItem.ReturnValue = Nothing
         Me.cboCAItem.RowsPerPage = 0
         Me.cboCAItem.SetQuerry = Nothing
@@ -194,7 +194,7 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.character
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = false
         Me.txtYear.Location = New System.Drawing.Point(167, 56)
         Me.txtYear.Name = "txtYear"
@@ -221,7 +221,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboAssetItem.assemblyName = Nothing
         Me.cboAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetItem.ConnectionString = Nothing
-        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.character
+        Me.cboAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetItem.DecimalPoint = 0
         Me.cboAssetItem.Enabled = false
         Me.cboAssetItem.IncludeField = Nothing
@@ -231,7 +231,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboAssetItem.MaxLength = Nothing
         Me.cboAssetItem.Name = "cboAssetItem"
         Me.cboAssetItem.OrderBy = Nothing
-        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Normal
+        Me.cboAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetItem.ReturnValue = Nothing
         Me.cboAssetItem.RowsPerPage = 0
         Me.cboAssetItem.SetQuerry = Nothing
@@ -248,7 +248,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboSubCat.assemblyName = Nothing
         Me.cboSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboSubCat.ConnectionString = Nothing
-        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.character
+        Me.cboSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboSubCat.DecimalPoint = 0
         Me.cboSubCat.Enabled = false
         Me.cboSubCat.IncludeField = Nothing
@@ -258,7 +258,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboSubCat.MaxLength = Nothing
         Me.cboSubCat.Name = "cboSubCat"
         Me.cboSubCat.OrderBy = Nothing
-        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Normal
+        Me.cboSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboSubCat.ReturnValue = Nothing
         Me.cboSubCat.RowsPerPage = 0
         Me.cboSubCat.SetQuerry = Nothing
@@ -275,7 +275,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboMainCat.assemblyName = Nothing
         Me.cboMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboMainCat.ConnectionString = Nothing
-        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.character
+        Me.cboMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboMainCat.DecimalPoint = 0
         Me.cboMainCat.Enabled = false
         Me.cboMainCat.IncludeField = Nothing
@@ -285,7 +285,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboMainCat.MaxLength = Nothing
         Me.cboMainCat.Name = "cboMainCat"
         Me.cboMainCat.OrderBy = Nothing
-        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Normal
+        Me.cboMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboMainCat.ReturnValue = Nothing
         Me.cboMainCat.RowsPerPage = 0
         Me.cboMainCat.SetQuerry = Nothing
@@ -302,7 +302,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboAssetType.assemblyName = Nothing
         Me.cboAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboAssetType.ConnectionString = Nothing
-        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.character
+        Me.cboAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboAssetType.DecimalPoint = 0
         Me.cboAssetType.IncludeField = Nothing
         Me.cboAssetType.IncludeID = false
@@ -311,7 +311,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboAssetType.MaxLength = Nothing
         Me.cboAssetType.Name = "cboAssetType"
         Me.cboAssetType.OrderBy = Nothing
-        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Normal
+        Me.cboAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboAssetType.ReturnValue = Nothing
         Me.cboAssetType.RowsPerPage = 0
         Me.cboAssetType.SetQuerry = Nothing
@@ -328,7 +328,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.character
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = false
@@ -337,7 +337,7 @@ Partial Class Trx_AR_HirePurchase
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Normal
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -439,8 +439,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtTotal
         '
-        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NoNegative_Default
-        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal.DecimalPoint = 0
         Me.txtTotal.Enabled = false
         Me.txtTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
@@ -488,8 +488,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtTotalQualifying
         '
-        Me.txtTotalQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.YesNegative
-        Me.txtTotalQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtTotalQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotalQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalQualifying.DecimalPoint = 0
         Me.txtTotalQualifying.Enabled = false
         Me.txtTotalQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
@@ -513,8 +513,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtPrincipleTotal
         '
-        Me.txtPrincipleTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NoNegative_Default
-        Me.txtPrincipleTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtPrincipleTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPrincipleTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleTotal.DecimalPoint = 0
         Me.txtPrincipleTotal.Enabled = false
         Me.txtPrincipleTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
@@ -528,8 +528,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtInterestSuspenseTotal
         '
-        Me.txtInterestSuspenseTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NoNegative_Default
-        Me.txtInterestSuspenseTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtInterestSuspenseTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtInterestSuspenseTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestSuspenseTotal.DecimalPoint = 0
         Me.txtInterestSuspenseTotal.Enabled = false
         Me.txtInterestSuspenseTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
@@ -543,8 +543,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtTotalNonQualifying
         '
-        Me.txtTotalNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NoNegative_Default
-        Me.txtTotalNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtTotalNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotalNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalNonQualifying.DecimalPoint = 0
         Me.txtTotalNonQualifying.Enabled = false
         Me.txtTotalNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
@@ -558,8 +558,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtPrincipleQualifying
         '
-        Me.txtPrincipleQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.YesNegative
-        Me.txtPrincipleQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtPrincipleQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPrincipleQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleQualifying.DecimalPoint = 0
         Me.txtPrincipleQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.txtPrincipleQualifying.Location = New System.Drawing.Point(200, 45)
@@ -571,8 +571,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtPrincipleNonQualifying
         '
-        Me.txtPrincipleNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.YesNegative
-        Me.txtPrincipleNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtPrincipleNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPrincipleNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPrincipleNonQualifying.DecimalPoint = 0
         Me.txtPrincipleNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.txtPrincipleNonQualifying.Location = New System.Drawing.Point(356, 45)
@@ -584,8 +584,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtInterestSuspenseQuali
         '
-        Me.txtInterestSuspenseQuali.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.YesNegative
-        Me.txtInterestSuspenseQuali.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtInterestSuspenseQuali.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtInterestSuspenseQuali.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestSuspenseQuali.DecimalPoint = 0
         Me.txtInterestSuspenseQuali.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.txtInterestSuspenseQuali.Location = New System.Drawing.Point(200, 70)
@@ -597,8 +597,8 @@ Partial Class Trx_AR_HirePurchase
         '
         'txtInterestSuspenseNonQuali
         '
-        Me.txtInterestSuspenseNonQuali.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.YesNegative
-        Me.txtInterestSuspenseNonQuali.DataType = DrateTix.FMerge_NumberBox.intDataType.amount
+        Me.txtInterestSuspenseNonQuali.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtInterestSuspenseNonQuali.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtInterestSuspenseNonQuali.DecimalPoint = 0
         Me.txtInterestSuspenseNonQuali.Font = New System.Drawing.Font("Microsoft Sans Serif", 9!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.txtInterestSuspenseNonQuali.Location = New System.Drawing.Point(356, 70)

@@ -173,7 +173,7 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtRemarks
         '
-        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.AlphaNumeric
+        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtRemarks.Location = New System.Drawing.Point(138, 262)
         Me.txtRemarks.MaxLength = 100
@@ -197,8 +197,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtTotal2
         '
-        Me.txtTotal2.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtTotal2.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtTotal2.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotal2.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal2.DecimalPoint = 0
         Me.txtTotal2.Enabled = False
         Me.txtTotal2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -212,8 +212,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtBFUtilised
         '
-        Me.txtBFUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtBFUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtBFUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBFUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFUtilised.DecimalPoint = 0
         Me.txtBFUtilised.Enabled = False
         Me.txtBFUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -227,8 +227,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtUtilised
         '
-        Me.txtUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtUtilised.DecimalPoint = 0
         Me.txtUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtUtilised.Location = New System.Drawing.Point(397, 210)
@@ -240,8 +240,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtTotalUtilised
         '
-        Me.txtTotalUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtTotalUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtTotalUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotalUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalUtilised.DecimalPoint = 0
         Me.txtTotalUtilised.Enabled = False
         Me.txtTotalUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -266,8 +266,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtBFAmtForfeited
         '
-        Me.txtBFAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtBFAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtBFAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBFAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFAmtForfeited.DecimalPoint = 0
         Me.txtBFAmtForfeited.Enabled = False
         Me.txtBFAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -281,8 +281,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtCurrentAmtForfeited
         '
-        Me.txtCurrentAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtCurrentAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtCurrentAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrentAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentAmtForfeited.DecimalPoint = 0
         Me.txtCurrentAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrentAmtForfeited.Location = New System.Drawing.Point(397, 160)
@@ -294,8 +294,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtTotalAmtForfeited
         '
-        Me.txtTotalAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtTotalAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtTotalAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotalAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalAmtForfeited.DecimalPoint = 0
         Me.txtTotalAmtForfeited.Enabled = False
         Me.txtTotalAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -331,8 +331,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtNetAdjIncome
         '
-        Me.txtNetAdjIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtNetAdjIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtNetAdjIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtNetAdjIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNetAdjIncome.DecimalPoint = 0
         Me.txtNetAdjIncome.Enabled = False
         Me.txtNetAdjIncome.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -346,8 +346,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtBFCurrent
         '
-        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCurrent.DecimalPoint = 0
         Me.txtBFCurrent.Enabled = False
         Me.txtBFCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -361,8 +361,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtCurrent
         '
-        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrent.DecimalPoint = 0
         Me.txtCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrent.Location = New System.Drawing.Point(397, 135)
@@ -374,8 +374,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtCurrentTotal
         '
-        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentTotal.DecimalPoint = 0
         Me.txtCurrentTotal.Enabled = False
         Me.txtCurrentTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -436,8 +436,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtTotal
         '
-        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal.DecimalPoint = 0
         Me.txtTotal.Enabled = False
         Me.txtTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -462,8 +462,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtBalanceCF
         '
-        Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceCF.DecimalPoint = 0
         Me.txtBalanceCF.Enabled = False
         Me.txtBalanceCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -488,8 +488,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtBalanceBF
         '
-        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceBF.DecimalPoint = 0
         Me.txtBalanceBF.Enabled = False
         Me.txtBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -514,8 +514,8 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtHistoricalAdjustment
         '
-        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow_No_Negative
-        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.Normal
+        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistoricalAdjustment.DecimalPoint = 0
         Me.txtHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistoricalAdjustment.Location = New System.Drawing.Point(540, 31)
@@ -533,7 +533,7 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Normal
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -542,7 +542,7 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.DefaultPreview
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -565,7 +565,7 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.AlphaNumeric
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(223, 61)
         Me.txtYear.Name = "txtYear"
@@ -581,7 +581,7 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Normal
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -590,7 +590,7 @@ Partial Class Trx_AR_IndustrialAdjAllowance_Deduct
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.DefaultPreview
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

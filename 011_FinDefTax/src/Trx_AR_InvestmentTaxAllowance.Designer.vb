@@ -174,7 +174,7 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtRemarks
         '
-        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.AllText
+        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtRemarks.Location = New System.Drawing.Point(206, 262)
         Me.txtRemarks.MaxLength = 100
@@ -198,8 +198,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtTotal2
         '
-        Me.txtTotal2.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtTotal2.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtTotal2.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTotal2.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal2.DecimalPoint = 0
         Me.txtTotal2.Enabled = False
         Me.txtTotal2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -213,8 +213,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtBFUtilised
         '
-        Me.txtBFUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtBFUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtBFUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBFUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFUtilised.DecimalPoint = 0
         Me.txtBFUtilised.Enabled = False
         Me.txtBFUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -228,8 +228,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtUtilised
         '
-        Me.txtUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtUtilised.DecimalPoint = 0
         Me.txtUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtUtilised.Location = New System.Drawing.Point(465, 210)
@@ -241,8 +241,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtTotalUtilised
         '
-        Me.txtTotalUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtTotalUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtTotalUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotalUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalUtilised.DecimalPoint = 0
         Me.txtTotalUtilised.Enabled = False
         Me.txtTotalUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -267,8 +267,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtBFAmtForfeited
         '
-        Me.txtBFAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtBFAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtBFAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBFAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFAmtForfeited.DecimalPoint = 0
         Me.txtBFAmtForfeited.Enabled = False
         Me.txtBFAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -282,8 +282,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtCurrentAmtForfeited
         '
-        Me.txtCurrentAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtCurrentAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtCurrentAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrentAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentAmtForfeited.DecimalPoint = 0
         Me.txtCurrentAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrentAmtForfeited.Location = New System.Drawing.Point(465, 160)
@@ -295,8 +295,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtTotalAmtForfeited
         '
-        Me.txtTotalAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtTotalAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtTotalAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotalAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalAmtForfeited.DecimalPoint = 0
         Me.txtTotalAmtForfeited.Enabled = False
         Me.txtTotalAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -332,8 +332,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtStatutory
         '
-        Me.txtStatutory.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtStatutory.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtStatutory.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtStatutory.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtStatutory.DecimalPoint = 0
         Me.txtStatutory.Enabled = False
         Me.txtStatutory.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -347,8 +347,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtBFCurrent
         '
-        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCurrent.DecimalPoint = 0
         Me.txtBFCurrent.Enabled = False
         Me.txtBFCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -362,8 +362,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtCurrent
         '
-        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrent.DecimalPoint = 0
         Me.txtCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrent.Location = New System.Drawing.Point(465, 135)
@@ -375,8 +375,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtCurrentTotal
         '
-        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentTotal.DecimalPoint = 0
         Me.txtCurrentTotal.Enabled = False
         Me.txtCurrentTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -437,8 +437,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtTotal
         '
-        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal.DecimalPoint = 0
         Me.txtTotal.Enabled = False
         Me.txtTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -463,8 +463,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtBalanceCF
         '
-        Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceCF.DecimalPoint = 0
         Me.txtBalanceCF.Enabled = False
         Me.txtBalanceCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -489,8 +489,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtBalanceBF
         '
-        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceBF.DecimalPoint = 0
         Me.txtBalanceBF.Enabled = False
         Me.txtBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -515,8 +515,8 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtHistoricalAdjustment
         '
-        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NonNegative
-        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.NumberOnly
+        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistoricalAdjustment.DecimalPoint = 0
         Me.txtHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistoricalAdjustment.Location = New System.Drawing.Point(608, 31)
@@ -534,7 +534,7 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.AllText
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -543,7 +543,7 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Linear
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -566,7 +566,7 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.AllText
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(223, 61)
         Me.txtYear.Name = "txtYear"
@@ -582,7 +582,7 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.AllText
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -591,7 +591,7 @@ Partial Class Trx_AR_InvestmentTaxAllowance
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Linear
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

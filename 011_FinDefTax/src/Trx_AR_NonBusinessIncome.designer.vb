@@ -151,7 +151,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboItem.assemblyName = Nothing
         Me.cboItem.BackColor = System.Drawing.Color.Transparent
         Me.cboItem.ConnectionString = Nothing
-        Me.cboItem.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboItem.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboItem.DecimalPoint = 0
         Me.cboItem.IncludeField = Nothing
         Me.cboItem.IncludeID = False
@@ -160,7 +160,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboItem.MaxLength = Nothing
         Me.cboItem.Name = "cboItem"
         Me.cboItem.OrderBy = Nothing
-        Me.cboItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboItem.ReturnValue = Nothing
         Me.cboItem.RowsPerPage = 0
         Me.cboItem.SetQuerry = Nothing
@@ -216,8 +216,8 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtBFCurrent
         '
-        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
-        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCurrent.DecimalPoint = 0
         Me.txtBFCurrent.Enabled = False
         Me.txtBFCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -231,8 +231,8 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtCurrent
         '
-        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
-        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrent.DecimalPoint = 0
         Me.txtCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrent.Location = New System.Drawing.Point(397, 92)
@@ -244,8 +244,8 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtCurrentTotal
         '
-        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
-        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentTotal.DecimalPoint = 0
         Me.txtCurrentTotal.Enabled = False
         Me.txtCurrentTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -306,8 +306,8 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtTaxable
         '
-        Me.txtTaxable.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
-        Me.txtTaxable.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtTaxable.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtTaxable.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTaxable.DecimalPoint = 0
         Me.txtTaxable.Enabled = False
         Me.txtTaxable.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -332,8 +332,8 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtClosingBalance
         '
-        Me.txtClosingBalance.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
-        Me.txtClosingBalance.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtClosingBalance.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtClosingBalance.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtClosingBalance.DecimalPoint = 0
         Me.txtClosingBalance.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtClosingBalance.Location = New System.Drawing.Point(540, 119)
@@ -356,8 +356,8 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtBalanceBF
         '
-        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
-        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceBF.DecimalPoint = 0
         Me.txtBalanceBF.Enabled = False
         Me.txtBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -382,8 +382,8 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtHistoricalAdjustment
         '
-        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.allow
-        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.Text
+        Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistoricalAdjustment.DecimalPoint = 0
         Me.txtHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistoricalAdjustment.Location = New System.Drawing.Point(540, 7)
@@ -401,7 +401,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboDepartment.assemblyName = Nothing
         Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
         Me.cboDepartment.ConnectionString = Nothing
-        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboDepartment.DecimalPoint = 0
         Me.cboDepartment.IncludeField = Nothing
         Me.cboDepartment.IncludeID = False
@@ -410,7 +410,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboDepartment.MaxLength = Nothing
         Me.cboDepartment.Name = "cboDepartment"
         Me.cboDepartment.OrderBy = Nothing
-        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboDepartment.ReturnValue = Nothing
         Me.cboDepartment.RowsPerPage = 0
         Me.cboDepartment.SetQuerry = Nothing
@@ -439,7 +439,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboLocation.assemblyName = Nothing
         Me.cboLocation.BackColor = System.Drawing.Color.Transparent
         Me.cboLocation.ConnectionString = Nothing
-        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboLocation.DecimalPoint = 0
         Me.cboLocation.IncludeField = Nothing
         Me.cboLocation.IncludeID = False
@@ -448,7 +448,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboLocation.MaxLength = Nothing
         Me.cboLocation.Name = "cboLocation"
         Me.cboLocation.OrderBy = Nothing
-        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboLocation.ReturnValue = Nothing
         Me.cboLocation.RowsPerPage = 0
         Me.cboLocation.SetQuerry = Nothing
@@ -477,7 +477,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -486,7 +486,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -509,7 +509,7 @@ Partial Class Trx_AR_NonBusinessIncome
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(218, 59)
         Me.txtYear.Name = "txtYear"
@@ -525,7 +525,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Text
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -534,7 +534,7 @@ Partial Class Trx_AR_NonBusinessIncome
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SelectAll
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

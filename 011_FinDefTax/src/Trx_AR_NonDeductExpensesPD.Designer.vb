@@ -215,8 +215,8 @@ Partial Class Trx_AR_NonDeductExpensesPD
         '
         'txtNonDeductExpPercentageOffset
         '
-        Me.txtNonDeductExpPercentageOffset.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.CanBeNegative
-        Me.txtNonDeductExpPercentageOffset.DataType = DrateTix.FMerge_NumberBox.intDataType.DoubleNumber
+        Me.txtNonDeductExpPercentageOffset.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtNonDeductExpPercentageOffset.DataType = DrateTix.FMerge_NumberBox.intDataType.[Decimal]
         Me.txtNonDeductExpPercentageOffset.DecimalPoint = 2
         Me.txtNonDeductExpPercentageOffset.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtNonDeductExpPercentageOffset.Location = New System.Drawing.Point(320, 159)
@@ -249,8 +249,8 @@ Partial Class Trx_AR_NonDeductExpensesPD
         '
         'txtOffsetAmt
         '
-        Me.txtOffsetAmt.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.MustBePositive
-        Me.txtOffsetAmt.DataType = DrateTix.FMerge_NumberBox.intDataType.NormalNumber
+        Me.txtOffsetAmt.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtOffsetAmt.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtOffsetAmt.DecimalPoint = 0
         Me.txtOffsetAmt.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtOffsetAmt.Location = New System.Drawing.Point(196, 132)
@@ -268,7 +268,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboBizIncome.assemblyName = My.Resources.errorMessage.MissingTBWorksheet
         Me.cboBizIncome.BackColor = System.Drawing.Color.Transparent
         Me.cboBizIncome.ConnectionString = Nothing
-        Me.cboBizIncome.DataType = DrateTix.FMerge_LookUp.intDataType.NormalNumber
+        Me.cboBizIncome.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboBizIncome.DecimalPoint = 0
         Me.cboBizIncome.IncludeField = Nothing
         Me.cboBizIncome.IncludeID = False
@@ -277,7 +277,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboBizIncome.MaxLength = Nothing
         Me.cboBizIncome.Name = "cboBizIncome"
         Me.cboBizIncome.OrderBy = Nothing
-        Me.cboBizIncome.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Simple
+        Me.cboBizIncome.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizIncome.ReturnValue = Nothing
         Me.cboBizIncome.RowsPerPage = 0
         Me.cboBizIncome.SetQuerry = Nothing
@@ -310,8 +310,8 @@ Partial Class Trx_AR_NonDeductExpensesPD
         '
         'txtAmt
         '
-        Me.txtAmt.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.MustBePositive
-        Me.txtAmt.DataType = DrateTix.FMerge_NumberBox.intDataType.NormalNumber
+        Me.txtAmt.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtAmt.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAmt.DecimalPoint = 0
         Me.txtAmt.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtAmt.Location = New System.Drawing.Point(196, 7)
@@ -329,7 +329,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboDepartment.assemblyName = Nothing
         Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
         Me.cboDepartment.ConnectionString = Nothing
-        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.NormalNumber
+        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboDepartment.DecimalPoint = 0
         Me.cboDepartment.IncludeField = Nothing
         Me.cboDepartment.IncludeID = False
@@ -338,7 +338,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboDepartment.MaxLength = Nothing
         Me.cboDepartment.Name = "cboDepartment"
         Me.cboDepartment.OrderBy = Nothing
-        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Simple
+        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboDepartment.ReturnValue = Nothing
         Me.cboDepartment.RowsPerPage = 0
         Me.cboDepartment.SetQuerry = Nothing
@@ -367,7 +367,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboLocation.assemblyName = Nothing
         Me.cboLocation.BackColor = System.Drawing.Color.Transparent
         Me.cboLocation.ConnectionString = Nothing
-        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.NormalNumber
+        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboLocation.DecimalPoint = 0
         Me.cboLocation.IncludeField = Nothing
         Me.cboLocation.IncludeID = False
@@ -376,7 +376,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboLocation.MaxLength = Nothing
         Me.cboLocation.Name = "cboLocation"
         Me.cboLocation.OrderBy = Nothing
-        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Simple
+        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboLocation.ReturnValue = Nothing
         Me.cboLocation.RowsPerPage = 0
         Me.cboLocation.SetQuerry = Nothing
@@ -405,7 +405,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.NormalNumber
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -414,7 +414,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Simple
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -437,7 +437,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.NormalNumber
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(248, 61)
         Me.txtYear.Name = "txtYear"
@@ -453,7 +453,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.NormalNumber
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -462,7 +462,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Simple
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -499,7 +499,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboItem.assemblyName = Nothing
         Me.cboItem.BackColor = System.Drawing.Color.Transparent
         Me.cboItem.ConnectionString = Nothing
-        Me.cboItem.DataType = DrateTix.FMerge_LookUp.intDataType.NormalNumber
+        Me.cboItem.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboItem.DecimalPoint = 0
         Me.cboItem.IncludeField = Nothing
         Me.cboItem.IncludeID = False
@@ -508,7 +508,7 @@ Partial Class Trx_AR_NonDeductExpensesPD
         Me.cboItem.MaxLength = Nothing
         Me.cboItem.Name = "cboItem"
         Me.cboItem.OrderBy = Nothing
-        Me.cboItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Simple
+        Me.cboItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboItem.ReturnValue = Nothing
         Me.cboItem.RowsPerPage = 0
         Me.cboItem.SetQuerry = Nothing

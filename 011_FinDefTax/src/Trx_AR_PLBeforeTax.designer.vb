@@ -127,7 +127,7 @@ Partial Class Trx_AR_PLBeforeTax
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Datatype_Text
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(209, 62)
         Me.txtYear.Name = "txtYear"
@@ -143,7 +143,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Datatype_Text
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -152,7 +152,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querrytype_Table
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -189,7 +189,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboDepartment.assemblyName = Nothing
         Me.cboDepartment.BackColor = System.Drawing.Color.Transparent
         Me.cboDepartment.ConnectionString = Nothing
-        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.Datatype_Text
+        Me.cboDepartment.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboDepartment.DecimalPoint = 0
         Me.cboDepartment.IncludeField = Nothing
         Me.cboDepartment.IncludeID = False
@@ -198,7 +198,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboDepartment.MaxLength = Nothing
         Me.cboDepartment.Name = "cboDepartment"
         Me.cboDepartment.OrderBy = Nothing
-        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querrytype_Table
+        Me.cboDepartment.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboDepartment.ReturnValue = Nothing
         Me.cboDepartment.RowsPerPage = 0
         Me.cboDepartment.SetQuerry = Nothing
@@ -227,7 +227,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboLocation.assemblyName = Nothing
         Me.cboLocation.BackColor = System.Drawing.Color.Transparent
         Me.cboLocation.ConnectionString = Nothing
-        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.Datatype_Text
+        Me.cboLocation.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboLocation.DecimalPoint = 0
         Me.cboLocation.IncludeField = Nothing
         Me.cboLocation.IncludeID = False
@@ -236,7 +236,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboLocation.MaxLength = Nothing
         Me.cboLocation.Name = "cboLocation"
         Me.cboLocation.OrderBy = Nothing
-        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querrytype_Table
+        Me.cboLocation.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboLocation.ReturnValue = Nothing
         Me.cboLocation.RowsPerPage = 0
         Me.cboLocation.SetQuerry = Nothing
@@ -265,7 +265,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.Datatype_Text
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -274,7 +274,7 @@ Partial Class Trx_AR_PLBeforeTax
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querrytype_Table
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -308,8 +308,8 @@ Partial Class Trx_AR_PLBeforeTax
         '
         'txtPL
         '
-        Me.txtPL.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.NumberNegative
-        Me.txtPL.DataType = DrateTix.FMerge_NumberBox.intDataType.Datatype_Number
+        Me.txtPL.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtPL.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPL.DecimalPoint = 0
         Me.txtPL.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPL.Location = New System.Drawing.Point(196, 7)

@@ -136,7 +136,7 @@ Partial Class Trx_AR_PioneerLoss
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.TEXT
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -145,7 +145,7 @@ Partial Class Trx_AR_PioneerLoss
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TextBox
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -168,7 +168,7 @@ Partial Class Trx_AR_PioneerLoss
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Text
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(228, 62)
         Me.txtYear.Name = "txtYear"
@@ -184,7 +184,7 @@ Partial Class Trx_AR_PioneerLoss
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.TEXT
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -193,7 +193,7 @@ Partial Class Trx_AR_PioneerLoss
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.TextBox
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -260,7 +260,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtOffsetPioneer
         '
         Me.txtOffsetPioneer.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtOffsetPioneer.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtOffsetPioneer.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtOffsetPioneer.DecimalPoint = 0
         Me.txtOffsetPioneer.Enabled = False
         Me.txtOffsetPioneer.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -286,7 +286,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtAdjustedLoss
         '
         Me.txtAdjustedLoss.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtAdjustedLoss.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtAdjustedLoss.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAdjustedLoss.DecimalPoint = 0
         Me.txtAdjustedLoss.Enabled = False
         Me.txtAdjustedLoss.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -312,7 +312,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtBalanceCF
         '
         Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceCF.DecimalPoint = 0
         Me.txtBalanceCF.Enabled = False
         Me.txtBalanceCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -338,7 +338,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtPioneerForfeitedTotal
         '
         Me.txtPioneerForfeitedTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtPioneerForfeitedTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPioneerForfeitedTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPioneerForfeitedTotal.DecimalPoint = 0
         Me.txtPioneerForfeitedTotal.Enabled = False
         Me.txtPioneerForfeitedTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -364,7 +364,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtBalanceBF
         '
         Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceBF.DecimalPoint = 0
         Me.txtBalanceBF.Enabled = False
         Me.txtBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -390,7 +390,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtHistoricalAdjustment
         '
         Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistoricalAdjustment.DecimalPoint = 0
         Me.txtHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistoricalAdjustment.Location = New System.Drawing.Point(613, 7)
@@ -439,7 +439,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtPioneerForfeited
         '
         Me.txtPioneerForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtPioneerForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPioneerForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPioneerForfeited.DecimalPoint = 0
         Me.txtPioneerForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPioneerForfeited.Location = New System.Drawing.Point(471, 144)
@@ -452,7 +452,7 @@ Partial Class Trx_AR_PioneerLoss
         'txtPioneerForfeitedBF
         '
         Me.txtPioneerForfeitedBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtPioneerForfeitedBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtPioneerForfeitedBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPioneerForfeitedBF.DecimalPoint = 0
         Me.txtPioneerForfeitedBF.Enabled = False
         Me.txtPioneerForfeitedBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

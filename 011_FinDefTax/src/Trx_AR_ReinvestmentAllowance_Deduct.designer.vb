@@ -174,7 +174,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         '
         'txtRemarks
         '
-        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.Description
+        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtRemarks.Location = New System.Drawing.Point(206, 262)
         Me.txtRemarks.MaxLength = 100
@@ -199,7 +199,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtTotal2
         '
         Me.txtTotal2.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtTotal2.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtTotal2.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal2.DecimalPoint = 0
         Me.txtTotal2.Enabled = False
         Me.txtTotal2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -214,7 +214,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtBFUtilised
         '
         Me.txtBFUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtBFUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtBFUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFUtilised.DecimalPoint = 0
         Me.txtBFUtilised.Enabled = False
         Me.txtBFUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -229,7 +229,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtUtilised
         '
         Me.txtUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtUtilised.DecimalPoint = 0
         Me.txtUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtUtilised.Location = New System.Drawing.Point(465, 210)
@@ -242,7 +242,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtTotalUtilised
         '
         Me.txtTotalUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtTotalUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtTotalUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalUtilised.DecimalPoint = 0
         Me.txtTotalUtilised.Enabled = False
         Me.txtTotalUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -268,7 +268,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtBFAmtForfeited
         '
         Me.txtBFAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtBFAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtBFAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFAmtForfeited.DecimalPoint = 0
         Me.txtBFAmtForfeited.Enabled = False
         Me.txtBFAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -283,7 +283,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtCurrentAmtForfeited
         '
         Me.txtCurrentAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtCurrentAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtCurrentAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentAmtForfeited.DecimalPoint = 0
         Me.txtCurrentAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrentAmtForfeited.Location = New System.Drawing.Point(465, 160)
@@ -296,7 +296,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtTotalAmtForfeited
         '
         Me.txtTotalAmtForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtTotalAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtTotalAmtForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalAmtForfeited.DecimalPoint = 0
         Me.txtTotalAmtForfeited.Enabled = False
         Me.txtTotalAmtForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -333,7 +333,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtStatutory
         '
         Me.txtStatutory.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtStatutory.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtStatutory.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtStatutory.DecimalPoint = 0
         Me.txtStatutory.Enabled = False
         Me.txtStatutory.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -348,7 +348,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtBFCurrent
         '
         Me.txtBFCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtBFCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCurrent.DecimalPoint = 0
         Me.txtBFCurrent.Enabled = False
         Me.txtBFCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -363,7 +363,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtCurrent
         '
         Me.txtCurrent.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtCurrent.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrent.DecimalPoint = 0
         Me.txtCurrent.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrent.Location = New System.Drawing.Point(465, 135)
@@ -376,7 +376,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtCurrentTotal
         '
         Me.txtCurrentTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtCurrentTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentTotal.DecimalPoint = 0
         Me.txtCurrentTotal.Enabled = False
         Me.txtCurrentTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -438,7 +438,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtTotal
         '
         Me.txtTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotal.DecimalPoint = 0
         Me.txtTotal.Enabled = False
         Me.txtTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -464,7 +464,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtBalanceCF
         '
         Me.txtBalanceCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtBalanceCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceCF.DecimalPoint = 0
         Me.txtBalanceCF.Enabled = False
         Me.txtBalanceCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -490,7 +490,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtBalanceBF
         '
         Me.txtBalanceBF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtBalanceBF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalanceBF.DecimalPoint = 0
         Me.txtBalanceBF.Enabled = False
         Me.txtBalanceBF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -516,7 +516,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         'txtHistoricalAdjustment
         '
         Me.txtHistoricalAdjustment.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtHistoricalAdjustment.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistoricalAdjustment.DecimalPoint = 0
         Me.txtHistoricalAdjustment.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistoricalAdjustment.Location = New System.Drawing.Point(608, 31)
@@ -534,7 +534,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.CharacterNumberDash
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -543,7 +543,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.DataBase
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -566,7 +566,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Description
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(223, 61)
         Me.txtYear.Name = "txtYear"
@@ -582,7 +582,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.CharacterNumberDash
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -591,7 +591,7 @@ Partial Class Trx_AR_ReinvestmentAllowance_Deduct
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.DataBase
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing

@@ -157,7 +157,7 @@ Partial Class Trx_AR_Transfer
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Number
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(220, 54)
         Me.txtYear.Name = "txtYear"
@@ -184,7 +184,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromAssetItem.assemblyName = Nothing
         Me.cboFromAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboFromAssetItem.ConnectionString = Nothing
-        Me.cboFromAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboFromAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboFromAssetItem.DecimalPoint = 0
         Me.cboFromAssetItem.Enabled = False
         Me.cboFromAssetItem.IncludeField = Nothing
@@ -194,7 +194,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromAssetItem.MaxLength = Nothing
         Me.cboFromAssetItem.Name = "cboFromAssetItem"
         Me.cboFromAssetItem.OrderBy = Nothing
-        Me.cboFromAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboFromAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboFromAssetItem.ReturnValue = Nothing
         Me.cboFromAssetItem.RowsPerPage = 0
         Me.cboFromAssetItem.SetQuerry = Nothing
@@ -211,7 +211,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromSubCat.assemblyName = Nothing
         Me.cboFromSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboFromSubCat.ConnectionString = Nothing
-        Me.cboFromSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboFromSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboFromSubCat.DecimalPoint = 0
         Me.cboFromSubCat.Enabled = False
         Me.cboFromSubCat.IncludeField = Nothing
@@ -221,7 +221,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromSubCat.MaxLength = Nothing
         Me.cboFromSubCat.Name = "cboFromSubCat"
         Me.cboFromSubCat.OrderBy = Nothing
-        Me.cboFromSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboFromSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboFromSubCat.ReturnValue = Nothing
         Me.cboFromSubCat.RowsPerPage = 0
         Me.cboFromSubCat.SetQuerry = Nothing
@@ -238,7 +238,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromMainCat.assemblyName = Nothing
         Me.cboFromMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboFromMainCat.ConnectionString = Nothing
-        Me.cboFromMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboFromMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboFromMainCat.DecimalPoint = 0
         Me.cboFromMainCat.Enabled = False
         Me.cboFromMainCat.IncludeField = Nothing
@@ -248,7 +248,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromMainCat.MaxLength = Nothing
         Me.cboFromMainCat.Name = "cboFromMainCat"
         Me.cboFromMainCat.OrderBy = Nothing
-        Me.cboFromMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboFromMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboFromMainCat.ReturnValue = Nothing
         Me.cboFromMainCat.RowsPerPage = 0
         Me.cboFromMainCat.SetQuerry = Nothing
@@ -265,7 +265,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromAssetType.assemblyName = Nothing
         Me.cboFromAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboFromAssetType.ConnectionString = Nothing
-        Me.cboFromAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboFromAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboFromAssetType.DecimalPoint = 0
         Me.cboFromAssetType.IncludeField = Nothing
         Me.cboFromAssetType.IncludeID = False
@@ -274,7 +274,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromAssetType.MaxLength = Nothing
         Me.cboFromAssetType.Name = "cboFromAssetType"
         Me.cboFromAssetType.OrderBy = Nothing
-        Me.cboFromAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboFromAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboFromAssetType.ReturnValue = Nothing
         Me.cboFromAssetType.RowsPerPage = 0
         Me.cboFromAssetType.SetQuerry = Nothing
@@ -291,7 +291,7 @@ Partial Class Trx_AR_Transfer
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -300,7 +300,7 @@ Partial Class Trx_AR_Transfer
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -409,7 +409,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToAssetItem.assemblyName = Nothing
         Me.cboToAssetItem.BackColor = System.Drawing.Color.Transparent
         Me.cboToAssetItem.ConnectionString = Nothing
-        Me.cboToAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboToAssetItem.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboToAssetItem.DecimalPoint = 0
         Me.cboToAssetItem.Enabled = False
         Me.cboToAssetItem.IncludeField = Nothing
@@ -419,7 +419,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToAssetItem.MaxLength = Nothing
         Me.cboToAssetItem.Name = "cboToAssetItem"
         Me.cboToAssetItem.OrderBy = Nothing
-        Me.cboToAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboToAssetItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboToAssetItem.ReturnValue = Nothing
         Me.cboToAssetItem.RowsPerPage = 0
         Me.cboToAssetItem.SetQuerry = Nothing
@@ -436,7 +436,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToSubCat.assemblyName = Nothing
         Me.cboToSubCat.BackColor = System.Drawing.Color.Transparent
         Me.cboToSubCat.ConnectionString = Nothing
-        Me.cboToSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboToSubCat.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboToSubCat.DecimalPoint = 0
         Me.cboToSubCat.Enabled = False
         Me.cboToSubCat.IncludeField = Nothing
@@ -446,7 +446,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToSubCat.MaxLength = Nothing
         Me.cboToSubCat.Name = "cboToSubCat"
         Me.cboToSubCat.OrderBy = Nothing
-        Me.cboToSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboToSubCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboToSubCat.ReturnValue = Nothing
         Me.cboToSubCat.RowsPerPage = 0
         Me.cboToSubCat.SetQuerry = Nothing
@@ -463,7 +463,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToMainCat.assemblyName = Nothing
         Me.cboToMainCat.BackColor = System.Drawing.Color.Transparent
         Me.cboToMainCat.ConnectionString = Nothing
-        Me.cboToMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboToMainCat.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboToMainCat.DecimalPoint = 0
         Me.cboToMainCat.Enabled = False
         Me.cboToMainCat.IncludeField = Nothing
@@ -473,7 +473,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToMainCat.MaxLength = Nothing
         Me.cboToMainCat.Name = "cboToMainCat"
         Me.cboToMainCat.OrderBy = Nothing
-        Me.cboToMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboToMainCat.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboToMainCat.ReturnValue = Nothing
         Me.cboToMainCat.RowsPerPage = 0
         Me.cboToMainCat.SetQuerry = Nothing
@@ -490,7 +490,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToAssetType.assemblyName = Nothing
         Me.cboToAssetType.BackColor = System.Drawing.Color.Transparent
         Me.cboToAssetType.ConnectionString = Nothing
-        Me.cboToAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboToAssetType.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboToAssetType.DecimalPoint = 0
         Me.cboToAssetType.IncludeField = Nothing
         Me.cboToAssetType.IncludeID = False
@@ -499,7 +499,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToAssetType.MaxLength = Nothing
         Me.cboToAssetType.Name = "cboToAssetType"
         Me.cboToAssetType.OrderBy = Nothing
-        Me.cboToAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboToAssetType.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboToAssetType.ReturnValue = Nothing
         Me.cboToAssetType.RowsPerPage = 0
         Me.cboToAssetType.SetQuerry = Nothing
@@ -574,8 +574,8 @@ Partial Class Trx_AR_Transfer
         '
         'txtCVNonQualifying
         '
-        Me.txtCVNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtCVNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtCVNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCVNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCVNonQualifying.DecimalPoint = 0
         Me.txtCVNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCVNonQualifying.Location = New System.Drawing.Point(369, 38)
@@ -587,8 +587,8 @@ Partial Class Trx_AR_Transfer
         '
         'txtCVQualifying
         '
-        Me.txtCVQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtCVQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtCVQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtCVQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCVQualifying.DecimalPoint = 0
         Me.txtCVQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCVQualifying.Location = New System.Drawing.Point(202, 38)
@@ -600,8 +600,8 @@ Partial Class Trx_AR_Transfer
         '
         'txtADNonQualifying
         '
-        Me.txtADNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtADNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtADNonQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADNonQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADNonQualifying.DecimalPoint = 0
         Me.txtADNonQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADNonQualifying.Location = New System.Drawing.Point(369, 65)
@@ -613,8 +613,8 @@ Partial Class Trx_AR_Transfer
         '
         'txtADQualifying
         '
-        Me.txtADQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtADQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtADQualifying.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtADQualifying.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtADQualifying.DecimalPoint = 0
         Me.txtADQualifying.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtADQualifying.Location = New System.Drawing.Point(202, 65)
@@ -626,8 +626,8 @@ Partial Class Trx_AR_Transfer
         '
         'txtExpenditure
         '
-        Me.txtExpenditure.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtExpenditure.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtExpenditure.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtExpenditure.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtExpenditure.DecimalPoint = 0
         Me.txtExpenditure.Enabled = False
         Me.txtExpenditure.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -641,8 +641,8 @@ Partial Class Trx_AR_Transfer
         '
         'txtResidual
         '
-        Me.txtResidual.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Allow
-        Me.txtResidual.DataType = DrateTix.FMerge_NumberBox.intDataType.Number
+        Me.txtResidual.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtResidual.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtResidual.DecimalPoint = 0
         Me.txtResidual.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtResidual.Location = New System.Drawing.Point(202, 119)
@@ -694,7 +694,7 @@ Partial Class Trx_AR_Transfer
         '
         'txtRemarks
         '
-        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.Number
+        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtRemarks.Location = New System.Drawing.Point(169, 419)
         Me.txtRemarks.MaxLength = 500
@@ -736,7 +736,7 @@ Partial Class Trx_AR_Transfer
         '
         'txtFromTypeFinance
         '
-        Me.txtFromTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.Number
+        Me.txtFromTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtFromTypeFinance.Enabled = False
         Me.txtFromTypeFinance.Location = New System.Drawing.Point(220, 226)
         Me.txtFromTypeFinance.Name = "txtFromTypeFinance"
@@ -756,7 +756,7 @@ Partial Class Trx_AR_Transfer
         '
         'txtToTypeFinance
         '
-        Me.txtToTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.Number
+        Me.txtToTypeFinance.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtToTypeFinance.Enabled = False
         Me.txtToTypeFinance.Location = New System.Drawing.Point(631, 226)
         Me.txtToTypeFinance.Name = "txtToTypeFinance"
@@ -782,7 +782,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromCAItem.assemblyName = Nothing
         Me.cboFromCAItem.BackColor = System.Drawing.Color.Transparent
         Me.cboFromCAItem.ConnectionString = Nothing
-        Me.cboFromCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboFromCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboFromCAItem.DecimalPoint = 0
         Me.cboFromCAItem.Enabled = False
         Me.cboFromCAItem.IncludeField = Nothing
@@ -792,7 +792,7 @@ Partial Class Trx_AR_Transfer
         Me.cboFromCAItem.MaxLength = Nothing
         Me.cboFromCAItem.Name = "cboFromCAItem"
         Me.cboFromCAItem.OrderBy = Nothing
-        Me.cboFromCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboFromCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboFromCAItem.ReturnValue = Nothing
         Me.cboFromCAItem.RowsPerPage = 0
         Me.cboFromCAItem.SetQuerry = Nothing
@@ -819,7 +819,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToCAItem.assemblyName = Nothing
         Me.cboToCAItem.BackColor = System.Drawing.Color.Transparent
         Me.cboToCAItem.ConnectionString = Nothing
-        Me.cboToCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.Number
+        Me.cboToCAItem.DataType = DrateTix.FMerge_LookUp.intDataType.[Integer]
         Me.cboToCAItem.DecimalPoint = 0
         Me.cboToCAItem.Enabled = False
         Me.cboToCAItem.IncludeField = Nothing
@@ -829,7 +829,7 @@ Partial Class Trx_AR_Transfer
         Me.cboToCAItem.MaxLength = Nothing
         Me.cboToCAItem.Name = "cboToCAItem"
         Me.cboToCAItem.OrderBy = Nothing
-        Me.cboToCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.LikeQuerry
+        Me.cboToCAItem.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboToCAItem.ReturnValue = Nothing
         Me.cboToCAItem.RowsPerPage = 0
         Me.cboToCAItem.SetQuerry = Nothing

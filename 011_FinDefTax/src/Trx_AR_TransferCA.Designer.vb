@@ -129,7 +129,7 @@ Partial Class Trx_AR_TransferCA
         Me.cboFromBizSource.assemblyName = Nothing
         Me.cboFromBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboFromBizSource.ConnectionString = Nothing
-        Me.cboFromBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.type_Char
+        Me.cboFromBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboFromBizSource.DecimalPoint = 0
         Me.cboFromBizSource.IncludeField = Nothing
         Me.cboFromBizSource.IncludeID = False
@@ -138,7 +138,7 @@ Partial Class Trx_AR_TransferCA
         Me.cboFromBizSource.MaxLength = Nothing
         Me.cboFromBizSource.Name = "cboFromBizSource"
         Me.cboFromBizSource.OrderBy = Nothing
-        Me.cboFromBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Search
+        Me.cboFromBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboFromBizSource.ReturnValue = Nothing
         Me.cboFromBizSource.RowsPerPage = 0
         Me.cboFromBizSource.SetQuerry = Nothing
@@ -161,7 +161,7 @@ Partial Class Trx_AR_TransferCA
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.type_Char
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(242, 60)
         Me.txtYear.Name = "txtYear"
@@ -177,7 +177,7 @@ Partial Class Trx_AR_TransferCA
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.type_Char
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -186,7 +186,7 @@ Partial Class Trx_AR_TransferCA
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Search
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -223,7 +223,7 @@ Partial Class Trx_AR_TransferCA
         Me.cboToBizSource.assemblyName = Nothing
         Me.cboToBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboToBizSource.ConnectionString = Nothing
-        Me.cboToBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.type_Char
+        Me.cboToBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboToBizSource.DecimalPoint = 0
         Me.cboToBizSource.IncludeField = Nothing
         Me.cboToBizSource.IncludeID = False
@@ -232,7 +232,7 @@ Partial Class Trx_AR_TransferCA
         Me.cboToBizSource.MaxLength = Nothing
         Me.cboToBizSource.Name = "cboToBizSource"
         Me.cboToBizSource.OrderBy = Nothing
-        Me.cboToBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Search
+        Me.cboToBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboToBizSource.ReturnValue = Nothing
         Me.cboToBizSource.RowsPerPage = 0
         Me.cboToBizSource.SetQuerry = Nothing
@@ -266,7 +266,7 @@ Partial Class Trx_AR_TransferCA
         '
         'txtRemarks
         '
-        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.type_Char
+        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtRemarks.Location = New System.Drawing.Point(224, 39)
         Me.txtRemarks.MaxLength = 500
@@ -290,7 +290,7 @@ Partial Class Trx_AR_TransferCA
         'txtAmount
         '
         Me.txtAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.type_Num
+        Me.txtAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAmount.DecimalPoint = 0
         Me.txtAmount.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtAmount.Location = New System.Drawing.Point(224, 12)

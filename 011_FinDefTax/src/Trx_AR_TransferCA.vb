@@ -94,7 +94,7 @@ Public Class Trx_AR_TransferCA
     Private Sub Trx_AR_TransferCA_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' The permission is checked under the key "MultiUtiliseCA". If it is refused, the form
         ' closes right after it is first shown.
-        If clsData.gf_ValidateAllowViewForm("MultiUtiliseCA", clsData.UserGroupId) = False Then
+        If clsData.gf_ValidateAllowViewForm("MultiUtiliseCA", clsData.UserGroupId, False) = False Then
             Me.Close()
             Exit Sub
         End If

@@ -123,7 +123,7 @@ Partial Class Trx_AR_UnderOverProvDeferTax
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.TextBox
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.Enabled = False
         Me.cboBizSource.IncludeField = Nothing
@@ -133,7 +133,7 @@ Partial Class Trx_AR_UnderOverProvDeferTax
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -156,7 +156,7 @@ Partial Class Trx_AR_UnderOverProvDeferTax
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.Char
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(216, 61)
         Me.txtYear.Name = "txtYear"
@@ -172,7 +172,7 @@ Partial Class Trx_AR_UnderOverProvDeferTax
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.TextBox
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -181,7 +181,7 @@ Partial Class Trx_AR_UnderOverProvDeferTax
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Table
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -223,7 +223,7 @@ Partial Class Trx_AR_UnderOverProvDeferTax
         '
         'txtRemarks
         '
-        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.Char
+        Me.txtRemarks.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtRemarks.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtRemarks.Location = New System.Drawing.Point(196, 30)
         Me.txtRemarks.MaxLength = 500
@@ -246,8 +246,8 @@ Partial Class Trx_AR_UnderOverProvDeferTax
         '
         'txtAmount
         '
-        Me.txtAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Negative
-        Me.txtAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.Numeric
+        Me.txtAmount.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+        Me.txtAmount.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAmount.DecimalPoint = 0
         Me.txtAmount.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtAmount.Location = New System.Drawing.Point(196, 4)

@@ -135,7 +135,7 @@ Partial Class Trx_AR_UtilisationCA
         Me.cboBizSource.assemblyName = Nothing
         Me.cboBizSource.BackColor = System.Drawing.Color.Transparent
         Me.cboBizSource.ConnectionString = Nothing
-        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.DBString
+        Me.cboBizSource.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboBizSource.DecimalPoint = 0
         Me.cboBizSource.IncludeField = Nothing
         Me.cboBizSource.IncludeID = False
@@ -144,7 +144,7 @@ Partial Class Trx_AR_UtilisationCA
         Me.cboBizSource.MaxLength = Nothing
         Me.cboBizSource.Name = "cboBizSource"
         Me.cboBizSource.OrderBy = Nothing
-        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SQL
+        Me.cboBizSource.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboBizSource.ReturnValue = Nothing
         Me.cboBizSource.RowsPerPage = 0
         Me.cboBizSource.SetQuerry = Nothing
@@ -167,7 +167,7 @@ Partial Class Trx_AR_UtilisationCA
         '
         'txtYear
         '
-        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.DBString
+        Me.txtYear.DataType = DrateTix.FMerge_TextBox.intDataType.[String]
         Me.txtYear.Enabled = False
         Me.txtYear.Location = New System.Drawing.Point(163, 58)
         Me.txtYear.Name = "txtYear"
@@ -183,7 +183,7 @@ Partial Class Trx_AR_UtilisationCA
         Me.cboPeriod.assemblyName = Nothing
         Me.cboPeriod.BackColor = System.Drawing.Color.Transparent
         Me.cboPeriod.ConnectionString = Nothing
-        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.DBString
+        Me.cboPeriod.DataType = DrateTix.FMerge_LookUp.intDataType.[String]
         Me.cboPeriod.DecimalPoint = 0
         Me.cboPeriod.IncludeField = Nothing
         Me.cboPeriod.IncludeID = False
@@ -192,7 +192,7 @@ Partial Class Trx_AR_UtilisationCA
         Me.cboPeriod.MaxLength = Nothing
         Me.cboPeriod.Name = "cboPeriod"
         Me.cboPeriod.OrderBy = Nothing
-        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.SQL
+        Me.cboPeriod.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.Querry
         Me.cboPeriod.ReturnValue = Nothing
         Me.cboPeriod.RowsPerPage = 0
         Me.cboPeriod.SetQuerry = Nothing
@@ -321,7 +321,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtTransferCA
         '
         Me.txtTransferCA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtTransferCA.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtTransferCA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTransferCA.DecimalPoint = 0
         Me.txtTransferCA.Enabled = False
         Me.txtTransferCA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -446,7 +446,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtNetAdjIncome
         '
         Me.txtNetAdjIncome.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtNetAdjIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtNetAdjIncome.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNetAdjIncome.DecimalPoint = 0
         Me.txtNetAdjIncome.Enabled = False
         Me.txtNetAdjIncome.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -461,7 +461,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtCurrentCAForfeited
         '
         Me.txtCurrentCAForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
-        Me.txtCurrentCAForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtCurrentCAForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentCAForfeited.DecimalPoint = 0
         Me.txtCurrentCAForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrentCAForfeited.Location = New System.Drawing.Point(505, 261)
@@ -474,7 +474,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtCurrentCAUtilised
         '
         Me.txtCurrentCAUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtCurrentCAUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtCurrentCAUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentCAUtilised.DecimalPoint = 0
         Me.txtCurrentCAUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrentCAUtilised.Location = New System.Drawing.Point(505, 309)
@@ -487,7 +487,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtCurrentIBA
         '
         Me.txtCurrentIBA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtCurrentIBA.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtCurrentIBA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCurrentIBA.DecimalPoint = 0
         Me.txtCurrentIBA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtCurrentIBA.Location = New System.Drawing.Point(505, 333)
@@ -500,7 +500,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtBFIBA
         '
         Me.txtBFIBA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtBFIBA.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtBFIBA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFIBA.DecimalPoint = 0
         Me.txtBFIBA.Enabled = False
         Me.txtBFIBA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -515,7 +515,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtBFCAUtilised
         '
         Me.txtBFCAUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtBFCAUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtBFCAUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCAUtilised.DecimalPoint = 0
         Me.txtBFCAUtilised.Enabled = False
         Me.txtBFCAUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -530,7 +530,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtBFCAForfeited
         '
         Me.txtBFCAForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtBFCAForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtBFCAForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBFCAForfeited.DecimalPoint = 0
         Me.txtBFCAForfeited.Enabled = False
         Me.txtBFCAForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -545,7 +545,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtBalCF
         '
         Me.txtBalCF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtBalCF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtBalCF.DecimalPoint = 0
         Me.txtBalCF.Enabled = False
         Me.txtBalCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -560,7 +560,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtTotalIBA
         '
         Me.txtTotalIBA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtTotalIBA.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtTotalIBA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalIBA.DecimalPoint = 0
         Me.txtTotalIBA.Enabled = False
         Me.txtTotalIBA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -575,7 +575,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtTotalCAUtilised
         '
         Me.txtTotalCAUtilised.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtTotalCAUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtTotalCAUtilised.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalCAUtilised.DecimalPoint = 0
         Me.txtTotalCAUtilised.Enabled = False
         Me.txtTotalCAUtilised.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -590,7 +590,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtSubTotal
         '
         Me.txtSubTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtSubTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtSubTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtSubTotal.DecimalPoint = 0
         Me.txtSubTotal.Enabled = False
         Me.txtSubTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -605,7 +605,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtTotalCAForfeited
         '
         Me.txtTotalCAForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtTotalCAForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtTotalCAForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtTotalCAForfeited.DecimalPoint = 0
         Me.txtTotalCAForfeited.Enabled = False
         Me.txtTotalCAForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -656,7 +656,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtAA
         '
         Me.txtAA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtAA.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtAA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAA.DecimalPoint = 0
         Me.txtAA.Enabled = False
         Me.txtAA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -671,7 +671,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtIA
         '
         Me.txtIA.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtIA.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtIA.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtIA.DecimalPoint = 0
         Me.txtIA.Enabled = False
         Me.txtIA.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -698,7 +698,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtNetBalancing
         '
         Me.txtNetBalancing.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtNetBalancing.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtNetBalancing.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtNetBalancing.DecimalPoint = 0
         Me.txtNetBalancing.Enabled = False
         Me.txtNetBalancing.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -725,7 +725,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtHistBalanceBFAdj
         '
         Me.txtHistBalanceBFAdj.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtHistBalanceBFAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtHistBalanceBFAdj.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtHistBalanceBFAdj.DecimalPoint = 0
         Me.txtHistBalanceBFAdj.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtHistBalanceBFAdj.Location = New System.Drawing.Point(611, 59)
@@ -749,7 +749,7 @@ Partial Class Trx_AR_UtilisationCA
         'txtCABF
         '
         Me.txtCABF.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
-        Me.txtCABF.DataType = DrateTix.FMerge_NumberBox.intDataType.DBNumber
+        Me.txtCABF.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtCABF.DecimalPoint = 0
         Me.txtCABF.Enabled = False
         Me.txtCABF.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -184,7 +184,39 @@ Public Class clsConnection
         End Try
 
     End Function
-    Private Function CheckConnectionString(ByRef strConnection As String) As Boolean
+    ''' <summary>
+    ''' Writes the server to connect to as the only row of M_MimetiaServer in FMerge_theme.xml beside
+    ''' the program (M_SeverReg, M_ConnServer).
+    ''' </summary>
+    Public Function gf_SaveServerInfomation(ByVal bIsNetwork As Boolean, ByVal sServerName As String, ByVal sUserId As String, ByVal sUserPassword As String) As Boolean
+        Dim strXMLFileName As String
+        Dim fs As System.IO.FileStream
+        Dim dtsServInfo As New DataSet
+        Dim dtblSeverReg As DataTable
+        Dim drSeverReg As DataRow
+
+        strXMLFileName = Application.StartupPath & "\FMerge_theme.xml"
+        fs = New System.IO.FileStream(strXMLFileName, FileMode.Open)
+        Try
+            dtsServInfo.ReadXml(fs)
+            fs.Close()
+            dtblSeverReg = dtsServInfo.Tables(dtsServInfo.Tables.IndexOf("M_MimetiaServer"))
+            drSeverReg = dtblSeverReg.NewRow
+            drSeverReg.Item("IsNetwork") = bIsNetwork
+            drSeverReg.Item("ServerName") = sServerName
+            drSeverReg.Item("UserId") = sUserId
+            drSeverReg.Item("UserPassword") = sUserPassword
+            dtblSeverReg.Rows.Clear()
+            dtblSeverReg.Rows.Add(drSeverReg)
+            dtsServInfo.WriteXml(strXMLFileName, XmlWriteMode.WriteSchema)
+            Return True
+        Catch ex As Exception
+            fs.Close()
+            gclsError.gf_ErrorHandler(ex, True)
+            Return False
+        End Try
+    End Function
+    Public Function CheckConnectionString(ByRef strConnection As String) As Boolean
         Dim objCon As SqlConnection = Nothing
         Try
             objCon = New SqlConnection(strConnection)

@@ -30,7 +30,7 @@ Public Class clsDoubleDeductNonTax
     Public Overrides Function gf_Validate() As Boolean
 
     End Function
-    Public Function gf_Validate(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
         'Created: 04 Nov 2005
         'Purpose: Validate the value key in
 
@@ -49,7 +49,7 @@ Public Class clsDoubleDeductNonTax
             gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Function
-    Public Function gf_IntializeForm(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
         'Created: 07 Nov 2005
         'Purpose: To intialize form
 
@@ -116,7 +116,7 @@ Public Class clsDoubleDeductNonTax
     ''' already exists for the same item, year and period, it deletes that row, writes the audit
     ''' entry, and then inserts the new row. AccCode is ByRef; "0" stands for a new item.
     ''' </summary>
-    Public Function gf_SaveRecord(ByRef inForm As Trx_DoubleDeductNonTax, ByRef AccCode As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_DoubleDeductNonTax, ByRef AccCode As String) As Boolean
 
 
         Dim RsRet As Data.DataSet
@@ -212,7 +212,7 @@ Public Class clsDoubleDeductNonTax
     ''' <summary>
     ''' Writes the audit entry before deleting. If the audit insert fails, nothing is deleted.
     ''' </summary>
-    Public Function gf_DeleteRecord(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
 
         Try
             Dim sFinCode As String

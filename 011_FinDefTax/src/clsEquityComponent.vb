@@ -34,7 +34,7 @@ Public Class clsEquityComponent
     ''' Fills the report form's From/To item lists and period list for the current company and year.
     ''' It also hides the period picker when transactions are kept by year.
     ''' </summary>
-    Public Function gf_IntializeForm(ByRef inForm As Rpt_EquityMovement) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Rpt_EquityMovement) As Boolean
         Dim sSQL As String
         Dim DS As DataSet
 
@@ -103,7 +103,7 @@ Public Class clsEquityComponent
     ''' only the grid and the item list, and keeps the year, period, income component and statutory
     ''' rate as they are.
     ''' </summary>
-    Public Function gf_IntializeForm(ByRef inForm As Trx_EquityComponent, Optional ByRef bUpdateDesc As Boolean = False) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_EquityComponent, Optional ByRef bUpdateDesc As Boolean = False) As Boolean
         Dim sSQL As String
         Dim ds As DataSet
 
@@ -248,7 +248,7 @@ Public Class clsEquityComponent
     ''' <summary>
     ''' Removes the record for the selected period and item in the current year.
     ''' </summary>
-    Public Function gf_DeleteRecord(ByRef inForm As Trx_EquityComponent) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_EquityComponent) As Boolean
         Dim sSPName As String
         Dim sCompanyID As SqlParameter
         Dim sFiscalMonth As SqlParameter
@@ -293,7 +293,7 @@ Public Class clsEquityComponent
     ''' uses cmbItemDesc.Text and cmbPeriod. Callers pass the same item and period that the form
     ''' shows.
     ''' </summary>
-    Public Function gf_SaveRecord(ByRef inForm As Trx_EquityComponent, ByRef sItemDescription As String, ByRef sFiscalMonth As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_EquityComponent, ByRef sItemDescription As String, ByRef sFiscalMonth As String) As Boolean
         Dim sSPName As String
         Dim sRetType As String
         Dim ds As DataSet
@@ -405,7 +405,7 @@ Public Class clsEquityComponent
     ''' With sRetType = "NextPeriod", the period first moves on, and the new period is written back
     ''' into sFiscalMonth.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef inForm As Trx_EquityComponent, ByRef sItemDescription As String, ByRef sFiscalMonth As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_EquityComponent, ByRef sItemDescription As String, ByRef sFiscalMonth As String, Optional ByRef sRetType As String = "") As Boolean
         Dim SparItemDescription As SqlParameter
         Dim SparFiscalMonth As SqlParameter
         Dim SparFiscalYear As SqlParameter
@@ -577,7 +577,7 @@ Public Class clsEquityComponent
     ''' Every check runs, so each failing field gets its own error mark. A blank item description,
     ''' or a rate outside 0–100 inclusive, gives False.
     ''' </summary>
-    Public Function gf_Validate(ByRef inForm As Trx_EquityComponent) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_EquityComponent) As Boolean
         Try
             gf_Validate = True
             With inForm

@@ -30,7 +30,7 @@ Public Class clsExport
 
     End Function
 
-    Public Function gf_IntializeForm(ByRef inForm As T_Export) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As T_Export) As Boolean
 
 
         Dim sSql As String

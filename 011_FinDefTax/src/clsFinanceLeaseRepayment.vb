@@ -36,7 +36,7 @@ Public Class clsFinanceLeaseRepayment
     Public Overrides Function gf_Validate() As Boolean
 
     End Function
-    Public Function gf_IntializeForm(ByRef inForm As Trx_RepaymentSettlement) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_RepaymentSettlement) As Boolean
 
         Dim dsList As DataSet
         Dim strSQL As String
@@ -172,7 +172,7 @@ Public Class clsFinanceLeaseRepayment
     ''' written, then details and main rows are deleted, and then creditor balances are
     ''' recalculated. A failed audit insert stops the delete before any row is removed.
     ''' </summary>
-    Public Function gf_DeleteRecord(ByRef Inform As Trx_RepaymentSettlement, ByRef sTrxID As String, ByRef sSubCategory As String, _
+    Public Overloads Function gf_DeleteRecord(ByRef Inform As Trx_RepaymentSettlement, ByRef sTrxID As String, ByRef sSubCategory As String, _
                                      ByRef sItemDescription As String, ByRef sFiscalPeriod As String, ByRef sFormName As String) As Boolean
 
 
@@ -250,7 +250,7 @@ Public Class clsFinanceLeaseRepayment
     ''' the main row, rewrite the details, then recalculate creditor balances. An audit failure
     ''' stops the save before the repayment tables are touched.
     ''' </summary>
-    Public Function gf_SaveRecord(ByRef inForm As Trx_RepaymentSettlement, ByRef sTrxID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_RepaymentSettlement, ByRef sTrxID As String) As Boolean
         Dim sqlCompanyID, sqlTrxID, sqlSubCatID, sqlItemDesc, sqlTypeOfPayment, sqlTrxIDRtn, _
             sqlFiscalYear, sqlFiscalMonth, sqlDataType, sqlPrincipal, sqlInterest As SqlParameter
         Dim sStoredProc As String
@@ -401,7 +401,7 @@ Public Class clsFinanceLeaseRepayment
     ''' <summary>
     ''' Dispatches on sRetrieveType. A value other than the four handled here does nothing.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef inForm As Trx_RepaymentSettlement, ByRef sTrxID As String, ByRef sSubCategory As String, _
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_RepaymentSettlement, ByRef sTrxID As String, ByRef sSubCategory As String, _
                                      ByRef sFiscalMonth As String, ByRef sType As String, ByRef sRetrieveType As String, _
                                      Optional ByRef NextPeriod As String = "") As Boolean
 
@@ -429,7 +429,7 @@ Public Class clsFinanceLeaseRepayment
     ''' Checks stop at the first failing field, so only one error icon appears at a time. Zero
     ''' amounts are accepted; only negative ones are rejected.
     ''' </summary>
-    Public Function gf_Validate(ByRef inForm As Trx_RepaymentSettlement) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_RepaymentSettlement) As Boolean
         Try
 
             gf_Validate = True

@@ -40,7 +40,7 @@ Public Class clsGroupAccess
     '
     ' ACCEPTS:    dgvSummary
     '--------------------------------------------------------------------------------
-    Public Function gf_IntializeForm(ByRef dgvSummary As DrateTix.FMerge_DataGridView_Ext, ByRef cboGroup As ComboBox) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef dgvSummary As DrateTix.FMerge_DataGridView_Ext, ByRef cboGroup As ComboBox) As Boolean
 
 
         Dim dsUserGroup As DataSet
@@ -209,7 +209,7 @@ Public Class clsGroupAccess
     ''' An empty sMenu leaves dgSubMenu as it is. The group's rights must already be in
     ''' dtblGroupAccess.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef GroupID As String, ByRef dgSubMenu As DataGridView, ByRef sMenu As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef GroupID As String, ByRef dgSubMenu As DataGridView, ByRef sMenu As String) As Boolean
 
         Try
 
@@ -266,7 +266,7 @@ Public Class clsGroupAccess
     ''' They appear only when the Process or View cell of one of those rows is selected. The
     ''' function also returns True when nothing is shown.
     ''' </summary>
-    Public Function gf_IntializeForm(ByRef dgSubMenu As DataGridView, ByRef dgDependency As DataGridView, ByRef lblRemark As Label, ByRef lblDependency As Label) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef dgSubMenu As DataGridView, ByRef dgDependency As DataGridView, ByRef lblRemark As Label, ByRef lblDependency As Label) As Boolean
 
         Dim dtblView As DataTable
         Dim sMenu As String
@@ -423,7 +423,7 @@ Public Class clsGroupAccess
     ''' deleting the existing rows, and inserting one row per matrix row, all in one transaction.
     ''' Any exception, or a failed audit insert, rolls back.
     ''' </summary>
-    Public Function gf_SaveRecord(ByRef cboGroup As ComboBox, ByRef sFormName As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef cboGroup As ComboBox, ByRef sFormName As String) As Boolean
 
         Dim sQuery As String
         Dim paraGroupID As SqlParameter

@@ -33,7 +33,7 @@ Public Class clsInvestmentTaxAllowance
         'Not Being used
     End Function
 
-    Public Function gf_Validate(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
         Try
 
 
@@ -44,7 +44,7 @@ Public Class clsInvestmentTaxAllowance
 
     End Function
 
-    Public Function gf_IntializeForm(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
 
         Dim DS_Grid As DataSet
 
@@ -101,7 +101,7 @@ Public Class clsInvestmentTaxAllowance
     ''' Runs the computation procedure for the selected year and the given period, fills the form's
     ''' boxes from its outputs, works out the totals and loads the remarks.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef inForm As Trx_InvestmentTaxAllowance, ByRef sMonthID As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_InvestmentTaxAllowance, ByRef sMonthID As String, Optional ByRef sRetType As String = "") As Boolean
 
         Dim DS_Grid As DataSet
         Dim sProcName As String
@@ -229,7 +229,7 @@ Public Class clsInvestmentTaxAllowance
     ''' Inserts or updates the entry for the current year and the selected period, after writing an
     ''' audit entry.
     ''' </summary>
-    Public Function gf_SaveRecord(ByRef inForm As Trx_InvestmentTaxAllowance, ByRef MonthID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_InvestmentTaxAllowance, ByRef MonthID As String) As Boolean
 
         Dim cmPeriod As SqlParameter
         Dim cmYear As SqlParameter
@@ -299,7 +299,7 @@ Public Class clsInvestmentTaxAllowance
 
     End Function
 
-    Public Function gf_DeleteRecord(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
         Dim cmPeriod As SqlParameter
         Dim cmCompanyID As SqlParameter
         Dim cmYear As SqlParameter

@@ -78,7 +78,7 @@ Public Class clsLogin
                     gUserPasswrdKeyIn = Password
                     gGroupId = oDT.Rows(0).Item("GroupId")
                     gLoginId = oDT.Rows(0).Item("LoginId")
-                    gLoginName = oDT.Rows(0).Item("UserName")
+                    globalModule.gLoginName = oDT.Rows(0).Item("UserName")
                     intLoginId = CInt(gLoginId)
                     Dim SqlActivationKey As String
                     SqlActivationKey = gActivationKey

@@ -202,7 +202,7 @@ Public Class clsMARAssetType
             pDescription.Value = txtDescription.Text
 
             ' The audit entry is written before the procedure runs; if it fails, nothing is saved.
-            If clsExtended.gf_AuditTrialInsert(sFormName, , , , , , pCode.Value, , , , , , sRemarks, sSQLAction) = False Then
+            If clsExtended.gf_AuditTrialInsert(sFormName, "", "", "", "", "", pCode.Value, "", "", "", "", "", sRemarks, sSQLAction, False) = False Then
                 gf_SaveRecord = False
                 Exit Function
             End If
@@ -253,7 +253,7 @@ Public Class clsMARAssetType
             ' The code is read before the delete because it can no longer be looked up afterwards.
             strTempCode = gf_RetrieveExistingCode(sFinCode)
             ' As with save, a failed audit insert stops the delete before the procedure runs.
-            If clsExtended.gf_AuditTrialInsert(sFormName, , , , , , strTempCode, , , , , , , "Delete") = False Then
+            If clsExtended.gf_AuditTrialInsert(sFormName, "", "", "", "", "", strTempCode, "", "", "", "", "", "", "Delete", False) = False Then
                 gf_DeleteRecord = False
                 Exit Function
             End If

@@ -184,7 +184,7 @@ Public Class clsMARCAItem
     ''' time. The two duplicate queries run before the CA class check.
     ''' </summary>
     Public Overloads Function gf_Validate(ByRef ErrorProvider As ErrorProvider, ByRef chkFilterOption As CheckBox, ByRef cboType As FMerge_LookUp, ByRef cboMainCat As FMerge_LookUp, ByRef cboSubCat As FMerge_LookUp, ByRef cboAssetItem As FMerge_LookUp, _
-                      ByRef txtCode As FMerge_TextBox, ByRef txtDescription As FMerge_TextBox, ByRef cboCAClass As FMerge_LookUp, ByRef sFinCode As String) As Boolean
+                      ByRef txtCode As DrateTix.FMerge_TextBox, ByRef txtDescription As DrateTix.FMerge_TextBox, ByRef cboCAClass As FMerge_LookUp, ByRef sFinCode As String) As Boolean
         Try
             'Initialized the value to true of the objected name gf_Validate
             gf_Validate = True
@@ -276,7 +276,7 @@ Public Class clsMARCAItem
     End Function
 
     '''<summary>Check redundancy of inputted Code for AR Asset Register</summary>
-    Private Overloads Function gf_Validate(ByRef ErrorProvider As ErrorProvider, ByRef iType As Integer, ByRef txtValidatedObj As FMerge_TextBox, ByRef sFinCode As String) As Boolean
+    Private Overloads Function gf_Validate(ByRef ErrorProvider As ErrorProvider, ByRef iType As Integer, ByRef txtValidatedObj As DrateTix.FMerge_TextBox, ByRef sFinCode As String) As Boolean
         Dim sSQLCmd As String
         Dim sValue As String
         Dim dsRes As DataSet
@@ -414,7 +414,7 @@ Public Class clsMARCAItem
 
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef sFinCode As String, ByRef txtCode As FMerge_TextBox, ByRef txtDescription As FMerge_TextBox, ByRef cboAssetItem As FMerge_LookUp, ByRef cboCAClass As FMerge_LookUp, _
+    Public Overloads Function gf_SaveRecord(ByRef sFinCode As String, ByRef txtCode As DrateTix.FMerge_TextBox, ByRef txtDescription As DrateTix.FMerge_TextBox, ByRef cboAssetItem As FMerge_LookUp, ByRef cboCAClass As FMerge_LookUp, _
                                   ByRef dtDate As DateTimePicker, ByRef chkAARateFactor As CheckBox, ByRef chkIsDisposalItem As CheckBox, ByRef sFormName As String) As Boolean
 
         Dim sMode As String
@@ -612,8 +612,8 @@ Public Class clsMARCAItem
     ''' The inner joins mean an item whose asset item has no sub-category or main category is not
     ''' found. The form is then left unchanged and True is returned.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef sFinCode As String, ByRef cboAssetType As FMerge_LookUp, ByRef cboMainCat As FMerge_LookUp, ByRef cboSubCat As FMerge_LookUp, ByRef cboAssetItem As FMerge_LookUp, ByRef chkFilterOption As CheckBox, ByRef txtCode As FMerge_TextBox, _
-                                      ByRef txtDescription As FMerge_TextBox, ByRef dtDate As DateTimePicker, ByRef cboCAClass As FMerge_LookUp, ByRef chkAARateFactor As CheckBox, ByRef chkIsDisposalItem As CheckBox) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef sFinCode As String, ByRef cboAssetType As FMerge_LookUp, ByRef cboMainCat As FMerge_LookUp, ByRef cboSubCat As FMerge_LookUp, ByRef cboAssetItem As FMerge_LookUp, ByRef chkFilterOption As CheckBox, ByRef txtCode As DrateTix.FMerge_TextBox, _
+                                      ByRef txtDescription As DrateTix.FMerge_TextBox, ByRef dtDate As DateTimePicker, ByRef cboCAClass As FMerge_LookUp, ByRef chkAARateFactor As CheckBox, ByRef chkIsDisposalItem As CheckBox) As Boolean
         Dim sSQLCmd As String
         Dim dsResult As DataSet
 

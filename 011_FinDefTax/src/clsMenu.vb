@@ -16,10 +16,10 @@ Public Class clsMenu
 
 
     Private sWizard As Fin_WorkFlow.W_WorkFlow
-    Private fWorkFlow As New Trx_BalancingAllowanceCharges
+    ' The old-generation Trx_BalancingAllowanceCharges screen that the work-flow wizard's disposal step
+    ' shows; made by name once, on the wizard's first launch, as ShowForm makes every screen.
+    Private fWorkFlow As Form
 
-    Private fWorkFlow2 As New Rpt_ChargeableIncome
-    Private fworkflow3 As New Rpt_QualifyingAndNon
 
     ''' <summary>
     ''' Adds one tab per top-level M_MENU row in SortSeq order, each carrying its own button column.
@@ -65,8 +65,8 @@ Public Class clsMenu
                     ' 0 always refers to the arrow.
                     Tab.TabPages(Tab.TabPages.Count - 1).ImageIndex = 0
 
-                    'Set the Color
-                    Tab.TabPages(Tab.TabCount - 1).ForeColor = Color.Transparent
+                    'Set the Color (white text: GDI drew Color.Transparent text white, Mono draws it not at all)
+                    Tab.TabPages(Tab.TabCount - 1).ForeColor = Color.White
                     'Add the Secondary Menu
                     AddNodeSec(.Rows(intI).Item("Code"), Tab)
 
@@ -304,7 +304,7 @@ Public Class clsMenu
                 btn.Parent.Controls(intI).Font = New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)
             Else
                 btn.Parent.Controls(intI).BackColor = System.Drawing.SystemColors.Highlight
-                btn.Parent.Controls(intI).ForeColor = Color.Transparent
+                btn.Parent.Controls(intI).ForeColor = Color.White
                 btn.Parent.Controls(intI).Font = New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular)
             End If
         Next
@@ -333,6 +333,9 @@ Public Class clsMenu
 
                 ' A new wizard is built on every launch, but each one is passed the same fWorkFlow
                 ' instance, created once with this object.
+                If fWorkFlow Is Nothing Then
+                    fWorkFlow = CType(System.AppDomain.CurrentDomain.CreateInstanceAndUnwrap(mdiMain.GetType().Assembly.GetName().Name, mdiMain.GetType().Assembly.GetName().Name & ".Trx_BalancingAllowanceCharges"), Form)
+                End If
                 sWizard = New Fin_WorkFlow.W_WorkFlow(clsConnection, fWorkFlow, CInt(gCompanyID), CInt(gCurrentYear), gTransactionYearType, UserGroupId, gLoginName)
                 With sWizard
                     .StartPosition = FormStartPosition.CenterScreen

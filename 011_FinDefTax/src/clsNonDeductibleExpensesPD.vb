@@ -264,7 +264,7 @@ Public Class clsNonDeductibleExpensesPD
 
         '<---------- INSERT ACTION AUDIT ------------->
 
-        If gf_AuditTrialInsert(inForm.Name, , , , , , , sparam4.Value, , , sparam6.Value, sparam7.Value, , strCurrent) = False Then
+        If gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", sparam4.Value, "", "", sparam6.Value, sparam7.Value, "", strCurrent, False) = False Then
             Return False
         End If
 
@@ -321,7 +321,7 @@ Public Class clsNonDeductibleExpensesPD
 
             '<----INSERT AUDIT TRAIL----->
 
-            If gf_AuditTrialInsert(inForm.Name, , , , , , , strPrevious, , , gCurrentYear, sParam3.Value, , "Delete") = False Then
+            If gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", strPrevious, "", "", gCurrentYear, sParam3.Value, "", "Delete", False) = False Then
                 Return False
             End If
 

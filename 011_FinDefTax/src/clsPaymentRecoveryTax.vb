@@ -26,14 +26,14 @@ Public Class clsPaymentRecoveryTax
     ''' <summary>
     ''' Always passes; there are no field checks before save.
     ''' </summary>
-    Public Function gf_Validate(ByRef inForm As Trx_PaymentRecoveryTax) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_PaymentRecoveryTax) As Boolean
         Try
             gf_Validate = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex)
         End Try
     End Function
-    Public Function gf_IntializeForm(ByRef inForm As Trx_PaymentRecoveryTax) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_PaymentRecoveryTax) As Boolean
 
         Dim sSQLStr As String
         Dim objDs As DataSet
@@ -105,7 +105,7 @@ Public Class clsPaymentRecoveryTax
     ''' <summary>
     ''' TrxID and the period must both match. If no row matches, the form keeps its current values.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByVal TransID As Integer, ByVal sMonth As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByVal TransID As Integer, ByVal sMonth As String) As Boolean
         Dim sSQLStr As String
         Dim objDs As DataSet
         Dim objDt As DataTable
@@ -133,7 +133,7 @@ Public Class clsPaymentRecoveryTax
         End Try
 
     End Function
-    Public Function gf_SaveRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByRef TransID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByRef TransID As String) As Boolean
 
         Dim piTransID As SqlParameter
         Dim piCompanyID As SqlParameter
@@ -195,7 +195,7 @@ Public Class clsPaymentRecoveryTax
 
     End Function
 
-    Public Function gf_DeleteRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByVal TransID As Integer, ByVal sFPeriod As Integer) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByVal TransID As Integer, ByVal sFPeriod As Integer) As Boolean
         Dim piTransID As SqlParameter
         Dim piCompanyID As SqlParameter
         Dim piFiscalyear As SqlParameter

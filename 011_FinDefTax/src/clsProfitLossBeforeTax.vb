@@ -39,7 +39,7 @@ Public Class clsProfitLossBeforeTax
         Return CStr(value).Replace("'", "''")
     End Function
 
-    Public Function gf_IntializeForm(ByRef inForm As Trx_ProfitLossBeforeTax) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_ProfitLossBeforeTax) As Boolean
         Dim dsProfitLoss As DataSet
         Try
 
@@ -95,7 +95,7 @@ Public Class clsProfitLossBeforeTax
 
     End Function
 
-    Public Function gf_DeleteRecord(ByRef inform As Trx_ProfitLossBeforeTax) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inform As Trx_ProfitLossBeforeTax) As Boolean
         Dim pCompanyID As New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
         Dim pFiscalYear As New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
         Dim pFiscalMonth As New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
@@ -121,7 +121,7 @@ Public Class clsProfitLossBeforeTax
         End Try
     End Function
 
-    Public Function gf_SaveRecord(ByRef inForm As Trx_ProfitLossBeforeTax, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_ProfitLossBeforeTax, ByRef sYear As String) As Boolean
 
         Dim dsProfitLoss As DataSet
         Dim pCompanyID As New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
@@ -167,7 +167,7 @@ Public Class clsProfitLossBeforeTax
         End Try
     End Function
 
-    Public Function gf_RetrieveRecord(ByRef inForm As Trx_ProfitLossBeforeTax, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_ProfitLossBeforeTax, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
         Dim dsProfitLoss As DataSet
         Dim sSQLCmd As String
 
@@ -206,7 +206,7 @@ Public Class clsProfitLossBeforeTax
     ''' <summary>
     ''' This always returns True.
     ''' </summary>
-    Public Function gf_Validate(ByRef inForm As Trx_ProfitLossBeforeTax) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_ProfitLossBeforeTax) As Boolean
 
         Try
 

@@ -16,7 +16,7 @@ Public Class clsRptARCapitalAllowance
     ''' The shared module routine sets up the period lookup and its label. Errors go to the handler
     ''' instead of reaching the caller.
     ''' </summary>
-    Public Function gf_IntializeForm(ByRef lblPeriod As System.Windows.Forms.Label, ByRef cboPeriod As DrateTix.FMerge_LookUp) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef lblPeriod As System.Windows.Forms.Label, ByRef cboPeriod As DrateTix.FMerge_LookUp) As Boolean
         Try
 
             gs_ARRptInitializePeriod(cboPeriod, lblPeriod)
@@ -27,7 +27,7 @@ Public Class clsRptARCapitalAllowance
 
     End Function
 
-    Public Function gf_IntializeForm(ByRef cboBizSource As DrateTix.FMerge_LookUp,
+    Public Overloads Function gf_IntializeForm(ByRef cboBizSource As DrateTix.FMerge_LookUp,
                                      ByRef cboAssetType As DrateTix.FMerge_LookUp,
                                      ByRef cboMainCategory As DrateTix.FMerge_LookUp,
                                      ByRef cboSubCategory As DrateTix.FMerge_LookUp) As Boolean
@@ -166,7 +166,7 @@ Public Class clsRptARCapitalAllowance
     ''' The period is required only when gTransactionYearType is not "YEAR". Under "YEAR" it may
     ''' stay blank.
     ''' </summary>
-    Public Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
                                 ByRef cboPeriod As DrateTix.FMerge_LookUp) As Boolean
 
         Try
@@ -190,7 +190,7 @@ Public Class clsRptARCapitalAllowance
     ''' Checks run in screen order and stop at the first failure, so only one field is marked at a
     ''' time. The business source rules are in gf_ARTranxValidatedBiz.
     ''' </summary>
-    Public Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
                                 ByRef cboBizSource As DrateTix.FMerge_LookUp, _
                                 ByRef cboAssetType As DrateTix.FMerge_LookUp, _
                                 ByRef cboMainCategory As DrateTix.FMerge_LookUp, _

@@ -9,7 +9,7 @@ Public Class clsRptARChargeableIncome
 
     End Function
 
-    Public Function gf_IntializeForm(ByRef lblPeriod As System.Windows.Forms.Label, _
+    Public Overloads Function gf_IntializeForm(ByRef lblPeriod As System.Windows.Forms.Label, _
                                      ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                                      ByRef cboBizSource As DrateTix.FMerge_LookUp) As Boolean
         Try
@@ -22,7 +22,7 @@ Public Class clsRptARChargeableIncome
         End Try
     End Function
 
-    Public Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
                                 ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                                 ByRef rdnspecific As System.Windows.Forms.RadioButton, _
                                 ByRef cboBizSource As DrateTix.FMerge_LookUp) As Boolean

@@ -59,7 +59,7 @@ Public Class clsRptAuditTrial
 
             ' The menu list comes from the same procedure as the report, called with @IsReport
             ' False and empty filters. FormDescription from its rows becomes the lookup value.
-            cboMenu.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.QT_STORE_PRO
+            cboMenu.QuerryType = DrateTix.FMerge_LookUp.intQuerryType.StoredProcedures
             With cboMenu
                 .ConnectionString = clsConnection.strConnection
                 .SetQuerry = "Finproc_Rpt_Sys_Audit_Trial"

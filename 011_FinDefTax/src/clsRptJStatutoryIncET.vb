@@ -37,7 +37,7 @@ Public Class clsRptJStatutoryIncET
     '
     ' ACCEPTS:    Form
     '--------------------------------------------------------------------------------
-    Public Function gf_IntializeForm(ByRef inForm As System.Windows.Forms.Form) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As System.Windows.Forms.Form) As Boolean
 
         Dim cmbPeriod As System.Windows.Forms.ComboBox
         Dim lblPeriod As System.Windows.Forms.Label

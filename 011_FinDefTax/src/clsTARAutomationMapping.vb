@@ -73,9 +73,9 @@ Public Class clsTARAutomationMapping
     ''' that control. The location is always required. A file name is needed only for export when
     ''' the default-name box is unchecked. An AR profile must exist only for import.
     ''' </summary>
-    Public Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
-                                 ByRef txtDefaultLoc As DrateTix.DralaNor_TextBox, ByRef blnImport As Boolean, _
-                                     ByRef chkDefaultName As System.Windows.Forms.CheckBox, ByRef txtFileName As DrateTix.DralaNor_TextBox) As Boolean
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
+                                 ByRef txtDefaultLoc As DrateTix.FMerge_TextBox, ByRef blnImport As Boolean, _
+                                     ByRef chkDefaultName As System.Windows.Forms.CheckBox, ByRef txtFileName As DrateTix.FMerge_TextBox) As Boolean
         Try
             gf_Validate = True
             ' Clearing first keeps marks from an earlier attempt from staying on controls that are
@@ -123,7 +123,7 @@ Public Class clsTARAutomationMapping
     ''' passes. Only after both passes succeed are the audit row, the new account codes and the
     ''' mappings written inside one transaction. Returns True only after commit.
     ''' </summary>
-    Public Function gf_ImportCOAMapping(ByRef txtDefaultLoc As DrateTix.DralaNor_TextBox, ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
+    Public Function gf_ImportCOAMapping(ByRef txtDefaultLoc As DrateTix.FMerge_TextBox, ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
                                         ByRef ProgressBar As System.Windows.Forms.ProgressBar, ByRef sFormName As String) As Boolean
 
 
@@ -1522,7 +1522,7 @@ Public Class clsTARAutomationMapping
     ''' export tables. Render Rpt_AR_COAMapping.rdlc to Excel. Rename and lay out the worksheets.
     ''' Write the audit row.
     ''' </summary>
-    Public Function gf_ExportTemplate(ByRef txtDefaultLoc As DrateTix.DralaNor_TextBox, ByRef txtFileName As DrateTix.DralaNor_TextBox, _
+    Public Function gf_ExportTemplate(ByRef txtDefaultLoc As DrateTix.FMerge_TextBox, ByRef txtFileName As DrateTix.FMerge_TextBox, _
             ByRef chkDefaultName As System.Windows.Forms.CheckBox, ByRef sFormName As String) As Boolean
         Try
             gf_ExportTemplate = True

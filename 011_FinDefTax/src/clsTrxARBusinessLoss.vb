@@ -38,7 +38,7 @@ Public Class clsTrxARBusinessLoss
 
 #Region "Tranx Year"
 
-    Public Function gf_IntializeForm(ByRef dgvSummary As DrateTix.FMerge_DataGridView_Ext, _
+    Public Overloads Function gf_IntializeForm(ByRef dgvSummary As DrateTix.FMerge_DataGridView_Ext, _
                                      ByRef txtYear As DrateTix.FMerge_TextBox, _
                                      ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                                      ByRef lblPeriod As System.Windows.Forms.Label, _
@@ -194,7 +194,7 @@ Public Class clsTrxARBusinessLoss
 
 #Region "INsert/update delete and validation"
 
-    Public Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
                                 ByRef sFinCode As String, ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                                 ByRef cboBizSource As DrateTix.FMerge_LookUp) As Boolean
 
@@ -269,7 +269,7 @@ Public Class clsTrxARBusinessLoss
         End Try
     End Function
 
-    Public Function gf_DeleteRecord(ByRef sFinCode As String, _
+    Public Overloads Function gf_DeleteRecord(ByRef sFinCode As String, _
                ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                ByRef cboBizSource As DrateTix.FMerge_LookUp, _
                ByRef sFormName As String) As Boolean
@@ -326,7 +326,7 @@ Public Class clsTrxARBusinessLoss
     ''' BUSINESSLOSSESS and the forfeited amount under BUSSINESSFORFEITED. Each row is inserted or
     ''' updated depending on whether it already exists.
     ''' </summary>
-    Public Function gf_SaveRecord(ByRef sFinCode As String, _
+    Public Overloads Function gf_SaveRecord(ByRef sFinCode As String, _
                        ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                        ByRef cboBizSource As DrateTix.FMerge_LookUp, _
                        ByRef txtHistAdj As DrateTix.FMerge_NumberBox, _
@@ -502,7 +502,7 @@ Public Class clsTrxARBusinessLoss
     ''' Looks the row up by code alone and moves both lookups to its period and business source.
     ''' Returns True even when no row is found, leaving the lookups unchanged.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef sFinCode As String, _
+    Public Overloads Function gf_RetrieveRecord(ByRef sFinCode As String, _
                        ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                        ByRef cboBizSource As DrateTix.FMerge_LookUp) As Boolean
 
@@ -542,7 +542,7 @@ Public Class clsTrxARBusinessLoss
     ''' Finds the BUSINESSLOSSESS row for the current company, year, given period and selected
     ''' business source, and returns its code through sFinCode.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef sFinCode As String, _
+    Public Overloads Function gf_RetrieveRecord(ByRef sFinCode As String, _
                        ByRef sFiscalMonth As String, _
                        ByRef cboBizSource As DrateTix.FMerge_LookUp) As Boolean
 

@@ -10,7 +10,7 @@ Partial Public Class clsTrxARDisposal
     ''' Loads one disposal, identified by its code, into the form controls. It fills the header and
     ''' category lookups first, then the qualifying and non-qualifying amounts.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef sFinCode As String, _
+    Public Overloads Function gf_RetrieveRecord(ByRef sFinCode As String, _
                                       ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                                       ByRef cboAssetType As DrateTix.FMerge_LookUp, _
                                       ByRef cboMainCat As DrateTix.FMerge_LookUp, _
@@ -143,7 +143,7 @@ Partial Public Class clsTrxARDisposal
     ''' Finds the disposal code for the current company and year, the given fiscal month, and the
     ''' selected item. An empty sFinCode afterwards means no disposal was found.
     ''' </summary>
-    Public Function gf_RetrieveRecord(ByRef sFinCode As String, _
+    Public Overloads Function gf_RetrieveRecord(ByRef sFinCode As String, _
                                       ByRef sFiscalMonth As String, _
                                       ByRef sTypeOFFinance As String, _
                                       ByRef cboAssetItem As DrateTix.FMerge_LookUp, _

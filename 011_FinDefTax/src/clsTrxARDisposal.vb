@@ -48,7 +48,7 @@ Partial Public Class clsTrxARDisposal
 
 #Region " User Defined Functions "
 
-    Public Function gf_IntializeForm(ByRef dgvSummary As FMerge_DataGridView_Ext, _
+    Public Overloads Function gf_IntializeForm(ByRef dgvSummary As FMerge_DataGridView_Ext, _
                                                 ByRef txtYear As DrateTix.FMerge_TextBox, _
                                                 ByRef cboPeriod As DrateTix.FMerge_LookUp, _
                                                 ByRef lblPeriod As Label, _
@@ -127,7 +127,7 @@ Partial Public Class clsTrxARDisposal
     ''' passed back ByRef and later drives which rules gf_Validate applies. If no row matches, every
     ''' output keeps its previous value.
     ''' </summary>
-    Public Function gf_IntializeForm(ByRef cboAssetItem As DrateTix.FMerge_LookUp, _
+    Public Overloads Function gf_IntializeForm(ByRef cboAssetItem As DrateTix.FMerge_LookUp, _
                               ByRef chkFilterOption As System.Windows.Forms.CheckBox, _
                               ByRef cboAssetType As DrateTix.FMerge_LookUp, _
                               ByRef cboMainCat As DrateTix.FMerge_LookUp, _
@@ -194,7 +194,7 @@ Partial Public Class clsTrxARDisposal
     ''' <summary>
     ''' Loads the purchase date of the selected CA item.
     ''' </summary>
-    Public Function gf_IntializeForm(ByRef cboCAItem As DrateTix.FMerge_LookUp, _
+    Public Overloads Function gf_IntializeForm(ByRef cboCAItem As DrateTix.FMerge_LookUp, _
                                   ByRef txtDatePurchase As DrateTix.FMerge_TextBox) As Boolean
         'Added New parameter to get Date of Purchase
 
@@ -225,7 +225,7 @@ Partial Public Class clsTrxARDisposal
     End Function
 
     'to validate with capital allowance claimed field 
-    Public Function gf_Validate(ByRef ErrorProvider As ErrorProvider, ByRef sFinCode As String, _
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As ErrorProvider, ByRef sFinCode As String, _
                                     ByRef chkFilterOption As CheckBox, _
                                     ByRef cboPeriod As FMerge_LookUp, _
                                     ByRef cboType As FMerge_LookUp, ByRef cboMainCat As FMerge_LookUp, _
@@ -448,7 +448,7 @@ Partial Public Class clsTrxARDisposal
     ''' gf_Validate. At least one of qualifying or non-qualifying cost must be non-zero, and neither
     ''' total nor qualifying cost may be negative.
     ''' </summary>
-    Public Function gf_Validate(ByRef ErrorProvider As ErrorProvider, _
+    Public Overloads Function gf_Validate(ByRef ErrorProvider As ErrorProvider, _
                                    ByRef txtCostQualifying As FMerge_NumberBox, ByRef txtCostNonQualifying As FMerge_NumberBox, _
                                    ByRef txtCostTotal As FMerge_NumberBox) As Boolean
         'For Asset Disposal

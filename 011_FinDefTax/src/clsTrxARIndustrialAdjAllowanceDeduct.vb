@@ -539,7 +539,7 @@ Public Class clsTrxARIndustrialAdjAllowanceDeduct
     ''' True checks the save right and False checks the delete right, both for "MultiTaxIncentive"
     ''' and the user's group. An exception denies the action.
     ''' </summary>
-    Public Function gf_ValidateUserSecurities(ByRef blnIsSave As Boolean) As Boolean
+    Public Function gf_ValidateUserSecurities(Optional ByRef blnIsSave As Boolean = True) As Boolean
         Try
             gf_ValidateUserSecurities = True
 

@@ -452,7 +452,7 @@ Public Class clsTrxARPioneerLoss
     ''' True checks the save right and False checks the delete right, both for the MultiBizLoss form
     ''' and the current user group.
     ''' </summary>
-    Public Function gf_ValidateUserSecurities(ByRef blnIsSave As Boolean) As Boolean
+    Public Function gf_ValidateUserSecurities(Optional ByRef blnIsSave As Boolean = True) As Boolean
         Try
             gf_ValidateUserSecurities = True
 

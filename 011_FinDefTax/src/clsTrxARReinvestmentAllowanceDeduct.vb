@@ -36,7 +36,7 @@ Public Class clsTrxARReinvestmentAllowanceDeduct : Inherits clsData
     ''' business source controls.
     ''' </summary>
     Public Overloads Function gf_IntializeForm(ByRef dgvSummary As FMerge_DataGridView_Ext, _
-                           ByRef txtYear As FMerge_TextBox, ByRef cboPeriod As FMerge_LookUp, _
+                           ByRef txtYear As DrateTix.FMerge_TextBox, ByRef cboPeriod As FMerge_LookUp, _
                            ByRef lblPeriod As Label, ByRef cboBizSource As FMerge_LookUp) As Boolean
 
         'Purpose    : Filling data into datagrid and setting control and column
@@ -86,10 +86,10 @@ Public Class clsTrxARReinvestmentAllowanceDeduct : Inherits clsData
     ''' totals of the earlier periods of the year.
     ''' </summary>
     Public Sub gs_RetrieveRecordIncludeBalBF(ByRef cboBizSource As FMerge_LookUp, ByRef sFiscalMonth As String, _
-                                          ByRef txtStatutory As FMerge_NumberBox, ByRef txtBalanceBF As FMerge_NumberBox, ByRef txtHistoricalAdjustment As FMerge_NumberBox, _
-                                          ByRef txtCurrent As FMerge_NumberBox, ByRef txtCurrentAmtForfeited As FMerge_NumberBox, _
-                                          ByRef txtUtilised As FMerge_NumberBox, ByRef txtBFCurrent As FMerge_NumberBox, _
-                                          ByRef txtBFAmtForfeited As FMerge_NumberBox, ByRef txtBFUtilised As FMerge_NumberBox, ByRef txtRemarks As FMerge_TextBox)
+                                          ByRef txtStatutory As DrateTix.FMerge_NumberBox, ByRef txtBalanceBF As DrateTix.FMerge_NumberBox, ByRef txtHistoricalAdjustment As DrateTix.FMerge_NumberBox, _
+                                          ByRef txtCurrent As DrateTix.FMerge_NumberBox, ByRef txtCurrentAmtForfeited As DrateTix.FMerge_NumberBox, _
+                                          ByRef txtUtilised As DrateTix.FMerge_NumberBox, ByRef txtBFCurrent As DrateTix.FMerge_NumberBox, _
+                                          ByRef txtBFAmtForfeited As DrateTix.FMerge_NumberBox, ByRef txtBFUtilised As DrateTix.FMerge_NumberBox, ByRef txtRemarks As DrateTix.FMerge_TextBox)
 
         'Purpose    : Retrieve data from database by following selected options from user that include Balance B/F   
         'Parameters :
@@ -307,9 +307,9 @@ Public Class clsTrxARReinvestmentAllowanceDeduct : Inherits clsData
     ''' output parameter. Otherwise the record with that code is updated.
     ''' </summary>
     Public Overloads Function gf_SaveRecord(ByRef sFinCode As String, ByRef cboPeriod As FMerge_LookUp, ByRef cboBizSource As FMerge_LookUp, _
-                                  ByRef txtHistoricalAdjustment As FMerge_NumberBox, ByRef txtCurrent As FMerge_NumberBox, _
-                                  ByRef txtCurrentAmtForfeited As FMerge_NumberBox, ByRef txtUtilised As FMerge_NumberBox, _
-                                  ByRef txtRemarks As FMerge_TextBox, ByRef sFormName As String) As Boolean
+                                  ByRef txtHistoricalAdjustment As DrateTix.FMerge_NumberBox, ByRef txtCurrent As DrateTix.FMerge_NumberBox, _
+                                  ByRef txtCurrentAmtForfeited As DrateTix.FMerge_NumberBox, ByRef txtUtilised As DrateTix.FMerge_NumberBox, _
+                                  ByRef txtRemarks As DrateTix.FMerge_TextBox, ByRef sFormName As String) As Boolean
 
         'Purpose    : Insert, update the record into database and close the form
         'Parameters : sFinCode-BP Financial Settings ID this is usedto determine whether it is a update or insert

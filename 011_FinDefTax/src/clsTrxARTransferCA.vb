@@ -560,7 +560,7 @@ Public Class clsTrxARTransferCA
     ''' blnIsSave chooses between save rights and delete rights. Both are checked under the
     ''' "MultiUtiliseCA" form key for the current user group, and any error denies the action.
     ''' </summary>
-    Public Function gf_ValidateUserSecurities(ByRef blnIsSave As Boolean) As Boolean
+    Public Function gf_ValidateUserSecurities(Optional ByRef blnIsSave As Boolean = True) As Boolean
 
         Try
             gf_ValidateUserSecurities = True

@@ -133,7 +133,7 @@ Public Class clsTrxAR_InvestmentTaxAllowance
             ParaPeriod.Value = sFiscalMonth
             ' The lookup's Fin_AR_BizSource_Code column is used, not the displayed text. The Int
             ' parameter converts it when the command runs.
-            ParaSource.Value = cboBizSource.get_Text("Fin_AR_BizSource_Code")
+            ParaSource.Value = cboBizSource.Text("Fin_AR_BizSource_Code")
             ParaAmount.Direction = ParameterDirection.Output
             ParaBFBal.Direction = ParameterDirection.Output
             ParaBFHisAdjust.Direction = ParameterDirection.Output
@@ -191,7 +191,7 @@ Public Class clsTrxAR_InvestmentTaxAllowance
             sSQL = "SELECT Description FROM Trx_AR_InvestmentTaxAllowance WITH (NOLOCK) WHERE CompanyID ='" & gCompanyID & _
                 "' AND FiscalYear ='" & gCurrentYear & _
                 "' AND       CAST(FiscalMonth as int)='" & Replace(sFiscalMonth, "'", "''") & _
-                "' AND       Fin_AR_BizSource_Code = '" & Replace(cboBizSource.get_Text("Fin_AR_BizSource_Code"), "'", "''") & "'"
+                "' AND       Fin_AR_BizSource_Code = '" & Replace(cboBizSource.Text("Fin_AR_BizSource_Code"), "'", "''") & "'"
             dtsTemp = clsConnection.gf_ExecuteDataset(sSQL)
 
             With dtsTemp
@@ -260,8 +260,8 @@ Public Class clsTrxAR_InvestmentTaxAllowance
             'Validate for duplicate records
             sSQL = "SELECT * FROM Trx_AR_InvestmentTaxAllowance WITH (NOLOCK) WHERE CompanyID = '" & gCompanyID & _
                 "' AND FiscalYear = '" & gCurrentYear & _
-                "' AND       FiscalMonth = '" & Replace(cboPeriod.get_Text("FiscalMonth"), "'", "''") & _
-                "' AND       Fin_AR_BizSource_Code = '" & Replace(cboBizSource.get_Text("Fin_AR_BizSource_Code"), "'", "''") & "'"
+                "' AND       FiscalMonth = '" & Replace(cboPeriod.Text("FiscalMonth"), "'", "''") & _
+                "' AND       Fin_AR_BizSource_Code = '" & Replace(cboBizSource.Text("Fin_AR_BizSource_Code"), "'", "''") & "'"
             ' When editing, the record's own code is excluded, so re-saving an unchanged period
             ' and source is not reported as its own duplicate. An empty sFinCode means a new
             ' record, and every match counts.
@@ -416,8 +416,8 @@ Public Class clsTrxAR_InvestmentTaxAllowance
             ParaCompanyID.Value = gCompanyID
             ParaFiscalYear.Value = gCurrentYear
             ' The FiscalMonth column of the lookup is stored, not its displayed text.
-            ParaFiscalMonth.Value = cboPeriod.get_Text("FiscalMonth")
-            ParaBiz.Value = cboBizSource.get_Text("Fin_AR_BizSource_Code")
+            ParaFiscalMonth.Value = cboPeriod.Text("FiscalMonth")
+            ParaBiz.Value = cboBizSource.Text("Fin_AR_BizSource_Code")
             ParaHistoricalAdjust.Value = clsExtended.IsDBNumberNull(txtHistoricalAdjustment.Text)
             ParaCurrentYear.Value = clsExtended.IsDBNumberNull(txtCurrent.Text)
             ParaAmtForfeited.Value = clsExtended.IsDBNumberNull(txtCurrentAmtForfeited.Text)
@@ -427,7 +427,7 @@ Public Class clsTrxAR_InvestmentTaxAllowance
             ' The audit uses the same period value as the save parameter, so both always record
             ' the same period. The audit is written before the procedure runs, and if it fails
             ' nothing is saved.
-            If Not clsExtended.gf_AuditTrialInsert(sFormName, "", "", "", "", "", cboBizSource.get_Text("Code"), cboBizSource.Text, _
+            If Not clsExtended.gf_AuditTrialInsert(sFormName, "", "", "", "", "", cboBizSource.Text("Code"), cboBizSource.Text, _
                     "", "", gCurrentYear, ParaFiscalMonth.Value, "", sAction, False) Then
                 gf_SaveRecord = False
                 Exit Try
@@ -561,7 +561,7 @@ Public Class clsTrxAR_InvestmentTaxAllowance
                         "WHERE CompanyID = '" & gCompanyID & _
                         "' AND FiscalYear = '" & gCurrentYear & _
                         "' AND       FiscalMonth = '" & Replace(sFiscalMonth, "'", "''") & _
-                        "' AND Fin_AR_BizSource_Code = '" & Replace(cboBizSource.get_Text("Fin_AR_BizSource_Code"), "'", "''") & "'"
+                        "' AND Fin_AR_BizSource_Code = '" & Replace(cboBizSource.Text("Fin_AR_BizSource_Code"), "'", "''") & "'"
 
             dtsTemp = clsConnection.gf_ExecuteDataset(sSQL)
 

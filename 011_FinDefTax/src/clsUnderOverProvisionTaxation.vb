@@ -31,7 +31,7 @@ Public Class clsUnderOverProvisionTaxation
     End Function
 
 
-    Public Function gf_Validate(ByRef inForm As Trx_UnderOverProvisionTaxation) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_UnderOverProvisionTaxation) As Boolean
 
         Try
 
@@ -43,7 +43,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Function gf_IntializeForm(ByRef inForm As Trx_UnderOverProvisionTaxation) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_UnderOverProvisionTaxation) As Boolean
 
         Try
             Dim ds As DataSet
@@ -117,7 +117,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Function gf_RetrieveRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, _
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, _
                                         ByVal TransID As Integer, _
                                         ByVal sMonth As String) As Boolean
 
@@ -157,7 +157,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Function gf_SaveRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, ByRef TransID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, ByRef TransID As String) As Boolean
 
         Try
             'Declarations
@@ -233,7 +233,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Function gf_DeleteRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, _
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, _
                                   ByVal TransID As Integer, _
                                   ByVal sFPeriod As Integer) As Boolean
 
