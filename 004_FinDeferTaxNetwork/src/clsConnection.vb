@@ -40,6 +40,8 @@ Public Class clsConnection
         Catch ex As SqlException
             MessageBox.Show(ex.Message.ToString)
             Return False
+        Finally
+            cnn.Close()
         End Try
 
     End Function

@@ -32,7 +32,7 @@ Public Class PatchTests
 
             prg.PressPatch(prg.Folder)
 
-            Assert.Equal("Patch query success", prg.Messages.Last)
+            Assert.True(prg.Messages.Last = "Patch query success", String.Join(" | ", prg.Messages))
             Assert.DoesNotContain("Patch query failed", prg.Messages)
             Assert.False(prg.Control("btnPatch").Enabled)
 
@@ -63,7 +63,7 @@ Public Class PatchTests
             prg.Messages.Clear()
             prg.Control("btnPatch").Enabled = True
             prg.PressPatch(prg.Folder)
-            Assert.Equal("Patch query success", prg.Messages.Last)
+            Assert.True(prg.Messages.Last = "Patch query success", String.Join(" | ", prg.Messages))
             Assert.Equal(lstBefore, prg.Catalog)
         End Using
     End Sub
