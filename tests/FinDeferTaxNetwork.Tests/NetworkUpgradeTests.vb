@@ -92,6 +92,30 @@ Public Class NetworkUpgradeTests
     End Sub
 
     <Fact>
+    Public Sub Next_WithOnlineActivation_IsRefusedByTheLicenceService()
+        Const intPort As Integer = 8741
+        WriteLicence(False)
+        Dim dsInfo As New DataSet("NewDataSet")
+        dsInfo.Tables.Add("M_Info").Columns.Add("WebService", GetType(String))
+        dsInfo.Tables(0).Rows.Add("http://127.0.0.1:" & intPort & "/Service.asmx")
+        dsInfo.WriteXml(Path.Combine(sFolder, "FMerge_Info.lic"), XmlWriteMode.WriteSchema)
+        Global.LicenceService.LicenceService.Start(intPort)
+        Try
+            Click("btnStep1Confirm")
+            Find("txtProductKey").Text = "PK-1234"
+            CType(Find("numUserCount"), NumericUpDown).Value = 5
+            CType(Find("chkOnline"), CheckBox).Checked = True
+            Click("btnStep2Confirm")
+        Finally
+            Global.LicenceService.LicenceService.Stop()
+        End Try
+        Assert.Contains(mwMessages.Messages, Function(m) m.Contains("could not be activated online"))
+        Assert.Equal("", Find("txtKey1").Text)
+        Assert.False(Find("pnlStep3").Visible)
+        Assert.True(Find("pnlStep2").Visible)
+    End Sub
+
+    <Fact>
     Public Sub UpdateVersion_WritesTheServerLicenceAndPointsTheThemeAtTheServer()
         WriteLicence(False)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FMerge_theme.xml"), Path.Combine(sFolder, "FMerge_theme.xml"))
