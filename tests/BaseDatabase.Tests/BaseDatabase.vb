@@ -1,0 +1,63 @@
+Imports System.Data.SqlClient
+Imports System.IO
+
+''' <summary>
+''' A copy of the shipped base database (DETv1.1.mdf) attached on the SQL Server stand-in under a name of
+''' its own, with sp_attach_db called as the network upgrade (004 clsNetworkUpgrade) calls it, and the
+''' program's connection (FinDefTax.clsConnection) pointed at it.
+''' </summary>
+Public Class BaseDatabase
+    Implements IDisposable
+
+    Public Const MasterConnection As String = "Data Source=127.0.0.1;Initial Catalog=master;User ID=sa;Password=FinDefTax2026"
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath, "BaseDatabase.Tests." & Guid.NewGuid.ToString("N"))
+    Public ReadOnly DatabaseName As String = "DETv1.1_Base" & Guid.NewGuid.ToString("N").Substring(0, 8)
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        Dim sFiles() As String = {Path.Combine(Folder, "DETv1.1.mdf"), Path.Combine(Folder, "DETv1.1_log.LDF")}
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DETv1.1.mdf"), sFiles(0))
+        Using cnn As New SqlConnection(MasterConnection)
+            cnn.Open()
+            Dim cmdAttach As New SqlCommand("sp_attach_db", cnn)
+            cmdAttach.CommandType = CommandType.StoredProcedure
+            cmdAttach.Parameters.Add(New SqlParameter("@dbname", DatabaseName))
+            cmdAttach.Parameters.Add(New SqlParameter("@filename1", sFiles(0)))
+            cmdAttach.Parameters.Add(New SqlParameter("@filename2", sFiles(1)))
+            cmdAttach.ExecuteNonQuery()
+        End Using
+        FinDefTax.clsConnection.strConnection = MasterConnection.Replace("master", DatabaseName)
+    End Sub
+
+    ''' <summary>Runs one statement on the attached database and returns its first table.</summary>
+    Public Function Query(ByVal sSQL As String) As DataTable
+        Using cnn As New SqlConnection(FinDefTax.clsConnection.strConnection)
+            Dim dsResult As New DataSet
+            Call New SqlDataAdapter(sSQL, cnn).Fill(dsResult)
+            Return If(dsResult.Tables.Count > 0, dsResult.Tables(0), Nothing)
+        End Using
+    End Function
+
+    ''' <summary>A global of the program (FinDefTax globalModule, which the program keeps to itself).</summary>
+    Public Shared Property ProgramGlobal(ByVal sName As String) As Object
+        Get
+            Return GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).GetValue(Nothing)
+        End Get
+        Set(ByVal value As Object)
+            GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).SetValue(Nothing, value)
+        End Set
+    End Property
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SqlConnection.ClearAllPools()
+        Using cnn As New SqlConnection(MasterConnection)
+            cnn.Open()
+            Dim cmdDetach As New SqlCommand("sp_detach_db", cnn)
+            cmdDetach.CommandType = CommandType.StoredProcedure
+            cmdDetach.Parameters.AddWithValue("@dbname", DatabaseName)
+            cmdDetach.ExecuteNonQuery()
+        End Using
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
