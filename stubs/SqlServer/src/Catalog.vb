@@ -40,12 +40,9 @@ Public Class Catalog
                 Exec(c, "CREATE DATABASE tsql_template")
                 Using t As New NpgsqlConnection(Settings.PgConnectionString("tsql_template"))
                     t.Open()
-                    Dim script As String
-                    Using s = GetType(Catalog).Assembly.GetManifestResourceStream("compat.sql")
-                        script = New IO.StreamReader(s).ReadToEnd()
-                    End Using
                     Try
-                        Exec(t, script)
+                        Exec(t, Resource("compat.sql"))
+                        UpdateCatalog(t)
                     Catch
                         t.Close()
                         NpgsqlConnection.ClearAllPools()
@@ -56,6 +53,33 @@ Public Class Catalog
             End If
             If FindDatabase("master") Is Nothing Then CreateDatabase("master")
         End Using
+    End Sub
+
+    Private Shared Function Resource(ByVal name As String) As String
+        Using s = GetType(Catalog).Assembly.GetManifestResourceStream(name)
+            Return New IO.StreamReader(s).ReadToEnd()
+        End Using
+    End Function
+
+    Private Shared ReadOnly catalogChecked As New HashSet(Of String)
+
+    ''' <summary>Makes the catalog views of a database those of this build (catalog.sql, marked by its hash).</summary>
+    Public Shared Sub UpdateCatalog(ByVal c As NpgsqlConnection)
+        SyncLock catalogChecked
+            If catalogChecked.Contains(c.Database) Then Return
+        End SyncLock
+        Dim script = Resource("catalog.sql")
+        Dim hash = Convert.ToHexString(Security.Cryptography.SHA256.HashData(Text.Encoding.UTF8.GetBytes(script))).Substring(0, 16)
+        Dim current = Scalar(c, "SELECT obj_description(oid, 'pg_namespace') FROM pg_namespace WHERE nspname = 'tsql_sys'")
+        If Not hash.Equals(If(TypeOf current Is String, CStr(current), "")) Then
+            Using tx = c.BeginTransaction()
+                Exec(c, script & "; COMMENT ON SCHEMA tsql_sys IS '" & hash & "'")
+                tx.Commit()
+            End Using
+        End If
+        SyncLock catalogChecked
+            catalogChecked.Add(c.Database)
+        End SyncLock
     End Sub
 
     Public Shared Function Scalar(ByVal c As NpgsqlConnection, ByVal sql As String) As Object

@@ -43,7 +43,13 @@ Partial Public Class Engine
     End Function
 
     Private Shared Function ColumnDef(ByVal s As Session, ByVal cd As ColumnDefinition, ByVal f As Frame) As String
-        Dim sb As New StringBuilder(Translator.Quote(cd.ColumnIdentifier.Value) & " " & ColumnType(s, cd.DataType))
+        Dim type = ColumnType(s, cd.DataType)
+        If cd.IdentityOptions IsNot Nothing AndAlso type.StartsWith("""") Then
+            ' PostgreSQL makes no identity of a domain: the alias type's base type stands in
+            type = ColTypeOfRef(cd.DataType, s).SqlName()
+            type = Translator.PgTypeOf(type.Split("("c)(0), New List(Of String))
+        End If
+        Dim sb As New StringBuilder(Translator.Quote(cd.ColumnIdentifier.Value) & " " & type)
         If cd.IdentityOptions IsNot Nothing Then
             Dim seed = If(cd.IdentityOptions.IdentitySeed Is Nothing, "1", SourceText(cd.IdentityOptions.IdentitySeed).Trim())
             Dim inc = If(cd.IdentityOptions.IdentityIncrement Is Nothing, "1", SourceText(cd.IdentityOptions.IdentityIncrement).Trim())
@@ -174,7 +180,9 @@ Partial Public Class Engine
                     sql &= "ALTER TABLE " & t & " ALTER COLUMN " & c & " TYPE " & pg & " USING " & c & "::" & If(baseType = "boolean", "text::boolean", baseType) & "; "
                 End If
                 If ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.NotNull Then sql &= "ALTER TABLE " & t & " ALTER COLUMN " & c & " SET NOT NULL; "
-                If ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.Null OrElse (ac.DataType IsNot Nothing AndAlso ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.NoOptionDefined) Then
+                Dim inKey = CLng(Catalog.Scalar(s.Conn, "SELECT count(*) FROM pg_index i JOIN pg_attribute a ON a.attrelid = i.indrelid AND a.attnum = ANY(i.indkey) " &
+                    "WHERE i.indisprimary AND i.indrelid = " & Lit(t) & "::regclass AND a.attname = " & Lit(ac.ColumnIdentifier.Value.ToLowerInvariant()))) > 0
+                If Not inKey AndAlso (ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.Null OrElse (ac.DataType IsNot Nothing AndAlso ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.NoOptionDefined)) Then
                     sql &= "ALTER TABLE " & t & " ALTER COLUMN " & c & " DROP NOT NULL; "
                 End If
                 If sql <> "" Then WithViewsRebuilt(s, sql)

@@ -131,6 +131,7 @@ Partial Public Class Engine
     End Function
 
     Public Shared Function TextOf(ByVal v As Object) As String
+        If TypeOf v Is Decimal AndAlso CDec(v) = Math.Truncate(CDec(v)) Then Return Math.Truncate(CDec(v)).ToString(CultureInfo.InvariantCulture)
         If TypeOf v Is DateTime Then Return CDate(v).ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture)
         If TypeOf v Is Boolean Then Return If(CBool(v), "1", "0")
         If TypeOf v Is Byte() Then Return "\x" & BitConverter.ToString(CType(v, Byte())).Replace("-", "")

@@ -151,7 +151,7 @@ Partial Public Class Engine
     Public Shared Sub BulkInsert(ByVal s As Session, ByVal rows As List(Of Object()))
         If s.BulkTarget Is Nothing Then Throw New TsqlException(4022, 16, "Bulk load data was expected but not sent.")
         Dim cols = s.BulkColumns
-        Dim n = InsertRows(s, s.BulkTarget, cols, rows)
+        Dim n = InsertRows(s, Translator.Quote(s.BulkTarget.PgName), cols, rows)
         AfterInsert(s, s.BulkTarget, cols.Any(Function(c) s.BulkTarget.IdentityColumn IsNot Nothing AndAlso String.Equals(c, s.BulkTarget.IdentityColumn.Name, StringComparison.OrdinalIgnoreCase)), n)
         s.BulkTarget = Nothing
         s.Sink.SendDone(False, n, True, CmdInsert)

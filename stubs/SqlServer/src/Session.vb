@@ -106,6 +106,7 @@ Partial Public Class Engine
             If Conn IsNot Nothing Then Conn.Dispose()
             Conn = New NpgsqlConnection(Settings.PgConnectionString(db) & ";Search Path=public,tsql_sys")
             Conn.Open()
+            Catalog.UpdateCatalog(Conn)
             Me.Db = db
         End Sub
 
@@ -364,8 +365,9 @@ Partial Public Class Engine
             Return r.Sets(0).Item2(0)(0)
         End Function
 
-        Public Function EvalCondition(ByVal pred As BooleanExpression, ByVal f As Frame) As Boolean
-            Dim tr = Translator.TranslateWith(pred, f, Function(t) "SELECT CASE WHEN " & t.Emit(pred) & " THEN 1 ELSE 0 END")
+        ''' <summary>The condition of IF/WHILE: the tokens between the keyword and the statement it guards.</summary>
+        Public Function EvalCondition(ByVal owner As TSqlStatement, ByVal body As TSqlStatement, ByVal f As Frame) As Boolean
+            Dim tr = Translator.TranslateWith(owner, f, Function(t) "SELECT CASE WHEN " & t.EmitRange(owner.FirstTokenIndex + 1, body.FirstTokenIndex - 1) & " THEN 1 ELSE 0 END")
             Dim r = RunPg(tr)
             Return CInt(r.Sets(0).Item2(0)(0)) = 1
         End Function
@@ -425,7 +427,7 @@ Partial Public Class Engine
                         If Not reportErrors Then Throw
                         Sink.SendError(ex.Number, ex.Severity, ex.Message, If(f.ProcName, ""), st.StartLine)
                         If Not ContinuesAfter(ex) Then Return
-                    Catch ex As Exception When TypeOf ex Is NpgsqlException OrElse TypeOf ex Is InvalidCastException OrElse TypeOf ex Is NotSupportedException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException OrElse TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException
+                    Catch ex As Exception
                         LastError = 50000
                         Console.Error.WriteLine(ex.ToString())
                         If Not reportErrors Then Throw New TsqlException(50000, 16, ex.Message)
@@ -475,6 +477,11 @@ Partial Public Class Engine
             Catch ex As TsqlException
                 LastError = ex.Number
                 Sink.SendError(ex.Number, ex.Severity, ex.Message, proc, 1)
+                Return Nothing
+            Catch ex As Exception
+                Console.Error.WriteLine(ex.ToString())
+                LastError = 50000
+                Sink.SendError(50000, 16, ex.Message, proc, 1)
                 Return Nothing
             End Try
         End Function

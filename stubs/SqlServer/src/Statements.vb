@@ -33,14 +33,14 @@ Partial Public Class Engine
                 Return ExecList(s, CType(st, BeginEndBlockStatement).StatementList, f)
             Case TypeOf st Is IfStatement
                 Dim i = CType(st, IfStatement)
-                If s.EvalCondition(i.Predicate, f) Then
+                If s.EvalCondition(i, i.ThenStatement, f) Then
                     Return Execute(s, i.ThenStatement, f)
                 ElseIf i.ElseStatement IsNot Nothing Then
                     Return Execute(s, i.ElseStatement, f)
                 End If
             Case TypeOf st Is WhileStatement
                 Dim w = CType(st, WhileStatement)
-                While s.EvalCondition(w.Predicate, f)
+                While s.EvalCondition(w, w.Statement, f)
                     Dim r = Execute(s, w.Statement, f)
                     If r = Flow.Break Then Exit While
                     If r = Flow.Return Then Return r
@@ -318,9 +318,11 @@ Partial Public Class Engine
             Finally
                 s.Sink = old
             End Try
+            Dim pgTable = Translator.TranslateWith(target, f, Function(t) t.Emit(target)).Sql.Trim()
             Dim cols = If(spec.Columns.Count > 0, spec.Columns.Select(Function(c) c.MultiPartIdentifier.Identifiers.Last().Value).ToList(),
-                          table.Columns.Where(Function(c) Not c.IsIdentity).Select(Function(c) c.Name).ToList())
-            Dim n = InsertRows(s, table, cols, cap.Rows)
+                          PgColumns(s, pgTable))
+            Dim n = InsertRows(s, pgTable, cols, cap.Rows)
+            AfterInsert(s, table, False, n)
             Done(s, f, n, CmdInsert)
             Return
         End If
@@ -358,13 +360,27 @@ Partial Public Class Engine
     End Sub
 
     ''' <summary>Inserts rows by position into the given columns (bulk copy, INSERT ... EXEC).</summary>
-    Public Shared Function InsertRows(ByVal s As Session, ByVal table As TableInfo, ByVal cols As List(Of String), ByVal rows As List(Of Object())) As Integer
+    ''' <summary>Columns of a table (also a temp table or table variable) that an insert without a column list fills.</summary>
+    Public Shared Function PgColumns(ByVal s As Session, ByVal pgTable As String) As List(Of String)
+        Dim r As New List(Of String)
+        Using cmd As New NpgsqlCommand("SELECT attname FROM pg_attribute WHERE attrelid = $1::regclass AND attnum > 0 AND NOT attisdropped AND attidentity = '' ORDER BY attnum", s.Conn)
+            cmd.Parameters.AddWithValue(pgTable)
+            Using rd = cmd.ExecuteReader()
+                While rd.Read()
+                    r.Add(rd.GetString(0))
+                End While
+            End Using
+        End Using
+        Return r
+    End Function
+
+    Public Shared Function InsertRows(ByVal s As Session, ByVal pgTable As String, ByVal cols As List(Of String), ByVal rows As List(Of Object())) As Integer
         If rows.Count = 0 Then Return 0
         Dim total = 0
         Dim colList = String.Join(", ", cols.Select(Function(c) Translator.Quote(c)))
         For start = 0 To rows.Count - 1 Step 200
             Dim tr As New Translation
-            Dim sb As New StringBuilder("INSERT INTO " & Translator.Quote(table.PgName) & " (" & colList & ") VALUES ")
+            Dim sb As New StringBuilder("INSERT INTO " & pgTable & " (" & colList & ") VALUES ")
             For r = start To Math.Min(rows.Count, start + 200) - 1
                 If r > start Then sb.Append(", ")
                 sb.Append("(")

@@ -68,6 +68,9 @@ Public Class TdsWriter
         If s Is Nothing Then s = ""
         U16(s.Length) : UStr(s)
     End Sub
+    Public Sub Append(ByVal other As TdsWriter)
+        Bytes(other.buf.ToArray())
+    End Sub
     Public ReadOnly Property Length As Long
         Get
             Return buf.Length
@@ -224,9 +227,9 @@ Public Class TdsWriter
 
     Public Shared Function ScaledInteger(ByVal d As Decimal, ByVal scale As Integer) As BigInteger
         Dim bits = Decimal.GetBits(d)
-        Dim mant As New BigInteger(CUInt(bits(0)))
-        mant += New BigInteger(CUInt(bits(1))) << 32
-        mant += New BigInteger(CUInt(bits(2))) << 64
+        Dim mant As New BigInteger(CLng(bits(0)) And &HFFFFFFFFL)
+        mant += New BigInteger(CLng(bits(1)) And &HFFFFFFFFL) << 32
+        mant += New BigInteger(CLng(bits(2)) And &HFFFFFFFFL) << 64
         Dim sc = (bits(3) >> 16) And &HFF
         If sc < scale Then
             mant *= BigInteger.Pow(10, scale - sc)

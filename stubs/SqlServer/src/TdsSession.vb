@@ -281,13 +281,16 @@ Public Class TdsSession
     Private pendingError As Boolean
 
     Public Sub SendResult(ByVal cols As List(Of ResultColumn), ByVal rows As List(Of Object())) Implements Engine.IResultSink.SendResult
-        w.ColMetadata(cols)
+        ' written aside first, so that a value that can't be sent leaves the stream whole
+        Dim part As New TdsWriter(Nothing)
+        part.ColMetadata(cols)
         For Each row In rows
-            w.B(&HD1)
+            part.B(&HD1)
             For i = 0 To cols.Count - 1
-                w.Value(cols(i).Type, row(i))
+                part.Value(cols(i).Type, row(i))
             Next
         Next
+        w.Append(part)
     End Sub
 
     Public Sub SendDone(ByVal inProc As Boolean, ByVal count As Long, ByVal hasCount As Boolean, ByVal curCmd As Integer) Implements Engine.IResultSink.SendDone
@@ -296,6 +299,7 @@ Public Class TdsSession
 
     Public Sub SendError(ByVal number As Integer, ByVal severity As Integer, ByVal message As String, ByVal proc As String, ByVal line As Integer) Implements Engine.IResultSink.SendError
         w.ErrorToken(If(severity > 10, &HAA, &HAB), number, 1, severity, message, proc, line)
+        If severity > 10 Then Console.Error.WriteLine("error " & number & " sent (" & session.Db & "): " & message)
         If severity > 10 Then pendingError = True
     End Sub
 

@@ -273,6 +273,9 @@ Public Class Translator
              (n IsNot Nothing AndAlso (n.TokenType = TSqlTokenType.RightParenthesis OrElse n.TokenType = TSqlTokenType.Comma)) AndAlso insideInsert) OrElse
             (p IsNot Nothing AndAlso p.TokenType = TSqlTokenType.In)
         If untyped AndAlso v.Type.Kind = "bit" Then untyped = False
+        ' numbers keep their type: PostgreSQL converts between numeric types itself (a decimal into an int column)
+        Dim val = v.Value
+        If TypeOf val Is Integer OrElse TypeOf val Is Long OrElse TypeOf val Is Short OrElse TypeOf val Is Decimal OrElse TypeOf val Is Double OrElse TypeOf val Is Single Then untyped = False
         Return AddParam(v.Value, v.Type, Not untyped)
     End Function
 
