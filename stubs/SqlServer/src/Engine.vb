@@ -56,6 +56,7 @@ Partial Public Class Engine
         Public Value As Object
         Public IsOutput As Boolean
         Public TypeInfo As TypeInfoDesc
+        Public OutType As ColType
     End Class
 
     Public Enum Flow

@@ -86,7 +86,7 @@ Partial Public Class Engine
                 Dim pname = p.VariableName.Value
                 Dim a = args.FirstOrDefault(Function(x) x.Name IsNot Nothing AndAlso String.Equals(x.Name, pname, StringComparison.OrdinalIgnoreCase))
                 If a Is Nothing AndAlso i < args.Count AndAlso args(i).Name Is Nothing Then a = args(i)
-                If a IsNot Nothing AndAlso a.IsOutput Then a.Value = f2.Vars(pname).Value
+                If a IsNot Nothing AndAlso a.IsOutput Then a.Value = f2.Vars(pname).Value : a.Type = f2.Vars(pname).Type
             Next
             Return f2.ReturnValue
         End Function

@@ -48,6 +48,11 @@ Partial Public Class Engine
             Return Nothing
         End Function
 
+        Public Function IsBitColumn(ByVal name As String) As Boolean Implements IVariableScope.IsBitColumn
+            Dim cols = Catalog.AllTables(Session.Conn, Session.Db).SelectMany(Function(t) t.Columns).Where(Function(c) c.PgName = name.ToLowerInvariant()).ToList()
+            Return cols.Count > 0 AndAlso cols.All(Function(c) c.PgType = "boolean")
+        End Function
+
         Public Function GlobalValue(ByVal name As String) As Object Implements IVariableScope.GlobalValue
             Select Case name.ToUpperInvariant()
                 Case "@@ROWCOUNT" : Return Session.RowCount
@@ -471,7 +476,7 @@ Partial Public Class Engine
                 Dim caller As New Frame(Me, Nothing)
                 Dim rc = CallProcedure(proc, args, caller)
                 For i = 0 To prms.Count - 1
-                    If prms(i).IsOutput Then prms(i).Value = args(i).Value
+                    If prms(i).IsOutput Then prms(i).Value = args(i).Value : prms(i).OutType = args(i).Type
                 Next
                 Return rc
             Catch ex As TsqlException
@@ -519,5 +524,6 @@ Partial Public Class Engine
         Public Value As Object
         Public IsOutput As Boolean
         Public IsDefault As Boolean
+        Public Type As ColType
     End Class
 End Class

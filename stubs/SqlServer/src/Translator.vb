@@ -17,6 +17,7 @@ Public Interface IVariableScope
     Function GetVariable(ByVal name As String) As Engine.Variable
     Function GlobalValue(ByVal name As String) As Object
     Function TableVariable(ByVal name As String) As String
+    Function IsBitColumn(ByVal name As String) As Boolean
 End Interface
 
 Public Class Translator
@@ -356,7 +357,10 @@ Public Class Translator
             Select Case c.FunctionName.Value.ToLowerInvariant()
                 Case "scope_identity", "error_message", "error_number", "error_severity", "error_state", "error_line", "error_procedure"
                     Return AddParam(scope.GlobalValue(c.FunctionName.Value.ToUpperInvariant()), Nothing, True)
-                Case "isnull" : Return "coalesce(" & String.Join(", ", args) & ")"
+                Case "isnull"
+                    ' ISNULL takes the type of its first argument: a bit's replacement (0/1) becomes boolean
+                    If IsBit(c.Parameters(0)) Then args(1) = "CAST(" & args(1) & " AS boolean)"
+                    Return "coalesce(" & String.Join(", ", args) & ")"
                 Case "len" : Return "len(CAST(" & args(0) & " AS text))"
                 Case "count"
                     Return "CAST(count(" & If(c.UniqueRowFilter = UniqueRowFilter.Distinct, "DISTINCT ", "") & If(args.Count = 0, "*", String.Join(", ", args)) & ") AS integer)"
@@ -393,6 +397,17 @@ Public Class Translator
             Return Emit(s.Expression) & " AS " & Quote(aliasText)
         End If
         Return EmitRange(f.FirstTokenIndex, f.LastTokenIndex)
+    End Function
+
+    Private Function IsBit(ByVal e As ScalarExpression) As Boolean
+        If TypeOf e Is VariableReference Then
+            Dim v = scope.GetVariable(CType(e, VariableReference).Name)
+            Return v IsNot Nothing AndAlso v.Type.Kind = "bit"
+        End If
+        If TypeOf e Is ColumnReferenceExpression AndAlso CType(e, ColumnReferenceExpression).MultiPartIdentifier IsNot Nothing Then
+            Return scope.IsBitColumn(CType(e, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value)
+        End If
+        Return False
     End Function
 
     Public Function ObjectName(ByVal s As SchemaObjectName, Optional ByVal intoTemp As Boolean = False) As String
