@@ -28,7 +28,7 @@ dotnet build "$HERE/SqlServerStandIn.vbproj" -c Release -o "$RUN/bin" -nologo -v
 if [ -f "$RUN/standin.pid" ] && kill -0 "$(cat "$RUN/standin.pid")" 2>/dev/null; then
   kill "$(cat "$RUN/standin.pid")"; sleep 1
 fi
-nohup dotnet "$RUN/bin/SqlServerStandIn.dll" >"$RUN/standin.log" 2>&1 &
+nohup dotnet "$RUN/bin/SqlServerStandIn.dll" >>"$RUN/standin.log" 2>&1 &
 echo $! >"$RUN/standin.pid"
 for i in $(seq 1 60); do
   if (echo >/dev/tcp/127.0.0.1/1433) 2>/dev/null; then break; fi

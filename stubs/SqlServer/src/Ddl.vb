@@ -144,6 +144,7 @@ Partial Public Class Engine
                 Dim name = ct.SchemaObjectName.BaseIdentifier.Value
                 Dim temp = name.StartsWith("#")
                 Dim sql = "CREATE " & If(temp, "TEMP ", "") & "TABLE " & Translator.Quote(name) & " (" & ColumnDefinitions(s, ct.Definition, f) & "); "
+                If temp Then f.TempTables.Add(Translator.Quote(name))
                 If Not temp Then sql &= "COMMENT ON TABLE " & Translator.Quote(name) & " IS " & Lit(name) & "; " & CommentColumns(name, ct.Definition.ColumnDefinitions)
                 For Each ix In ct.Definition.Indexes
                     sql &= "CREATE " & If(ix.Unique, "UNIQUE ", "") & "INDEX " & Translator.Quote(name & "__" & ix.Name.Value) & " ON " & Translator.Quote(name) & " (" & ColumnNames(ix.Columns) & "); "

@@ -21,6 +21,7 @@ Partial Public Class Engine
         Public ReadOnly ProcName As String
         Public Vars As New Dictionary(Of String, Variable)(StringComparer.OrdinalIgnoreCase)
         Public TableVars As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        Public TempTables As New List(Of String)
         Public ReturnValue As Integer
         Public ErrorInfo As TsqlException
         Public ErrorLine As Integer
@@ -505,13 +506,15 @@ Partial Public Class Engine
         End Sub
 
         Public Sub DropTableVariables(ByVal f As Frame)
-            For Each t In f.TableVars.Values
+            ' temp tables a procedure made end with it, as table variables do
+            For Each t In f.TableVars.Values.Concat(If(f.InProc, f.TempTables, New List(Of String)))
                 Try
                     PgExec("DROP TABLE IF EXISTS " & t)
                 Catch
                 End Try
             Next
             f.TableVars.Clear()
+            If f.InProc Then f.TempTables.Clear()
         End Sub
 
         Public Function ExecStatement(ByVal st As TSqlStatement, ByVal f As Frame) As Flow

@@ -289,6 +289,7 @@ Partial Public Class Engine
         Dim tr2 = Translator.Translate(st, f)
         Dim res = s.RunPg(tr2)
         If st.Into IsNot Nothing Then
+            If st.Into.BaseIdentifier.Value.StartsWith("#") Then f.TempTables.Add(Translator.Quote(st.Into.BaseIdentifier.Value))
             Catalog.Invalidate(s.Db)
             Done(s, f, res.Affected, CmdInsert)
             Return

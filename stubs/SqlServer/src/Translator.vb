@@ -85,7 +85,7 @@ Public Class Translator
         End Sub
         Public Overrides Sub ExplicitVisit(ByVal node As FunctionCall)
             Select Case node.FunctionName.Value.ToLowerInvariant()
-                Case "isnull", "dateadd", "datediff", "datepart", "datename", "count", "len", "iif", "scope_identity",
+                Case "isnull", "dateadd", "datediff", "datepart", "datename", "count", "len", "iif", "scope_identity", "char",
                      "error_message", "error_number", "error_severity", "error_state", "error_line", "error_procedure"
                     t.AddRepl(node)
             End Select
@@ -364,6 +364,7 @@ Public Class Translator
                 Case "len" : Return "len(CAST(" & args(0) & " AS text))"
                 Case "count"
                     Return "CAST(count(" & If(c.UniqueRowFilter = UniqueRowFilter.Distinct, "DISTINCT ", "") & If(args.Count = 0, "*", String.Join(", ", args)) & ") AS integer)"
+                Case "char" : Return "chr(" & args(0) & ")"
                 Case "iif" : Return "(CASE WHEN " & args(0) & " THEN " & args(1) & " ELSE " & args(2) & " END)"
                 Case "dateadd", "datediff", "datepart", "datename"
                     Dim part = Engine.SourceText(c.Parameters(0)).Trim()

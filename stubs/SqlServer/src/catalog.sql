@@ -59,7 +59,8 @@ CREATE VIEW tsql_information_schema.columns AS
     LEFT JOIN pg_attrdef d ON d.adrelid = a.attrelid AND d.adnum = a.attnum
    WHERE n.nspname = 'public' AND c.relkind IN ('r', 'v') AND a.attnum > 0 AND NOT a.attisdropped AND c.relname NOT LIKE 'tsql\_%';
 CREATE OR REPLACE FUNCTION object_id(text) RETURNS integer STABLE LANGUAGE sql AS $$
-  SELECT id FROM tsql_sys.tsql_objects WHERE name = regexp_replace(regexp_replace($1, '^(\[?dbo\]?\.)', '', 'i'), '[\[\]]', '', 'g') COLLATE ci LIMIT 1 $$;
+  SELECT CASE WHEN strpos($1, '#') > 0 THEN to_regclass(quote_ident(lower(substr($1, strpos($1, '#')))))::oid::int
+    ELSE (SELECT id FROM tsql_sys.tsql_objects WHERE name = regexp_replace(regexp_replace($1, '^(\[?dbo\]?\.)', '', 'i'), '[\[\]]', '', 'g') COLLATE ci LIMIT 1) END $$;
 CREATE OR REPLACE FUNCTION object_id(text, text) RETURNS integer STABLE LANGUAGE sql AS $$ SELECT object_id($1) $$;
 CREATE OR REPLACE FUNCTION objectproperty(integer, text) RETURNS integer STABLE LANGUAGE sql AS $$
   SELECT CASE lower($2) WHEN 'isprocedure' THEN (SELECT CASE WHEN count(*) > 0 THEN 1 ELSE 0 END FROM tsql_sys.tsql_objects WHERE id = $1 AND xtype = 'P ')
