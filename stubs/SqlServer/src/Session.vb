@@ -227,9 +227,9 @@ Partial Public Class Engine
                     number = 2627
                     msg = "Violation of PRIMARY KEY constraint '" & ex.ConstraintName & "'. Cannot insert duplicate key in object 'dbo." & TableSpelling(ex.TableName) & "'. " & If(ex.Detail, "")
                 Case "23503" : number = 547 : msg = "The statement conflicted with the FOREIGN KEY constraint """ & ex.ConstraintName & """. " & If(ex.Detail, "")
-                Case "23502" : number = 515 : msg = "Cannot insert the value NULL into column '" & ex.ColumnName & "', table '" & Db & ".dbo." & TableSpelling(ex.TableName) & "'; column does not allow nulls. INSERT fails."
-                Case "42703" : number = 207 : msg = "Invalid column name. " & ex.MessageText
-                Case "42P01" : number = 208 : msg = "Invalid object name. " & ex.MessageText
+                Case "23502" : number = 515 : msg = "Cannot insert the value NULL into column '" & ColumnSpelling(ex.TableName, ex.ColumnName) & "', table '" & Db & ".dbo." & TableSpelling(ex.TableName) & "'; column does not allow nulls. INSERT fails."
+                Case "42703" : number = 207 : msg = "Invalid column name '" & QuotedName(ex.MessageText) & "'."
+                Case "42P01" : number = 208 : msg = "Invalid object name '" & QuotedName(ex.MessageText) & "'."
                 Case "42P07" : number = 2714 : msg = "There is already an object named in the database. " & ex.MessageText
                 Case "22P02", "22007", "22008" : number = 245 : msg = "Conversion failed: " & ex.MessageText
                 Case "22012" : number = 8134 : msg = "Divide by zero error encountered."
@@ -240,6 +240,17 @@ Partial Public Class Engine
             Dim t As New TsqlException(number, 16, msg)
             t.State = 1
             Return t
+        End Function
+
+        Private Shared Function QuotedName(ByVal pgMessage As String) As String
+            Dim m = Text.RegularExpressions.Regex.Match(pgMessage, "(column|relation) ""?([^"" ]+)""?")
+            Return If(m.Success, m.Groups(2).Value, pgMessage)
+        End Function
+
+        Private Function ColumnSpelling(ByVal table As String, ByVal column As String) As String
+            Dim t = If(table Is Nothing, Nothing, Catalog.Table(Conn, Db, table))
+            Dim c = If(t Is Nothing, Nothing, t.Columns.FirstOrDefault(Function(x) x.PgName = column))
+            Return If(c Is Nothing, column, c.Name)
         End Function
 
         Private Function TableSpelling(ByVal pgName As String) As String
