@@ -1,7 +1,7 @@
 #!/bin/bash
 # Starts the SQL Server stand-in (README.md): a PostgreSQL cluster on 127.0.0.1:54329 (if none runs), then the
 # TDS server on 127.0.0.1:1433 in the background; attaches the base database DETv1.1 when the server lacks it.
-# Usage: start.sh [path/to/DETv1.1.mdf]   (or DETV_MDF=path)
+# Usage: start.sh [path/to/DETv1.1.mdf]   (or DETV_MDF=path; default: the FinDefTax build output, else its source)
 set -e
 HERE="$(cd "$(dirname "$0")" && pwd)"
 ROOT="$(cd "$HERE/../.." && pwd)"
@@ -9,6 +9,7 @@ RUN=/var/tmp/sqlserver-standin
 PGDATA="$RUN/pgdata"
 PGPORT=54329
 MDF="${1:-${DETV_MDF:-$ROOT/011_FinDefTax/src/bin/Debug/DETv1.1.mdf}}"
+[ -f "$MDF" ] || [ -n "${1:-${DETV_MDF:-}}" ] || MDF="$ROOT/011_FinDefTax/src/DETv1.1.mdf"
 mkdir -p "$RUN"
 PGBIN="$(dirname "$(readlink -f "$(command -v initdb || echo /usr/local/bin/initdb)")")"
 [ -x "$PGBIN/initdb" ] || PGBIN="$(ls -d /usr/lib/postgresql/*/bin | tail -1)"
@@ -38,7 +39,9 @@ done
 # Attach the base database when the server has none.
 if ! psql -h 127.0.0.1 -p $PGPORT -U postgres -d postgres -tAc "SELECT 1 FROM pg_database WHERE datname='DETv1.1'" | grep -q 1; then
   if [ -f "$MDF" ]; then
-    dotnet "$RUN/bin/SqlServerStandIn.dll" --attach DETv1.1 "$MDF"
+    # attached from a copy: a later sp_detach_db writes the database back to the file it came from
+    cp "$MDF" "$RUN/DETv1.1.mdf"
+    dotnet "$RUN/bin/SqlServerStandIn.dll" --attach DETv1.1 "$RUN/DETv1.1.mdf"
   else
     echo "note: no database DETv1.1 and no file $MDF to attach"
   fi

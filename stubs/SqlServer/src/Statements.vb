@@ -70,6 +70,7 @@ Partial Public Class Engine
                 Dim value = s.EvalScalar(sv.Expression, f)
                 If sv.AssignmentKind <> AssignmentKind.Equals Then value = Combine(s, f, v, sv.AssignmentKind, value)
                 v.Value = ConvertTo(value, v.Type)
+                s.RowCount = 1
             Case TypeOf st Is TryCatchStatement
                 Dim tc = CType(st, TryCatchStatement)
                 Dim caught As TsqlException = Nothing

@@ -91,6 +91,9 @@ Public Class Translator
             End Select
             MyBase.ExplicitVisit(node)
         End Sub
+        Public Overrides Sub ExplicitVisit(ByVal node As IIfCall)
+            t.AddRepl(node) : MyBase.ExplicitVisit(node)
+        End Sub
         Public Overrides Sub ExplicitVisit(ByVal node As LikePredicate)
             t.AddRepl(node) : MyBase.ExplicitVisit(node)
         End Sub
@@ -372,6 +375,9 @@ Public Class Translator
                     If c.FunctionName.Value.ToLowerInvariant() = "dateadd" Then rest(0) = args(1)
                     Return c.FunctionName.Value.ToLowerInvariant() & "('" & part & "', " & String.Join(", ", rest) & ")"
             End Select
+        ElseIf TypeOf f Is IIfCall Then
+            Dim c = CType(f, IIfCall)
+            Return "(CASE WHEN " & Emit(c.Predicate) & " THEN " & Emit(c.ThenExpression) & " ELSE " & Emit(c.ElseExpression) & " END)"
         ElseIf TypeOf f Is LikePredicate Then
             Dim l = CType(f, LikePredicate)
             Dim s = "CAST(" & Emit(l.FirstExpression) & " AS text) COLLATE ""C"" " & If(l.NotDefined, "NOT ", "") & "ILIKE CAST(" & Emit(l.SecondExpression) & " AS text)"
