@@ -1,0 +1,18 @@
+ALTER PROCEDURE Finproc_M_AR_CAItemInsert
+    @CompanyID int,
+    @Code nvarchar(20),
+    @Description nvarchar(100),
+    @Fin_AR_Item_Code int,
+    @DateOfPurchase datetime,
+    @Fin_Class_Code int,
+    @AnnualAllowanceRateFactor bit,
+    @IsDisposalItem bit = 0,
+    @Fin_AR_M_ReturnCode int = NULL OUTPUT
+AS
+INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, DateOfPurchase, Fin_Class_Code,
+    AnnualAllowanceRateFactor, IsDisposalItem, Fin_AR_SubCategory_Code, TypeOfFinancingCode)
+SELECT @CompanyID, @Code, @Description, @Fin_AR_Item_Code, @DateOfPurchase, @Fin_Class_Code,
+    @AnnualAllowanceRateFactor, ISNULL(@IsDisposalItem, 0),
+    (SELECT Fin_AR_SubCategory_Code FROM M_AR_AssetItem WHERE Fin_AR_Item_Code = @Fin_AR_Item_Code),
+    (SELECT TypeOfFinancingCode FROM M_AR_AssetItem WHERE Fin_AR_Item_Code = @Fin_AR_Item_Code)
+SET @Fin_AR_M_ReturnCode = SCOPE_IDENTITY()

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_M_AR_CAItemUpdate
+AS
+RETURN

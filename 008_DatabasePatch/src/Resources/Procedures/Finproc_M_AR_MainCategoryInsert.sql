@@ -1,0 +1,10 @@
+ALTER PROCEDURE Finproc_M_AR_MainCategoryInsert
+    @CompanyID int,
+    @Code nvarchar(20),
+    @Description nvarchar(100),
+    @Fin_AR_AssetType_Code int,
+    @Fin_AR_M_ReturnCode int = NULL OUTPUT
+AS
+INSERT INTO M_AR_MainCategory (CompanyID, Code, Description, Fin_AR_AssetType_Code)
+VALUES (@CompanyID, @Code, @Description, @Fin_AR_AssetType_Code)
+SET @Fin_AR_M_ReturnCode = SCOPE_IDENTITY()

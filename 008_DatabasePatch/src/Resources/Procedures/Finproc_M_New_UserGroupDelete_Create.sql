@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_M_New_UserGroupDelete
+AS
+RETURN
