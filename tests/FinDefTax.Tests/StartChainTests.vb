@@ -82,7 +82,7 @@ Public Class StartChainTests
         mwMessages.Run(Sub() bAllowed = FinDefTax.clsConnection.gf_NetworkCount("THIS-PC"))
 
         Assert.False(bAllowed)
-        Assert.Equal(FinDefTax.clsError.resourcesError.GetString("InvalidNetwork"), Assert.Single(mwMessages.Messages))
+        Assert.Equal("The number of users allowed on the network has been reached.", Assert.Single(mwMessages.Messages))
         Assert.Equal(0, dbBase.Query("SELECT * FROM M_SystemNetwork WHERE LogInKey = 'THIS-PC'").Rows.Count)
     End Sub
 
