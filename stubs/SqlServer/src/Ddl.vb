@@ -182,7 +182,7 @@ Partial Public Class Engine
                 End If
                 If ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.NotNull Then sql &= "ALTER TABLE " & t & " ALTER COLUMN " & c & " SET NOT NULL; "
                 Dim inKey = CLng(Catalog.Scalar(s.Conn, "SELECT count(*) FROM pg_index i JOIN pg_attribute a ON a.attrelid = i.indrelid AND a.attnum = ANY(i.indkey) " &
-                    "WHERE i.indisprimary AND i.indrelid = " & Lit(t) & "::regclass AND a.attname = " & Lit(ac.ColumnIdentifier.Value.ToLowerInvariant()))) > 0
+                    "WHERE i.indisprimary AND i.indrelid = to_regclass(" & Lit(t) & ") AND a.attname = " & Lit(ac.ColumnIdentifier.Value.ToLowerInvariant()))) > 0
                 If Not inKey AndAlso (ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.Null OrElse (ac.DataType IsNot Nothing AndAlso ac.AlterTableAlterColumnOption = AlterTableAlterColumnOption.NoOptionDefined)) Then
                     sql &= "ALTER TABLE " & t & " ALTER COLUMN " & c & " DROP NOT NULL; "
                 End If

@@ -230,6 +230,8 @@ Partial Public Class Engine
                 Case "23502" : number = 515 : msg = "Cannot insert the value NULL into column '" & ColumnSpelling(ex.TableName, ex.ColumnName) & "', table '" & Db & ".dbo." & TableSpelling(ex.TableName) & "'; column does not allow nulls. INSERT fails."
                 Case "42703" : number = 207 : msg = "Invalid column name '" & QuotedName(ex.MessageText) & "'."
                 Case "42P01" : number = 208 : msg = "Invalid object name '" & QuotedName(ex.MessageText) & "'."
+                Case "42701" : number = 2705 : msg = "Column names in each table must be unique. " & ex.MessageText
+                Case "42710" : number = 2714 : msg = "There is already an object named in the database. " & ex.MessageText
                 Case "42P07" : number = 2714 : msg = "There is already an object named in the database. " & ex.MessageText
                 Case "22P02", "22007", "22008" : number = 245 : msg = "Conversion failed: " & ex.MessageText
                 Case "22012" : number = 8134 : msg = "Divide by zero error encountered."
@@ -447,8 +449,9 @@ Partial Public Class Engine
                     Catch ex As Exception
                         LastError = 50000
                         Console.Error.WriteLine(ex.ToString())
-                        If Not reportErrors Then Throw New TsqlException(50000, 16, ex.Message)
-                        Sink.SendError(50000, 16, ex.Message, If(f.ProcName, ""), st.StartLine)
+                        Dim te = If(TypeOf ex Is PostgresException, MapError(CType(ex, PostgresException)), New TsqlException(50000, 16, ex.Message))
+                        If Not reportErrors Then Throw te
+                        Sink.SendError(te.Number, te.Severity, te.Message, If(f.ProcName, ""), st.StartLine)
                         Return
                     End Try
                 Next
