@@ -333,6 +333,7 @@ Public Class Translator
             Case "isnull" : Return "coalesce"
             Case "ceiling" : Return "ceiling"
             Case "replicate" : Return "replicate"
+            Case "replace" : Return "tsql_replace"
             Case "scope_identity", "ident_current" : Return "lastval"
             Case Else : Return n.ToLowerInvariant()
         End Select

@@ -74,3 +74,14 @@ CREATE OR REPLACE FUNCTION col_length(text, text) RETURNS integer STABLE LANGUAG
     FROM tsql_information_schema.columns WHERE table_name = regexp_replace($1, '^(dbo\.)', '', 'i') AND column_name = $2 LIMIT 1 $$;
 CREATE OR REPLACE FUNCTION db_name() RETURNS text STABLE LANGUAGE sql AS $$ SELECT current_database()::text $$;
 CREATE OR REPLACE FUNCTION newid() RETURNS uuid VOLATILE LANGUAGE sql AS $$ SELECT gen_random_uuid() $$;
+-- String searches compare without case, as the default collation of SQL Server does (PostgreSQL's
+-- case-insensitive collation can't search inside strings).
+CREATE OR REPLACE FUNCTION charindex(text, text) RETURNS integer IMMUTABLE LANGUAGE sql AS $$ SELECT strpos(lower($2) COLLATE "C", lower($1) COLLATE "C") $$;
+CREATE OR REPLACE FUNCTION charindex(text, text, integer) RETURNS integer IMMUTABLE LANGUAGE sql AS $$
+  SELECT CASE WHEN strpos(substr(lower($2) COLLATE "C", greatest($3, 1)), lower($1) COLLATE "C") = 0 THEN 0
+    ELSE strpos(substr(lower($2) COLLATE "C", greatest($3, 1)), lower($1) COLLATE "C") + greatest($3, 1) - 1 END $$;
+CREATE OR REPLACE FUNCTION tsql_replace(text, text, text) RETURNS text IMMUTABLE LANGUAGE sql AS $$
+  SELECT CASE WHEN $2 COLLATE "C" = '' THEN $1 ELSE regexp_replace($1 COLLATE "C", regexp_replace($2 COLLATE "C", '([.^$*+?()\[\]{}|\\])', '\\\1', 'g'),
+    replace($3 COLLATE "C", '\', '\\'), 'gi') END $$;
+CREATE OR REPLACE FUNCTION patindex(text, text) RETURNS integer IMMUTABLE LANGUAGE sql AS $$
+  SELECT coalesce((SELECT min(i) FROM generate_series(1, greatest(length($2), 1)) i WHERE substr($2 COLLATE "C", i) ILIKE trim(leading '%' from $1) COLLATE "C"), 0) $$;
