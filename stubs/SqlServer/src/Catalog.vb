@@ -51,6 +51,11 @@ Public Class Catalog
                     End Try
                 End Using
             End If
+            ' new databases start with the catalog views of this build
+            Using t As New NpgsqlConnection(Settings.PgConnectionString("tsql_template"))
+                t.Open()
+                UpdateCatalog(t)
+            End Using
             If FindDatabase("master") Is Nothing Then CreateDatabase("master")
         End Using
     End Sub
