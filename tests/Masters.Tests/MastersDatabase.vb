@@ -29,6 +29,7 @@ Public Class MastersDatabase
                     End Sub)
         Database.Query("CREATE TABLE M_UserGroup_Access (GroupId Int NULL, CompanyId Int NULL, LoginId Int NULL)")
         mwPatch.Messages.Clear()
+        Data.SqlClient.SqlConnection.ClearAllPools()
         mwPatch.Run(Sub()
                         Dim dicScripts As New Dictionary(Of String, String)
                         Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
