@@ -99,7 +99,6 @@ Partial Public Class Engine
         Public TryDepth As Integer
         Private tranId As Long
         Private Shared tranCounter As Long
-        Private spCounter As Integer
         Private tvCounter As Integer
 
         Public Sub New(ByVal db As String, ByVal sink As IResultSink)
@@ -194,7 +193,6 @@ Partial Public Class Engine
         Public Function RunPg(ByVal tr As Translation, Optional ByVal wantRows As Boolean = True) As QueryResult
             Dim sp As String = Nothing
             If TranCount > 0 Then
-                spCounter += 1
                 sp = "tsql_sp"
                 PgExec("SAVEPOINT " & sp)
             End If

@@ -10,7 +10,6 @@ Public Class TdsSession
     Private ReadOnly w As TdsWriter
     Private session As Engine.Session
     Private resetPending As Boolean
-    Private Shared nextTran As Long = 1
 
     Private Sub New(ByVal c As TcpClient)
         client = c
@@ -239,7 +238,6 @@ Public Class TdsSession
     End Sub
 
     Private Sub BulkLoad(ByVal data As Byte())
-        If Environment.GetEnvironmentVariable("STANDIN_TRACE") = "1" Then Console.Error.WriteLine("BULK " & BitConverter.ToString(data))
         Dim r As New TdsReader(data)
         Dim rows As New List(Of Object())
         Dim types As New List(Of TypeInfoDesc)

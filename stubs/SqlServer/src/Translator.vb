@@ -129,9 +129,6 @@ Public Class Translator
             If node.ColumnName IsNot Nothing AndAlso node.ColumnName.ValueExpression IsNot Nothing Then t.AddRepl(node)
             MyBase.ExplicitVisit(node)
         End Sub
-        Public Overrides Sub ExplicitVisit(ByVal node As BinaryExpression)
-            MyBase.ExplicitVisit(node)
-        End Sub
     End Class
 
     ' ---------- emitting ----------
@@ -331,8 +328,6 @@ Public Class Translator
     Private Shared Function FunctionName(ByVal n As String) As String
         Select Case n.ToLowerInvariant()
             Case "isnull" : Return "coalesce"
-            Case "ceiling" : Return "ceiling"
-            Case "replicate" : Return "replicate"
             Case "replace" : Return "tsql_replace"
             Case "scope_identity", "ident_current" : Return "lastval"
             Case Else : Return n.ToLowerInvariant()
