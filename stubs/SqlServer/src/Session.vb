@@ -414,13 +414,13 @@ Partial Public Class Engine
             Dim f As New Frame(Me, Nothing)
             If prms IsNot Nothing Then
                 For Each p In prms
-                    f.Vars(If(p.Name.StartsWith("@"), p.Name, "@" & p.Name)) = New Variable(ColTypeOf(p.SqlType), p.Value)
+                    f.Vars(If(p.Name.StartsWith("@"), p.Name.TrimEnd(), "@" & p.Name.TrimEnd())) = New Variable(ColTypeOf(p.SqlType), p.Value)
                 Next
             End If
             RunText(text, f, True)
             If prms IsNot Nothing Then
                 For Each p In prms
-                    If p.IsOutput Then p.Value = f.Vars(If(p.Name.StartsWith("@"), p.Name, "@" & p.Name)).Value
+                    If p.IsOutput Then p.Value = f.Vars(If(p.Name.StartsWith("@"), p.Name.TrimEnd(), "@" & p.Name.TrimEnd())).Value
                 Next
             End If
             DropTableVariables(f)
@@ -442,6 +442,7 @@ Partial Public Class Engine
                     Catch ex As TsqlException
                         LastError = ex.Number
                         If Not reportErrors Then Throw
+                        Console.Error.WriteLine("  in: " & Left(Engine.SourceText(st).Replace(vbLf, " "), 300))
                         Sink.SendError(ex.Number, ex.Severity, ex.Message, If(f.ProcName, ""), st.StartLine)
                         If Not ContinuesAfter(ex) Then Return
                     Catch ex As Exception
@@ -485,7 +486,8 @@ Partial Public Class Engine
                         RunBatch(stmt, rest)
                         Return Nothing
                 End Select
-                Dim args = prms.Select(Function(p) New Arg With {.Name = If(p.Name = "", Nothing, p.Name), .Value = p.Value, .IsOutput = p.IsOutput}).ToList()
+                ' names compare as SQL Server compares them: trailing blanks don't count
+                Dim args = prms.Select(Function(p) New Arg With {.Name = If(p.Name.Trim() = "", Nothing, p.Name.TrimEnd()), .Value = p.Value, .IsOutput = p.IsOutput}).ToList()
                 Dim caller As New Frame(Me, Nothing)
                 Dim rc = CallProcedure(proc, args, caller)
                 For i = 0 To prms.Count - 1
