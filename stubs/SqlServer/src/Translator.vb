@@ -391,7 +391,13 @@ Public Class Translator
             Dim top = q.TopRowFilter
             Dim before = EmitRange(q.FirstTokenIndex, top.FirstTokenIndex - 1)
             Dim after = EmitRange(top.LastTokenIndex + 1, q.LastTokenIndex)
-            Return before & " " & after & " LIMIT " & Emit(top.Expression)
+            Dim sql = before & " " & after & " LIMIT " & Emit(top.Expression)
+            ' a part of UNION/EXCEPT/INTERSECT keeps its LIMIT in parentheses
+            Dim nx = Significant(q.LastTokenIndex, 1), pv = Significant(q.FirstTokenIndex, -1)
+            For Each tk In {nx, pv}
+                If tk IsNot Nothing AndAlso (tk.TokenType = TSqlTokenType.Union OrElse tk.TokenType = TSqlTokenType.Except OrElse tk.TokenType = TSqlTokenType.Intersect) Then Return "(" & sql & ")"
+            Next
+            Return sql
         ElseIf TypeOf f Is SelectScalarExpression Then
             Dim s = CType(f, SelectScalarExpression)
             Dim aliasExpr = s.ColumnName.ValueExpression
