@@ -306,7 +306,7 @@ Public Class clsExport
         End Try
     End Sub
 
-    Private Function CheckPassword(ByVal sPassword As String) As String
+    Friend Shared Function CheckPassword(ByVal sPassword As String) As String
         If sPassword.Length > 23 Then
             sPassword = sPassword.Substring(0, 23)
         ElseIf sPassword.Length < 23 Then

@@ -305,11 +305,11 @@ Public Class clsExtended
 
             ExcelConnection = True
 
-            Dim objConn As New System.Data.OleDb.OleDbConnection(strConnection)
+            Dim objConn As New OleDb.OleDbConnection(strConnection)
 
             Dim exlcmd As New OleDb.OleDbCommand
 
-            Dim exlda As New System.Data.OleDb.OleDbDataAdapter
+            Dim exlda As New OleDb.OleDbDataAdapter
 
             exlcmd.CommandText = "SELECT * FROM [" & ExcelSheetName & "] " & _
                                  "WHERE [Main Category] <>'' AND [Sub Category] <> ''"

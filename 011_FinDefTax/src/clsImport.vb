@@ -6,6 +6,9 @@ Imports System.Globalization
 Partial Public Class clsImport
     Inherits clsData
 
+    Dim dtMARAssetType As DataTable
+    Dim dtMARMainCategory As DataTable
+
 #Region "Data Import"
     Private Function ImportData(ByRef inForm As T_Import, ByVal ldataset As DataSet, ByRef bCreateCo As Boolean) As Boolean
         Dim lstrSql As String, lstrSqlValues As String
@@ -598,6 +601,318 @@ Exit_output:
             ImportData = False
             gclsError.gf_ErrorHandler(ex, True)
         End Try
+    End Function
+#End Region
+
+#Region "Restore"
+    Public Overrides Function gf_DeleteRecord() As Boolean
+
+    End Function
+
+    Public Overrides Function gf_IntializeForm() As Boolean
+
+    End Function
+
+    Public Overrides Function gf_RetrieveRecord() As System.Data.DataSet
+
+    End Function
+
+    Public Overrides Function gf_SaveRecord() As Boolean
+
+    End Function
+
+    Public Overrides Function gf_Validate() As Boolean
+
+    End Function
+
+    ''' <summary>
+    ''' Restores a backup written by T_Export: reads the file (decrypted with the password when
+    ''' T_Export encrypted it) into a DataSet, then ImportData. A new company gets the backup's
+    ''' rows under its own CompanyID; otherwise the current company's data is cleared first and
+    ''' replaced.
+    ''' </summary>
+    Public Function gf_ImportData(ByRef inForm As T_Import, ByVal sLocation As String, ByVal sPassword As String, ByVal bCreateCo As Boolean) As Boolean
+        Dim lDataSet As New DataSet
+        Dim xmlDoc As New System.Xml.XmlDocument
+
+        Try
+            gf_ImportData = False
+
+            If sLocation = "" OrElse Not System.IO.File.Exists(sLocation) Then
+                gclsError.gf_ErrorHandler("ImportFailed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, True)
+                Exit Function
+            End If
+
+            xmlDoc.XmlResolver = Nothing
+            xmlDoc.Load(sLocation)
+
+            If xmlDoc.GetElementsByTagName("EncryptedData").Count > 0 Then
+                If sPassword = "" Then
+                    gclsError.gf_ErrorHandler("ImportPasswordReq", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, True)
+                    Exit Function
+                End If
+                If Decrypt(xmlDoc, sPassword) = False Then
+                    gclsError.gf_ErrorHandler("ImportPasswordWrong", MessageBoxButtons.OK, MessageBoxIcon.Information, True)
+                    Exit Function
+                End If
+            End If
+
+            lDataSet.ReadXml(New System.Xml.XmlNodeReader(xmlDoc), XmlReadMode.ReadSchema)
+
+            If lDataSet.Tables.IndexOf("M_CompanyProfile") < 0 Then
+                gclsError.gf_ErrorHandler("ImportFailed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, True)
+                Exit Function
+            End If
+
+            If bCreateCo = False Then
+                If pf_clearData(gCompanyID) = False Then
+                    gclsError.gf_ErrorHandler("ImportFailed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, True)
+                    Exit Function
+                End If
+            End If
+
+            If ImportData(inForm, lDataSet, bCreateCo) Then
+                If clsExtended.gf_AuditTrialInsert(inForm.Name, sLocation, "", "", "", "", "", "", "", "", "", "", "", "Process", False) = False Then
+                    Exit Function
+                End If
+                inForm.ProgressBar.Value = 0
+                gclsError.gf_ErrorHandler("ImportSuccess", MessageBoxButtons.OK, MessageBoxIcon.Information, True)
+                gf_ImportData = True
+            Else
+                gclsError.gf_ErrorHandler("ImportFailed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, True)
+            End If
+
+        Catch ex As Exception
+            gf_ImportData = False
+            gclsError.gf_ErrorHandler(ex, True)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Replaces the EncryptedData element written by clsExport.Encrypt with the data it holds:
+    ''' TripleDES, keyed by the password padded or cut to 23 characters as clsExport does. False
+    ''' when the password does not open it.
+    ''' </summary>
+    Private Function Decrypt(ByRef xmlDoc As System.Xml.XmlDocument, ByVal sPassword As String) As Boolean
+        Dim exml As New System.Security.Cryptography.Xml.EncryptedXml(xmlDoc)
+        Dim key As New System.Security.Cryptography.TripleDESCryptoServiceProvider
+        Dim ed As New System.Security.Cryptography.Xml.EncryptedData
+        Dim UE As New System.Text.UTF8Encoding
+        Dim encElem As System.Xml.XmlElement
+
+        Try
+            sPassword = clsExport.CheckPassword(sPassword)
+            Dim bytes(sPassword.Length) As Byte
+            UE.GetBytes(sPassword, 0, sPassword.Length, bytes, 0)
+            key.Key = bytes
+
+            encElem = xmlDoc.GetElementsByTagName("EncryptedData")(0)
+            ed.LoadXml(encElem)
+            exml.ReplaceData(encElem, exml.DecryptData(ed, key))
+
+            Return xmlDoc.SelectSingleNode("/NewDataSet") IsNot Nothing
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Doubles the single quotes of a value written between quotes in the SQL text.</summary>
+    Private Function validSQLStr(ByVal sValue As String) As String
+        Return Replace(sValue, "'", "''")
+    End Function
+
+    ''' <summary>
+    ''' The backup's company profile as a new company: its row without the old CompanyID, which
+    ''' the new company takes in gCompanyID (all later tables are written under it), with the
+    ''' access rights the new-company wizard grants.
+    ''' </summary>
+    Private Function pf_CompanyProfile(ByVal ldataset As DataSet) As Boolean
+        Dim dtProfile As DataTable
+
+        Try
+            dtProfile = ldataset.Tables(ldataset.Tables.IndexOf("M_CompanyProfile"))
+            If dtProfile.Rows.Count = 0 Then Return False
+
+            gCompanyID = CStr(pf_InsertRows(dtProfile, "CompanyID", True))
+            gCompanyName = IsDBStrNull(dtProfile.Rows(0).Item("CompanyName"))
+            gCurrentYear = IsDBStrNull(dtProfile.Rows(0).Item("CurrentYear"))
+
+            clsConnection.gf_ExecuteDataset("INSERT INTO M_UserGroup_Access(GroupId, CompanyId, LoginId) VALUES ('1', '" & gCompanyID & "', '1')")
+            clsConnection.gf_ExecuteDataset("INSERT INTO M_UserGroup_Access(GroupId, CompanyId, LoginId) VALUES ('2', '" & gCompanyID & "', '2')")
+            If LoginId > 2 Then
+                clsConnection.gf_ExecuteDataset("INSERT INTO M_UserGroup_Access(GroupId, CompanyId, LoginId) VALUES ('" & UserGroupId & "', '" & gCompanyID & "', '" & LoginId & "')")
+            End If
+
+            Return True
+        Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
+            Return False
+        End Try
+    End Function
+
+    Private Function QualifyingAndNonMain(ByVal ldataset As DataSet) As Boolean
+        Try
+            If ldataset.Tables.IndexOf("M_QualifyingAndNon_Main") >= 0 Then
+                pf_InsertRows(ldataset.Tables("M_QualifyingAndNon_Main"), "", False)
+            End If
+            Return True
+        Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>The transfers take new TransferIDs under the company.</summary>
+    Private Function QualifyingAndNonDetails(ByVal ldataset As DataSet) As Boolean
+        Try
+            If ldataset.Tables.IndexOf("M_QualifyingAndNon_Details") >= 0 Then
+                pf_InsertRows(ldataset.Tables("M_QualifyingAndNon_Details"), "TransferID", False)
+            End If
+            Return True
+        Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Inserts each row of the table into the table of the same name under gCompanyID, the values
+    ''' as parameters, leaving out sIdentity (the table's identity column, which takes a new
+    ''' value). bReturnIdentity gives the new identity of the last row.
+    ''' </summary>
+    Private Function pf_InsertRows(ByVal dtbl As DataTable, ByVal sIdentity As String, ByVal bReturnIdentity As Boolean) As Object
+        Dim sColumns As String = ""
+        Dim sValues As String = ""
+        Dim oIdentity As Object = Nothing
+
+        For Each dc As DataColumn In dtbl.Columns
+            If dc.ColumnName <> sIdentity Then
+                sColumns = sColumns & IIf(sColumns = "", "", ", ") & "[" & dc.ColumnName & "]"
+                sValues = sValues & IIf(sValues = "", "", ", ") & "@p" & dc.Ordinal
+            End If
+        Next
+
+        Using conn As New SqlConnection(strConnection)
+            conn.Open()
+            For Each dr As DataRow In dtbl.Rows
+                Using cmd As New SqlCommand("INSERT INTO " & dtbl.TableName & " (" & sColumns & ") VALUES (" & sValues & ")" & IIf(bReturnIdentity, " SELECT CAST(SCOPE_IDENTITY() AS int)", ""), conn)
+                    For Each dc As DataColumn In dtbl.Columns
+                        If dc.ColumnName = "CompanyID" Then
+                            cmd.Parameters.AddWithValue("@p" & dc.Ordinal, gCompanyID)
+                        ElseIf dc.ColumnName <> sIdentity Then
+                            cmd.Parameters.AddWithValue("@p" & dc.Ordinal, dr(dc))
+                        End If
+                    Next
+                    oIdentity = cmd.ExecuteScalar()
+                End Using
+            Next
+        End Using
+
+        Return oIdentity
+    End Function
+
+    Private Function pf_ARAssetType(ByVal ldataset As DataSet) As Boolean
+        dtMARAssetType = pf_ARMasterTable(ldataset, "M_AR_AssetsType", "Fin_New_AR_AssetType_Code")
+        Return pf_ARMasterInsert(dtMARAssetType, "Finproc_M_AR_AssetsTypeInsert", "Fin_New_AR_AssetType_Code")
+    End Function
+
+    Private Function pf_ARMainCat(ByVal ldataset As DataSet) As Boolean
+        dtMARMainCategory = pf_ARMasterTable(ldataset, "M_AR_MainCategory", "Fin_New_AR_MainCategory_Code")
+        Return pf_ARMasterInsert(dtMARMainCategory, "Finproc_M_AR_MainCategoryInsert", "Fin_New_AR_MainCategory_Code", _
+                                 "@Fin_AR_AssetType_Code", dtMARAssetType, "Fin_AR_AssetType_Code", "Fin_New_AR_AssetType_Code")
+    End Function
+
+    Private Function pf_ARSubCat(ByVal ldataset As DataSet) As Boolean
+        dtMARSubCategory = pf_ARMasterTable(ldataset, "M_AR_SubCategory", "Fin_New_AR_SubCategory_Code")
+        Return pf_ARMasterInsert(dtMARSubCategory, "Finproc_M_AR_SubCategoryInsert", "Fin_New_AR_SubCategory_Code", _
+                                 "@Fin_AR_MainCategory_Code", dtMARMainCategory, "Fin_AR_MainCategory_Code", "Fin_New_AR_MainCategory_Code")
+    End Function
+
+    Private Function pf_ARBizSource(ByVal ldataset As DataSet) As Boolean
+        dtMARBizSource = pf_ARMasterTable(ldataset, "M_AR_BizSource", "Fin_New_AR_BizSource_Code")
+        Return pf_ARMasterInsert(dtMARBizSource, "Finproc_M_AR_BizSourceInsert", "Fin_New_AR_BizSource_Code", "@IsSystem", Nothing, "IsSystem", "", "@PioneerStatus", "PioneerStatus")
+    End Function
+
+    Private Function pf_ARLocation(ByVal ldataset As DataSet) As Boolean
+        dtMARLocation = pf_ARMasterTable(ldataset, "M_AR_Location", "Fin_New_AR_Location_Code")
+        Return pf_ARMasterInsert(dtMARLocation, "Finproc_M_AR_LocationInsert", "Fin_New_AR_Location_Code")
+    End Function
+
+    Private Function pf_ARDepartment(ByVal ldataset As DataSet) As Boolean
+        dtMARDepartment = pf_ARMasterTable(ldataset, "M_AR_Department", "Fin_New_AR_Department_Code")
+        Return pf_ARMasterInsert(dtMARDepartment, "Finproc_M_AR_DepartmentInsert", "Fin_New_AR_Department_Code")
+    End Function
+
+    ''' <summary>
+    ''' The backup's table (an empty one when the backup has none), given the column that keeps
+    ''' each row's new code for the pf_AR...Code lookups.
+    ''' </summary>
+    Private Function pf_ARMasterTable(ByVal ldataset As DataSet, ByVal sTableName As String, ByVal sNewCodeColumn As String) As DataTable
+        Dim dtbl As DataTable
+
+        If ldataset.Tables.IndexOf(sTableName) >= 0 Then
+            dtbl = ldataset.Tables(sTableName)
+        Else
+            dtbl = New DataTable(sTableName)
+        End If
+        If Not dtbl.Columns.Contains(sNewCodeColumn) Then dtbl.Columns.Add(sNewCodeColumn, GetType(String))
+
+        Return dtbl
+    End Function
+
+    ''' <summary>
+    ''' Saves each row (Code, Description) through the master's insert procedure, which gives back
+    ''' the new code in @Fin_AR_M_ReturnCode; kept in sNewCodeColumn. sParam names one more
+    ''' parameter: the row's sColumn translated through dtRef's new codes (sRefNewColumn), or, with
+    ''' no dtRef, the row's bit sColumn (sParam2 / sColumn2 a second bit).
+    ''' </summary>
+    Private Function pf_ARMasterInsert(ByVal dtbl As DataTable, ByVal sSpName As String, ByVal sNewCodeColumn As String, _
+                                       Optional ByVal sParam As String = "", Optional ByVal dtRef As DataTable = Nothing, _
+                                       Optional ByVal sColumn As String = "", Optional ByVal sRefNewColumn As String = "", _
+                                       Optional ByVal sParam2 As String = "", Optional ByVal sColumn2 As String = "") As Boolean
+        Dim lParams As List(Of SqlParameter)
+        Dim loCmd_ReturnCode As SqlParameter
+
+        Try
+            pf_ARMasterInsert = True
+
+            For Each dr As DataRow In dtbl.Rows
+                lParams = New List(Of SqlParameter)
+                lParams.Add(New SqlParameter("@CompanyID", SqlDbType.Int) With {.Value = gCompanyID})
+                lParams.Add(New SqlParameter("@Code", SqlDbType.NVarChar, 20) With {.Value = IsDBStrNull(dr.Item("Code"))})
+                lParams.Add(New SqlParameter("@Description", SqlDbType.NVarChar, 100) With {.Value = IsDBStrNull(dr.Item("Description"))})
+                If sParam <> "" AndAlso dtRef IsNot Nothing Then
+                    lParams.Add(New SqlParameter(sParam, SqlDbType.Int) With {.Value = pf_ARNewCode(dtRef, sColumn, sRefNewColumn, IsDBStrNull(dr.Item(sColumn)))})
+                ElseIf sParam <> "" Then
+                    lParams.Add(New SqlParameter(sParam, SqlDbType.Bit) With {.Value = dtbl.Columns.Contains(sColumn) AndAlso IsDBBitNull(dr.Item(sColumn))})
+                    lParams.Add(New SqlParameter(sParam2, SqlDbType.Bit) With {.Value = dtbl.Columns.Contains(sColumn2) AndAlso IsDBBitNull(dr.Item(sColumn2))})
+                End If
+                loCmd_ReturnCode = New SqlParameter("@Fin_AR_M_ReturnCode", SqlDbType.Int)
+                loCmd_ReturnCode.Direction = ParameterDirection.Output
+                lParams.Add(loCmd_ReturnCode)
+
+                If gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSpName, lParams.ToArray) = 0 Then
+                    pf_ARMasterInsert = False
+                    Exit Function
+                End If
+
+                dr.Item(sNewCodeColumn) = loCmd_ReturnCode.Value
+            Next
+
+        Catch ex As Exception
+            pf_ARMasterInsert = False
+            Call gclsError.gf_ErrorHandler(ex, True)
+        End Try
+    End Function
+
+    ''' <summary>The new code kept for an old code in a master table, or 0 when there is none.</summary>
+    Private Function pf_ARNewCode(ByVal dtbl As DataTable, ByVal sCodeColumn As String, ByVal sNewCodeColumn As String, ByVal sCode As String) As Integer
+        Dim drCode As DataRow()
+
+        If dtbl Is Nothing OrElse dtbl.Rows.Count = 0 Then Return 0
+        drCode = dtbl.Select(sCodeColumn & " = '" & Replace(sCode, "'", "''") & "'")
+        If drCode.Length = 0 Then Return 0
+        Return IsDBNumberNull(drCode(0).Item(sNewCodeColumn))
     End Function
 #End Region
 End Class

@@ -446,33 +446,5 @@ Public Class clsYearEnd
         inform.grpbNoDefPeriod.Visible = False
     End Sub
 
-    ''' <summary>
-    ''' True marks a year end as running for the current company. False resets the flag and the
-    ''' company ID to '0'.
-    ''' </summary>
-    Public Sub gs_UpdateM_SystemSetting(ByRef bYearEndStart As Boolean)
-
-        Dim sSQL As String
-
-        Try
-            sSQL = ""
-
-            If bYearEndStart = True Then
-
-                ' With no WHERE clause, every row of M_SystemSetting is updated.
-                sSQL = "UPDATE M_SystemSetting SET Fin_YearEnd = 1, Fin_YearEndCompID = '" & Replace(gCompanyID, "'", "''") & "'"
-
-            Else
-
-                sSQL = "UPDATE M_SystemSetting SET Fin_YearEnd = 0, Fin_YearEndCompID = '0'"
-
-            End If
-
-            clsConnection.gf_ExecuteDataset(sSQL)
-
-        Catch ex As Exception
-
-        End Try
-    End Sub
 
 End Class
