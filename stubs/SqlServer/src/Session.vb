@@ -54,6 +54,11 @@ Partial Public Class Engine
             Return cols.Count > 0 AndAlso cols.All(Function(c) c.PgType = "boolean")
         End Function
 
+        Public Function IsIntColumn(ByVal name As String) As Boolean Implements IVariableScope.IsIntColumn
+            Dim cols = Catalog.AllTables(Session.Conn, Session.Db).SelectMany(Function(t) t.Columns).Where(Function(c) c.PgName = name.ToLowerInvariant()).ToList()
+            Return cols.Count > 0 AndAlso cols.All(Function(c) c.PgType = "integer" OrElse c.PgType = "smallint" OrElse c.PgType = "bigint")
+        End Function
+
         Public Function GlobalValue(ByVal name As String) As Object Implements IVariableScope.GlobalValue
             Select Case name.ToUpperInvariant()
                 Case "@@ROWCOUNT" : Return Session.RowCount

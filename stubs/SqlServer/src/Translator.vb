@@ -18,6 +18,7 @@ Public Interface IVariableScope
     Function GlobalValue(ByVal name As String) As Object
     Function TableVariable(ByVal name As String) As String
     Function IsBitColumn(ByVal name As String) As Boolean
+    Function IsIntColumn(ByVal name As String) As Boolean
 End Interface
 
 Public Class Translator
@@ -229,7 +230,10 @@ Public Class Translator
                 sb.Append(tok.Text.Substring(1))
             Case TSqlTokenType.AsciiStringLiteral
                 Dim p = Significant(i, -1)
-                If p IsNot Nothing AndAlso p.TokenType = TSqlTokenType.As Then
+                If tok.Text = "''" AndAlso ComparedWithIntColumn(i) Then
+                    ' T-SQL converts '' to 0 when it meets an int column
+                    sb.Append("'0'")
+                ElseIf p IsNot Nothing AndAlso p.TokenType = TSqlTokenType.As Then
                     Dim aliasName = tok.Text.Substring(1, tok.Text.Length - 2).Replace("''", "'")
                     sb.Append(Quote(aliasName))
                 Else
@@ -277,7 +281,24 @@ Public Class Translator
         ' numbers keep their type: PostgreSQL converts between numeric types itself (a decimal into an int column)
         Dim val = v.Value
         If TypeOf val Is Integer OrElse TypeOf val Is Long OrElse TypeOf val Is Short OrElse TypeOf val Is Decimal OrElse TypeOf val Is Double OrElse TypeOf val Is Single Then untyped = False
+        If untyped AndAlso TypeOf val Is String AndAlso CStr(val) = "" AndAlso ComparedWithIntColumn(i) Then Return AddParam("0", v.Type, False)
         Return AddParam(v.Value, v.Type, Not untyped)
+    End Function
+
+    Private Function ComparedWithIntColumn(ByVal i As Integer) As Boolean
+        Dim p = SignificantIndex(i, -1), n = SignificantIndex(i, 1)
+        Dim col = -1
+        If p >= 0 AndAlso IsComparison(tokens(p)) Then
+            col = SignificantIndex(p, -1)
+            If col >= 0 AndAlso IsComparison(tokens(col)) Then col = SignificantIndex(col, -1)
+        ElseIf n >= 0 AndAlso IsComparison(tokens(n)) Then
+            col = SignificantIndex(n, 1)
+            If col >= 0 AndAlso IsComparison(tokens(col)) Then col = SignificantIndex(col, 1)
+        End If
+        If col < 0 Then Return False
+        Dim t = tokens(col)
+        If t.TokenType <> TSqlTokenType.Identifier AndAlso t.TokenType <> TSqlTokenType.QuotedIdentifier Then Return False
+        Return scope.IsIntColumn(Unbracket(t.Text))
     End Function
 
     ''' <summary>Adds a parameter; typed ones carry their PostgreSQL type, the others are left for the server to infer.</summary>
