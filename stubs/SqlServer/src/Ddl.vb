@@ -150,6 +150,7 @@ Partial Public Class Engine
                     sql &= "CREATE " & If(ix.Unique, "UNIQUE ", "") & "INDEX " & Translator.Quote(name & "__" & ix.Name.Value) & " ON " & Translator.Quote(name) & " (" & ColumnNames(ix.Columns) & "); "
                 Next
                 DdlExec(s, sql)
+                If Not temp Then RestoreViews(s)
             Case TypeOf st Is AlterTableAddTableElementStatement
                 Dim at = CType(st, AlterTableAddTableElementStatement)
                 Dim name = at.SchemaObjectName.BaseIdentifier.Value
@@ -344,6 +345,28 @@ Partial Public Class Engine
         Dim f As New Frame(s, Nothing)
         For Each v In views
             CreateView(s, CType(s.Parse(v).Batches(0).Statements(0), ViewStatementBody), f)
+        Next
+    End Sub
+
+    ''' <summary>A view whose table was dropped comes back when its tables are there again (SQL Server keeps the
+    ''' view; PostgreSQL drops it with the table).</summary>
+    Private Shared Sub RestoreViews(ByVal s As Session)
+        Dim missing As New List(Of String)
+        Using cmd As New NpgsqlCommand("SELECT definition FROM tsql_modules WHERE kind = 'V' AND to_regclass(quote_ident(lower(name))) IS NULL ORDER BY created", s.Conn)
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    missing.Add(r.GetString(0))
+                End While
+            End Using
+        End Using
+        Dim f As New Frame(s, Nothing)
+        For Each v In missing
+            Try
+                If s.TranCount > 0 Then s.PgExec("SAVEPOINT tsql_view")
+                CreateView(s, CType(s.Parse(v).Batches(0).Statements(0), ViewStatementBody), f)
+            Catch ex As Exception When TypeOf ex Is TsqlException OrElse TypeOf ex Is PostgresException
+                If s.TranCount > 0 Then s.PgExec("ROLLBACK TO SAVEPOINT tsql_view")
+            End Try
         Next
     End Sub
 
