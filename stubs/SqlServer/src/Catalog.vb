@@ -128,6 +128,7 @@ Public Class Catalog
             Exec(c, "DROP DATABASE " & QuoteDb(name) & " WITH (FORCE)")
         End Using
         Invalidate(name)
+        Engine.ClearProcedureCache()
     End Sub
 
     Public Shared Function QuoteDb(ByVal name As String) As String
