@@ -111,14 +111,26 @@ Public Class Catalog
         End Using
     End Function
 
+    Private Shared ReadOnly createLock As New Object
+
+    ''' <summary>CREATE DATABASE copies the template, which PostgreSQL allows one copy at a time: others wait.</summary>
     Public Shared Sub CreateDatabase(ByVal name As String)
-        Using t As New NpgsqlConnection(Settings.PgConnectionString("tsql_template"))
-            NpgsqlConnection.ClearPool(t)
-        End Using
-        Using c As New NpgsqlConnection(Settings.PgConnectionString("postgres"))
-            c.Open()
-            Exec(c, "CREATE DATABASE " & QuoteDb(name) & " TEMPLATE tsql_template")
-        End Using
+        SyncLock createLock
+            Using t As New NpgsqlConnection(Settings.PgConnectionString("tsql_template"))
+                NpgsqlConnection.ClearPool(t)
+            End Using
+            Using c As New NpgsqlConnection(Settings.PgConnectionString("postgres"))
+                c.Open()
+                For attempt = 1 To 40
+                    Try
+                        Exec(c, "CREATE DATABASE " & QuoteDb(name) & " TEMPLATE tsql_template")
+                        Return
+                    Catch ex As PostgresException When ex.SqlState = "55006" AndAlso attempt < 40
+                        Threading.Thread.Sleep(250)
+                    End Try
+                Next
+            End Using
+        End SyncLock
     End Sub
 
     Public Shared Sub DropDatabase(ByVal name As String)
