@@ -234,8 +234,8 @@ Partial Public Class Engine
                 Case "42703" : number = 207 : msg = "Invalid column name '" & QuotedName(ex.MessageText) & "'."
                 Case "42P01" : number = 208 : msg = "Invalid object name '" & QuotedName(ex.MessageText) & "'."
                 Case "42701" : number = 2705 : msg = "Column names in each table must be unique. " & ex.MessageText
-                Case "42710" : number = 2714 : msg = "There is already an object named in the database. " & ex.MessageText
-                Case "42P07" : number = 2714 : msg = "There is already an object named in the database. " & ex.MessageText
+                Case "42710" : number = 2714 : msg = "There is already an object named '" & QuotedName(ex.MessageText) & "' in the database."
+                Case "42P07" : number = 2714 : msg = "There is already an object named '" & QuotedName(ex.MessageText) & "' in the database."
                 Case "22P02", "22007", "22008" : number = 245 : msg = "Conversion failed: " & ex.MessageText
                 Case "22012" : number = 8134 : msg = "Divide by zero error encountered."
                 Case "22001" : number = 8152 : msg = "String or binary data would be truncated."
@@ -248,7 +248,7 @@ Partial Public Class Engine
         End Function
 
         Private Shared Function QuotedName(ByVal pgMessage As String) As String
-            Dim m = Text.RegularExpressions.Regex.Match(pgMessage, "(column|relation) ""?([^"" ]+)""?")
+            Dim m = Text.RegularExpressions.Regex.Match(pgMessage, "(column|relation|constraint|type|index) ""?([^"" ]+)""?")
             Return If(m.Success, m.Groups(2).Value, pgMessage)
         End Function
 
