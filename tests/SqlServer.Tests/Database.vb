@@ -28,6 +28,7 @@ Public Class TestDatabase
     ''' <summary>Points the program's data layer at this database.</summary>
     Public Sub Use()
         clsConnection.strConnection = ConnectionString
+        FinDefTax.clsConnection.strConnection = ConnectionString
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -141,18 +141,15 @@ END CATCH")
 
     <Fact>
     Public Sub A_transaction_over_several_procedure_calls_rolls_back_whole()
-        Using cn As New SqlConnection(clsConnection.strConnection)
-            cn.Open()
-            Dim tran = cn.BeginTransaction(IsolationLevel.Serializable, "Begin")
-            For Each c In {"T1", "T2"}
-                Dim n = SqlHelper.ExecuteNonQuery(tran, CommandType.StoredProcedure, "Finproc_Test_ItemInsert",
-                    New SqlParameter("@CompanyID", SqlDbType.Int) With {.Value = 7}, New SqlParameter("@Code", SqlDbType.NVarChar, 20) With {.Value = c})
-                Assert.True(n > 0)
-            Next
-            Assert.Equal(2, CInt(SqlHelper.ExecuteDataset(tran, CommandType.Text, "SELECT COUNT(*) AS N FROM M_Item WHERE CompanyID = 7").Tables(0).Rows(0)("N")))
-            tran.Rollback()
-        End Using
-        Assert.Equal(0, CInt(clsConnection.gf_ExecuteDataset("SELECT COUNT(*) AS N FROM M_Item WITH (NOLOCK) WHERE CompanyID = 7").Tables(0).Rows(0)("N")))
+        FinDefTax.clsConnection.gf_BeginTrans()
+        For Each c In {"T1", "T2"}
+            Dim n = FinDefTax.clsConnection.gf_ExecuteStoredProcedure(True, CommandType.StoredProcedure, "Finproc_Test_ItemInsert",
+                New SqlParameter("@CompanyID", SqlDbType.Int) With {.Value = 7}, New SqlParameter("@Code", SqlDbType.NVarChar, 20) With {.Value = c})
+            Assert.True(n > 0)
+        Next
+        Assert.Equal(2, CInt(FinDefTax.clsConnection.gf_ExecuteDataset("SELECT COUNT(*) AS N FROM M_Item WHERE CompanyID = 7").Tables(0).Rows(0)("N")))
+        FinDefTax.clsConnection.gf_RollbackTrans()
+        Assert.Equal(0, CInt(FinDefTax.clsConnection.gf_ExecuteDataset("SELECT COUNT(*) AS N FROM M_Item WITH (NOLOCK) WHERE CompanyID = 7").Tables(0).Rows(0)("N")))
     End Sub
 
     <Fact>
