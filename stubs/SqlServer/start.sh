@@ -22,7 +22,7 @@ if [ ! -f "$PGDATA/PG_VERSION" ]; then
   asdb "'$PGBIN/initdb' -D '$PGDATA' -U postgres --auth=trust -E UTF8 --locale=C.UTF-8 >'$RUN/initdb.log' 2>&1"
 fi
 if ! asdb "'$PGBIN/pg_ctl' -D '$PGDATA' status" >/dev/null 2>&1; then
-  asdb "'$PGBIN/pg_ctl' -D '$PGDATA' -l '$RUN/postgres.log' -w -o \"-p $PGPORT -k /tmp -c listen_addresses=127.0.0.1\" start" >/dev/null
+  asdb "'$PGBIN/pg_ctl' -D '$PGDATA' -l '$RUN/postgres.log' -w -o \"-p $PGPORT -k /tmp -c listen_addresses=127.0.0.1 -c max_connections=300\" start" >/dev/null
 fi
 # Build and start the stand-in.
 dotnet build "$HERE/SqlServerStandIn.vbproj" -c Release -o "$RUN/bin" -nologo -v q >"$RUN/build.log" 2>&1 || { cat "$RUN/build.log"; exit 1; }

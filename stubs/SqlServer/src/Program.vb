@@ -27,7 +27,7 @@ Public Class Settings
 
     Public Shared Function PgConnectionString(ByVal database As String) As String
         Return "Host=" & PgHost & ";Port=" & PgPort & ";Username=" & PgUser & ";Database=" & database &
-            ";Pooling=true;Include Error Detail=true;Timeout=30;Command Timeout=0;No Reset On Close=false"
+            ";Pooling=true;Connection Idle Lifetime=30;Connection Pruning Interval=5;Include Error Detail=true;Timeout=30;Command Timeout=0;No Reset On Close=false"
     End Function
 End Class
 
