@@ -92,7 +92,7 @@ Public Class M_GroupAccess
 
             ' The rights table for the first group is loaded before the grid. No menu is given at
             ' load.
-            Call .gf_IntializeDataTableData(Me.cboGroup.SelectedValue)
+            Call .gf_IntializeDataTableData(CStr(Me.cboGroup.SelectedValue))
             Call RetrieveFormData(Me.cboGroup.SelectedValue)
             ' Filling the grid can raise CellValueChanged, which marks the form dirty, so the
             ' state is reset afterwards.
@@ -139,8 +139,10 @@ Public Class M_GroupAccess
 
             Call .gf_IntializeForm(Me.dgvSummary, Me.cboGroup)                           'Call procedure to retrieved only summary information
             Call RetrieveFormData(Me.cboGroup.SelectedValue)
-            Call .gf_IntializeDataTableData(Me.cboGroup.SelectedValue)
+            Call .gf_IntializeDataTableData(CStr(Me.cboGroup.SelectedValue))
 
+            ' No current cell while the columns go (Mono's grid otherwise leaves a removed cell).
+            Me.dgSubMenu.CurrentCell = Nothing
             Me.dgSubMenu.Columns.Clear()
             Call pf_DependencyInVisible()
 
@@ -204,8 +206,9 @@ Public Class M_GroupAccess
             Else
                 pclsGroupAccess.gf_IntializeDataTable() 'Initialize dtblGroupAccess for every group change.
 
-                Call pclsGroupAccess.gf_IntializeDataTableData(Me.cboGroup.SelectedValue)
+                Call pclsGroupAccess.gf_IntializeDataTableData(CStr(Me.cboGroup.SelectedValue))
                 Call RetrieveFormData(Me.cboGroup.SelectedValue)
+                Me.dgSubMenu.CurrentCell = Nothing
                 Me.dgSubMenu.Columns.Clear()
                 Call pf_DependencyInVisible()
 
@@ -619,8 +622,9 @@ Public Class M_GroupAccess
         With pclsGroupAccess
             Call .gf_IntializeForm(Me.dgvSummary, Me.cboGroup)                           'Call procedure to retrieved only summary information
 
-            Call .gf_IntializeDataTableData(Me.cboGroup.SelectedValue)
+            Call .gf_IntializeDataTableData(CStr(Me.cboGroup.SelectedValue))
 
+            Me.dgSubMenu.CurrentCell = Nothing
             Me.dgSubMenu.Columns.Clear()
             Call pf_DependencyInVisible()
 
@@ -653,6 +657,7 @@ Public Class M_GroupAccess
             Me.cboGroup.SelectedValue = sGroupID
 
             Call .gf_IntializeDataTableData(sGroupID)
+            Me.dgSubMenu.CurrentCell = Nothing
             Me.dgSubMenu.Columns.Clear()
             Call pf_DependencyInVisible()
 
@@ -1034,7 +1039,8 @@ Public Class M_GroupAccess
         If tabInfomation.SelectedIndex = 0 Then
             sGroupID = ""
             Call pclsGroupAccess.gf_IntializeForm(Me.dgvSummary, Me.cboGroup) 'Call procedure to retrieved only summary information
-            Call pclsGroupAccess.gf_IntializeDataTableData(Me.cboGroup.SelectedValue)
+            Call pclsGroupAccess.gf_IntializeDataTableData(CStr(Me.cboGroup.SelectedValue))
+            Me.dgSubMenu.CurrentCell = Nothing
             Me.dgSubMenu.Columns.Clear()
             Call pf_DependencyInVisible()
             blnIsFormLoad = True
@@ -1199,6 +1205,7 @@ Public Class M_GroupAccess
         If Not node.Name = "Setup" And Not node.Name = "SingleSegment" And Not node.Name = "MultiSegment" And Not node.Name = "Transaction" Then
             RetrieveFormData(Me.cboGroup.SelectedValue, node.Name)
         Else
+            Me.dgSubMenu.CurrentCell = Nothing
             Me.dgSubMenu.Columns.Clear()
             Call pf_DependencyInVisible()
         End If

@@ -232,6 +232,8 @@ Public Class clsGroupAccess
 
         Dim dtblView As DataTable
 
+        ' No current cell while the columns go (Mono's grid otherwise leaves a removed cell).
+        dgSubMenu.CurrentCell = Nothing
         dgSubMenu.Columns.Clear()
         dgSubMenu.EditMode = DataGridViewEditMode.EditOnEnter
 

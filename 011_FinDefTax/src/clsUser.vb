@@ -69,7 +69,7 @@ Public Class clsUser
                 .dgvData.Columns("UserName").HeaderText = "User Name"
                 .dgvData.Columns("LoginId").Visible = False
                 .dgvData.Columns("UserPassword").Visible = False
-                .dgvData.Columns("GroupID").Visible = False
+                .dgvData.Columns("GroupId").Visible = False
 
             End With
 

@@ -39,10 +39,10 @@ Public Class MastersDatabase
                         For Each sName As String In dicScripts.Keys.Where(Function(s) s.StartsWith("Finproc_M_") AndAlso Not s.EndsWith("_Create")).OrderBy(Function(s) s)
                             Dim blnExists As Boolean = DatabasePatch.clsExtended.CheckIsNewStoredProcExits(sName)
                             If Not blnExists AndAlso dicScripts.ContainsKey(sName & "_Create") Then
-                                Assert.True(DatabasePatch.clsConnection.gf_ExecuteSQL(dicScripts(sName & "_Create")), sName & "_Create")
+                                Assert.True(DatabasePatch.clsConnection.gf_ExecuteSQL(dicScripts(sName & "_Create")), sName & "_Create: " & String.Join(" | ", mwPatch.Messages))
                                 blnExists = True
                             End If
-                            If blnExists Then Assert.True(DatabasePatch.clsConnection.gf_ExecuteSQL(dicScripts(sName)), sName)
+                            If blnExists Then Assert.True(DatabasePatch.clsConnection.gf_ExecuteSQL(dicScripts(sName)), sName & ": " & String.Join(" | ", mwPatch.Messages))
                         Next
                     End Sub)
         Assert.True(mwPatch.Messages.Count = 0, String.Join(" | ", mwPatch.Messages))

@@ -2,7 +2,9 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' User groups: a group added, renamed and deleted on M_UserGroup.
+''' Users, groups and rights: a group added, renamed and deleted on M_UserGroup; a user added on M_User in
+''' a group, who is given the company through M_UserGroup_Access (a user ID already used is refused); the
+''' rights a group is given on M_GroupAccess decide what its users may do on the master screens.
 ''' </summary>
 <Collection("Masters")>
 Public Class UserAdminTests
@@ -37,5 +39,95 @@ Public Class UserAdminTests
             Assert.DoesNotContain("Auditors", scr.GridValues("GroupName"))
             Assert.Equal(0, dbMasters.Database.Query("SELECT * FROM M_New_UserGroup WHERE GroupName = 'Auditors'").Rows.Count)
         End Using
+    End Sub
+
+    Private Function AddGroup(ByVal sName As String) As Integer
+        dbMasters.Database.Query("INSERT INTO M_New_UserGroup (GroupName, Description) VALUES ('" & sName & "', '" & sName & "')")
+        Return CInt(dbMasters.Database.Query("SELECT Fin_UserGroupCode FROM M_New_UserGroup WHERE GroupName = '" & sName & "'").Rows(0)(0))
+    End Function
+
+    Private Sub RemoveGroup(ByVal iGroup As Integer)
+        dbMasters.Database.Query("DELETE FROM M_UserGroup_Access WHERE GroupId = " & iGroup)
+        dbMasters.Database.Query("DELETE FROM M_New_GroupAccess WHERE Fin_UserGroupCode = " & iGroup)
+        dbMasters.Database.Query("DELETE FROM M_New_UserGroup WHERE Fin_UserGroupCode = " & iGroup)
+    End Sub
+
+    <Fact>
+    Public Sub User_AddedInAGroup_GetsTheCompany_AndASecondWithTheSameIdIsRefused()
+        Dim iGroup As Integer = AddGroup("Clerks")
+        Try
+            Using scr As New Screen(New FinDefTax.M_User)
+                For Each sUser As String In {"CLERK1", "clerk1"}
+                    scr.AddNew()
+                    scr.Type("txtUserId", sUser)
+                    scr.Type("txtUserName", "Clerk One")
+                    scr.Type("txtPassword", "pw1")
+                    scr.Type("txtRepassword", "pw1")
+                    scr.Field(Of ComboBox)("CmbUserGroup").SelectedValue = iGroup
+                    scr.Press("btnSaveNNew")
+                Next
+                Assert.Equal("This user ID already exists.", scr.ErrorOn("txtUserId"))
+                Assert.Contains("CLERK1", scr.GridValues("UserLogin"))
+            End Using
+            Dim tblUser As DataTable = dbMasters.Database.Query("SELECT LoginId, UserName, UserPassword FROM M_User WHERE UserLogin = 'CLERK1'")
+            Assert.Equal(1, tblUser.Rows.Count)
+            Assert.Equal("pw1", tblUser.Rows(0)("UserPassword"))
+            Dim tblAccess As DataTable = dbMasters.Database.Query("SELECT GroupId, CompanyId FROM M_UserGroup_Access WHERE LoginId = " & CInt(tblUser.Rows(0)("LoginId")))
+            Assert.Equal(iGroup, CInt(tblAccess.Rows(0)("GroupId")))
+            Assert.Equal(dbMasters.CompanyID, CStr(tblAccess.Rows(0)("CompanyId")))
+        Finally
+            dbMasters.Database.Query("DELETE FROM M_User WHERE UserLogin = 'CLERK1'")
+            RemoveGroup(iGroup)
+        End Try
+    End Sub
+
+    Private Sub AddLocationAs(ByVal iGroup As Integer, ByVal sCode As String, ByVal lstMessages As List(Of String))
+        FinDefTax.clsData.UserGroupId = iGroup
+        Using scr As New Screen(New FinDefTax.M_AR_Location)
+            If scr.Form.IsDisposed Then
+                lstMessages.AddRange(scr.Messages.Messages)
+                Return
+            End If
+            scr.AddNew()
+            scr.Type("txtMainCategoryCode", sCode)
+            scr.Type("txtDescription", "Location " & sCode)
+            scr.Press("btnSaveNNew")
+            lstMessages.AddRange(scr.Messages.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GroupAccess_RightsGiven_LetTheGroupsUsersSaveOnTheSetupScreens()
+        Dim iGroup As Integer = AddGroup("Keepers")
+        Try
+            ' A group without rights: its users may not even open the screen.
+            Dim lstMessages As New List(Of String)
+            AddLocationAs(iGroup, "L1", lstMessages)
+            Assert.Equal({"You have no right to view this screen."}, lstMessages)
+
+            ' The administrator gives the group every right of the multi-segment setup screens.
+            dbMasters.LogIn()
+            Using scr As New Screen(New FinDefTax.M_GroupAccess)
+                scr.Messages.Run(Sub() scr.Field(Of TabControl)("tabInfomation").SelectedIndex = 1)
+                Dim cboGroup As ComboBox = scr.Field(Of ComboBox)("cboGroup")
+                scr.Messages.Run(Sub() cboGroup.SelectedIndex = cboGroup.FindStringExact("Keepers"))
+                Dim tvMenu As TreeView = scr.Form.Controls.Find("lvReports", True)(0).Controls.OfType(Of TreeView).First
+                tvMenu.SelectedNode = tvMenu.Nodes.Find("MultiSgmtProfile", True)(0)
+                scr.Field(Of CheckBox)("ChkSelectAll").Checked = True
+                scr.Press("btnSaveNNew")
+                Assert.Empty(scr.Messages.Messages)
+            End Using
+            Dim tblRights As DataTable = dbMasters.Database.Query("SELECT GA_Save, GA_Delete, GA_View FROM M_New_GroupAccess WHERE Fin_UserGroupCode = " & iGroup & " AND UserPrivilege_DetailCode = 'MultiProfile'")
+            Assert.True(CBool(tblRights.Rows(0)("GA_Save")))
+
+            lstMessages.Clear()
+            AddLocationAs(iGroup, "L2", lstMessages)
+            Assert.Empty(lstMessages)
+            Assert.Equal(1, dbMasters.Database.Query("SELECT * FROM M_AR_Location WHERE Code = 'L2'").Rows.Count)
+        Finally
+            dbMasters.Database.Query("DELETE FROM M_AR_Location")
+            RemoveGroup(iGroup)
+            dbMasters.LogIn()
+        End Try
     End Sub
 End Class
