@@ -509,19 +509,19 @@ Public Class clsTrxARDeferredIncomeTD
 
             If blnIsSave = True Then
                 strFormName = "MultiIncomeExp"
-                strGroupID = CStr(gctlData.UserGroupId)
+                strGroupID = CStr(clsData.UserGroupId)
 
                 ' The save check takes the form name first and the group id second.
-                gf_ValidateUserSecurities = gctlData.gf_ValidateAllowSaveForm(strFormName, strGroupID)
-                gctlData.UserGroupId = CInt(strGroupID)
+                gf_ValidateUserSecurities = clsData.gf_ValidateAllowSaveForm(strFormName, strGroupID)
+                clsData.UserGroupId = CInt(strGroupID)
             Else
                 ' In this branch strGroupID holds the form name and strFormName holds the group
                 ' id, the order the delete check takes them in.
                 strGroupID = "MultiIncomeExp"
-                strFormName = CStr(gctlData.UserGroupId)
+                strFormName = CStr(clsData.UserGroupId)
 
-                gf_ValidateUserSecurities = gctlData.gf_ValidateAllowDeleteForm(strGroupID, strFormName)
-                gctlData.UserGroupId = CInt(strFormName)
+                gf_ValidateUserSecurities = clsData.gf_ValidateAllowDeleteForm(strGroupID, strFormName)
+                clsData.UserGroupId = CInt(strFormName)
             End If
         Catch ex As Exception
             ' Any error counts as no permission.

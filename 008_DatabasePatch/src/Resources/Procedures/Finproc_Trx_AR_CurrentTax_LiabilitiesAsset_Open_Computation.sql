@@ -1,0 +1,59 @@
+-- Current tax liabilities / assets of a period: balance brought forward, the provision on the chargeable income, under / over provision and payments.
+ALTER PROCEDURE Finproc_Trx_AR_CurrentTax_LiabilitiesAsset_Open_Computation
+(
+    @sYear nvarchar(20),
+    @sCompanyID nvarchar(20),
+    @sPeriod nvarchar(20),
+    @Fin_AR_BizSource_Code int,
+    @nCurrentProvision numeric(22, 7) OUTPUT,
+    @nTaxAtSource numeric(22, 7) OUTPUT,
+    @nPaymentRecovery numeric(22, 7) OUTPUT,
+    @nUnderOver numeric(22, 7) OUTPUT,
+    @nBalanceBF numeric(22, 7) OUTPUT
+)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
+    SET @CompanyID = CAST(@sCompanyID AS int)
+    DECLARE @CA numeric(22, 7), @Incentive numeric(22, 7), @Chargeable numeric(22, 7), @Band numeric(22, 7), @BandRate numeric(22, 7), @AboveRate numeric(22, 7)
+    -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
+    -- deductions / non-taxable income and the non-business income taken out of it.
+    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SET @AdjIncome = @PL + @NDE - @DD - @NBI
+    -- Chargeable income: statutory income after capital allowances and the incentives utilised, and non-business income.
+    SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_IndustrialAdjustmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SET @Chargeable = @AdjIncome - @CA - @Incentive
+    SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_InvestmentTaxAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SET @Chargeable = @Chargeable - @Incentive
+    SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_ReinvestmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SET @Chargeable = @Chargeable - @Incentive
+    IF @Chargeable < 0
+        SET @Chargeable = 0.0
+    SET @Chargeable = @Chargeable + @NBI
+    -- Tax on it at the year's rates: the first band at its rate, the rest at the rate above it.
+    SELECT @Band = ISNULL(ToChargeableIncome, 0), @BandRate = ISNULL(FromTaxRate, 0), @AboveRate = ISNULL(AboveTaxRate, 0)
+      FROM M_TaxRate WHERE CompanyID = @CompanyID AND FiscalYear = @sYear
+    SET @Band = ISNULL(@Band, 0)
+    SET @BandRate = ISNULL(@BandRate, 0)
+    SET @AboveRate = ISNULL(@AboveRate, 0)
+    IF @Chargeable <= @Band
+        SET @nCurrentProvision = @Chargeable * @BandRate / 100.0
+    ELSE
+        SET @nCurrentProvision = @Band * @BandRate / 100.0 + (@Chargeable - @Band) * @AboveRate / 100.0
+    -- No AR table holds tax deducted at source: nothing is set against the liability for it.
+    SET @nTaxAtSource = 0.0
+    -- Payments reduce the liability, recoveries (negative payments) raise it.
+    SELECT @nPaymentRecovery = -ISNULL(SUM(Amount), 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @nUnderOver = ISNULL(SUM(Amount), 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    -- Brought forward: the opening amounts, under / over provisions and payments of every earlier period.
+    SELECT @nBalanceBF = ISNULL(SUM(Amount), 0) FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+    SELECT @Incentive = ISNULL(SUM(Amount), 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+    SET @nBalanceBF = @nBalanceBF + @Incentive
+    SELECT @Incentive = ISNULL(SUM(Amount), 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+    SET @nBalanceBF = @nBalanceBF - @Incentive
+END

@@ -1,0 +1,31 @@
+-- Changes the row of non-business income with the given code (Trx_AR_NonBusinessIncome).
+ALTER PROCEDURE Finproc_Trx_AR_NonBusinessIncomeUpdate
+(
+    @CompanyID int,
+    @FiscalYear nvarchar(20),
+    @FiscalMonth nvarchar(20),
+    @Fin_AR_AccCode int,
+    @Fin_AR_BizSource_Code int,
+    @Fin_AR_Location_Code int,
+    @Fin_AR_Department_Code int,
+    @HistoricalAdjustment numeric(22, 7),
+    @IncomeCurrentYear numeric(22, 7),
+    @ClosingBalance numeric(22, 7),
+    @Fin_AR_NonBusinessIncome_Code int
+)
+AS
+BEGIN
+    SET NOCOUNT ON
+    UPDATE Trx_AR_NonBusinessIncome
+       SET CompanyID = @CompanyID,
+           FiscalYear = @FiscalYear,
+           FiscalMonth = @FiscalMonth,
+           Fin_AR_AccCode = @Fin_AR_AccCode,
+           Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code,
+           Fin_AR_Location_Code = @Fin_AR_Location_Code,
+           Fin_AR_Department_Code = @Fin_AR_Department_Code,
+           HistoricalAdjustment = @HistoricalAdjustment,
+           IncomeCurrentYear = @IncomeCurrentYear,
+           ClosingBalance = @ClosingBalance
+     WHERE Fin_AR_NonBusinessIncome_Code = @Fin_AR_NonBusinessIncome_Code
+END

@@ -1,0 +1,10 @@
+-- Removes the row of reinvestment allowance recognised as deferred tax asset with the given code (Trx_AR_ReinvestmentAllowance_Deduct).
+ALTER PROCEDURE Finproc_Trx_AR_ReinvestmentAllowance_DeductDelete
+(
+    @Fin_AR_ReinvestmentAllowance_Deduct_Code int
+)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DELETE FROM Trx_AR_ReinvestmentAllowance_Deduct WHERE Fin_AR_ReinvestmentAllowance_Deduct_Code = @Fin_AR_ReinvestmentAllowance_Deduct_Code
+END

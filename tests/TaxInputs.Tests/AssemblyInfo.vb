@@ -1,0 +1,4 @@
+Imports Xunit
+
+' The screens share the program's globals and one display: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>

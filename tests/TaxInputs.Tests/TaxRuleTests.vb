@@ -1,0 +1,130 @@
+Imports Xunit
+
+''' <summary>
+''' The figures the screens compute from what was entered on the others: allowances and losses used
+''' only as far as there is income for them, the current tax provision with the under/over provision
+''' and payments entered, and the exempt share of pioneer income. Business source 2, one period each.
+''' </summary>
+Public Class TaxRuleTests
+    Implements IClassFixture(Of TaxDatabaseFixture)
+
+    Private ReadOnly db As TaxDatabase
+
+    Public Sub New(ByVal fx As TaxDatabaseFixture)
+        db = fx.Database
+    End Sub
+
+    ''' <summary>Profit before tax of a period of business source 2, as its screen saves it.</summary>
+    Private Sub EnterProfit(ByVal sPeriod As String, ByVal sAmount As String)
+        Using scr As New Screen(New FinDefTax.Trx_AR_PLBeforeTax)
+            Choose(scr, sPeriod, "2", Nothing, True)
+            Fill(scr, "txtPL", sAmount)
+            SaveNew(scr)
+            Assert.Empty(scr.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IndustrialAdjustmentAllowance_UtilisedIsLimitedByTheStatutoryIncomeAndByTheAllowanceAvailable()
+        ' Period 4: an allowance of 5,000 and none used. Period 5: income 1,000, so 1,000 is used.
+        Using scr As New Screen(New FinDefTax.Trx_AR_IndustrialAdjustmentAllowance)
+            Choose(scr, "4", "2")
+            Fill(scr, "txtCurrent", "5000", "txtUtilised", "0")
+            SaveNew(scr)
+        End Using
+        EnterProfit("5", "1000")
+        EnterProfit("6", "9000")
+        Using scr As New Screen(New FinDefTax.Trx_AR_IndustrialAdjustmentAllowance)
+            Choose(scr, "5", "2")
+            Assert.Equal(1000D, scr.Amount("txtNetAdjIncome"))
+            Assert.Equal(5000D, scr.Amount("txtBFCurrent"))
+            Assert.Equal(1000D, scr.Amount("txtUtilised"))
+            Assert.Equal(4000D, scr.Amount("txtBalanceCF"))
+            SaveNew(scr)
+
+            ' Period 6: income 9,000, but only the 4,000 left of the allowance can be used.
+            Choose(scr, "6", "2")
+            Assert.Equal(9000D, scr.Amount("txtNetAdjIncome"))
+            Assert.Equal(4000D, scr.Amount("txtUtilised"))
+            Assert.Equal(0D, scr.Amount("txtBalanceCF"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BusinessLoss_SetOffIsLimitedByTheAggregateIncome()
+        ' Losses of 10,000 brought in at period 7, income of 4,000 in period 8.
+        Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
+            Choose(scr, "7", "2")
+            Fill(scr, "txtHistAdj", "10000", "txtForfeited", "0")
+            SaveNew(scr)
+        End Using
+        EnterProfit("8", "4000")
+        Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
+            Choose(scr, "8", "2")
+            Assert.Equal(10000D, scr.Amount("txtBF"))
+            Assert.Equal(10000D, scr.Amount("txtAggregateLoss"))
+            Assert.Equal(-4000D, scr.Amount("txtChargeableIncome"))
+            Assert.Equal(6000D, scr.Amount("txtBalCF"))
+        End Using
+        ' With more income than losses, all the losses are used and nothing is carried forward.
+        EnterProfit("7", "25000")
+        Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
+            Choose(scr, "7", "2")
+            Assert.Equal(-10000D, scr.Amount("txtChargeableIncome"))
+            Assert.Equal(0D, scr.Amount("txtBalCF"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CurrentTax_ProvisionUnderOverProvisionAndPaymentsMakeTheBalance()
+        ' Period 9: profit 600,000 taxed 20% on the first 500,000 and 25% above; 3,000 under
+        ' provided; 50,000 paid.
+        EnterProfit("9", "600000")
+        Using scr As New Screen(New FinDefTax.Trx_AR_UnderOverProvCurrentTax)
+            Choose(scr, "9", "2")
+            Fill(scr, "txtAmount", "3000", "txtRemarks", "prior year assessment")
+            SaveNew(scr)
+        End Using
+        Using scr As New Screen(New FinDefTax.Trx_AR_PaymentCurrentTax)
+            Choose(scr, "9", "2")
+            Fill(scr, "txtAmount", "50000", "txtRemarks", "instalments")
+            SaveNew(scr)
+        End Using
+        Using scr As New Screen(New FinDefTax.Trx_AR_CurrentTax_LiabilitiesAsset_Open)
+            Choose(scr, "9", "2")
+            Fill(scr, "txtHistAdj", "1000")
+            Assert.Equal(125000D, scr.Amount("txtCurrentYrProvision"))
+            Assert.Equal(3000D, scr.Amount("txtUnderProvision"))
+            Assert.Equal(-50000D, scr.Amount("txtPaymentRecovery"))
+            Assert.Equal(1000D + 125000D + 3000D - 50000D, scr.Amount("txtBalCF"))
+            SaveNew(scr)
+            ' Period 10 brings forward the opening amount, the under provision and the payment.
+            Choose(scr, "10", "2")
+            Assert.Equal(1000D + 3000D - 50000D, scr.Amount("txtBF"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExemptedPioneerIncome_IsTheExemptShareOfTheAdjustedIncomeAndNothingOfALoss()
+        db.Execute("UPDATE M_AR_BizSource SET PioneerStatus = 1 WHERE Fin_AR_BizSource_Code = 2")
+        EnterProfit("11", "250000")
+        EnterProfit("12", "-40000")
+        Using scr As New Screen(New FinDefTax.Trx_AR_ExemPioneerIn)
+            Choose(scr, "11", "2")
+            Fill(scr, "txtPercentageExempted", "70")
+            Assert.Equal(250000D, scr.Amount("txtAdjustedIncome"))
+            Assert.Equal(175000D, scr.Amount("txtStatutoryPioneerIncome"))
+            Fill(scr, "txtUtilisationPioneerTotal", "-20000")
+            Assert.Equal(155000D, scr.Amount("txtExemptedPioneerIncome"))
+
+            Choose(scr, "12", "2")
+            Assert.Equal(0D, scr.Amount("txtAdjustedIncome"))
+            Assert.Equal(0D, scr.Amount("txtStatutoryPioneerIncome"))
+        End Using
+        ' The loss of period 12 is the pioneer loss of the period.
+        Using scr As New Screen(New FinDefTax.Trx_AR_PioneerLoss)
+            Choose(scr, "12", "2")
+            Assert.Equal(40000D, scr.Amount("txtAdjustedLoss"))
+        End Using
+    End Sub
+End Class
