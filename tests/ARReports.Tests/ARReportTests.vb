@@ -9,7 +9,8 @@ Imports Xunit
 ''' - Van (asset A002, CA item C002, finance lease, depreciation 20%): bought June 2026 for 50,000, depreciation
 '''   5,000; lease principal 40,000 taken up in June, 8,000 repaid (interest 1,200) in December.
 ''' - December 2026: profit before tax 200,000, non-deductible expenses 5,000, non-business income 3,000 (its
-'''   closing balance entered as 3,500), capital allowances utilised 20,000, tax paid 30,000.
+'''   closing balance entered as 3,500), capital allowances utilised 20,000, tax paid 30,000; 2,000 of capital
+'''   allowances transferred from Trading to a second business source, Manufacturing.
 ''' </summary>
 Public Class EntriesFixture
     Inherits ReportDatabase
@@ -42,6 +43,8 @@ Public Class EntriesFixture
         ProgramGlobal("gLoginName") = "ADMIN"
         FinDefTax.clsExtended.gf_AuditTrialInsert("Trx_AR_Entry", "", "", "", "", "", "A001", "Lorry", "", "", "2026", "12", "", "Insert", False)
         Execute("INSERT INTO Sys_AuditTrial_GroupFile (CompanyID, CompanyName, UserName, Remarks, Action, TrxDate) VALUES (@p0, 'ABC Sdn Bhd', 'ADMIN', '', 'Open', GETDATE())", CompanyID)
+        Dim iManufacturing As Integer = Insert("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'MFG', 'Manufacturing', 0)", CompanyID)
+        Execute("INSERT INTO Trx_AR_TransferCA (CompanyID, FiscalYear, FiscalMonth, Fin_AR_From_BizSource_Code, Fin_AR_To_BizSource_Code, Amount, Remarks) VALUES (@p0, '2026', '12', 1, @p1, 2000, 'Group')", CompanyID, iManufacturing)
         Execute("INSERT INTO Trx_AR_PaymentCurrentTax (CompanyID, FiscalYear, FiscalMonth, Fin_AR_BizSource_Code, Remark, Amount) VALUES (@p0, '2026', '12', 1, 'Instalments', 30000)", CompanyID)
     End Sub
 
@@ -203,7 +206,7 @@ Public Class ARReportTests
     <InlineData("Rpt_AR_EquityMovement", 0)>
     <InlineData("Rpt_AR_EquityMovementDetailsSummary", 6)>
     <InlineData("Rpt_AR_QualifyingAndNon", 2)>
-    <InlineData("Rpt_AR_TransferCA", 0)>
+    <InlineData("Rpt_AR_TransferCA", 1)>
     <InlineData("Rpt_AR_FLDispET", -1)>
     <InlineData("Rpt_AR_JStatutoryIncET", -1)>
     <InlineData("Rpt_AR_J2StatutoryIncET", -1)>
