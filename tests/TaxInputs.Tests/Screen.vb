@@ -56,7 +56,13 @@ Public Class Screen
 
     ''' <summary>Runs a handler of the screen (a toolbar button, a grid double-click) by its name.</summary>
     Public Sub Press(ByVal sHandler As String)
-        Dim miHandler As MethodInfo = Form.GetType.GetMethod(sHandler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        ' A screen that is a shared form with its own controller has its handlers on that form.
+        Dim miHandler As MethodInfo = Nothing
+        Dim tForm As Type = Form.GetType
+        Do While miHandler Is Nothing AndAlso tForm IsNot Nothing
+            miHandler = tForm.GetMethod(sHandler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
+            tForm = tForm.BaseType
+        Loop
         If miHandler Is Nothing Then Throw New ArgumentException("no handler " & sHandler & " on " & Form.Name)
         Dim oArgs() As Object = If(miHandler.GetParameters.Length = 0, New Object() {}, New Object() {Form, EventArgs.Empty})
         mwMessages.Run(Sub()

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Trx_AR_ExpenditureUnrealizedGain
+Partial Class Trx_AR_TemporaryDifference
     Inherits FinDefTax.bsForm
 
     'Form overrides dispose to clean up the component list.
@@ -132,7 +132,6 @@ Partial Class Trx_AR_ExpenditureUnrealizedGain
         Me.lblRule.Name = "lblRule"
         Me.lblRule.Size = New System.Drawing.Size(147, 15)
         Me.lblRule.TabIndex = 1
-        Me.lblRule.Text = "Deferred Expenditure/Unrealized Gains"
         '
         'cboItem
         '
@@ -447,13 +446,13 @@ Partial Class Trx_AR_ExpenditureUnrealizedGain
         Me.lblFinancialYear.TabIndex = 16
         Me.lblFinancialYear.Text = "Financial Year"
         '
-        'Trx_AR_ExpenditureUnrealizedGain
+        'Trx_AR_TemporaryDifference
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(774, 462)
-        Me.Name = "Trx_AR_ExpenditureUnrealizedGain"
-        Me.Text = "Trx_AR_ExpenditureUnrealizedGain"
+        Me.Name = "Trx_AR_TemporaryDifference"
+        Me.Text = "Trx_AR_TemporaryDifference"
         Me.tabInfomation.ResumeLayout(False)
         Me.tabpSummary.ResumeLayout(False)
         Me.tabpDetails.ResumeLayout(False)

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class T_AR_BatchDeleteAssetRegister
+Partial Class T_AR_BatchDelete
     Inherits bsFormSingle
 
     'Form overrides dispose to clean up the component list.
@@ -70,13 +70,12 @@ Partial Class T_AR_BatchDeleteAssetRegister
         Me.dgvDetails.Size = New System.Drawing.Size(856, 370)
         Me.dgvDetails.TabIndex = 2
         '
-        'T_AR_BatchDeleteAssetRegister
+        'T_AR_BatchDelete
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(880, 440)
-        Me.Name = "T_AR_BatchDeleteAssetRegister"
-        Me.Text = "Batch Delete Asset Register"
+        Me.Name = "T_AR_BatchDelete"
         Me.bpnlBsForm.ResumeLayout(False)
         Me.bpnlBsForm.PerformLayout()
         CType(Me.dgvDetails, System.ComponentModel.ISupportInitialize).EndInit()
