@@ -101,6 +101,11 @@ Public Class Screen
         Field(Of Control)(sName).Text = sText
     End Sub
 
+    ''' <summary>Picks the row of a look-up by the value it shows.</summary>
+    Public Sub Choose(ByVal sName As String, ByVal sShown As String)
+        Field(Of DrateTix.FMerge_LookUp)(sName).Text = sShown
+    End Sub
+
     ''' <summary>The grid's Add label.</summary>
     Public Sub AddNew()
         Dim lblAdd As Label = Field(Of DrateTix.FMerge_DataGridView_Ext)("dgvSummary").lblAdd
