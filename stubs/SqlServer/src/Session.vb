@@ -442,8 +442,10 @@ Partial Public Class Engine
             End Try
             For Each b In script.Batches
                 For Each st In b.Statements
+                    Dim sw = Diagnostics.Stopwatch.StartNew()
                     Try
                         If ExecStatement(st, f) = Flow.Return Then Return
+                        If sw.ElapsedMilliseconds > 300 Then Console.Error.WriteLine("slow " & sw.ElapsedMilliseconds & " ms: " & Left(Engine.SourceText(st).Replace(vbLf, " "), 200))
                     Catch ex As TsqlException
                         LastError = ex.Number
                         If Not reportErrors Then Throw

@@ -86,7 +86,7 @@ Public Class Translator
         End Sub
         Public Overrides Sub ExplicitVisit(ByVal node As FunctionCall)
             Select Case node.FunctionName.Value.ToLowerInvariant()
-                Case "isnull", "dateadd", "datediff", "datepart", "datename", "count", "len", "iif", "scope_identity", "char",
+                Case "isnull", "dateadd", "datediff", "datepart", "datename", "count", "len", "iif", "scope_identity", "char", "object_id",
                      "error_message", "error_number", "error_severity", "error_state", "error_line", "error_procedure"
                     t.AddRepl(node)
             End Select
@@ -385,6 +385,7 @@ Public Class Translator
                 Case "count"
                     Return "CAST(count(" & If(c.UniqueRowFilter = UniqueRowFilter.Distinct, "DISTINCT ", "") & If(args.Count = 0, "*", String.Join(", ", args)) & ") AS integer)"
                 Case "char" : Return "chr(" & args(0) & ")"
+                Case "object_id" : Return "(SELECT object_id(" & String.Join(", ", args) & "))"
                 Case "iif" : Return "(CASE WHEN " & args(0) & " THEN " & args(1) & " ELSE " & args(2) & " END)"
                 Case "dateadd", "datediff", "datepart", "datename"
                     Dim part = Engine.SourceText(c.Parameters(0)).Trim()

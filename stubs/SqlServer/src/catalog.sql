@@ -59,14 +59,19 @@ CREATE VIEW tsql_information_schema.columns AS
     LEFT JOIN pg_attrdef d ON d.adrelid = a.attrelid AND d.adnum = a.attnum
    WHERE n.nspname = 'public' AND c.relkind IN ('r', 'v') AND a.attnum > 0 AND NOT a.attisdropped AND c.relname NOT LIKE 'tsql\_%';
 CREATE OR REPLACE FUNCTION object_id(text) RETURNS integer STABLE LANGUAGE sql AS $$
+  WITH n AS (SELECT lower(regexp_replace(regexp_replace($1, '^.*\.', ''), '[\[\]]', '', 'g')) AS nm)
   SELECT CASE WHEN strpos($1, '#') > 0 THEN to_regclass(quote_ident(lower(substr($1, strpos($1, '#')))))::oid::int
-    ELSE (SELECT id FROM tsql_sys.tsql_objects WHERE name = regexp_replace(regexp_replace($1, '^(\[?dbo\]?\.)', '', 'i'), '[\[\]]', '', 'g') COLLATE ci LIMIT 1) END $$;
+    ELSE coalesce(
+      (SELECT c.oid::int FROM pg_class c, n WHERE c.relnamespace = 'public'::regnamespace AND c.relname = n.nm AND c.relkind IN ('r', 'v', 'p')),
+      (SELECT (hashtext(lower(m.name)) & 2147483647)::int FROM tsql_modules m, n WHERE m.kind = 'P' AND lower(m.name) = n.nm),
+      (SELECT k.oid::int FROM pg_constraint k, n WHERE k.connamespace = 'public'::regnamespace AND k.conname = n.nm LIMIT 1)) END $$;
 CREATE OR REPLACE FUNCTION object_id(text, text) RETURNS integer STABLE LANGUAGE sql AS $$ SELECT object_id($1) $$;
 CREATE OR REPLACE FUNCTION objectproperty(integer, text) RETURNS integer STABLE LANGUAGE sql AS $$
-  SELECT CASE lower($2) WHEN 'isprocedure' THEN (SELECT CASE WHEN count(*) > 0 THEN 1 ELSE 0 END FROM tsql_sys.tsql_objects WHERE id = $1 AND xtype = 'P ')
-    WHEN 'isusertable' THEN (SELECT CASE WHEN count(*) > 0 THEN 1 ELSE 0 END FROM tsql_sys.tsql_objects WHERE id = $1 AND xtype = 'U ')
-    WHEN 'isview' THEN (SELECT CASE WHEN count(*) > 0 THEN 1 ELSE 0 END FROM tsql_sys.tsql_objects WHERE id = $1 AND xtype = 'V ')
-    WHEN 'istable' THEN (SELECT CASE WHEN count(*) > 0 THEN 1 ELSE 0 END FROM tsql_sys.tsql_objects WHERE id = $1 AND xtype = 'U ') END $$;
+  SELECT CASE lower($2)
+    WHEN 'isprocedure' THEN (SELECT CASE WHEN EXISTS (SELECT 1 FROM tsql_modules WHERE kind = 'P' AND (hashtext(lower(name)) & 2147483647) = $1) THEN 1 ELSE 0 END)
+    WHEN 'isusertable' THEN (SELECT CASE WHEN EXISTS (SELECT 1 FROM pg_class WHERE oid = $1::oid AND relkind = 'r') THEN 1 ELSE 0 END)
+    WHEN 'istable' THEN (SELECT CASE WHEN EXISTS (SELECT 1 FROM pg_class WHERE oid = $1::oid AND relkind = 'r') THEN 1 ELSE 0 END)
+    WHEN 'isview' THEN (SELECT CASE WHEN EXISTS (SELECT 1 FROM pg_class WHERE oid = $1::oid AND relkind = 'v') THEN 1 ELSE 0 END) END $$;
 CREATE OR REPLACE FUNCTION col_length(text, text) RETURNS integer STABLE LANGUAGE sql AS $$
   SELECT CASE WHEN data_type IN ('nvarchar', 'nchar') THEN CASE WHEN character_maximum_length = -1 THEN -1 ELSE 2 * character_maximum_length END
      WHEN data_type = 'int' THEN 4 WHEN data_type = 'bit' THEN 1 WHEN data_type = 'datetime' THEN 8 WHEN data_type = 'float' THEN 8 WHEN data_type = 'bigint' THEN 8
