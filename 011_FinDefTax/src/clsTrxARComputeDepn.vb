@@ -261,6 +261,9 @@ Public Class clsTrxARComputeDepn
 
             With dgvComputationOfDep
                 'Clear Data From DataGridView
+                ' No current cell is left on the rows about to go: Mono's grid otherwise looks it up
+                ' among rows it has already dropped while the columns are cleared.
+                .CurrentCell = Nothing
                 .Columns.Clear()
                 ' The grid is hidden while it is rebound and its columns are set up, so it is not
                 ' repainted at each step.

@@ -1,0 +1,18 @@
+-- Adds the header of one asset-register entry (additions and adjustments of an asset item in a period) (Trx_AR_Entry_Main); the new row's code goes back to the caller,
+-- which then adds the detail rows under it.
+ALTER PROCEDURE Finproc_Trx_AR_Entry_MainInsert
+(
+    @CompanyID int,
+    @FiscalYear nvarchar(20),
+    @FiscalMonth nvarchar(20),
+    @Fin_AR_Item_Code int,
+    @Fin_AR_Trx_ReturnCode int OUTPUT
+)
+AS
+BEGIN
+    SET NOCOUNT ON
+    INSERT INTO Trx_AR_Entry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code)
+    VALUES (@CompanyID, @FiscalYear, @FiscalMonth, @Fin_AR_Item_Code)
+
+    SET @Fin_AR_Trx_ReturnCode = SCOPE_IDENTITY()
+END

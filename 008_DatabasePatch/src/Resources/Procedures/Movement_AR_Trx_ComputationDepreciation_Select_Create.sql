@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_AR_Trx_ComputationDepreciation_Select
+AS
+RETURN

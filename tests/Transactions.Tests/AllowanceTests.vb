@@ -1,0 +1,91 @@
+Imports Xunit
+
+''' <summary>
+''' Capital allowances of a CA item on the CA entry screen, its disposal with the balancing allowance or
+''' charge, and a transfer moving cost and allowances between items.
+''' Worked example: LORRY (hire purchase, depreciation 20%), its CA item of class "Plant and machinery"
+''' (initial 20%, annual 14%, 12 periods):
+'''   period 1 addition 120,000 (its cost in the register too): IA = 20% x 120,000 = 24,000; AA = 1/12 x 14% x 120,000 = 1,400.
+'''   period 2: brought forward expenditure 120,000, residual 120,000 - 24,000 - 1,400 = 94,600;
+'''     AA = round(2/12 x 16,800) - 1,400 = 1,400; IA 0.
+'''   disposal in period 3 (the AR profile gives back the year's IA on a disposal): tax written-down
+'''     value = 120,000 - AA 2,800 = 117,200; allowances claimed = cost 120,000 - TWDV 117,200 = 2,800;
+'''     proceeds 118,000: balancing charge 118,000 - 117,200 = 800;
+'''     proceeds 150,000: the charge is held to the allowances claimed, 2,800;
+'''     proceeds 80,000: balancing allowance 80,000 - 117,200 = -37,200.
+'''   period 4 brings nothing forward: expenditure 120,000 - 120,000, residual 120,000 - 117,200 - 2,800.
+''' </summary>
+<Collection("Asset register")>
+Public Class AllowanceTests
+
+    Private ReadOnly db As AssetDatabase
+
+    Public Sub New(ByVal fixture As AssetDatabaseFixture)
+        db = fixture.Database
+    End Sub
+
+    Private Function OpenCAEntry(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_CAEntry)
+        scr.Check("chkFilterOption")
+        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+        scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
+        scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
+        Return scr
+    End Function
+
+    <Fact>
+    Public Sub AllowancesOfACAItemAndItsDisposalGiveTheBalancingAllowanceOrCharge()
+        Dim intCA As Integer
+        Dim intItem As Integer = db.AddItem("LORRY", "FINTYPE2", 20, 1, intCA)
+        ' Its cost in the register, which the disposal may not exceed.
+        Using scr As Screen = OpenEntry("1", intItem)
+            scr.Type("txtACVQualifyingAddition", "120000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenCAEntry("1", intItem, intCA)
+            scr.Type("txtCAExpenditureAddition", "120000")
+            Assert.Equal(24000D, scr.Amount("txtCAIA"))
+            Assert.Equal(1400D, scr.Amount("txtCAAA"))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        Using scr As Screen = OpenCAEntry("2", intItem, intCA)
+            Assert.Equal(120000D, scr.Amount("txtCAExpdentireBalBf"))
+            Assert.Equal(94600D, scr.Amount("txtCAResidualBalBf"))
+            Assert.Equal(0D, scr.Amount("txtCAIA"))
+            Assert.Equal(1400D, scr.Amount("txtCAAA"))
+        End Using
+
+        ' The disposal screen fetches the tax written-down value and sets the proceeds against it.
+        Using scr As New Screen(New FinDefTax.Trx_AR_Disposal)
+            scr.Check("chkFilterOption")
+            scr.Pick("cboPeriod", "3", "FiscalMonth")
+            scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
+            scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
+            scr.Press("btnQualiTWDVUpdate_Click")
+            Assert.Equal(117200D, scr.Amount("txtTWDV"))
+            scr.Type("txtCostQualifying", "120000")
+            scr.Type("txtDisposalProceedQualifying", "118000")
+            Assert.Equal(2800D, scr.Amount("txtCapitalAllowanceClaimed"))
+            Assert.Equal(800D, scr.Amount("txtBABC"))
+            scr.Type("txtDisposalProceedQualifying", "150000")
+            Assert.Equal(2800D, scr.Amount("txtBABC"))
+            scr.Type("txtDisposalProceedQualifying", "80000")
+            Assert.Equal(-37200D, scr.Amount("txtBABC"))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            ' Only the progress window the fetch shows ("System in Progress") came up.
+            Assert.True(scr.Messages.All(Function(s) s.StartsWith("System in Progress")), String.Join(" | ", scr.Messages))
+        End Using
+        Dim dtDisposal As DataTable = db.Query("SELECT B.DisposalProceed, B.Cost, B.TWDV FROM Trx_AR_Disposal_Main A INNER JOIN Trx_AR_Disposal_Detail B ON A.Fin_AR_Disposal_Code = B.Fin_AR_Disposal_Code " &
+                                               "WHERE A.Fin_AR_CAItem_Code = @p0 AND B.DataType = 'QUALIFYING'", intCA)
+        Assert.Equal(1, dtDisposal.Rows.Count)
+        Assert.Equal(80000D, CDec(dtDisposal.Rows(0)("DisposalProceed")))
+        Assert.Equal(117200D, CDec(dtDisposal.Rows(0)("TWDV")))
+
+        ' After the disposal the CA item brings nothing forward into period 4.
+        Using scr As Screen = OpenCAEntry("4", intItem, intCA)
+            Assert.Equal(0D, scr.Amount("txtCAExpdentireBalBf"))
+            Assert.Equal(0D, scr.Amount("txtCAResidualBalBf"))
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,178 @@
+Imports System.Data.SqlClient
+Imports System.IO
+
+''' <summary>
+''' A copy of the base database DETv1.1 on the SQL Server stand-in with the patch's AR tables (010's
+''' gf_CreateNewTable) and the procedures of the asset-register screens (the patch's script resources,
+''' create script then full script, as 010 installs them); one company by period (12 periods of 2026,
+''' the year before ending in 2025), its AR profile, one asset type / main / sub category, two rates of
+''' capital allowance and asset items with their CA items; the program's globals point at it.
+''' </summary>
+Public Class AssetDatabase
+    Implements IDisposable
+
+    Public Const MasterConnection As String = "Data Source=127.0.0.1;Initial Catalog=master;User ID=sa;Password=FinDefTax2026"
+    Public Const CompanyID As Integer = 1
+    Public Const FiscalYear As String = "2026"
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath, "Transactions.Tests." & Guid.NewGuid.ToString("N"))
+    Public ReadOnly DatabaseName As String = "DETv1.1_Trx" & Guid.NewGuid.ToString("N").Substring(0, 8)
+    Public ReadOnly Property ConnectionString As String
+        Get
+            Return MasterConnection.Replace("master", DatabaseName)
+        End Get
+    End Property
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        Dim sFiles() As String = {Path.Combine(Folder, "DETv1.1.mdf"), Path.Combine(Folder, "DETv1.1_log.LDF")}
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DETv1.1.mdf"), sFiles(0))
+        Using cnn As New SqlConnection(MasterConnection)
+            cnn.Open()
+            Dim cmdAttach As New SqlCommand("sp_attach_db", cnn)
+            cmdAttach.CommandType = CommandType.StoredProcedure
+            cmdAttach.Parameters.AddWithValue("@dbname", DatabaseName)
+            cmdAttach.Parameters.AddWithValue("@filename1", sFiles(0))
+            cmdAttach.Parameters.AddWithValue("@filename2", sFiles(1))
+            cmdAttach.ExecuteNonQuery()
+        End Using
+
+        ' The patch's table steps, as the patch program runs them: the tables, then the columns it adds.
+        DatabasePatch.clsConnection.strConnection = ConnectionString
+        Using frmPatch As New DatabasePatch.Fin_DeferTaxPatch, mwPatch As New MessageWatch(frmPatch)
+            Dim blnCreated As Boolean
+            Dim clsTable As New DatabasePatch.clsFinDeferTaxPatch_Table
+            mwPatch.Run(Sub() blnCreated = clsTable.gf_CreateNewTable(frmPatch))
+            If Not blnCreated OrElse mwPatch.Messages.Count > 0 Then Throw New InvalidOperationException("table step: " & String.Join(" | ", mwPatch.Messages))
+            ' The column step goes on past the tables the base database lacks (M_SystemNetwork, M_SubCategory);
+            ' the asset register's columns (IsDisposalItem, IsSystem) are what these screens need of it.
+            mwPatch.Run(Sub() clsTable.gf_CreateNewColumn(frmPatch))
+        End Using
+
+        ' The screens' procedures from the patch's resources.
+        Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
+        For Each sName As String In ProcedureNames()
+                        If Query("SELECT name FROM sysobjects WHERE id = OBJECT_ID('" & sName & "')").Rows.Count = 0 Then
+                Execute(rm.GetString(sName & "_Create"))
+            End If
+            Execute(rm.GetString(sName))
+        Next
+        ' The previous financial year the entry screen reads balances from: a script the patch runs whole.
+        Execute(rm.GetString("Movement_prevFiscalYear"))
+
+        ' The program's globals: this company and year, periods by month, the administrators' group.
+        FinDefTax.clsConnection.strConnection = ConnectionString
+        ProgramGlobal("gCompanyID") = CStr(CompanyID)
+        ProgramGlobal("gCurrentYear") = FiscalYear
+        ProgramGlobal("gTransactionYearType") = "PERIOD"
+        ProgramGlobal("gDepValue1") = 1.0
+        ProgramGlobal("gDepValue2") = 1.0
+        ProgramGlobal("gDepAsset") = True
+        ProgramGlobal("gDepDisposal") = False
+        ProgramGlobal("gLoginName") = "ADMIN"
+        FinDefTax.clsData.UserGroupId = 2
+        ProgramGlobal("gclsError") = New FinDefTax.clsError
+
+        ' The base database holds no company: the first one gets CompanyID 1.
+        Execute("INSERT INTO M_CompanyProfile (CompanyName, CurrentYear, ParameterID, CAValue1, CAValue2, DepValue1, DepValue2, DepAsset, DepDisposal) " &
+                "VALUES ('Asset Test Sdn Bhd', @p0, 'PERIOD', 1, 1, 1, 1, 1, 0)", FiscalYear)
+        Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (@p0, '2025', '12', '4', @p1, @p2)",
+                CompanyID, New Date(2025, 12, 1), New Date(2025, 12, 31))
+        For intMonth As Integer = 1 To 12
+            Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
+                    CompanyID, FiscalYear, CStr(intMonth), CStr((intMonth + 2) \ 3), New Date(2026, intMonth, 1), New Date(2026, intMonth, 1).AddMonths(1).AddDays(-1))
+        Next
+        Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'MAN', 'Manufacturing', 0)", CompanyID)
+        Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'TRD', 'Trading', 0)", CompanyID)
+        Execute("INSERT INTO M_AR_Location (CompanyID, Code, Description) VALUES (@p0, 'HQ', 'Head Office')", CompanyID)
+        Execute("INSERT INTO M_AR_Department (CompanyID, Code, Description) VALUES (@p0, 'ADM', 'Administration')", CompanyID)
+        Execute("INSERT INTO M_AR_Profile (CompanyID, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, ClaimIADispose) VALUES (@p0, 1, 1, 1, 0)", CompanyID)
+        Execute("INSERT INTO M_AR_AssetsType (CompanyID, Code, Description) VALUES (@p0, 'PPE', 'Property, plant and equipment')", CompanyID)
+        Execute("INSERT INTO M_AR_MainCategory (CompanyID, Code, Description, Fin_AR_AssetType_Code) VALUES (@p0, 'PM', 'Plant and machinery', 1)", CompanyID)
+        Execute("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code) VALUES (@p0, 'MAC', 'Machinery', 1)", CompanyID)
+        Execute("INSERT INTO M_AR_RateOfCapitalAllowance (CompanyID, Code, Description, InitialAllowanceRate, AnnualAllowanceRate) VALUES (@p0, 'PM', 'Plant and machinery', 20, 14)", CompanyID)
+        Execute("INSERT INTO M_AR_RateOfCapitalAllowance (CompanyID, Code, Description, InitialAllowanceRate, AnnualAllowanceRate) VALUES (@p0, 'MV', 'Motor vehicles', 20, 20)", CompanyID)
+    End Sub
+
+    ''' <summary>
+    ''' Adds an asset item (sub-category Machinery, business source Manufacturing) and, for hire purchase
+    ''' (FINTYPE2), its CA item of the given rate class; returns the asset item's code (and the CA item's).
+    ''' </summary>
+    Public Function AddItem(ByVal sCode As String, ByVal sFinancing As String, ByVal dblPercentage As Double, ByVal intClass As Integer, ByRef intCAItem As Integer) As Integer
+        Execute("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, " &
+                "DepreciationRatePercentage, DepreciationRateDenominator, DepreciationRateNumerator, TypeOfFinancingCode, ThresholdAmount, UseThreshold, RestrictCarryForward, " &
+                "NetBookValueRestriction, DateOfPurchase, Fin_AR_MainCategory_Code, Fin_Class_Code) " &
+                "VALUES (@p0, 1, @p1, @p2, 1, 1, 1, @p3, 0, 0, @p4, 0, 0, 0, 0, @p5, 1, @p6)",
+                CompanyID, sCode, "Asset " & sCode, dblPercentage, sFinancing, New Date(2026, 1, 1), intClass)
+        Dim intItem As Integer = CInt(Query("SELECT MAX(Fin_AR_Item_Code) FROM M_AR_AssetItem").Rows(0)(0))
+        intCAItem = 0
+        If sFinancing = "FINTYPE2" Then
+            Execute("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, DateOfPurchase, Fin_Class_Code, AnnualAllowanceRateFactor, Fin_AR_SubCategory_Code) " &
+                    "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0, 1)", CompanyID, "CA-" & sCode, "Allowance " & sCode, intItem, New Date(2026, 1, 1), intClass)
+            intCAItem = CInt(Query("SELECT MAX(Fin_AR_CAItem_Code) FROM M_AR_CAItem").Rows(0)(0))
+        End If
+        Return intItem
+    End Function
+
+    ''' <summary>The procedures of the asset-register screens, as named in the patch's resources.</summary>
+    Public Shared Function ProcedureNames() As List(Of String)
+        Dim lstNames As New List(Of String)
+        Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
+        For Each de As DictionaryEntry In rm.GetResourceSet(Globalization.CultureInfo.InvariantCulture, True, True)
+            Dim sName As String = CStr(de.Key)
+            If Not sName.EndsWith("_Create") AndAlso Not sName.Contains("RestoreInsert") AndAlso
+               (Screens.Any(Function(s) sName.StartsWith("Finproc_Trx_AR_" & s)) OrElse sName = "Movement_AR_ComputeDepreciation" OrElse sName = "Movement_AR_Trx_ComputationDepreciation_Select") Then
+                lstNames.Add(sName)
+            End If
+        Next
+        Return lstNames
+    End Function
+
+    Private Shared ReadOnly Screens() As String = {"Entry_", "CAEntry_", "Transfer_", "Disposal_", "HPEntry_", "FLEntry_", "FLPayment_Entry_", "ComputationDepreciation_",
+        "EquityComponents_", "TransferCA", "UtilisationCA"}
+
+    Public Sub Execute(ByVal sSQL As String, ParamArray oValues() As Object)
+        Using cnn As New SqlConnection(ConnectionString)
+            cnn.Open()
+            Dim cmd As New SqlCommand(sSQL, cnn)
+            For i As Integer = 0 To oValues.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, oValues(i))
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function Query(ByVal sSQL As String, ParamArray oValues() As Object) As DataTable
+        Using cnn As New SqlConnection(ConnectionString)
+            Dim cmd As New SqlCommand(sSQL, cnn)
+            For i As Integer = 0 To oValues.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, oValues(i))
+            Next
+            Dim dsResult As New DataSet
+            Call New SqlDataAdapter(cmd).Fill(dsResult)
+            Return If(dsResult.Tables.Count > 0, dsResult.Tables(0), Nothing)
+        End Using
+    End Function
+
+    ''' <summary>A global of the program (FinDefTax globalModule, which the program keeps to itself).</summary>
+    Public Shared Property ProgramGlobal(ByVal sName As String) As Object
+        Get
+            Return GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).GetValue(Nothing)
+        End Get
+        Set(ByVal value As Object)
+            GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).SetValue(Nothing, value)
+        End Set
+    End Property
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SqlConnection.ClearAllPools()
+        Using cnn As New SqlConnection(MasterConnection)
+            cnn.Open()
+            Dim cmdDetach As New SqlCommand("sp_detach_db", cnn)
+            cmdDetach.CommandType = CommandType.StoredProcedure
+            cmdDetach.Parameters.AddWithValue("@dbname", DatabaseName)
+            cmdDetach.ExecuteNonQuery()
+        End Using
+        Directory.Delete(Folder, True)
+    End Sub
+End Class

@@ -1,0 +1,116 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>The database of the asset-register screens, shared by the tests of one class.</summary>
+Public Class AssetDatabaseFixture
+    Implements IDisposable
+    Public ReadOnly Database As AssetDatabase
+    Public Sub New()
+        FinDefTax.clsError.resourcesError.InitializeResources()
+        Database = New AssetDatabase
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Database.Dispose()
+    End Sub
+End Class
+
+''' <summary>The asset-register tests share one database and run one after another (the program's connection is global).</summary>
+<CollectionDefinition("Asset register")>
+Public Class AssetRegisterCollection
+    Implements ICollectionFixture(Of AssetDatabaseFixture)
+End Class
+
+''' <summary>Steps a user takes on the asset-register screens.</summary>
+Public Module AssetSteps
+    ''' <summary>Opens the addition/adjustment entry of an asset item in a period (item list unfiltered).</summary>
+    Public Function OpenEntry(ByVal sPeriod As String, ByVal intItem As Integer) As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_Entry)
+        scr.Check("chkFilterOption")
+        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+        scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
+        Return scr
+    End Function
+
+    ''' <summary>Runs Compute Depreciation for a period over every item the screen lists (all types, all categories).</summary>
+    Public Function ComputeDepreciation(ByVal sPeriod As String) As List(Of String)
+        Using scr As New Screen(New FinDefTax.Trx_AR_ComputeDepn)
+            scr.Check("chkAllAssetType")
+            scr.Check("chkallMainCat")
+            scr.Check("chkallSubCat")
+            scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+            scr.Check("chkSelectAll", False)
+            scr.Check("chkSelectAll")
+            scr.Press("ProcessClick")
+            Return scr.Messages
+        End Using
+    End Function
+
+    ''' <summary>The charge for the period posted for an item: qualifying and non-qualifying.</summary>
+    Public Function Charge(ByVal db As AssetDatabase, ByVal intItem As Integer, ByVal sPeriod As String, ByVal sDataType As String) As Decimal
+        Dim dt As DataTable = db.Query("SELECT B.Addition FROM Trx_AR_Entry_Main A INNER JOIN Trx_AR_Entry_Detail B ON A.Fin_AR_Entry_Code = B.Fin_AR_Entry_Code " &
+                                       "WHERE A.Fin_AR_Item_Code = @p0 AND A.FiscalMonth = @p1 AND B.CodeType = 'AP' AND B.DataType = @p2", intItem, sPeriod, sDataType)
+        Return If(dt.Rows.Count = 0, -1D, CDec(dt.Rows(0)(0)))
+    End Function
+End Module
+
+''' <summary>
+''' Additions entered on the asset-register entry screen, depreciation computed for them on the compute
+''' screen, and capital allowances worked out on the CA entry screen.
+''' Worked example (company by period, 12 periods, DepAsset on, DepDisposal off, factors 1/1):
+'''   MACH, hire purchase, 20% a year: period 1 addition qualifying 120,000, non-qualifying 30,000
+'''     depreciation period 1 = 120,000 x 20% / 12 = 2,000 and 30,000 x 20% / 12 = 500.
+'''   VAN, cash, 10% a year: period 1 addition qualifying 50,000
+'''     period 1 = round(50,000 x 10% / 12 = 416.67) = 417; period 2 = round(833.33) - round(416.67) = 416.
+'''   MACH's CA item (initial 20%, annual 14%): period 1 IA = 20% x 120,000 = 24,000,
+'''     AA = 1/12 x 14% x 120,000 = 1,400; period 2 brings forward expenditure 120,000, residual
+'''     120,000 - 24,000 - 1,400 = 94,600, and claims AA round(2/12 x 16,800) - 1,400 = 1,400, no IA.
+''' </summary>
+<Collection("Asset register")>
+Public Class DepreciationTests
+
+    Private ReadOnly db As AssetDatabase
+    Private Shared intMach, intMachCA, intVan As Integer
+
+    Public Sub New(ByVal fixture As AssetDatabaseFixture)
+        db = fixture.Database
+        If intMach = 0 OrElse db.Query("SELECT 1 FROM M_AR_AssetItem WHERE Code = 'MACH'").Rows.Count = 0 Then
+            intMach = db.AddItem("MACH", "FINTYPE2", 20, 1, intMachCA)
+            intVan = db.AddItem("VAN", "FINTYPE1", 10, 2, 0)
+            Using scr As Screen = OpenEntry("1", intMach)
+                scr.Type("txtACVQualifyingAddition", "120000")
+                scr.Type("txtACVNonQualifyingAddition", "30000")
+                scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+                Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+            End Using
+            Using scr As Screen = OpenEntry("1", intVan)
+                scr.Type("txtACVQualifyingAddition", "50000")
+                scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+                Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+            End Using
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub AdditionComputedToDepreciationForEachItemAndPeriod()
+        Dim lstMessages As List(Of String) = ComputeDepreciation("1")
+        Assert.True(lstMessages.Any(Function(s) s.Contains("has been computed")), String.Join(" | ", lstMessages))
+        Assert.Equal(2000D, Charge(db, intMach, "1", "QUALIFYING"))
+        Assert.Equal(500D, Charge(db, intMach, "1", "NONQUALIFYING"))
+        Assert.Equal(417D, Charge(db, intVan, "1", "QUALIFYING"))
+        Assert.Equal(0D, Charge(db, intVan, "1", "NONQUALIFYING"))
+
+        ' Period 2 has no entry yet: the computation makes one, and its rounding keeps the year to date whole.
+        ComputeDepreciation("2")
+        Assert.Equal(2000D, Charge(db, intMach, "2", "QUALIFYING"))
+        Assert.Equal(416D, Charge(db, intVan, "2", "QUALIFYING"))
+
+        ' The entry screen shows the charge with the cost and depreciation carried forward.
+        Using scr As Screen = OpenEntry("2", intMach)
+            Assert.Equal(120000D, scr.Amount("txtACVQualifyingBalBF"))
+            Assert.Equal(2000D, scr.Amount("txtADQualifingBalBF"))
+            Assert.Equal(2000D, scr.Amount("txtADQualifyingCharrgePeriod"))
+            Assert.Equal(4000D, scr.Amount("txtADQualifyingBalCF"))
+            Assert.Equal(150000D, scr.Amount("txtACVTotalBalCF"))
+        End Using
+    End Sub
+End Class
