@@ -92,8 +92,10 @@ Public Class TdsWriter
             hdr(1) = CByte(If(last, 1, 0))
             hdr(2) = CByte(((n + 8) >> 8) And &HFF) : hdr(3) = CByte((n + 8) And &HFF)
             hdr(4) = 0 : hdr(5) = 0 : hdr(6) = id : hdr(7) = 0
-            stream.Write(hdr, 0, 8)
-            stream.Write(data, pos, n)
+            Dim packet(n + 7) As Byte
+            Array.Copy(hdr, packet, 8)
+            Array.Copy(data, pos, packet, 8, n)
+            stream.Write(packet, 0, packet.Length)
             pos += n
             id = CByte((id + 1) Mod 256)
             If last Then Exit Do

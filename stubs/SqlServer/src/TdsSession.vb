@@ -13,6 +13,7 @@ Public Class TdsSession
 
     Private Sub New(ByVal c As TcpClient)
         client = c
+        c.NoDelay = True
         stream = c.GetStream()
         w = New TdsWriter(stream)
     End Sub
