@@ -72,6 +72,10 @@ Public Class TaxRuleTests
             Choose(scr, "7", "2")
             Assert.Equal(-10000D, scr.Amount("txtChargeableIncome"))
             Assert.Equal(0D, scr.Amount("txtBalCF"))
+            ' Used up in period 7, nothing comes forward to period 8.
+            Choose(scr, "8", "2")
+            Assert.Equal(0D, scr.Amount("txtBF"))
+            Assert.Equal(0D, scr.Amount("txtChargeableIncome"))
         End Using
     End Sub
 

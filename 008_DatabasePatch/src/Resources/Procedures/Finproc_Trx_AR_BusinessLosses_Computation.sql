@@ -22,9 +22,51 @@ BEGIN
     SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
     SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
     SET @AdjIncome = @PL + @NDE - @DD - @NBI
-    -- Losses brought forward: the losses and forfeits entered for every earlier period.
-    SELECT @nBalanceBF = ISNULL(SUM(CASE WHEN Code = 'BUSSINESSFORFEITED' THEN -Amount ELSE Amount END), 0)
-      FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+    -- Losses brought forward: period by period from the company's first, each period's losses
+    -- entered less forfeited, with its adjusted loss, less what its aggregate income used.
+    DECLARE @Y nvarchar(20), @M nvarchar(20), @NextY nvarchar(20), @NextM nvarchar(20), @Used numeric(22, 7)
+    SET @nBalanceBF = 0.0
+    SET @Y = NULL
+    WHILE 1 = 1
+    BEGIN
+        SET @NextY = NULL
+        SELECT TOP 1 @NextY = FiscalYear, @NextM = FiscalMonth FROM M_Period
+         WHERE CompanyID = @CompanyID
+           AND (@Y IS NULL OR CAST(FiscalYear AS int) > CAST(@Y AS int) OR (FiscalYear = @Y AND CAST(FiscalMonth AS int) > CAST(@M AS int)))
+           AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+         ORDER BY CAST(FiscalYear AS int), CAST(FiscalMonth AS int)
+        IF @NextY IS NULL
+            BREAK
+        SET @Y = @NextY
+        SET @M = @NextM
+        SELECT @Used = ISNULL(SUM(CASE WHEN Code = 'BUSSINESSFORFEITED' THEN -Amount ELSE Amount END), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @nBalanceBF = @nBalanceBF + @Used
+        SELECT @Used = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @Used = @Used + @AggregateIncome
+        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @Used = @Used - @AggregateIncome
+        SELECT @AggregateIncome = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @Used = @Used - @AggregateIncome
+        -- @Used holds the period's adjusted income here: a loss joins the balance; an income, after
+        -- the allowances and with the non-business income, is what the balance is set off against.
+        IF @Used < 0
+        BEGIN
+            SET @nBalanceBF = @nBalanceBF - @Used
+            SET @Used = 0.0
+        END
+        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @Used = @Used - @CA
+        IF @Used < 0
+            SET @Used = 0.0
+        SET @Used = @Used + @AggregateIncome
+        IF @nBalanceBF > 0
+        BEGIN
+            IF @Used > @nBalanceBF
+                SET @Used = @nBalanceBF
+            SET @nBalanceBF = @nBalanceBF - @Used
+        END
+    END
     SELECT @HistAdj = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSINESSLOSSESS'
     SELECT @Forfeited = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSSINESSFORFEITED'
     -- Losses available: brought forward, adjusted and forfeited this period, and this period's adjusted loss.
