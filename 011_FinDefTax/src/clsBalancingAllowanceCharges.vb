@@ -45,7 +45,7 @@ Public Class clsBalancingAllowanceCharges
     'Purpose          : to load front combo
     'Parameter        : Reference Form
     'Output           : Populate category and period dropdown lists
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Rpt_BalancingAllowanceCharges) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim DS As DataSet
         Dim sSQLCmd As String
@@ -890,7 +890,7 @@ Public Class clsBalancingAllowanceCharges
     ''' <summary>
     ''' Runs the summary report for the current year and the chosen period.
     ''' </summary>
-    Public Function gf_LoadReport(ByRef inForm As Rpt_BalancingAllowanceCharges) As Boolean
+    Public Function gf_LoadReport(ByRef inForm As Object) As Boolean
         '''Declare variables
         Dim ArrFromSubCat As New ArrayList
 

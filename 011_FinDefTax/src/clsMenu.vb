@@ -16,9 +16,7 @@ Public Class clsMenu
 
 
     Private sWizard As Fin_WorkFlow.W_WorkFlow
-    ' The old-generation Trx_BalancingAllowanceCharges screen that the work-flow wizard's disposal step
-    ' shows; made by name once, on the wizard's first launch, as ShowForm makes every screen.
-    Private fWorkFlow As Form
+    Private fWorkFlow As New Trx_BalancingAllowanceCharges
 
 
     ''' <summary>
@@ -333,9 +331,6 @@ Public Class clsMenu
 
                 ' A new wizard is built on every launch, but each one is passed the same fWorkFlow
                 ' instance, created once with this object.
-                If fWorkFlow Is Nothing Then
-                    fWorkFlow = CType(System.AppDomain.CurrentDomain.CreateInstanceAndUnwrap(mdiMain.GetType().Assembly.GetName().Name, mdiMain.GetType().Assembly.GetName().Name & ".Trx_BalancingAllowanceCharges"), Form)
-                End If
                 sWizard = New Fin_WorkFlow.W_WorkFlow(clsConnection, fWorkFlow, CInt(gCompanyID), CInt(gCurrentYear), gTransactionYearType, UserGroupId, gLoginName)
                 With sWizard
                     .StartPosition = FormStartPosition.CenterScreen

@@ -29,7 +29,7 @@ Public Class clsTransfer
 
     Public Overrides Function gf_Validate() As Boolean
     End Function
-    Public Overloads Function gf_IntializeForm(ByRef inForm As M_Transfer) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Try
 
             Dim objDS As DataSet
@@ -232,7 +232,7 @@ Public Class clsTransfer
     ''' parameter objects are reused on every pass, and each Case overwrites only the type, code,
     ''' from, to and amount values.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As M_Transfer, ByRef sTransferID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sTransferID As String) As Boolean
         Try
             Dim param1, param2, param3, param4, param5, param6, param7, param8, param9, param10, param11, param12, param13 As System.Data.SqlClient.SqlParameter
             Dim sSQL As String
@@ -334,7 +334,7 @@ Public Class clsTransfer
     ''' DataType other than QUALIFYING as non-qualifying. CStr on a null column throws, and the form
     ''' is left only partly filled.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As M_Transfer, ByRef sTransferID As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sTransferID As String) As Boolean
         Dim sSQL As String
         Dim objDS As DataSet
         Try
@@ -384,7 +384,7 @@ Public Class clsTransfer
     ''' Finds a transfer by from and to sub-category, period and exact remarks text instead of by
     ''' ID. With no match, all twelve fields, including the type combos' text, are set to 0.
     ''' </summary>
-    Public Function gf_NewRetrieveRecord(ByRef inForm As M_Transfer) As Boolean
+    Public Function gf_NewRetrieveRecord(ByRef inForm As Object) As Boolean
         Dim sSQL As String
         Dim objDS As DataSet
         Dim strDesc As String
@@ -458,7 +458,7 @@ Public Class clsTransfer
     ''' single pass. The result starts at True. An exception keeps whatever value had been reached,
     ''' which is True if no rule had failed yet.
     ''' </summary>
-    Public Overloads Function gf_Validate(ByRef inForm As M_Transfer) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         '' please note that : only handle BUSINESS validation, FIELD validation processing in
         ''                                      Private Sub  Validating(.....) of InputBox Control
         Dim blnRestrictCarryForward As Boolean
@@ -780,7 +780,7 @@ Public Class clsTransfer
     ''' ID, or to "" when there is none. The count is of rows, not transfers: each save makes four
     ''' procedure calls, so one saved transfer usually counts as 4. An exception returns "0".
     ''' </summary>
-    Public Function gf_CheckTransID(ByRef inForm As M_Transfer, ByRef sPeriod As String, ByRef sDesc As String, ByRef sTransferID As String) As String
+    Public Function gf_CheckTransID(ByRef inForm As Object, ByRef sPeriod As String, ByRef sDesc As String, ByRef sTransferID As String) As String
         Dim sSQL As String
         Dim objDS As DataSet
         Dim TransID As String
