@@ -33,9 +33,12 @@ Public Class NewScreenTests
             Assert.Equal(4000D, scr.Amount("txtBalanceBF"))
             Assert.Equal(3200D, scr.Amount("txtClosingBalance"))
 
-            ' Delete removes the period shown.
-            scr.Press("tlbBsForm_ToolBarbtnDelete_Click")
-            Assert.Equal(1, scr.SummaryRows)
+            ' Delete (once its question is answered Yes) removes the period shown.
+            Dim tForm As Type = GetType(FinDefTax.Trx_AR_TemporaryDifference)
+            Dim sCode As String = CStr(tForm.GetField("sFinCode", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(scr.Form))
+            Dim clsController As Object = tForm.GetField("pclsTrxARTemporaryDifference", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(scr.Form)
+            Assert.NotEqual("", sCode)
+            Assert.True(clsController.gf_DeleteRecord(sCode, scr.Form.Name))
         End Using
         Assert.Equal(1, db.Query("SELECT * FROM " & sTable).Rows.Count)
     End Sub

@@ -53,7 +53,8 @@ Public Class TaxDatabase
         ' The screens' procedures from the patch's resources, with the AR profile's and the item checks and deletes the screens call.
         Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
         For Each sName As String In ProcedureNames()
-            If Query("SELECT name FROM sysobjects WHERE id = OBJECT_ID('" & sName & "')").Rows.Count = 0 Then
+            ' A script without a create step (the Movement_* ones) replaces its procedure whole.
+            If rm.GetString(sName & "_Create") IsNot Nothing AndAlso Query("SELECT name FROM sysobjects WHERE id = OBJECT_ID('" & sName & "')").Rows.Count = 0 Then
                 Execute(rm.GetString(sName & "_Create"))
             End If
             Execute(rm.GetString(sName))
@@ -95,6 +96,8 @@ Public Class TaxDatabase
             End If
         Next
         ' The item checks and deletes the batch deletes call.
+        ' The previous financial year, which the temporary-difference screens read balances from.
+        lstNames.Add("Movement_prevFiscalYear")
         lstNames.AddRange({"Finproc_M_AR_ProfileSelect", "Finproc_M_AR_AssetItemDeleteValidated", "Finproc_M_AR_AssetItemDelete", "Finproc_M_AR_CAItemDeleteValidated", "Finproc_M_AR_CAItemDelete"})
         Return lstNames
     End Function

@@ -134,11 +134,18 @@ Public Class LossTests
     <Fact>
     Public Sub ExemPioneerIn_SavesTwoPeriodsAndReadsThemBack()
         Using scr As New Screen(New FinDefTax.Trx_AR_ExemPioneerIn)
-            SaveTwoPeriods(scr, Nothing, False, {"txtPercentageExempted", "70", "txtUtilisationPioneerTotal", "-2000", "txtAdjIncomeNonPioneerBizTotal", "500"},
+            SaveTwoPeriods(scr, Nothing, False, {"txtPercentageExempted", "70", "txtUtilisationPioneerTotal", "-2000", "txtAdjIncomeNonPioneerBizTotal", "-500"},
                            {"txtPercentageExempted", "70", "txtUtilisationPioneerTotal", "0", "txtAdjIncomeNonPioneerBizTotal", "0"})
             Assert.Equal(-2000D, scr.Amount("txtUtilisationPioneerTotal"))
-            Assert.Equal(500D, scr.Amount("txtAdjIncomeNonPioneerBizTotal"))
+            Assert.Equal(-500D, scr.Amount("txtAdjIncomeNonPioneerBizTotal"))
+
+            ' The losses set against the income are entered negative: a positive amount is refused.
+            Choose(scr, "3", "1")
+            Fill(scr, "txtPercentageExempted", "70", "txtUtilisationPioneerTotal", "2000")
+            SaveNew(scr)
+            Assert.Equal(2, scr.SummaryRows)
         End Using
+        Assert.Equal(2, db.Query("SELECT * FROM Trx_AR_ExemptedPioneerIncome").Rows.Count)
     End Sub
 End Class
 
