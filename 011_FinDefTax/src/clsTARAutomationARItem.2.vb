@@ -234,6 +234,134 @@ Partial Public Class clsTARAutomationARItem
 
 
     End Function
+
+    ''' <summary>
+    ''' First pass over the AR_Item_Setup rows, before any master data is read: the cells every row
+    ''' needs, the leading spaces, the numbers and the Y/blank flags. A row whose type of financing is
+    ''' "1" carries a CA item, so its CA item, purchase date and CA class are required too. Each row
+    ''' logs at most one error, the first rule it breaks in column order; the loop goes on to the next
+    ''' row, so every bad row is listed.
+    ''' </summary>
+    Private Function pf_ImportARCAItemExcelValidation(ByRef lExcelDataset As DataSet, ByRef tblErrorLog As DataTable) As Boolean
+        Dim lintRowCount As Integer
+        Dim lintCol As Integer
+        Dim blnValid As Boolean
+        Dim blnCAItem As Boolean
+        Dim sValue As String
+        ' Column letter, column name and the name used in the message, in the template's order.
+        Dim sRequired(,) As String = {{"A", "AssetTypeCode", "Asset Type Code"}, {"B", "AssetType", "Asset Type Description"}, _
+                                      {"C", "MainCatCode", "Main Category Code"}, {"D", "MainCat", "Main Category Description"}, _
+                                      {"E", "SubCatCode", "Sub Category Code"}, {"F", "SubCat", "Sub Category Description"}, _
+                                      {"G", "AssetItemCode", "Asset Item Code"}, {"H", "AssetItem", "Asset Item Description"}}
+        Dim sCARequired(,) As String = {{"I", "CAItemCode", "CA Item Code"}, {"J", "CAItem", "CA Item Description"}, _
+                                        {"Q", "DatePurchase", "Date of Purchase"}, {"R", "CAClassCode", "CA Class Code"}, _
+                                        {"S", "CAClass", "CA Class Description"}}
+        Dim sNumeric(,) As String = {{"T", "DepreciationRate"}, {"U", "Numerator"}, {"V", "Denominator"}, _
+                                     {"X", "ThresholdAmount"}, {"AB", "NetBookValueRestrictionAmt"}}
+        Dim sYesNo(,) As String = {{"Y", "UseThreshold"}, {"Z", "RestrictCarryForward"}}
+        Try
+            pf_ImportARCAItemExcelValidation = True
+
+            With lExcelDataset
+                If .Tables.Count > 0 Then
+                    With .Tables(0)
+                        If .Rows.Count = 0 Then
+                            gclsError.gf_ErrorHandler("NoData", MessageBoxButtons.OK, MessageBoxIcon.Error, True)
+                            pf_ImportARCAItemExcelValidation = False
+                            Exit Function
+                        End If
+
+                        For lintRowCount = 0 To .Rows.Count - 1
+                            blnValid = True
+
+                            ' The type of financing decides whether the CA item columns are needed.
+                            sValue = clsExtended.IsDBStrNull(.Rows(lintRowCount).Item("TypeofFinancing")).Trim
+                            If sValue.Length = 0 Then
+                                ps_ImportExcelValidation(tblErrorLog, "W", CStr(lintRowCount + 1), CStr(0), "Type of Financing", "", "")
+                                blnValid = False
+                            ElseIf Not IsNumeric(sValue) Then
+                                ps_ImportExcelValidation(tblErrorLog, "W", CStr(lintRowCount + 1), CStr(3), "", "", "")
+                                blnValid = False
+                            End If
+                            blnCAItem = (sValue = "1")
+
+                            For lintCol = 0 To sRequired.GetUpperBound(0)
+                                If blnValid Then
+                                    blnValid = pf_ValidateRequiredCell(.Rows(lintRowCount), sRequired(lintCol, 0), sRequired(lintCol, 1), sRequired(lintCol, 2), lintRowCount, tblErrorLog)
+                                End If
+                            Next
+
+                            If blnCAItem Then
+                                For lintCol = 0 To sCARequired.GetUpperBound(0)
+                                    If blnValid Then
+                                        blnValid = pf_ValidateRequiredCell(.Rows(lintRowCount), sCARequired(lintCol, 0), sCARequired(lintCol, 1), sCARequired(lintCol, 2), lintRowCount, tblErrorLog)
+                                    End If
+                                Next
+                                If blnValid Then
+                                    If Not IsDate(.Rows(lintRowCount).Item("DatePurchase")) Then
+                                        ps_ImportExcelValidation(tblErrorLog, "Q", CStr(lintRowCount + 1), CStr(21), "", "", "")
+                                        blnValid = False
+                                    End If
+                                End If
+                            End If
+
+                            For lintCol = 0 To sNumeric.GetUpperBound(0)
+                                If blnValid Then
+                                    sValue = clsExtended.IsDBStrNull(.Rows(lintRowCount).Item(sNumeric(lintCol, 1))).Trim
+                                    If sValue <> "" Then
+                                        If Not IsNumeric(sValue) Then
+                                            ps_ImportExcelValidation(tblErrorLog, sNumeric(lintCol, 0), CStr(lintRowCount + 1), CStr(3), "", "", "")
+                                            blnValid = False
+                                        ElseIf CDbl(sValue) < 0 Then
+                                            ps_ImportExcelValidation(tblErrorLog, sNumeric(lintCol, 0), CStr(lintRowCount + 1), CStr(22), "", "", "")
+                                            blnValid = False
+                                        ElseIf sNumeric(lintCol, 1) = "DepreciationRate" And CDbl(sValue) > 100 Then
+                                            ps_ImportExcelValidation(tblErrorLog, sNumeric(lintCol, 0), CStr(lintRowCount + 1), CStr(24), "", "", "")
+                                            blnValid = False
+                                        End If
+                                    End If
+                                End If
+                            Next
+
+                            For lintCol = 0 To sYesNo.GetUpperBound(0)
+                                If blnValid Then
+                                    sValue = clsExtended.IsDBStrNull(.Rows(lintRowCount).Item(sYesNo(lintCol, 1))).Trim
+                                    If sValue <> "" And sValue.ToUpper <> "Y" Then
+                                        ps_ImportExcelValidation(tblErrorLog, sYesNo(lintCol, 0), CStr(lintRowCount + 1), CStr(18), "", "", "")
+                                        blnValid = False
+                                    End If
+                                End If
+                            Next
+
+                            If Not blnValid Then
+                                pf_ImportARCAItemExcelValidation = False
+                            End If
+                        Next
+                    End With
+                End If
+            End With
+        Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, False)
+            pf_ImportARCAItemExcelValidation = False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A code or description cell must be filled and must not start with a space. Logs the error and
+    ''' returns False otherwise.
+    ''' </summary>
+    Private Function pf_ValidateRequiredCell(ByRef drRow As DataRow, ByRef sColumnIndex As String, ByRef sColumnName As String, ByRef sControlDesc As String, ByRef lintRowCount As Integer, ByRef tblErrorLog As DataTable) As Boolean
+        Dim sValue As String = clsExtended.IsDBStrNull(drRow.Item(sColumnName))
+        If sValue.Trim.Length = 0 Then
+            ps_ImportExcelValidation(tblErrorLog, sColumnIndex, CStr(lintRowCount + 1), CStr(0), sControlDesc, "", "")
+            Return False
+        End If
+        If sValue.StartsWith(" ") Then
+            ps_ImportExcelValidation(tblErrorLog, sColumnIndex, CStr(lintRowCount + 1), CStr(4), sControlDesc, "", "")
+            Return False
+        End If
+        Return True
+    End Function
 #End Region
 
 End Class
