@@ -3,7 +3,6 @@ Imports FMergeControl.FMerge_TabControl
 Imports FMergeControl.FMerge_ComboBox
 Imports FMergeControl.FMerge_Spread
 Imports FMergeControl.FMerge_Spreadsheet
-Imports FMergeControl.FMerge_NumberBox
 Imports Microsoft.Office.Interop
 Imports FMergeControl.FMerge_Spread.FPSpreadADO.fpSpread
 Imports FMergeControl.FMerge_Spread.SharedSheetFunctions
