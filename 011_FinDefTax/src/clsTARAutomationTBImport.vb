@@ -749,7 +749,7 @@ Public Class clsTARAutomationTBImport
             'Check Excel file format.'
             Dim strWSRecord_Location As String = strExcelFile
             Dim sExcelTempName As String = "bjFgIbNcMdEvRbGkEjbbdbkbkb1" 'Temporary report file name
-            Dim sSplitFilePath As String() = strWSRecord_Location.Split("\")
+            Dim sSplitFilePath As String() = strWSRecord_Location.Split("\"c, "/"c)
             Dim sExcelRecordFileName As String = sSplitFilePath(sSplitFilePath.Length - 1)
 
             strWSRecord_Location = "" 'Reset

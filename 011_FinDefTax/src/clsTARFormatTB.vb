@@ -488,7 +488,7 @@ Public Class clsTARFormatTB
                 ' A workbook opened from a web location has an http path and is saved in place
                 ' instead of being written to the export folder.
                 If xlWorkBook.Path.Contains("http") = False Then
-                    xlWorkBook.SaveAs(strNewExportLocation, , , , , , Microsoft.Office.Interop.Excel.XlSaveAsAccessMode.xlNoChange)
+                    NewWBk.SaveAs(strNewExportLocation, , , , , , Microsoft.Office.Interop.Excel.XlSaveAsAccessMode.xlNoChange)
                 Else
                     xlWorkBook.Save()
                 End If
