@@ -92,20 +92,19 @@ Public Class clsGenerateTemplate
 
 
     ''' <summary>
-    ''' Creates a missing folder and grants Everyone read access. Returns False only if creating the
-    ''' folder or changing its access throws.
+    ''' Creates a missing folder and grants Everyone read access. Returns False only if the folder
+    ''' could not be made (its access rule is Windows-only; the folder serves without it).
     ''' </summary>
     Public Function CheckFolderExists(ByVal sDBPath As String)
         If System.IO.Directory.Exists(sDBPath) = False Then
             Try
                 System.IO.Directory.CreateDirectory(sDBPath)
-                ' If this throws, the folder has already been created but False is returned.
                 AddDirectorySecurity(sDBPath, "Everyone", Security.AccessControl.FileSystemRights.Read, Security.AccessControl.AccessControlType.Allow)
                 CheckFolderExists = True
             Catch e As Exception
                 Dim errorMessage As String
                 errorMessage = e.ToString()
-                CheckFolderExists = False
+                CheckFolderExists = System.IO.Directory.Exists(sDBPath)
             End Try
         Else
             CheckFolderExists = True

@@ -217,7 +217,8 @@ Public Class clsExport
                 Dim strMsg As System.Exception
                 strMsg = ex
                 Str = strMsg.ToString
-                Return False
+                ' The folder stays made when only its access rule fails (folder ACLs are Windows-only).
+                Return System.IO.Directory.Exists(sDBPath)
             End Try
         Else
             Return True

@@ -1,0 +1,84 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Backup (T_Export, clsExport) and restore (T_Import, clsImport) as the user runs them: the company's file
+''' written to the chosen folder, read back as a new company (company selection sets T_Import.CreateNewCo).
+''' </summary>
+<Collection("Tools")>
+Public Class BackupRestoreTests
+    Private ReadOnly dbTools As ToolsDatabase
+
+    Public Sub New(ByVal dbFixture As ToolsDatabase)
+        dbTools = dbFixture
+        dbTools.LogIn()
+    End Sub
+
+    ''' <summary>The file a backup of the current company writes to a new folder, with a password when one is given.</summary>
+    Private Function Backup(ByVal sPassword As String) As String
+        Dim sFolder As String = Path.Combine(dbTools.Folder, Guid.NewGuid.ToString("N"))
+        Using scrExport As New ScreenSteps(New FinDefTax.T_Export)
+            scrExport.Type("txtLocation", sFolder)
+            If sPassword <> "" Then
+                scrExport.Field(Of CheckBox)("chkSetPassword").Checked = True
+                scrExport.Type("txtPassword", sPassword)
+                scrExport.Type("txtConfirm", sPassword)
+            End If
+            ' The toolbar's Export button (after the rights and network checks) runs clsExport.ExportData.
+            scrExport.Run(Sub() Call New FinDefTax.clsExport().ExportData(CType(scrExport.Form, FinDefTax.T_Export)))
+            Assert.Equal({"The export has been completed."}, scrExport.Messages.ToArray)
+        End Using
+        Return Directory.GetFiles(sFolder, "*.xml").Single
+    End Function
+
+    Private Function Restore(ByVal sFile As String, ByVal sPassword As String) As String()
+        FinDefTax.T_Import.CreateNewCo = True
+        Using scrImport As New ScreenSteps(New FinDefTax.T_Import)
+            scrImport.Type("txtLocation", sFile)
+            scrImport.Type("txtPassword", sPassword)
+            scrImport.Click("btnRestore")
+            Return scrImport.Messages.ToArray
+        End Using
+    End Function
+
+    Private Function Rows(ByVal sSQL As String, ByVal sCompanyID As String) As String()
+        Return dbTools.Database.Query(sSQL.Replace("@CompanyID", sCompanyID)).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(o) Convert.ToString(o)))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub BackupRestoredAsNewCompanyGivesTheSameRows()
+        Dim sFile As String = Backup("")
+        Assert.StartsWith("Tools Co-2026-", Path.GetFileName(sFile))
+
+        Dim sMessages() As String = Restore(sFile, "")
+
+        Assert.Equal({"The import has been completed."}, sMessages)
+        Dim sNewCompanyID As String = CStr(BaseDatabase.ProgramGlobal("gCompanyID"))
+        Assert.NotEqual(dbTools.CompanyID, sNewCompanyID)
+        For Each sSQL As String In {"SELECT CompanyName, CurrentYear FROM M_CompanyProfile WHERE CompanyID = @CompanyID", _
+                                    "SELECT FiscalYear, FiscalMonth, StartDate, EndDate FROM M_Period WHERE CompanyID = @CompanyID ORDER BY FiscalYear, StartDate", _
+                                    "SELECT I.Code, I.Description, S.Code, M.Code, B.Code FROM M_AR_AssetItem I INNER JOIN M_AR_SubCategory S ON S.Fin_AR_SubCategory_Code = I.Fin_AR_SubCategory_Code " & _
+                                    "INNER JOIN M_AR_MainCategory M ON M.Fin_AR_MainCategory_Code = S.Fin_AR_MainCategory_Code INNER JOIN M_AR_BizSource B ON B.Fin_AR_BizSource_Code = I.Fin_AR_BizSource_Code " & _
+                                    "WHERE I.CompanyID = @CompanyID AND S.CompanyID = @CompanyID AND M.CompanyID = @CompanyID AND B.CompanyID = @CompanyID ORDER BY I.Code"}
+            Assert.Equal(Rows(sSQL, dbTools.CompanyID), Rows(sSQL, sNewCompanyID))
+        Next
+        Assert.Equal(2, Rows("SELECT Code FROM M_AR_AssetItem WHERE CompanyID = @CompanyID", sNewCompanyID).Length)
+        ' The new company is listed for the user at company selection.
+        Assert.Single(Rows("SELECT CompanyId FROM M_UserGroup_Access WHERE CompanyId = @CompanyID AND LoginId = 2", sNewCompanyID))
+    End Sub
+
+    <Fact>
+    Public Sub EncryptedBackupRefusesAWrongPassword()
+        Dim sFile As String = Backup("secret")
+        Assert.DoesNotContain("Tools Co", File.ReadAllText(sFile))
+        Dim iCompanies As Integer = dbTools.Database.Query("SELECT CompanyID FROM M_CompanyProfile").Rows.Count
+
+        Assert.Equal({"The password of the backup file is wrong."}, Restore(sFile, "wrong"))
+        Assert.Equal(iCompanies, dbTools.Database.Query("SELECT CompanyID FROM M_CompanyProfile").Rows.Count)
+
+        dbTools.LogIn()
+        Assert.Equal({"The import has been completed."}, Restore(sFile, "secret"))
+        Assert.Equal(iCompanies + 1, dbTools.Database.Query("SELECT CompanyID FROM M_CompanyProfile").Rows.Count)
+    End Sub
+End Class
