@@ -277,7 +277,7 @@ Public Class clsBalancingAllowanceCharges
                     inForm.cmbPeriod.SelectedValue = .Rows(0)("FiscalMonth")
                     inForm.cmbFinancialYear.SelectedValue = .Rows(0)("FiscalYear")
                     ' A NULL date shows today's date in the picker.
-                    inForm.dtDateOfAcquisition.Text = IIf(Not IsDBNull(.Rows(0)("DateOfAcquisition")), .Rows(0)("DateOfAcquisition"), DateTime.Now)
+                    inForm.dtDateOfAcquisition.Value = IIf(Not IsDBNull(.Rows(0)("DateOfAcquisition")), .Rows(0)("DateOfAcquisition"), DateTime.Now)
 
                     'fixed bug bAL-032 - Value of balancing allow/charge not cleared and automatically duplicate in form, 4 may 2011
                     inForm.cmbItemDesc.Text = .Rows(0)("Description")
@@ -403,7 +403,7 @@ Public Class clsBalancingAllowanceCharges
                 If .Rows.Count > 0 Then
                     inForm.cmbCatOfAsset.SelectedValue = .Rows(0)("SubCategoryID")
                     inForm.cmbFinancialYear.SelectedValue = .Rows(0)("FiscalYear")
-                    inForm.dtDateOfAcquisition.Text = IIf(Not IsDBNull(.Rows(0)("DateOfAcquisition")), .Rows(0)("DateOfAcquisition"), DateTime.Now)
+                    inForm.dtDateOfAcquisition.Value = IIf(Not IsDBNull(.Rows(0)("DateOfAcquisition")), .Rows(0)("DateOfAcquisition"), DateTime.Now)
                     inForm.cmbItemDesc.Text = .Rows(0)("Description")
                     inForm.chkClawback.Checked = .Rows(0)("Clawback")
 
@@ -472,7 +472,7 @@ Public Class clsBalancingAllowanceCharges
                     inForm.txtNonQualiCapitalAllowance.Text = 0
                     inForm.txtNonQualiBABC.Text = 0
 
-                    inForm.dtDateOfAcquisition.Text = Date.Now
+                    inForm.dtDateOfAcquisition.Value = Date.Now
                     inForm.txtFinLeaseCA.Text = 0
                 End If
             End With
@@ -485,7 +485,7 @@ Public Class clsBalancingAllowanceCharges
     ''' argument is not used. With CountVisible = 1 the description is ignored. Otherwise it must
     ''' match.
     ''' </summary>
-    Sub CheckTransIDSelectPeriod(ByRef inForm As Trx_BalancingAllowanceCharges, ByRef sSubCat As String, ByVal sFPeriod As String, Optional ByVal Description As String = "")
+    Sub CheckTransIDSelectPeriod(ByRef inForm As Trx_BalancingAllowanceCharges, ByVal sSubCat As String, ByVal sFPeriod As String, Optional ByVal Description As String = "")
         Dim sSQLCmd As String
         Dim DS As DataSet
         Dim Desc As String 'SRS A21 Clawback Description Change - 1st April 2011
@@ -1255,7 +1255,7 @@ Public Class clsBalancingAllowanceCharges
     ''' presence rather than counting transactions. Example: 2 main rows and 4 matching detail rows
     ''' give "8".
     ''' </summary>
-    Public Function gf_CheckRow(ByRef inForm As Trx_BalancingAllowanceCharges, ByRef sSubCat As String, ByVal sFPeriod As String) As String
+    Public Function gf_CheckRow(ByRef inForm As Trx_BalancingAllowanceCharges, ByVal sSubCat As String, ByVal sFPeriod As String) As String
 
         Dim DS As DataSet
         Dim sSQLCmd As String

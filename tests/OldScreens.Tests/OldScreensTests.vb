@@ -1,0 +1,130 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' The old-generation screens the program reaches: the disposal screen the work-flow wizard opens
+''' (Trx_BalancingAllowanceCharges with clsBalancingAllowanceCharges) and the qualifying / non-qualifying
+''' master's depreciation by percentage (M_QualifyingAndNon with M_Percent).
+''' </summary>
+Public Class OldScreensTests
+    Implements IDisposable
+
+    Private ReadOnly dbOld As New BaseDatabase
+
+    ''' <summary>
+    ''' The base database with what the patch program leaves before these screens run (its audit-trail table and previous-year
+    ''' procedure), one company by period (the twelve periods of 2026), one main category with its
+    ''' sub-category; the program's globals point at them.
+    ''' </summary>
+    Public Sub New()
+        Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
+        dbOld.Query(rm.GetString("Movement_prevFiscalYear"))
+        dbOld.Query(rm.GetString("Sys_Audit_Trial"))
+        BaseDatabase.ProgramGlobal("gCompanyID") = "1"
+        BaseDatabase.ProgramGlobal("gCurrentYear") = "2026"
+        BaseDatabase.ProgramGlobal("gTransactionYearType") = "PERIOD"
+        BaseDatabase.ProgramGlobal("gLoginName") = "ADMIN"
+        BaseDatabase.ProgramGlobal("gDepValue1") = 1.0
+        BaseDatabase.ProgramGlobal("gDepValue2") = 1.0
+        BaseDatabase.ProgramGlobal("gDepAsset") = True
+        BaseDatabase.ProgramGlobal("gDepDisposal") = False
+        FinDefTax.clsData.UserGroupId = 2
+        FinDefTax.clsError.resourcesError.InitializeResources()
+        BaseDatabase.ProgramGlobal("gclsError") = New FinDefTax.clsError
+
+        dbOld.Query("INSERT INTO M_CompanyProfile (CompanyName, CurrentYear, ParameterID, CAValue1, CAValue2, DepValue1, DepValue2, DepAsset, DepDisposal) " &
+                    "VALUES ('Old Screens Sdn Bhd', '2026', 'PERIOD', 1, 1, 1, 1, 1, 0)")
+        dbOld.Query("INSERT INTO M_Year (CompanyID, FiscalYear) VALUES (1, '2026')")
+        For intMonth As Integer = 1 To 12
+            dbOld.Query(String.Format("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (1, '2026', '{0}', '{1}', '{2:yyyy-MM-dd}', '{3:yyyy-MM-dd}')",
+                                      intMonth, (intMonth + 2) \ 3, New Date(2026, intMonth, 1), New Date(2026, intMonth, 1).AddMonths(1).AddDays(-1)))
+        Next
+        dbOld.Query("INSERT INTO M_MainCategory (CompanyID, Description) VALUES (1, 'Plant and machinery')")
+        dbOld.Query("INSERT INTO M_SubCategory (CompanyID, CategoryID, Description, TypeOfFinancingCode, DepreciationRatePercentage, DepreciationRateDenominator, " &
+                    "DepreciationRateNumerator, ThresholdAmount, UseThreshold, RestrictCarryForward, NetBookValueRestriction, NetBookValueRestrictionType, NetBookValueRestrictionAmt) " &
+                    "VALUES (1, 1, 'Machinery', 'FINTYPE1', 10, 0, 0, 0, 0, 0, 0, '', 0)")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        dbOld.Dispose()
+    End Sub
+
+    Private Shared Sub Click(ByVal scr As Screen, ByVal sStrip As String, ByVal sButton As String)
+        scr.Run(Sub()
+                    CType(scr.Control(sStrip), ToolStrip).Items(sButton).PerformClick()
+                    Application.DoEvents()
+                End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub Disposal_BalancingChargeLimitedToAllowancesGiven_SavedIntoTheMovement()
+        Using scr As New Screen(New FinDefTax.Trx_BalancingAllowanceCharges)
+            scr.Run(Sub() CType(scr.Control("tabBalanceAllowanceCharges"), TabControl).SelectedIndex = 1)
+            scr.Run(Sub() CType(scr.Control("cmbCatOfAsset"), ComboBox).SelectedIndex = 0)
+            scr.Run(Sub() CType(scr.Control("cmbPeriod"), ComboBox).SelectedValue = "3")
+            scr.Type("cmbItemDesc", "Lathe")
+            ' Cost 1,000 with 400 depreciated; tax written down value 600, so 400 of allowances given.
+            scr.Type("txtQualiCost", "1000")
+            scr.Type("txtQualiAccDepreciation", "400")
+            scr.Type("txtQualiNotional", "0")
+            scr.Type("txtQualiTWDV", "600")
+            ' Sold for 1,200: 600 over the written down value, charged only up to the 400 given.
+            scr.Type("txtQualiDisposal", "1200")
+            scr.Press("txtQualiAccDepreciation_Validated")
+            Assert.Equal(400D, scr.Amount("txtQualiCapitalAllowance"))
+            Assert.Equal(400D, scr.Amount("txtBABC"))
+            Assert.Equal(600D, scr.Amount("txtQualiGainLoss"))
+            ' Sold for 900: a balancing charge of 300.
+            scr.Type("txtQualiDisposal", "900")
+            scr.Press("txtQualiAccDepreciation_Validated")
+            Assert.Equal(300D, scr.Amount("txtBABC"))
+
+            Click(scr, "tsBalAllChanges", "SaveToolStripButton")
+            Assert.Empty(scr.Messages)
+        End Using
+
+        Dim dtDetail As DataTable = dbOld.Query("SELECT DisposalProceed, Cost, TWDV FROM Trx_BalanceAllowanceCharges_Details WHERE FiscalMonth = '3' AND DataType = 'QUALIFYING'")
+        Assert.Equal(900D, CDec(dtDetail.Rows(0)("DisposalProceed")))
+        Dim dtMovement As DataTable = dbOld.Query("SELECT CodeType, Disposal FROM M_QualifyingAndNon_Main WHERE FiscalMonth = '3' AND DataType = 'QUALIFYING' ORDER BY CodeType")
+        Assert.Equal({"AP", "CSR"}, dtMovement.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CodeType"))).ToArray)
+        Assert.Equal({400D, 1000D}, dtMovement.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("Disposal"))).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub QualifyingAndNon_DepreciationAtTheSubCategoryPercentage_SpreadOverThePeriods()
+        Using scr As New Screen(New FinDefTax.M_QualifyingAndNon)
+            scr.Run(Sub() CType(scr.Control("tabQualifyingAndNon"), TabControl).SelectedIndex = 1)
+            scr.Run(Sub() CType(scr.Control("cmbPeriod"), ComboBox).SelectedValue = "1")
+            scr.Type("txtQualiACAdditions", "12000")
+            scr.Type("txtNonQualiACAdditions", "2400")
+            scr.Press("txtQualiACBalCF_Validated")
+            scr.Press("txtNonQualiACBalCF_Validated")
+            Assert.Equal(12000D, scr.Amount("txtQualiACBalCF"))
+
+            ' "Compute Depreciation" offers the sub-category's 10 %; Compute takes it: a year's 10 % of the
+            ' cost carried forward, one twelfth of it in this period.
+            Dim tmrDialog As New Timer With {.Interval = 100}
+            AddHandler tmrDialog.Tick, Sub()
+                                           For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+                                               If frmOpen.Name = "M_Percent" Then
+                                                   tmrDialog.Stop()
+                                                   CType(frmOpen.Controls.Find("btnCompute", True)(0), Button).PerformClick()
+                                               End If
+                                           Next
+                                       End Sub
+            tmrDialog.Start()
+            CType(scr.Control("btnQualiPercent"), Button).PerformClick()
+            tmrDialog.Dispose()
+            Assert.Equal(100D, scr.Amount("txtQualiDepAdditions"))
+            Assert.Equal(20D, scr.Amount("txtNonQualiDepAdditions"))
+            Assert.Equal(100D, scr.Amount("txtQualiDepBalCF"))
+
+            Click(scr, "tsQualifyingAndNon", "SaveToolStripButton")
+            Assert.Empty(scr.Messages)
+        End Using
+
+        Dim dtSaved As DataTable = dbOld.Query("SELECT DataType, Addition FROM M_QualifyingAndNon_Main WHERE FiscalMonth = '1' AND CodeType = 'AP' ORDER BY DataType")
+        Assert.Equal({20D, 100D}, dtSaved.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("Addition"))).ToArray)
+    End Sub
+End Class
