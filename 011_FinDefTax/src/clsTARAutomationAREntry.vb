@@ -2444,34 +2444,34 @@ Public Class clsTARAutomationAREntry
             dtExportMain.Columns.Clear()
 
             With dtExportMain
-                .Columns.Add("AssetItemCode", Type.GetType("System.String"))
-                .Columns.Add("AssetItem", Type.GetType("System.String"))
-                .Columns.Add("CAItemCode", Type.GetType("System.String"))
-                .Columns.Add("CAItem", Type.GetType("System.String"))
+                .Columns.Add("AssetItemCode", Type.GetType("System.String")).Caption = "Asset Item Code"
+                .Columns.Add("AssetItem", Type.GetType("System.String")).Caption = "Asset Item Description"
+                .Columns.Add("CAItemCode", Type.GetType("System.String")).Caption = "CA Item Code"
+                .Columns.Add("CAItem", Type.GetType("System.String")).Caption = "CA Item Description"
 
-                .Columns.Add("CSRHistAdjTotal", Type.GetType("System.Decimal"))
-                .Columns.Add("CSRQualiHistoricalAdjustment", Type.GetType("System.Decimal"))
-                .Columns.Add("CSRNonQualiHistoricalAdjustment", Type.GetType("System.Decimal"))
+                .Columns.Add("CSRHistAdjTotal", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Historical Adj_(Total)"
+                .Columns.Add("CSRQualiHistoricalAdjustment", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Historical Adj_(Qualifying)"
+                .Columns.Add("CSRNonQualiHistoricalAdjustment", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Historical Adj_(Non-Qualifying)"
 
-                .Columns.Add("CSRAdditionTotal", Type.GetType("System.Decimal"))
-                .Columns.Add("CSRQualiAddition", Type.GetType("System.Decimal"))
-                .Columns.Add("CSRNonQualiAddition", Type.GetType("System.Decimal"))
+                .Columns.Add("CSRAdditionTotal", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Additions_(Total)"
+                .Columns.Add("CSRQualiAddition", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Additions_(Qualifying)"
+                .Columns.Add("CSRNonQualiAddition", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Additions_(Non-Qualifying)"
 
-                .Columns.Add("CSRAdjImpairmentTotal", Type.GetType("System.Decimal"))
-                .Columns.Add("CSRQualiAdjImpairment", Type.GetType("System.Decimal"))
-                .Columns.Add("CSRNonQualiAdjImpairment", Type.GetType("System.Decimal"))
+                .Columns.Add("CSRAdjImpairmentTotal", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Adj/ (Impairment)_(Total)"
+                .Columns.Add("CSRQualiAdjImpairment", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Adj/ (Impairment)_(Qualifying)"
+                .Columns.Add("CSRNonQualiAdjImpairment", Type.GetType("System.Decimal")).Caption = "At Cost/Valuation - Adj/ (Impairment)_(Non-Qualifying)"
 
-                .Columns.Add("APHistAdjTotal", Type.GetType("System.Decimal"))
-                .Columns.Add("APQualiHistoricalAdjustment", Type.GetType("System.Decimal"))
-                .Columns.Add("APNonQualiHistoricalAdjustment", Type.GetType("System.Decimal"))
+                .Columns.Add("APHistAdjTotal", Type.GetType("System.Decimal")).Caption = "Acc Depn - Historical Adj_(Total)"
+                .Columns.Add("APQualiHistoricalAdjustment", Type.GetType("System.Decimal")).Caption = "Acc Depn - Historical Adj_(Qualifying)"
+                .Columns.Add("APNonQualiHistoricalAdjustment", Type.GetType("System.Decimal")).Caption = "Acc Depn - Historical Adj_(Non-Qualifying)"
 
-                .Columns.Add("APAdditionTotal", Type.GetType("System.Decimal"))
-                .Columns.Add("APQualiAddition", Type.GetType("System.Decimal"))
-                .Columns.Add("APNonQualiAddition", Type.GetType("System.Decimal"))
+                .Columns.Add("APAdditionTotal", Type.GetType("System.Decimal")).Caption = "Acc Depn - Additions_(Total)"
+                .Columns.Add("APQualiAddition", Type.GetType("System.Decimal")).Caption = "Acc Depn - Additions_(Qualifying)"
+                .Columns.Add("APNonQualiAddition", Type.GetType("System.Decimal")).Caption = "Acc Depn - Additions_(Non-Qualifying)"
 
-                .Columns.Add("APNonQualiAdjImpairment", Type.GetType("System.Decimal"))
-                .Columns.Add("ExpenditureHistAdj", Type.GetType("System.Decimal"))
-                .Columns.Add("ResidualHistAdj", Type.GetType("System.Decimal"))
+                .Columns.Add("APNonQualiAdjImpairment", Type.GetType("System.Decimal")).Caption = "Acc Depn - Adj/ (Impairment)_(Non-Qualifying)"
+                .Columns.Add("ExpenditureHistAdj", Type.GetType("System.Decimal")).Caption = "Qualifying Expenditure Historical Adj"
+                .Columns.Add("ResidualHistAdj", Type.GetType("System.Decimal")).Caption = "Residual Expenditure Historical Adj"
             End With
 
         Catch ex As Exception

@@ -117,34 +117,34 @@ Partial Public Class clsTARAutomationARItem
             dtExportMain.Columns.Clear()
 
             With dtExportMain
-                .Columns.Add("AssetTypeCode", System.Type.GetType("System.String"))
-                .Columns.Add("AssetType", System.Type.GetType("System.String"))
-                .Columns.Add("MainCatCode", System.Type.GetType("System.String"))
-                .Columns.Add("MainCat", System.Type.GetType("System.String"))
-                .Columns.Add("SubCatCode", System.Type.GetType("System.String"))
-                .Columns.Add("SubCat", System.Type.GetType("System.String"))
-                .Columns.Add("AssetItemCode", System.Type.GetType("System.String"))
-                .Columns.Add("AssetItem", System.Type.GetType("System.String"))
-                .Columns.Add("CAItemCode", System.Type.GetType("System.String"))
-                .Columns.Add("CAItem", System.Type.GetType("System.String"))
-                .Columns.Add("BizSourceCode", System.Type.GetType("System.String"))
-                .Columns.Add("BizSource", System.Type.GetType("System.String"))
-                .Columns.Add("LocationCode", System.Type.GetType("System.String"))
-                .Columns.Add("Location", System.Type.GetType("System.String"))
-                .Columns.Add("DepartmentCode", System.Type.GetType("System.String"))
-                .Columns.Add("Department", System.Type.GetType("System.String"))
-                .Columns.Add("DatePurchase", System.Type.GetType("System.String"))
-                .Columns.Add("CAClassCode", System.Type.GetType("System.String"))
-                .Columns.Add("CAClass", System.Type.GetType("System.String"))
-                .Columns.Add("DepreciationRate", System.Type.GetType("System.Decimal"))
-                .Columns.Add("Numerator", System.Type.GetType("System.Decimal"))
-                .Columns.Add("Denominator", System.Type.GetType("System.Decimal"))
-                .Columns.Add("TypeofFinancing", System.Type.GetType("System.Decimal"))
-                .Columns.Add("ThresholdAmount", System.Type.GetType("System.Decimal"))
-                .Columns.Add("UseThreshold", System.Type.GetType("System.String"))
-                .Columns.Add("RestrictCarryForward", System.Type.GetType("System.String"))
-                .Columns.Add("NetBookValueRestrictionType", System.Type.GetType("System.String"))
-                .Columns.Add("NetBookValueRestrictionAmt", System.Type.GetType("System.Decimal"))
+                .Columns.Add("AssetTypeCode", System.Type.GetType("System.String")).Caption = "Asset Type Code"
+                .Columns.Add("AssetType", System.Type.GetType("System.String")).Caption = "Asset Type Description"
+                .Columns.Add("MainCatCode", System.Type.GetType("System.String")).Caption = "Main Category Code"
+                .Columns.Add("MainCat", System.Type.GetType("System.String")).Caption = "Main Category Description"
+                .Columns.Add("SubCatCode", System.Type.GetType("System.String")).Caption = "Sub Category Code"
+                .Columns.Add("SubCat", System.Type.GetType("System.String")).Caption = "Sub Category Description"
+                .Columns.Add("AssetItemCode", System.Type.GetType("System.String")).Caption = "Asset Item Code"
+                .Columns.Add("AssetItem", System.Type.GetType("System.String")).Caption = "Asset Item Description"
+                .Columns.Add("CAItemCode", System.Type.GetType("System.String")).Caption = "CA Item Code"
+                .Columns.Add("CAItem", System.Type.GetType("System.String")).Caption = "CA Item Description"
+                .Columns.Add("BizSourceCode", System.Type.GetType("System.String")).Caption = "Biz Source Code"
+                .Columns.Add("BizSource", System.Type.GetType("System.String")).Caption = "Biz Source Description"
+                .Columns.Add("LocationCode", System.Type.GetType("System.String")).Caption = "Location Code"
+                .Columns.Add("Location", System.Type.GetType("System.String")).Caption = "Location Description"
+                .Columns.Add("DepartmentCode", System.Type.GetType("System.String")).Caption = "Department Code"
+                .Columns.Add("Department", System.Type.GetType("System.String")).Caption = "Department Description"
+                .Columns.Add("DatePurchase", System.Type.GetType("System.String")).Caption = "Date of Purchase"
+                .Columns.Add("CAClassCode", System.Type.GetType("System.String")).Caption = "CA Class Code"
+                .Columns.Add("CAClass", System.Type.GetType("System.String")).Caption = "CA Class Description"
+                .Columns.Add("DepreciationRate", System.Type.GetType("System.Decimal")).Caption = "Depreciation Rate (%)"
+                .Columns.Add("Numerator", System.Type.GetType("System.Decimal")).Caption = "Depreciation Rate (1) -Numerator"
+                .Columns.Add("Denominator", System.Type.GetType("System.Decimal")).Caption = "Depreciation Rate (2) - Denominator"
+                .Columns.Add("TypeofFinancing", System.Type.GetType("System.Decimal")).Caption = "Type of Financing"
+                .Columns.Add("ThresholdAmount", System.Type.GetType("System.Decimal")).Caption = "Threshold Amount"
+                .Columns.Add("UseThreshold", System.Type.GetType("System.String")).Caption = "Use Threshold for Depreciation"
+                .Columns.Add("RestrictCarryForward", System.Type.GetType("System.String")).Caption = "Restrict Balance Carry Forward by Threshold"
+                .Columns.Add("NetBookValueRestrictionType", System.Type.GetType("System.String")).Caption = "Minimum Net Book Value Restriction"
+                .Columns.Add("NetBookValueRestrictionAmt", System.Type.GetType("System.Decimal")).Caption = "Minimum Net Book Value"
             End With
 
         Catch ex As Exception

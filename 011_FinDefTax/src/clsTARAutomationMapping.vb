@@ -1618,15 +1618,15 @@ Public Class clsTARAutomationMapping
             dtExportDepart.Columns.Clear()
 
             With dtExportMain
-                .Columns.Add("TBCode", Type.GetType("System.String"))
-                .Columns.Add("TBDesc", Type.GetType("System.String"))
-                .Columns.Add("AccType", Type.GetType("System.String"))
-                .Columns.Add("AccCat", Type.GetType("System.String"))
-                .Columns.Add("ExpCode", Type.GetType("System.String"))
-                .Columns.Add("ExpDesc", Type.GetType("System.String"))
-                .Columns.Add("BizSource", Type.GetType("System.String"))
-                .Columns.Add("Location", Type.GetType("System.String"))
-                .Columns.Add("Department", Type.GetType("System.String"))
+                .Columns.Add("TBCode", Type.GetType("System.String")).Caption = "TB Code"
+                .Columns.Add("TBDesc", Type.GetType("System.String")).Caption = "TB Description"
+                .Columns.Add("AccType", Type.GetType("System.String")).Caption = "Acc Type"
+                .Columns.Add("AccCat", Type.GetType("System.String")).Caption = "Acc Category"
+                .Columns.Add("ExpCode", Type.GetType("System.String")).Caption = "Exp Code"
+                .Columns.Add("ExpDesc", Type.GetType("System.String")).Caption = "Exp Description"
+                .Columns.Add("BizSource", Type.GetType("System.String")).Caption = "Business Source"
+                .Columns.Add("Location", Type.GetType("System.String")).Caption = "Location"
+                .Columns.Add("Department", Type.GetType("System.String")).Caption = "Department"
             End With
 
             With dtExportAccType
