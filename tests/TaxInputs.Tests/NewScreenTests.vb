@@ -154,4 +154,22 @@ Public Class NewScreenTests
         End Using
         Assert.Equal({"CA-PC-A"}, db.Query("SELECT Code FROM M_AR_CAItem WHERE Code LIKE 'CA-PC-%'").Rows.Cast(Of DataRow).Select(Function(dr) CStr(dr(0))).ToArray)
     End Sub
+
+    <Fact>
+    Public Sub EveryTaxScreen_OnTheMenu_IsMadeByItsNameAsTheMenuMakesIt()
+        Dim sScreens() As String = {"Trx_AR_PLBeforeTax", "Trx_AR_NonDeductExpensesPD", "Trx_AR_NonDeductExpensesTD", "Trx_AR_DeferredIncomeTD",
+            "Trx_AR_ExpenditureUnrealizedGain", "Trx_AR_DoubleDeductNonTaxPD", "Trx_AR_NonBusinessIncome", "Trx_AR_BusinessLoss", "Trx_AR_PioneerLoss",
+            "Trx_AR_ExemPioneerIn", "Trx_AR_GroupRelief", "Trx_AR_IndustrialAdjustmentAllowance", "Trx_AR_InvestmentTaxAllowance",
+            "Trx_AR_ReinvestmentAllowance", "Trx_AR_IndustrialAdjAllowance_Deduct", "Trx_AR_InvestmentTaxAllowance_Deduct",
+            "Trx_AR_ReinvestmentAllowance_Deduct", "Trx_AR_CurrentTax_LiabilitiesAsset_Open", "Trx_AR_PaymentCurrentTax",
+            "Trx_AR_UnderOverProvCurrentTax", "Trx_AR_UnderOverProvDeferTax", "Trx_AR_DefferedTaxAssetsNotRecog",
+            "T_AR_BatchDeleteAssetRegister", "T_AR_BatchDeleteCAItem", "M_UserLoginTool"}
+        For Each sScreen As String In sScreens
+            ' Each has its menu row, and clsData.ShowForm makes the form from the row's code.
+            Assert.Equal(1, db.Query("SELECT Code FROM M_Menu WHERE Code = '" & sScreen & "' AND Form = 'True'").Rows.Count)
+            Using frm As Windows.Forms.Form = CType(AppDomain.CurrentDomain.CreateInstanceAndUnwrap("FinDefTax", "FinDefTax." & sScreen), Windows.Forms.Form)
+                Assert.Equal(sScreen, frm.Name)
+            End Using
+        Next
+    End Sub
 End Class
