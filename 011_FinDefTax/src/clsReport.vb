@@ -161,8 +161,8 @@ Public Class clsReport
                     Params.Add(New SqlParameter("@sFromItemDesc", inForm.Controls.Find("cmbItemDescription1", True)(0).Text))
                     Params.Add(New SqlParameter("@sToItemDesc", inForm.Controls.Find("cmbItemDescription2", True)(0).Text))
                 Case Else
-                    ' Section 108, tax written down and the incentive summaries: one procedure each.
-                    sProcedure = "Finproc_" & inForm.Name
+                    ' Section 108, tax written down and the incentive summaries: Rpt_X(Summary) runs Finproc_Rpt_X.
+                    sProcedure = "Finproc_" & inForm.Name.Replace("Summary", "")
                     sReportName = inForm.Text
                     sReportPath = inForm.Name & ".rdlc"
             End Select
