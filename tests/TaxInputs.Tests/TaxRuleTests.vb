@@ -100,11 +100,14 @@ Public Class TaxRuleTests
             Assert.Equal(125000D, scr.Amount("txtCurrentYrProvision"))
             Assert.Equal(3000D, scr.Amount("txtUnderProvision"))
             Assert.Equal(-50000D, scr.Amount("txtPaymentRecovery"))
-            Assert.Equal(1000D + 125000D + 3000D - 50000D, scr.Amount("txtBalCF"))
+            ' Brought forward: what the other tests of this class entered for earlier periods of the source.
+            Dim decBF As Decimal = scr.Amount("txtBF")
+            Assert.Equal(decBF + 1000D + 125000D + 3000D - 50000D, scr.Amount("txtBalCF"))
             SaveNew(scr)
-            ' Period 10 brings forward the opening amount, the under provision and the payment.
+            ' Period 10 brings forward period 9's balance carried forward.
             Choose(scr, "10", "2")
-            Assert.Equal(1000D + 3000D - 50000D, scr.Amount("txtBF"))
+            Assert.Equal(decBF + 1000D + 125000D + 3000D - 50000D, scr.Amount("txtBF"))
+            Assert.Equal(0D, scr.Amount("txtCurrentYrProvision"))
         End Using
     End Sub
 

@@ -15,45 +15,75 @@ AS
 BEGIN
     SET NOCOUNT ON
     DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
-    SET @CompanyID = CAST(@sCompanyID AS int)
     DECLARE @CA numeric(22, 7), @Incentive numeric(22, 7), @Chargeable numeric(22, 7), @Band numeric(22, 7), @BandRate numeric(22, 7), @AboveRate numeric(22, 7)
-    -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
-    -- deductions / non-taxable income and the non-business income taken out of it.
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SET @AdjIncome = @PL + @NDE - @DD - @NBI
-    -- Chargeable income: statutory income after capital allowances and the incentives utilised, and non-business income.
-    SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_IndustrialAdjustmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SET @Chargeable = @AdjIncome - @CA - @Incentive
-    SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_InvestmentTaxAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SET @Chargeable = @Chargeable - @Incentive
-    SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_ReinvestmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SET @Chargeable = @Chargeable - @Incentive
-    IF @Chargeable < 0
-        SET @Chargeable = 0.0
-    SET @Chargeable = @Chargeable + @NBI
-    -- Tax on it at the year's rates: the first band at its rate, the rest at the rate above it.
-    SELECT @Band = ISNULL(ToChargeableIncome, 0), @BandRate = ISNULL(FromTaxRate, 0), @AboveRate = ISNULL(AboveTaxRate, 0)
-      FROM M_TaxRate WHERE CompanyID = @CompanyID AND FiscalYear = @sYear
-    SET @Band = ISNULL(@Band, 0)
-    SET @BandRate = ISNULL(@BandRate, 0)
-    SET @AboveRate = ISNULL(@AboveRate, 0)
-    IF @Chargeable <= @Band
-        SET @nCurrentProvision = @Chargeable * @BandRate / 100.0
-    ELSE
-        SET @nCurrentProvision = @Band * @BandRate / 100.0 + (@Chargeable - @Band) * @AboveRate / 100.0
-    -- No AR table holds tax deducted at source: nothing is set against the liability for it.
-    SET @nTaxAtSource = 0.0
-    -- Payments reduce the liability, recoveries (negative payments) raise it.
-    SELECT @nPaymentRecovery = -ISNULL(SUM(Amount), 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @nUnderOver = ISNULL(SUM(Amount), 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    -- Brought forward: the opening amounts, under / over provisions and payments of every earlier period.
-    SELECT @nBalanceBF = ISNULL(SUM(Amount), 0) FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
-    SELECT @Incentive = ISNULL(SUM(Amount), 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
-    SET @nBalanceBF = @nBalanceBF + @Incentive
-    SELECT @Incentive = ISNULL(SUM(Amount), 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
-    SET @nBalanceBF = @nBalanceBF - @Incentive
+    DECLARE @Open numeric(22, 7), @Y nvarchar(20), @M nvarchar(20), @NextY nvarchar(20), @NextM nvarchar(20), @Last int
+    SET @CompanyID = CAST(@sCompanyID AS int)
+    SET @nBalanceBF = 0.0
+    SET @Last = 0
+    SET @Y = NULL
+    -- Period by period from the company's first: every earlier period's closing balance is brought
+    -- forward; the last pass is the period asked for.
+    WHILE 1 = 1
+    BEGIN
+        SET @NextY = NULL
+        SELECT TOP 1 @NextY = FiscalYear, @NextM = FiscalMonth FROM M_Period
+         WHERE CompanyID = @CompanyID
+           AND (@Y IS NULL OR CAST(FiscalYear AS int) > CAST(@Y AS int) OR (FiscalYear = @Y AND CAST(FiscalMonth AS int) > CAST(@M AS int)))
+           AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+         ORDER BY CAST(FiscalYear AS int), CAST(FiscalMonth AS int)
+        IF @NextY IS NULL
+        BEGIN
+            SET @Last = 1
+            SET @Y = @sYear
+            SET @M = @sPeriod
+        END
+        ELSE
+        BEGIN
+            SET @Y = @NextY
+            SET @M = @NextM
+        END
+
+        -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
+        -- deductions / non-taxable income and the non-business income taken out of it.
+        SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @AdjIncome = @PL + @NDE - @DD - @NBI
+        -- Chargeable income: statutory income after capital allowances and the incentives utilised, and non-business income.
+        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_IndustrialAdjustmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @Chargeable = @AdjIncome - @CA - @Incentive
+        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_InvestmentTaxAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @Chargeable = @Chargeable - @Incentive
+        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_ReinvestmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @Chargeable = @Chargeable - @Incentive
+        IF @Chargeable < 0
+            SET @Chargeable = 0.0
+        SET @Chargeable = @Chargeable + @NBI
+        -- Tax on it at the year's rates: the first band at its rate, the rest at the rate above it.
+        SET @Band = NULL
+        SELECT @Band = ISNULL(ToChargeableIncome, 0), @BandRate = ISNULL(FromTaxRate, 0), @AboveRate = ISNULL(AboveTaxRate, 0)
+          FROM M_TaxRate WHERE CompanyID = @CompanyID AND FiscalYear = @Y
+        IF @Band IS NULL
+        BEGIN
+            SET @Band = 0.0
+            SET @BandRate = 0.0
+            SET @AboveRate = 0.0
+        END
+        IF @Chargeable <= @Band
+            SET @nCurrentProvision = @Chargeable * @BandRate / 100.0
+        ELSE
+            SET @nCurrentProvision = @Band * @BandRate / 100.0 + (@Chargeable - @Band) * @AboveRate / 100.0
+        -- No AR table holds tax deducted at source: nothing is set against the liability for it.
+        SET @nTaxAtSource = 0.0
+        -- Payments reduce the liability, recoveries (negative payments) raise it.
+        SELECT @nPaymentRecovery = -ISNULL(SUM(Amount), 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @nUnderOver = ISNULL(SUM(Amount), 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        IF @Last = 1
+            BREAK
+        -- An earlier period: its opening adjustment and its movements are brought forward.
+        SELECT @Open = ISNULL(SUM(Amount), 0) FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SET @nBalanceBF = @nBalanceBF + @Open + @nCurrentProvision + @nTaxAtSource + @nPaymentRecovery + @nUnderOver
+    END
 END
