@@ -112,26 +112,34 @@ Public Class TaxRuleTests
     End Sub
 
     <Fact>
-    Public Sub ExemptedPioneerIncome_IsTheExemptShareOfTheAdjustedIncomeAndNothingOfALoss()
+    Public Sub ExemptedPioneerIncome_IsTheExemptShareOfTheAdjustedIncomeAndALossGoesToThePioneerLosses()
         db.Execute("UPDATE M_AR_BizSource SET PioneerStatus = 1 WHERE Fin_AR_BizSource_Code = 2")
-        EnterProfit("11", "250000")
-        EnterProfit("12", "-40000")
+        EnterProfit("11", "-40000")
+        EnterProfit("12", "250000")
         Using scr As New Screen(New FinDefTax.Trx_AR_ExemPioneerIn)
+            ' A loss leaves nothing to exempt.
             Choose(scr, "11", "2")
+            Assert.Equal(0D, scr.Amount("txtAdjustedIncome"))
+            Assert.Equal(0D, scr.Amount("txtStatutoryPioneerIncome"))
+
+            Choose(scr, "12", "2")
             Fill(scr, "txtPercentageExempted", "70")
             Assert.Equal(250000D, scr.Amount("txtAdjustedIncome"))
             Assert.Equal(175000D, scr.Amount("txtStatutoryPioneerIncome"))
             Fill(scr, "txtUtilisationPioneerTotal", "-20000")
             Assert.Equal(155000D, scr.Amount("txtExemptedPioneerIncome"))
-
-            Choose(scr, "12", "2")
-            Assert.Equal(0D, scr.Amount("txtAdjustedIncome"))
-            Assert.Equal(0D, scr.Amount("txtStatutoryPioneerIncome"))
+            SaveNew(scr)
+            Assert.Empty(scr.Messages)
         End Using
-        ' The loss of period 12 is the pioneer loss of the period.
+        ' Period 11's loss is its pioneer loss, brought forward to period 12, where 20,000 of it is used.
         Using scr As New Screen(New FinDefTax.Trx_AR_PioneerLoss)
-            Choose(scr, "12", "2")
+            Choose(scr, "11", "2")
             Assert.Equal(40000D, scr.Amount("txtAdjustedLoss"))
+            Choose(scr, "12", "2")
+            Assert.Equal(0D, scr.Amount("txtAdjustedLoss"))
+            Assert.Equal(40000D, scr.Amount("txtBalanceBF"))
+            Assert.Equal(-20000D, scr.Amount("txtOffsetPioneer"))
+            Assert.Equal(20000D, scr.Amount("txtBalanceCF"))
         End Using
     End Sub
 End Class
