@@ -34,7 +34,7 @@ Public Class clsAuditTeam
     ''' Intialize form 
     ''' </summary>
     ''' <returns>Boolean value describle this function is succeed or not</returns>
-    Overloads Function gf_IntializeForm(ByRef inForm As M_AuditTeam) As Boolean
+    Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Try
             ' Inner join: a member whose AuditorPosition has no row in M_SystemParameter does not
             ' appear in the grid.
@@ -118,7 +118,7 @@ Public Class clsAuditTeam
         End Try
     End Function
 
-    Overloads Function gf_SaveRecord(ByRef inForm As M_AuditTeam, ByRef sAuditTeamCode As String) As Boolean
+    Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sAuditTeamCode As String) As Boolean
         Dim paramCompanyID As SqlParameter
         Dim paramAuditorName As SqlParameter
         Dim paramAuditTeamInitial As SqlParameter
@@ -226,7 +226,7 @@ Public Class clsAuditTeam
     ''' <summary>
     ''' Retrieve Data For A Specific Record
     ''' </summary>
-    Overloads Function gf_RetrieveRecord(ByRef inForm As M_AuditTeam, ByRef sAuditTeamCode As String) As Boolean
+    Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sAuditTeamCode As String) As Boolean
         Try
 
 
@@ -250,7 +250,7 @@ Public Class clsAuditTeam
         End Try
     End Function
 
-    Overloads Function gf_Validate(ByRef inForm As M_AuditTeam) As Boolean
+    Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
             mdiMain.ErrorProvider.Clear()

@@ -24,7 +24,7 @@ Public Class clsBusinessLosses
 
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As FinDefTax.Trx_BusinessLosses) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Try
             Dim dsData As System.Data.DataSet
             ' One grid row per period of the current year, except period 99. The forfeited amount
@@ -112,7 +112,7 @@ Public Class clsBusinessLosses
             gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Function
-    Public Overloads Function gf_SaveRecord(ByRef inForm As FinDefTax.Trx_BusinessLosses, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sYear As String) As Boolean
         Try
             Dim sAction As String = ""
             Dim pCompanyID, pFiscalYear, pFiscalMonth, pCode, pDescription As SqlParameter
@@ -182,7 +182,7 @@ Public Class clsBusinessLosses
             gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Function
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As FinDefTax.Trx_BusinessLosses, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
         Try
 
             Dim pCompanyID, pYear, pPeriod As SqlParameter
@@ -261,7 +261,7 @@ Public Class clsBusinessLosses
 
         End Try
     End Function
-    Public Overloads Function gf_Validate(ByRef inForm As FinDefTax.Trx_BusinessLosses) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
             mdiMain.ErrorProvider.Clear()
@@ -281,7 +281,7 @@ Public Class clsBusinessLosses
     ''' If the highest already equals the maximum period, the combo stays on it. If no row exists,
     ''' the combo is left unchanged.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As FinDefTax.Trx_BusinessLosses)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim dsData As DataSet
         Dim sMax, CurrMonth, sNext As String
 
@@ -313,7 +313,7 @@ Public Class clsBusinessLosses
         End Try
     End Sub
 
-    Public Function gf_CheckData(ByRef inForm As FinDefTax.Trx_BusinessLosses, ByRef sYear As String, ByRef sPeriod As String) As String
+    Public Function gf_CheckData(ByRef inForm As Object, ByRef sYear As String, ByRef sPeriod As String) As String
 
         Dim dsData As DataSet
         Dim sSQL As String

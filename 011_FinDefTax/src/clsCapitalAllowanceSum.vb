@@ -33,7 +33,7 @@ Public Class clsCapitalAllowanceSum
     ''' Loads the saved periods of the current year into the grid, fills the year and period combos,
     ''' then computes net adjusted income.
     ''' </summary>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_CapitalAllowanceSum) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim dsCapitalAllowance As DataSet
 
@@ -152,7 +152,7 @@ Public Class clsCapitalAllowanceSum
     ''' Inserts or updates the summary row for the company, the current year and the selected
     ''' period, depending on whether a row already exists.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_CapitalAllowanceSum) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object) As Boolean
         Dim dsCapitalAllowance As DataSet
         Dim prmHistoricalAdjustment As SqlParameter
         Dim prmNetBalancingAllowance As SqlParameter
@@ -254,7 +254,7 @@ Public Class clsCapitalAllowanceSum
     ''' <summary>
     ''' Loads one period's figures from the summary procedure into the form's text boxes.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_CapitalAllowanceSum, ByRef sFiscalMonth As String, Optional ByVal sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sFiscalMonth As String, Optional ByVal sRetType As String = "") As Boolean
 
         Dim prmFiscalMonth As SqlParameter
         Dim prmFiscalYear As SqlParameter
@@ -357,7 +357,7 @@ Public Class clsCapitalAllowanceSum
     ''' Starts as True, so only a negative manual forfeited amount makes the check fail. The error
     ''' is shown on the main window's ErrorProvider against that box.
     ''' </summary>
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_CapitalAllowanceSum) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
 
@@ -382,7 +382,7 @@ Public Class clsCapitalAllowanceSum
     ''' Has no Try of its own, so a failure here is caught by the calling method's handler. A NULL
     ''' output is shown as "0".
     ''' </summary>
-    Private Sub getNetAdjustedIncome(ByRef inform As Trx_CapitalAllowanceSum)
+    Private Sub getNetAdjustedIncome(ByRef inform As Object)
 
         Dim prmCompanyID As New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
         Dim prmYear As New SqlParameter("@sYear", SqlDbType.NVarChar, 20)
@@ -415,7 +415,7 @@ Public Class clsCapitalAllowanceSum
     ''' Fills the brought-forward and allowance totals for the selected year and period, then the
     ''' sums of earlier periods. Each NULL output is shown as "0".
     ''' </summary>
-    Function gf_RetrievePeriodSum(ByRef inForm As Trx_CapitalAllowanceSum) As Boolean
+    Function gf_RetrievePeriodSum(ByRef inForm As Object) As Boolean
 
         Try
 
@@ -488,7 +488,7 @@ Public Class clsCapitalAllowanceSum
 
     End Function
 
-    Private Function gf_RetrieveSum(ByRef inForm As Trx_CapitalAllowanceSum) As Boolean
+    Private Function gf_RetrieveSum(ByRef inForm As Object) As Boolean
         Dim dsSumCapitalAllowance As DataSet
         Try
 
@@ -522,7 +522,7 @@ Public Class clsCapitalAllowanceSum
     ''' Chooses the period to show after a save, based on the highest period already saved for the
     ''' current year.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_CapitalAllowanceSum)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
 
         Dim dsMonth As DataSet
         Dim strMaxMonth As String
@@ -575,7 +575,7 @@ Public Class clsCapitalAllowanceSum
     ''' Returns how many rows exist for the period in the current year. It returns 0 on error or
     ''' when sFiscalMonth is Nothing, because a DBNull comparison matches no row.
     ''' </summary>
-    Public Function gf_CheckRow(ByRef inForm As Trx_CapitalAllowanceSum, ByRef sFiscalMonth As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sFiscalMonth As String) As Integer
         Dim dsCapitalAllowance As DataSet
         Try
 

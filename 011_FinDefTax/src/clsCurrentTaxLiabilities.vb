@@ -29,7 +29,7 @@ Public Class clsCurrentTaxLiabilities
 
 #Region " Intialize Form "
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As FinDefTax.Trx_CurrentTaxLiabilities) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Try
             Dim dsOption As DataSet
@@ -128,7 +128,7 @@ Public Class clsCurrentTaxLiabilities
 
 #Region " Save Data "
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As FinDefTax.Trx_CurrentTaxLiabilities, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sYear As String) As Boolean
         '**Declare
         Dim dsOption As DataSet
         Dim prmCompanyID As SqlParameter
@@ -189,7 +189,7 @@ Public Class clsCurrentTaxLiabilities
 
 #Region " Retrieve Data "
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As FinDefTax.Trx_CurrentTaxLiabilities, _
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, _
     ByRef sYear As String, ByRef sPeriod As Integer, Optional ByRef sRetType As String = "") As Boolean
         Dim dsOption As DataSet
         Dim prmCompanyID As SqlClient.SqlParameter
@@ -289,7 +289,7 @@ Public Class clsCurrentTaxLiabilities
 
 #Region " Validate "
 
-    Public Overloads Function gf_Validate(ByRef inForm As FinDefTax.Trx_CurrentTaxLiabilities) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
 
         Try
             ' No rules are checked here, so this validation always passes.
@@ -303,7 +303,7 @@ Public Class clsCurrentTaxLiabilities
 #End Region
 
 #Region "Retrieve Next Period"
-    Private Sub retrieveNextPeriod(ByRef inform As FinDefTax.Trx_CurrentTaxLiabilities)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim dsOption As DataSet
         Dim sCurrYearMaxPeriod As String
         Dim sDBMaxPeriod As String
@@ -342,7 +342,7 @@ Public Class clsCurrentTaxLiabilities
     ''' Returns the matching row count as a string, and "0" when nothing matches or the query fails.
     ''' Callers treat "0" as a new record.
     ''' </summary>
-    Public Function gf_CheckData(ByRef inForm As FinDefTax.Trx_CurrentTaxLiabilities, ByRef sYear As String, ByRef sPeriod As String) As String
+    Public Function gf_CheckData(ByRef inForm As Object, ByRef sYear As String, ByRef sPeriod As String) As String
         'check whether new or update
         Dim sStatus As String
         Dim dsOption As DataSet

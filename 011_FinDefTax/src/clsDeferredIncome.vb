@@ -22,7 +22,7 @@ Public Class clsDeferredIncome
     Public Overrides Function gf_Validate() As Boolean
 
     End Function
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_DeferredIncome) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
             mdiMain.ErrorProvider.Clear()
@@ -42,7 +42,7 @@ Public Class clsDeferredIncome
         End Try
     End Function
 
-    Overloads Function gf_IntializeForm(ByRef inForm As Trx_DeferredIncome) As Boolean
+    Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim rsTemp As DataSet
         'Load the Dgrid
@@ -105,7 +105,7 @@ Public Class clsDeferredIncome
 
 
     End Function
-    Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_DeferredIncome, ByRef AccCode As Integer, ByRef sMonth As String, Optional ByRef sRetType As String = "") As Boolean
+    Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef AccCode As Integer, ByRef sMonth As String, Optional ByRef sRetType As String = "") As Boolean
         Try
 
             Dim rsTemp As DataSet
@@ -123,8 +123,8 @@ Public Class clsDeferredIncome
                 inForm.cmbItemDesc.SelectedValue = rsTable.Rows(0)("AccCode")
                 inForm.cmbFinancialYear.SelectedValue = rsTable.Rows(0)("FiscalYear")
                 inForm.cmbPeriod.SelectedValue = rsTable.Rows(0)("FiscalMonth")
-                inForm.txtHistoricalAdj.Text = FormatNumber(rsTable.Rows(0)("HistoricalAdjustment"), 0, , , )
-                inForm.txtClosing.Text = FormatNumber(rsTable.Rows(0)("ClosingBalance"), 0, , , )
+                inForm.txtHistoricalAdj.Text = Strings.FormatNumber(rsTable.Rows(0)("HistoricalAdjustment"), 0, , , )
+                inForm.txtClosing.Text = Strings.FormatNumber(rsTable.Rows(0)("ClosingBalance"), 0, , , )
             Else
                 inForm.txtClosing.Text = 0
                 inForm.txtHistoricalAdj.Text = 0
@@ -166,7 +166,7 @@ Public Class clsDeferredIncome
             End If
             rsTable = Nothing
             inForm.txtBalanceBF.Text = CDbl(dBalanceBF)
-            inForm.txtMovement.Text = FormatNumber(CDbl(inForm.txtClosing.Text) - CDbl(inForm.txtHistoricalAdj.Text) - CDbl(inForm.txtBalanceBF.Text), 0, , , )
+            inForm.txtMovement.Text = Strings.FormatNumber(CDbl(inForm.txtClosing.Text) - CDbl(inForm.txtHistoricalAdj.Text) - CDbl(inForm.txtBalanceBF.Text), 0, , , )
 
 
         Catch myException As Exception
@@ -174,7 +174,7 @@ Public Class clsDeferredIncome
         End Try
 
     End Function
-    Overloads Function gf_SaveRecord(ByRef inForm As Trx_DeferredIncome, ByRef AccCode As String) As Boolean
+    Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef AccCode As String) As Boolean
         Dim rsTemp As DataSet
 
         Dim finParam As SqlParameter
@@ -281,7 +281,7 @@ Public Class clsDeferredIncome
     End Function
 
 
-    Overloads Function gf_DeleteRecord(ByRef inForm As Trx_DeferredIncome) As Boolean
+    Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
 
         Dim OriginalDeferredIncome As String
         Dim CompanyId As SqlParameter
@@ -317,7 +317,7 @@ Public Class clsDeferredIncome
 
     End Function
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_DeferredIncome)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim rsTemp As DataSet
         Dim rsTable As DataTable
         Dim MaxPeriod As String
@@ -355,7 +355,7 @@ Public Class clsDeferredIncome
         End Try
     End Sub
 
-    Function gf_CheckAccCode(ByRef inForm As Trx_DeferredIncome, ByRef AccCode As Integer, ByRef sMonth As String) As Object
+    Function gf_CheckAccCode(ByRef inForm As Object, ByRef AccCode As Integer, ByRef sMonth As String) As Object
         Try
 
             Dim accCD As String = ""
@@ -377,7 +377,7 @@ Public Class clsDeferredIncome
 
     End Function
 
-    Function gf_CheckAccCodeChanged(ByRef inForm As Trx_DeferredIncome) As String
+    Function gf_CheckAccCodeChanged(ByRef inForm As Object) As String
         Try
 
             Dim accCD As String = ""

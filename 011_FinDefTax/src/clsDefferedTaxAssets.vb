@@ -22,7 +22,7 @@ Public Class clsDefferedTaxAssets
 
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_DefferedTaxAssets) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Try
             Dim ds As DataSet
             Dim sSQL As String
@@ -65,7 +65,7 @@ Public Class clsDefferedTaxAssets
         End Try
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_DefferedTaxAssets, ByRef sMonthID As String, Optional ByVal sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sMonthID As String, Optional ByVal sRetType As String = "") As Boolean
         Try
             Dim sprmCompanyID As New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
             Dim sprmYear As New SqlParameter("@sYear", SqlDbType.NVarChar, 20)
@@ -105,7 +105,7 @@ Public Class clsDefferedTaxAssets
         End Try
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_DefferedTaxAssets, ByRef MonthID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef MonthID As String) As Boolean
         Dim dstemp As DataSet
 
         Dim sProcName As String
@@ -146,7 +146,7 @@ Public Class clsDefferedTaxAssets
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_DefferedTaxAssets) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
         Dim sprmCompanyID As New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
         Dim sprmYear As New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
         Dim sprmMonth As New SqlParameter("@FiscalMonth", SqlDbType.Int)
@@ -167,7 +167,7 @@ Public Class clsDefferedTaxAssets
         gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, sprmCompanyID, sprmYear, sprmMonth)
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_DefferedTaxAssets) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
 
@@ -176,7 +176,7 @@ Public Class clsDefferedTaxAssets
         End Try
     End Function
 
-    Private Sub InitializeValue(ByRef inForm As Trx_DefferedTaxAssets)
+    Private Sub InitializeValue(ByRef inForm As Object)
         inForm.txtBalBF.Text = "0"
         inForm.txtHistoricalAdjustment.Text = "0"
         inForm.txtBFCurrent.Text = "0"
@@ -186,7 +186,7 @@ Public Class clsDefferedTaxAssets
         inForm.txtGroupTot2.Text = "0"
     End Sub
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_DefferedTaxAssets)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim sSql As DataSet
         Dim sMaxPeriod As String
         Dim sQuerySQL As Object
@@ -216,7 +216,7 @@ Public Class clsDefferedTaxAssets
         End Try
     End Sub
 
-    Public Function gf_CheckRow(ByRef inForm As Trx_DefferedTaxAssets, ByRef sMonthID As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sMonthID As String) As Integer
         Try
             Dim ds As DataSet
             Dim sSQL As String

@@ -30,7 +30,7 @@ Public Class clsDoubleDeductNonTax
     Public Overrides Function gf_Validate() As Boolean
 
     End Function
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         'Created: 04 Nov 2005
         'Purpose: Validate the value key in
 
@@ -49,7 +49,7 @@ Public Class clsDoubleDeductNonTax
             gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Function
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         'Created: 07 Nov 2005
         'Purpose: To intialize form
 
@@ -116,7 +116,7 @@ Public Class clsDoubleDeductNonTax
     ''' already exists for the same item, year and period, it deletes that row, writes the audit
     ''' entry, and then inserts the new row. AccCode is ByRef; "0" stands for a new item.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_DoubleDeductNonTax, ByRef AccCode As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef AccCode As String) As Boolean
 
 
         Dim RsRet As Data.DataSet
@@ -212,7 +212,7 @@ Public Class clsDoubleDeductNonTax
     ''' <summary>
     ''' Writes the audit entry before deleting. If the audit insert fails, nothing is deleted.
     ''' </summary>
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_DoubleDeductNonTax) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
 
         Try
             Dim sFinCode As String
@@ -249,7 +249,7 @@ Public Class clsDoubleDeductNonTax
     ''' With sRetType "NextPeriod", moves the period combo to the next unsaved period first. sMonth
     ''' is then taken from that new selection, so the query uses the moved period.
     ''' </summary>
-    Public Function gf_RetrieveRecordPeriodChanged(ByRef inForm As Trx_DoubleDeductNonTax, ByRef sFYear As String, ByRef sMonth As String, ByRef AccCode As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Function gf_RetrieveRecordPeriodChanged(ByRef inForm As Object, ByRef sFYear As String, ByRef sMonth As String, ByRef AccCode As String, Optional ByRef sRetType As String = "") As Boolean
         Dim RsRet As Data.DataSet
         Dim sSQL As String
         Dim ObjDataTable As Data.DataTable
@@ -288,7 +288,7 @@ Public Class clsDoubleDeductNonTax
     ''' example, saved periods 1 to 4 give 5. If the highest saved period is already the year's last
     ''' one, it stays there. With no saved rows, the current selection is kept.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_DoubleDeductNonTax)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim V_YearMaxPeriod, V_strMonth, V_strNewMonth As String
         Dim query As Object
         Dim RsRet As Data.DataSet
@@ -328,7 +328,7 @@ Public Class clsDoubleDeductNonTax
     ''' Returns the account code as a string when the item has a row for this year and month.
     ''' Otherwise, or on error, it returns "".
     ''' </summary>
-    Public Function gf_CheckAccCode(ByRef inForm As Trx_DoubleDeductNonTax, ByRef AccCode As Integer, ByRef sMonth As String) As String
+    Public Function gf_CheckAccCode(ByRef inForm As Object, ByRef AccCode As Integer, ByRef sMonth As String) As String
 
         Dim sSQL As String
         Dim RsRet As DataSet
@@ -361,7 +361,7 @@ Public Class clsDoubleDeductNonTax
     ''' Looks up the account by its typed description, not its code, within the current year, the
     ''' selected period and GroupType "C". Returns 0 when nothing matches or on error.
     ''' </summary>
-    Public Function gf_CheckAccCodeChanged(ByRef inForm As Trx_DoubleDeductNonTax) As Integer
+    Public Function gf_CheckAccCodeChanged(ByRef inForm As Object) As Integer
         Dim RsRet As Data.DataSet
         Dim sSQL, sDescription As String
         Dim ObjDataTable As Data.DataTable

@@ -34,7 +34,7 @@ Public Class clsEquityComponent
     ''' Fills the report form's From/To item lists and period list for the current company and year.
     ''' It also hides the period picker when transactions are kept by year.
     ''' </summary>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Rpt_EquityMovement) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Dim sSQL As String
         Dim DS As DataSet
 
@@ -103,7 +103,7 @@ Public Class clsEquityComponent
     ''' only the grid and the item list, and keeps the year, period, income component and statutory
     ''' rate as they are.
     ''' </summary>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_EquityComponent, Optional ByRef bUpdateDesc As Boolean = False) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object, Optional ByRef bUpdateDesc As Boolean = False) As Boolean
         Dim sSQL As String
         Dim ds As DataSet
 
@@ -248,7 +248,7 @@ Public Class clsEquityComponent
     ''' <summary>
     ''' Removes the record for the selected period and item in the current year.
     ''' </summary>
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_EquityComponent) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
         Dim sSPName As String
         Dim sCompanyID As SqlParameter
         Dim sFiscalMonth As SqlParameter
@@ -293,7 +293,7 @@ Public Class clsEquityComponent
     ''' uses cmbItemDesc.Text and cmbPeriod. Callers pass the same item and period that the form
     ''' shows.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_EquityComponent, ByRef sItemDescription As String, ByRef sFiscalMonth As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sItemDescription As String, ByRef sFiscalMonth As String) As Boolean
         Dim sSPName As String
         Dim sRetType As String
         Dim ds As DataSet
@@ -405,7 +405,7 @@ Public Class clsEquityComponent
     ''' With sRetType = "NextPeriod", the period first moves on, and the new period is written back
     ''' into sFiscalMonth.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_EquityComponent, ByRef sItemDescription As String, ByRef sFiscalMonth As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sItemDescription As String, ByRef sFiscalMonth As String, Optional ByRef sRetType As String = "") As Boolean
         Dim SparItemDescription As SqlParameter
         Dim SparFiscalMonth As SqlParameter
         Dim SparFiscalYear As SqlParameter
@@ -577,7 +577,7 @@ Public Class clsEquityComponent
     ''' Every check runs, so each failing field gets its own error mark. A blank item description,
     ''' or a rate outside 0–100 inclusive, gives False.
     ''' </summary>
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_EquityComponent) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
             With inForm
@@ -605,7 +605,7 @@ Public Class clsEquityComponent
     ''' Builds the movement report for the selected item range and period. Only RptType "Details"
     ''' gives the detail layout; any other value gives the summary.
     ''' </summary>
-    Public Function gf_LoadReport(ByRef inForm As Rpt_EquityMovement, ByRef RptType As String) As Boolean
+    Public Function gf_LoadReport(ByRef inForm As Object, ByRef RptType As String) As Boolean
         Dim SparYear As SqlParameter
         Dim SparPeriod As SqlParameter
         Dim SparCompanyID As SqlParameter
@@ -669,7 +669,7 @@ Public Class clsEquityComponent
     ''' highest period is already the year's last, it stays there. Example: saved up to 5 of 12
     ''' selects 6; saved up to 12 stays at 12. With nothing saved, the period is left unchanged.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_EquityComponent)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim ds As DataSet
         Dim sSQL As String
         Dim sMaxPeriod As String
@@ -721,7 +721,7 @@ Public Class clsEquityComponent
     ''' Returns how many main rows the item has in the current year, across all periods. Returns 0
     ''' when there are none or when the lookup fails.
     ''' </summary>
-    Public Function gf_CheckGroupType(ByRef inForm As Trx_EquityComponent, ByRef sItemDescription As String, ByRef sFiscalMonth As String) As Integer
+    Public Function gf_CheckGroupType(ByRef inForm As Object, ByRef sItemDescription As String, ByRef sFiscalMonth As String) As Integer
         Dim iCount As Integer
         Dim ds As DataSet
         Dim sSQL As String
@@ -764,7 +764,7 @@ Public Class clsEquityComponent
     ''' Resets every entry and result box to 0, including txtTotIncomeCom, which nothing else in
     ''' this class sets.
     ''' </summary>
-    Private Sub InitializeData(ByRef inForm As Trx_EquityComponent)
+    Private Sub InitializeData(ByRef inForm As Object)
 
         With inForm
             .txtPrevTaxRate.Text = CStr(0)
@@ -804,7 +804,7 @@ Public Class clsEquityComponent
     ''' Shows the historical adjustment and rate change boxes only for period 1. In YEAR mode, the
     ''' HA amount and rate change are always shown.
     ''' </summary>
-    Public Sub DisableHistoricalAdj(ByVal inform As Trx_EquityComponent)
+    Public Sub DisableHistoricalAdj(ByVal inform As Object)
         ' While the combo is being bound, SelectedValue can be the DataRowView itself rather than
         ' a period, so nothing is changed until a real value is set.
         If inform.cmbPeriod.SelectedValue.ToString.Equals("System.Data.DataRowView") Then

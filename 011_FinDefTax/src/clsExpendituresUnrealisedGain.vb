@@ -26,7 +26,7 @@ Public Class clsExpendituresUnrealisedGain
     Public Overrides Function gf_Validate() As Boolean
 
     End Function
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_ExpendituresUnrealisedGain) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
 
@@ -46,7 +46,7 @@ Public Class clsExpendituresUnrealisedGain
             gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Function
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_ExpendituresUnrealisedGain) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Dim dsView As DataSet
         Dim sSQL As String
         sSQL = "SELECT B.Description, A.* FROM Trx_ExpendituresUnrealizedGain A WITH (NOLOCK) " &
@@ -100,7 +100,7 @@ Public Class clsExpendituresUnrealisedGain
         inForm.cmbItemDesc.ValueMember = dsView.Tables(0).Columns(0).ToString
 
     End Function
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_ExpendituresUnrealisedGain, ByRef AccCode As Integer, ByVal sMonth As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef AccCode As Integer, ByVal sMonth As String, Optional ByRef sRetType As String = "") As Boolean
 
         Dim dsView As DataSet
         Dim sSQL As String
@@ -170,7 +170,7 @@ Public Class clsExpendituresUnrealisedGain
         End Try
 
     End Function
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_ExpendituresUnrealisedGain, ByRef AccCode As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef AccCode As String) As Boolean
 
         Dim dsView As DataSet
         Dim prmCompanyID, prmDescription, prmAccCodeRtn, prmGroupType As SqlParameter
@@ -265,7 +265,7 @@ Public Class clsExpendituresUnrealisedGain
             New SqlParameter() {prmCID, prmFiscalYear, prmFiscalMonth, prmAccCode, prmHistoricalAdj, prmClosingBal, Nothing})
 
     End Function
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_ExpendituresUnrealisedGain) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
 
         Dim prmAccCode, prmCID, prmFiscalYear, prmFiscalMonth As SqlParameter
         Dim sSQL As String
@@ -300,7 +300,7 @@ Public Class clsExpendituresUnrealisedGain
 
     End Function
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_ExpendituresUnrealisedGain)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim dsView As DataSet
         Dim sSQL As Object
         Dim sCurrentPeriod, sNextPeriod As String
@@ -330,7 +330,7 @@ Public Class clsExpendituresUnrealisedGain
 
     End Sub
 
-    Public Function gf_CheckAccCode(ByRef inForm As Trx_ExpendituresUnrealisedGain, ByRef AccCode As Integer, ByVal sMonth As String) As String
+    Public Function gf_CheckAccCode(ByRef inForm As Object, ByRef AccCode As Integer, ByVal sMonth As String) As String
         Dim sCode As String = ""
         Dim dsView As DataSet
 
@@ -349,7 +349,7 @@ Public Class clsExpendituresUnrealisedGain
         End Try
         Return sCode
     End Function
-    Public Function gf_CheckAccCodeChanged(ByRef inForm As Trx_ExpendituresUnrealisedGain) As String
+    Public Function gf_CheckAccCodeChanged(ByRef inForm As Object) As String
         Dim sCode As String = "0"
         Dim dsView As DataSet
         Dim sSQL As String

@@ -38,7 +38,7 @@ Public Class clsFinanceLeaseCreditor
     ''' Binds the grid and, unless only the description list is refreshed, the year, period, main
     ''' and sub category combos, all limited to FINTYPE3 sub categories.
     ''' </summary>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As M_FinanceLeaseCreditor, Optional ByRef bUpdateDesc As Boolean = False) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object, Optional ByRef bUpdateDesc As Boolean = False) As Boolean
         Try
             Dim dsGridview As DataSet
             Dim strselectCommand As String
@@ -139,7 +139,7 @@ Public Class clsFinanceLeaseCreditor
     ''' Fills the report filters. The main categories here are ordered by ID, while the entry form
     ''' orders them by description.
     ''' </summary>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Rpt_FinanceLeaseCreditor) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Try
             clsCloseButtonRemove.Disable(inForm)
             Dim dsCombobox As DataSet
@@ -264,7 +264,7 @@ Public Class clsFinanceLeaseCreditor
     ''' Writes the four rows of one record through the insert or update procedure, after writing the
     ''' audit entry.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As M_FinanceLeaseCreditor, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String) As Boolean
         Try
             Dim dsSave As DataSet
             Dim sp_Parameter_ItemDescription As SqlParameter
@@ -373,7 +373,7 @@ Public Class clsFinanceLeaseCreditor
     ''' <summary>
     ''' Dispatches on sRetrieveType. Any other value does nothing.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As M_FinanceLeaseCreditor, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String, ByRef sRetrieveType As String, Optional ByVal sNextPeriod As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String, ByRef sRetrieveType As String, Optional ByVal sNextPeriod As String = "") As Boolean
         Try
             If sRetrieveType = "FormData" Then
                 retrieveFormRecord(inForm, sItemDesc, sSubCategory, sFiscalMonth, sNextPeriod)
@@ -397,7 +397,7 @@ Public Class clsFinanceLeaseCreditor
     ''' Loads the balances brought forward, the stored amounts and the balances carried forward for
     ''' one item, sub category and period.
     ''' </summary>
-    Private Sub retrieveFormRecord(ByRef inForm As M_FinanceLeaseCreditor, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String, ByRef sRetType As String)
+    Private Sub retrieveFormRecord(ByRef inForm As Object, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String, ByRef sRetType As String)
         Try
             Dim dsForm As DataSet
             Dim dTableForm As DataTable
@@ -588,7 +588,7 @@ Public Class clsFinanceLeaseCreditor
     ''' are checked for negatives, and blank counts through IsDBNumberNull. gf_Validate is set True
     ''' first, so an exception in a later check leaves it True.
     ''' </summary>
-    Public Overloads Function gf_Validate(ByRef inForm As M_FinanceLeaseCreditor) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
             mdiMain.ErrorProvider.Clear()
@@ -625,7 +625,7 @@ Public Class clsFinanceLeaseCreditor
     ''' <summary>
     ''' Runs the report procedure for the current year and the chosen period, then shows the result.
     ''' </summary>
-    Public Function gf_LoadReport(ByRef inForm As Rpt_FinanceLeaseCreditor) As Boolean
+    Public Function gf_LoadReport(ByRef inForm As Object) As Boolean
         Try
             Dim arrCurrentSubCat As ArrayList
             Dim dsMain As DataSet
@@ -678,7 +678,7 @@ Public Class clsFinanceLeaseCreditor
     ''' <summary>
     ''' Moves the period combo to the first period after the item's latest saved one.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As M_FinanceLeaseCreditor)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Try
             Dim dsSelect As DataSet
             Dim sCurrentperiod As String
@@ -722,7 +722,7 @@ Public Class clsFinanceLeaseCreditor
     ''' Returns the number of stored rows for the item, sub category and period. A full save gives
     ''' four, and 0 means none or an error.
     ''' </summary>
-    Public Function gf_CheckRow(ByRef inForm As M_FinanceLeaseCreditor, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sItemDesc As String, ByRef sSubCategory As String, ByRef sFiscalMonth As String) As Integer
         Try
             Dim dsTable As DataSet
             Dim sSelect As String
@@ -749,7 +749,7 @@ Public Class clsFinanceLeaseCreditor
     ''' Only DataSource is changed. The ItemDescription display and value members set during form
     ''' initialisation must stay in place for this to bind.
     ''' </summary>
-    Private Sub retrieveItemDescription(ByRef inForm As M_FinanceLeaseCreditor, ByVal sSubCategory As String)
+    Private Sub retrieveItemDescription(ByRef inForm As Object, ByVal sSubCategory As String)
         Try
             Dim dsSubCategory As DataSet
             Dim strSelectedCommand As String

@@ -36,7 +36,7 @@ Public Class clsFinanceLeaseRepayment
     Public Overrides Function gf_Validate() As Boolean
 
     End Function
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_RepaymentSettlement) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim dsList As DataSet
         Dim strSQL As String
@@ -172,7 +172,7 @@ Public Class clsFinanceLeaseRepayment
     ''' written, then details and main rows are deleted, and then creditor balances are
     ''' recalculated. A failed audit insert stops the delete before any row is removed.
     ''' </summary>
-    Public Overloads Function gf_DeleteRecord(ByRef Inform As Trx_RepaymentSettlement, ByRef sTrxID As String, ByRef sSubCategory As String, _
+    Public Overloads Function gf_DeleteRecord(ByRef Inform As Object, ByRef sTrxID As String, ByRef sSubCategory As String, _
                                      ByRef sItemDescription As String, ByRef sFiscalPeriod As String, ByRef sFormName As String) As Boolean
 
 
@@ -250,7 +250,7 @@ Public Class clsFinanceLeaseRepayment
     ''' the main row, rewrite the details, then recalculate creditor balances. An audit failure
     ''' stops the save before the repayment tables are touched.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_RepaymentSettlement, ByRef sTrxID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sTrxID As String) As Boolean
         Dim sqlCompanyID, sqlTrxID, sqlSubCatID, sqlItemDesc, sqlTypeOfPayment, sqlTrxIDRtn, _
             sqlFiscalYear, sqlFiscalMonth, sqlDataType, sqlPrincipal, sqlInterest As SqlParameter
         Dim sStoredProc As String
@@ -401,7 +401,7 @@ Public Class clsFinanceLeaseRepayment
     ''' <summary>
     ''' Dispatches on sRetrieveType. A value other than the four handled here does nothing.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_RepaymentSettlement, ByRef sTrxID As String, ByRef sSubCategory As String, _
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sTrxID As String, ByRef sSubCategory As String, _
                                      ByRef sFiscalMonth As String, ByRef sType As String, ByRef sRetrieveType As String, _
                                      Optional ByRef NextPeriod As String = "") As Boolean
 
@@ -429,7 +429,7 @@ Public Class clsFinanceLeaseRepayment
     ''' Checks stop at the first failing field, so only one error icon appears at a time. Zero
     ''' amounts are accepted; only negative ones are rejected.
     ''' </summary>
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_RepaymentSettlement) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
 
             gf_Validate = True
@@ -477,7 +477,7 @@ Public Class clsFinanceLeaseRepayment
     ''' qualifying boxes, and every other row fills the non-qualifying boxes. When no row matches,
     ''' the form is left as it was.
     ''' </summary>
-    Private Sub retrieveFormRecord(ByRef inForm As Trx_RepaymentSettlement, ByRef sTrxID As String, ByRef sSubCategory As String, _
+    Private Sub retrieveFormRecord(ByRef inForm As Object, ByRef sTrxID As String, ByRef sSubCategory As String, _
                                      ByRef sFiscalMonth As String, ByRef sType As String)
 
         Dim dsList As DataSet
@@ -542,7 +542,7 @@ Public Class clsFinanceLeaseRepayment
     ''' nothing matches, all six amount boxes are set to zero so figures from the previous period do
     ''' not remain.
     ''' </summary>
-    Private Sub RetrieveFormRecordPeriodChange(ByRef inForm As Trx_RepaymentSettlement, ByRef sSubCategory As String, _
+    Private Sub RetrieveFormRecordPeriodChange(ByRef inForm As Object, ByRef sSubCategory As String, _
                                              ByRef sFiscalMonth As String, ByRef sRetType As String, ByRef sType As String)
         Dim sSQL As String
         Dim dsList As DataSet
@@ -631,7 +631,7 @@ Public Class clsFinanceLeaseRepayment
     ''' highest recorded period is 4, period 5 is selected. Once the highest recorded period equals
     ''' retrieveMaxPeriod, it stays there. If nothing is recorded yet, the period is left unchanged.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_RepaymentSettlement)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
 
         Dim sSQL As String
         Dim dsList As DataSet
@@ -681,7 +681,7 @@ Public Class clsFinanceLeaseRepayment
     ''' Passes the form's current selections to the movement procedure that keeps creditor balances
     ''' in step with the repayments.
     ''' </summary>
-    Private Sub UpdateFinanceLeaseCreditor(ByVal inform As Trx_RepaymentSettlement)
+    Private Sub UpdateFinanceLeaseCreditor(ByVal inform As Object)
 
         Dim srSqlSubCatID As New SqlClient.SqlParameter("@SubCategoryID", SqlDbType.NVarChar, 20)
         Dim srSqlCompanyID As New SqlClient.SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
@@ -719,7 +719,7 @@ Public Class clsFinanceLeaseRepayment
     ''' insert. Both detail rows of a transaction carry the same TrxID, so taking the first row is
     ''' enough.
     ''' </summary>
-    Public Function gf_checkTransID(ByRef inForm As Trx_RepaymentSettlement) As Integer
+    Public Function gf_checkTransID(ByRef inForm As Object) As Integer
         Dim dsList As DataSet
         Dim sSQL As Object
 
@@ -770,7 +770,7 @@ Public Class clsFinanceLeaseRepayment
     ''' must stay named ItemDescription, because DisplayMember and ValueMember were set to that name
     ''' when the form was loaded.
     ''' </summary>
-    Private Sub RetrieveItemDescription(ByRef inForm As Trx_RepaymentSettlement, ByRef sSubCategory As String, ByRef sFiscalMonth As String)
+    Private Sub RetrieveItemDescription(ByRef inForm As Object, ByRef sSubCategory As String, ByRef sFiscalMonth As String)
         Dim sSQL As String
         Dim dsList As DataSet
         Dim dtMS As DataTable

@@ -26,7 +26,7 @@ Public Class clsIndustrialAdjustmentAllowance
 
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_IndustrialAdjustmentAllowance) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
 
@@ -35,7 +35,7 @@ Public Class clsIndustrialAdjustmentAllowance
         End Try
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_IndustrialAdjustmentAllowance) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim ds As DataSet
         ds = gf_ExecuteDataset("Select * From Trx_IndustrialAdjustmentAllowance Where CompanyID = '" & gCompanyID & "' AND CAST(FiscalMonth as int)<> '99' AND FiscalYear='" & gCurrentYear & "' ORDER BY CAST(FiscalMonth as int)")
@@ -87,7 +87,7 @@ Public Class clsIndustrialAdjustmentAllowance
 
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_IndustrialAdjustmentAllowance, ByRef sMonthID As String, Optional ByVal sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sMonthID As String, Optional ByVal sRetType As String = "") As Boolean
         Try
             Dim cbfAmtForfeith As SqlParameter
             Dim cbfCurYear As SqlParameter
@@ -209,7 +209,7 @@ Public Class clsIndustrialAdjustmentAllowance
 
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_IndustrialAdjustmentAllowance, ByRef MonthID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef MonthID As String) As Boolean
         Dim sCompanyID As SqlParameter
         Dim sFiscalYear As SqlParameter
         Dim sFiscalMonth As SqlParameter
@@ -271,7 +271,7 @@ Public Class clsIndustrialAdjustmentAllowance
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_IndustrialAdjustmentAllowance) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
 
         Dim sCompanyID As New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
         Dim sFiscalYear As New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
@@ -292,7 +292,7 @@ Public Class clsIndustrialAdjustmentAllowance
         End If
     End Function
 
-    Private Sub InitializeValue(ByRef inForm As Trx_IndustrialAdjustmentAllowance)
+    Private Sub InitializeValue(ByRef inForm As Object)
         inForm.txtNetAdjIncome.Text = "0"
         inForm.txtCAUtilised.Text = "0"
         inForm.txtIBAUtilised.Text = "0"
@@ -313,7 +313,7 @@ Public Class clsIndustrialAdjustmentAllowance
         inForm.txtTotUtilised.Text = "0"
     End Sub
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_IndustrialAdjustmentAllowance)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Try
             Dim ds As DataSet
             Dim maxFiscalMonth As String, sMaxPeriod As String, dSelectedPeriod As String
@@ -354,7 +354,7 @@ Public Class clsIndustrialAdjustmentAllowance
         End Try
     End Sub
 
-    Public Function gf_CheckRow(ByRef inForm As Trx_IndustrialAdjustmentAllowance, ByRef sMonthID As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sMonthID As String) As Integer
         Dim sSQL As String
         Try
             gf_CheckRow = 0

@@ -33,7 +33,7 @@ Public Class clsInvestmentTaxAllowance
         'Not Being used
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
 
 
@@ -44,7 +44,7 @@ Public Class clsInvestmentTaxAllowance
 
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim DS_Grid As DataSet
 
@@ -101,7 +101,7 @@ Public Class clsInvestmentTaxAllowance
     ''' Runs the computation procedure for the selected year and the given period, fills the form's
     ''' boxes from its outputs, works out the totals and loads the remarks.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_InvestmentTaxAllowance, ByRef sMonthID As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sMonthID As String, Optional ByRef sRetType As String = "") As Boolean
 
         Dim DS_Grid As DataSet
         Dim sProcName As String
@@ -229,7 +229,7 @@ Public Class clsInvestmentTaxAllowance
     ''' Inserts or updates the entry for the current year and the selected period, after writing an
     ''' audit entry.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_InvestmentTaxAllowance, ByRef MonthID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef MonthID As String) As Boolean
 
         Dim cmPeriod As SqlParameter
         Dim cmYear As SqlParameter
@@ -299,7 +299,7 @@ Public Class clsInvestmentTaxAllowance
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_InvestmentTaxAllowance) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
         Dim cmPeriod As SqlParameter
         Dim cmCompanyID As SqlParameter
         Dim cmYear As SqlParameter
@@ -326,7 +326,7 @@ Public Class clsInvestmentTaxAllowance
     ''' Picks the period after the highest one already saved for the current year, but never past
     ''' the max period.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_InvestmentTaxAllowance)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim DT As DataTable
         Dim sNextPeriod As String
 
@@ -372,7 +372,7 @@ Public Class clsInvestmentTaxAllowance
     ''' Returns how many rows exist for the period in the current year. It also returns 0 after an
     ''' error, so an error looks the same as an empty period.
     ''' </summary>
-    Public Function gf_CheckRow(ByRef inForm As Trx_InvestmentTaxAllowance, ByRef sMonthID As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sMonthID As String) As Integer
         Dim sSql As String
         Dim DS As DataSet
 

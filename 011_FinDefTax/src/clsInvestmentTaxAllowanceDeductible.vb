@@ -26,7 +26,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_InvestmentTaxAllowance_Deductible) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
         Catch ex As Exception
@@ -34,7 +34,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
         End Try
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_InvestmentTaxAllowance_Deductible) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Dim sesql As String
         Dim ds As DataSet
 
@@ -90,7 +90,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_InvestmentTaxAllowance_Deductible, ByRef sMonthID As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sMonthID As String, Optional ByRef sRetType As String = "") As Boolean
         Dim ds As DataSet
 
         Dim _param1, _param2, _param3, _param4, _param5, _param6, _param7, _param8, _param9, _param10, _param11, _param12, _param16, _param13, _param14, _param15 As SqlClient.SqlParameter
@@ -187,7 +187,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_InvestmentTaxAllowance_Deductible, ByRef MonthID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef MonthID As String) As Boolean
 
         Dim ds As DataSet
 
@@ -242,7 +242,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_InvestmentTaxAllowance_Deductible) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
 
         Dim _param1, _param2, _param3 As SqlClient.SqlParameter
         Dim pvSPName As String
@@ -259,7 +259,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
     End Function
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_InvestmentTaxAllowance_Deductible)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim RSTemp As DataSet
         Dim MaxPeriod, CurrentPeriod, NewPeriod As String
         Dim sesql As String
@@ -294,7 +294,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
     End Sub
 
-    Public Function gf_CheckRow(ByRef inForm As Trx_InvestmentTaxAllowance_Deductible, ByRef sMonthID As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sMonthID As String) As Integer
         Dim ds As DataSet
         Dim sesql As String
         Dim RecCount As Integer

@@ -25,7 +25,7 @@ Public Class clsNonBusinessIncome
 
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_NonBusinessIncome) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
 
@@ -39,7 +39,7 @@ Public Class clsNonBusinessIncome
 
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_NonBusinessIncome) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Dim rsTmp As DataSet
         Dim strSQL As String
 
@@ -114,7 +114,7 @@ Public Class clsNonBusinessIncome
 
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_NonBusinessIncome, ByRef AccCode As Integer, ByVal sMonth As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef AccCode As Integer, ByVal sMonth As String, Optional ByRef sRetType As String = "") As Boolean
         Try
             Dim nResult As String
             Dim sqlstr As String
@@ -247,7 +247,7 @@ Public Class clsNonBusinessIncome
         End Try
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_NonBusinessIncome, ByRef AccCode As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef AccCode As String) As Boolean
 
         Dim mCurrentData As String
         Dim rstmp As DataSet
@@ -343,7 +343,7 @@ Public Class clsNonBusinessIncome
         clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, procName, New SqlParameter() {pCompanyID2, pFiscalYear, pFiscalMonth, pAccCode, pHistoricalAdjustment, pIncomeCurrentYear, pClosingBalance, pTaxAtSource, Nothing})
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_NonBusinessIncome) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
         Try
 
             Dim mCurrentData As String
@@ -376,7 +376,7 @@ Public Class clsNonBusinessIncome
     End Function
 
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_NonBusinessIncome)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim sqlstr As String
         Dim rsTemp As DataSet
         Dim dtTemp As DataTable
@@ -415,7 +415,7 @@ Public Class clsNonBusinessIncome
         End Try
     End Sub
 
-    Public Function gf_CheckCode(ByRef inForm As Trx_NonBusinessIncome, ByVal sMonth As String, ByVal AccCode As String) As String
+    Public Function gf_CheckCode(ByRef inForm As Object, ByVal sMonth As String, ByVal AccCode As String) As String
         Dim dtTemp As DataTable
         Dim rsTemp As DataSet
         Dim strSQL As String
@@ -446,7 +446,7 @@ Public Class clsNonBusinessIncome
         Return (ErrMsg)
     End Function
 
-    Public Function gf_CheckCodeChanged(ByRef inForm As Trx_NonBusinessIncome) As Integer
+    Public Function gf_CheckCodeChanged(ByRef inForm As Object) As Integer
         Dim dtTemp As DataTable
         Dim rsTemp As DataSet
         Dim strSQL As String

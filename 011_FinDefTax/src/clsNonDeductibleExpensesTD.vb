@@ -22,7 +22,7 @@ Public Class clsNonDeductibleExpensesTD
 
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_NonDeductibleExpensesTD) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
             mdiMain.ErrorProvider.Clear()
@@ -51,7 +51,7 @@ Public Class clsNonDeductibleExpensesTD
     '--------------------------
     'Description:Display Data in Grid form
     '--------------------------
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_NonDeductibleExpensesTD) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Dim selectstr As String
         Dim dsAccCode As DataSet
         selectstr = "Select M_AccCode.Description, Trx_NonDeductableExpensesTD.* From Trx_NonDeductableExpensesTD  INNER JOIN M_AccCode  ON Trx_NonDeductableExpensesTD.AccCode = M_AccCode.AccCode Where " & _
@@ -118,7 +118,7 @@ Public Class clsNonDeductibleExpensesTD
     '--------------------------
     'Description:Display Record in Form
     '--------------------------
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_NonDeductibleExpensesTD, ByRef AccCode As Integer, ByVal sMonth As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef AccCode As Integer, ByVal sMonth As String, Optional ByRef sRetType As String = "") As Boolean
         Try
             Dim dsAccCode As DataSet
             Dim tblAccCode As DataTable
@@ -192,7 +192,7 @@ Public Class clsNonDeductibleExpensesTD
     End Function
 
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_NonDeductibleExpensesTD, ByRef AccCode As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef AccCode As String) As Boolean
         Dim dsCustomExp As DataSet
         Dim tblView As String = ""
         Dim CodeRtn As String = ""
@@ -288,7 +288,7 @@ Public Class clsNonDeductibleExpensesTD
         clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, SQLcmd, New SqlClient.SqlParameter() {ParamCompanyID, ParamFiscalYear, ParamFiscalMonth, ParamAccCode, ParamHistoricalAdj, ParamEndBalance, Nothing})
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_NonDeductibleExpensesTD) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
         Dim ParamAccCode As New SqlClient.SqlParameter("@AccCode", SqlDbType.Int)
         Dim ParamCompanyID As New SqlClient.SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
         Dim ParamFiscalMonth As New SqlClient.SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
@@ -319,7 +319,7 @@ Public Class clsNonDeductibleExpensesTD
         End Try
     End Function
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_NonDeductibleExpensesTD)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
 
         Dim tblAccCode As DataTable
         Dim dsAccCode As DataSet
@@ -355,7 +355,7 @@ Public Class clsNonDeductibleExpensesTD
 
     End Sub
 
-    Public Function gf_CheckAccCode(ByRef inForm As Trx_NonDeductibleExpensesTD, ByRef AccCode As Integer, ByVal sMonth As String) As String
+    Public Function gf_CheckAccCode(ByRef inForm As Object, ByRef AccCode As Integer, ByVal sMonth As String) As String
 
         Try
             Dim selectstr As String
@@ -380,7 +380,7 @@ Public Class clsNonDeductibleExpensesTD
         End Try
     End Function
 
-    Public Function gf_CheckAccCodeChanged(ByRef inForm As Trx_NonDeductibleExpensesTD) As String
+    Public Function gf_CheckAccCodeChanged(ByRef inForm As Object) As String
         Dim strSelectstr, sDescription As String
         Dim dsBF As DataSet
         Dim tblBF As DataTable

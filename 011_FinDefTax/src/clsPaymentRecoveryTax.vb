@@ -26,14 +26,14 @@ Public Class clsPaymentRecoveryTax
     ''' <summary>
     ''' Always passes; there are no field checks before save.
     ''' </summary>
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_PaymentRecoveryTax) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             gf_Validate = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex)
         End Try
     End Function
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_PaymentRecoveryTax) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim sSQLStr As String
         Dim objDs As DataSet
@@ -105,7 +105,7 @@ Public Class clsPaymentRecoveryTax
     ''' <summary>
     ''' TrxID and the period must both match. If no row matches, the form keeps its current values.
     ''' </summary>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByVal TransID As Integer, ByVal sMonth As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByVal TransID As Integer, ByVal sMonth As String) As Boolean
         Dim sSQLStr As String
         Dim objDs As DataSet
         Dim objDt As DataTable
@@ -133,7 +133,7 @@ Public Class clsPaymentRecoveryTax
         End Try
 
     End Function
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByRef TransID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef TransID As String) As Boolean
 
         Dim piTransID As SqlParameter
         Dim piCompanyID As SqlParameter
@@ -195,7 +195,7 @@ Public Class clsPaymentRecoveryTax
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_PaymentRecoveryTax, ByVal TransID As Integer, ByVal sFPeriod As Integer) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object, ByVal TransID As Integer, ByVal sFPeriod As Integer) As Boolean
         Dim piTransID As SqlParameter
         Dim piCompanyID As SqlParameter
         Dim piFiscalyear As SqlParameter
@@ -231,7 +231,7 @@ Public Class clsPaymentRecoveryTax
 
     End Function
 
-    Public Function gf_RetrieveRecordPeriodchanged(ByRef inForm As Trx_PaymentRecoveryTax, ByVal sFYear As String, ByVal sFMonth As Integer, Optional ByRef sRetType As String = "") As Boolean
+    Public Function gf_RetrieveRecordPeriodchanged(ByRef inForm As Object, ByVal sFYear As String, ByVal sFMonth As Integer, Optional ByRef sRetType As String = "") As Boolean
         Dim sSQLStr As String
         Dim objDs As DataSet
         Dim objDt As DataTable
@@ -280,7 +280,7 @@ Public Class clsPaymentRecoveryTax
     ''' saved and a maximum of 12, it selects 4. If the last period is already saved, it stays
     ''' there. With no entries, the picker is unchanged.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_PaymentRecoveryTax)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim objLRds As DataSet
         Dim sMaxPeriod, sPeriod, sNextPeriod As String
         Try
@@ -318,7 +318,7 @@ Public Class clsPaymentRecoveryTax
     ''' Returns the TrxID of this period's entry in the current year, or "0" if there is none. Save
     ''' treats "0" as insert, so an error here also leads to an insert.
     ''' </summary>
-    Public Function gf_CheckTransID(ByRef inForm As Trx_PaymentRecoveryTax, ByVal sMonth As String) As String
+    Public Function gf_CheckTransID(ByRef inForm As Object, ByVal sMonth As String) As String
         Dim sSQLStr As String
         Dim objDs As DataSet
         Dim objDt As DataTable

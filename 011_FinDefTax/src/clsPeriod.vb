@@ -28,7 +28,7 @@ Public Class clsPeriod
     ''' retrieve data to form
     ''' </summary>
     ''' <param name="inForm">an instance of form</param>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As M_Period) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         ' Declare variables
         Dim dsYear As DataSet
 
@@ -116,7 +116,7 @@ Public Class clsPeriod
     ''' </summary>
     ''' <param name="inForm">an instance of form</param>
     ''' <param name="sFiscalYear">actual financial year</param>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As M_Period, ByRef sFiscalYear As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sFiscalYear As String) As Boolean
         'Declare variables
         Dim dsYear As DataSet
         Dim pFiscalYear As SqlParameter
@@ -232,7 +232,7 @@ Public Class clsPeriod
     ''' </summary>
     ''' <param name="inForm">an instance of form</param>
     ''' <param name="sFiscalYear">the actual FiscalYear</param>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As M_Period, ByRef sFiscalYear As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sFiscalYear As String) As Boolean
         'Declare variables
         Dim dsYear As DataSet
         Dim sSQL As String
@@ -332,7 +332,7 @@ Public Class clsPeriod
     ''' </summary>
     ''' <param name="inForm">an instance of form</param>
     ''' <returns>True if success and vice versa</returns>
-    Public Overloads Function gf_Validate(ByRef inForm As M_Period) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Dim dToDate As Date
         Try
             'Clear all error message

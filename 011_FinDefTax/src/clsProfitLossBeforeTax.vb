@@ -39,7 +39,7 @@ Public Class clsProfitLossBeforeTax
         Return CStr(value).Replace("'", "''")
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_ProfitLossBeforeTax) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Dim dsProfitLoss As DataSet
         Try
 
@@ -95,7 +95,7 @@ Public Class clsProfitLossBeforeTax
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inform As Trx_ProfitLossBeforeTax) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inform As Object) As Boolean
         Dim pCompanyID As New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
         Dim pFiscalYear As New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
         Dim pFiscalMonth As New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
@@ -121,7 +121,7 @@ Public Class clsProfitLossBeforeTax
         End Try
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_ProfitLossBeforeTax, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sYear As String) As Boolean
 
         Dim dsProfitLoss As DataSet
         Dim pCompanyID As New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
@@ -167,7 +167,7 @@ Public Class clsProfitLossBeforeTax
         End Try
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_ProfitLossBeforeTax, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
         Dim dsProfitLoss As DataSet
         Dim sSQLCmd As String
 
@@ -206,7 +206,7 @@ Public Class clsProfitLossBeforeTax
     ''' <summary>
     ''' This always returns True.
     ''' </summary>
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_ProfitLossBeforeTax) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
 
         Try
 
@@ -227,7 +227,7 @@ Err:
     ''' stays there. If nothing is saved for the year, MaxMonth is null and the selection is
     ''' unchanged.
     ''' </summary>
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_ProfitLossBeforeTax)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
 
         Dim dsMaxPeriod As DataSet
         Dim sSQL As String
@@ -268,7 +268,7 @@ Err:
     ''' Returns how many rows match the year and period. It returns 0 both when none exist and when
     ''' the query fails.
     ''' </summary>
-    Public Function gf_CheckRow(ByRef inForm As Trx_ProfitLossBeforeTax, ByRef sYear As String, ByRef sPeriod As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sYear As String, ByRef sPeriod As String) As Integer
         Dim iTotalRow As Integer
         Dim sSQLCmd As String
         Dim dsRows As DataSet

@@ -34,7 +34,7 @@ Public Class clsReinvestmentAllowance
     ' Return        : Boolean  True ( success)
     '                          False (Failure)
     '----------------------------------------------------------------------------
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_ReinvestmentAllowance) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
         Try
             With inForm
                 gf_Validate = True
@@ -68,7 +68,7 @@ Public Class clsReinvestmentAllowance
         End Try
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_ReinvestmentAllowance) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Dim dstReinvestmentAllowance As DataSet
         dstReinvestmentAllowance = gf_ExecuteDataset("Select * From Trx_ReinvestmentAllowance Where CompanyID = '" & _
                                             gCompanyID & "' AND CAST(FiscalMonth as int)<> '99' AND FiscalYear='" & gCurrentYear & "' ORDER BY CAST(FiscalMonth as int)")
@@ -120,7 +120,7 @@ Public Class clsReinvestmentAllowance
 
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_ReinvestmentAllowance, ByRef sFiscalMonth As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sFiscalMonth As String, Optional ByRef sRetType As String = "") As Boolean
         Dim dstReinvestmentAllowance As DataSet
         Dim sSQL As String
         Try
@@ -165,7 +165,7 @@ Public Class clsReinvestmentAllowance
     End Function
 
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_ReinvestmentAllowance, ByRef MonthID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef MonthID As String) As Boolean
         Dim CurrentYear As New SqlParameter("@CurrentYear", SqlDbType.NVarChar, 20)
         Dim Forfeithed As New SqlParameter("@AmountForfeithed", SqlDbType.NVarChar, 20)
         Dim OtherAdjustment As New SqlParameter("@OtherAdjustment", SqlDbType.NVarChar, 20)
@@ -230,7 +230,7 @@ Public Class clsReinvestmentAllowance
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_ReinvestmentAllowance) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
         Dim strmessage As String = "Finproc_Trx_ReinvestmentAllowanceDelete"
 
         Dim CompanyID As New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
@@ -252,7 +252,7 @@ Public Class clsReinvestmentAllowance
     End Function
 
 
-    Private Function RetrieveBF(ByRef inform As Trx_ReinvestmentAllowance, ByRef sFiscalMonth As String) As Boolean
+    Private Function RetrieveBF(ByRef inform As Object, ByRef sFiscalMonth As String) As Boolean
         Dim nBalBF As SqlParameter
         Dim sCompanyID As SqlParameter
         Dim sYear As SqlParameter
@@ -300,7 +300,7 @@ Public Class clsReinvestmentAllowance
 
     End Function
 
-    Private Function RetrieveSum(ByRef inForm As Trx_ReinvestmentAllowance, ByRef sFiscalMonth As String) As Boolean
+    Private Function RetrieveSum(ByRef inForm As Object, ByRef sFiscalMonth As String) As Boolean
         Dim dstReinvestmentAllowance As DataSet
         Dim dtblReinvestmentAllowance As DataTable
         Dim sSQL As String
@@ -335,7 +335,7 @@ Public Class clsReinvestmentAllowance
 
     End Function
 
-    Private Function InitializeBFValue(ByRef inform As Trx_ReinvestmentAllowance) As Boolean
+    Private Function InitializeBFValue(ByRef inform As Object) As Boolean
         inform.txtBFCurrentYear.Text = "0"
         inform.txtBFForfeithed.Text = "0"
         inform.txtBFOthers.Text = "0"
@@ -353,7 +353,7 @@ Public Class clsReinvestmentAllowance
 
     End Function
 
-    Private Sub CalculateGrandTotal(ByRef inform As Trx_ReinvestmentAllowance)
+    Private Sub CalculateGrandTotal(ByRef inform As Object)
         inform.txtTotCurrentYear.Text = CDbl(inform.txtBFCurrentYear.Text) + CDbl(inform.txtCurrentYear.Text)
         inform.txtTotForfeithed.Text = CDbl(inform.txtBFForfeithed.Text) + CDbl(inform.txtForfeithed.Text)
         inform.txtTotOthers.Text = CDbl(inform.txtBFOthers.Text) + CDbl(inform.txtOthers.Text)
@@ -366,7 +366,7 @@ Public Class clsReinvestmentAllowance
 
     End Sub
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_ReinvestmentAllowance)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim dstReinvestmentAllowance As DataSet
         Dim dtblReinvestmentAllowance As DataTable
         Dim sHelp As String
@@ -398,7 +398,7 @@ Public Class clsReinvestmentAllowance
         End Try
     End Sub
 
-    Public Function gf_CheckRow(ByRef inForm As Trx_ReinvestmentAllowance, ByRef sFiscalMonth As String) As Integer
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sFiscalMonth As String) As Integer
         Dim dstReinvestmentAllowance As DataSet
         Dim dtblReinvestmentAllowance As DataTable
         Dim sSQL As String

@@ -27,7 +27,7 @@ Public Class clsTaxWrittenDown
     End Function
 #End Region
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_TaxWrittenDown) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
         Try
 
             Dim dsTaxWrittenDown As DataSet
@@ -109,7 +109,7 @@ Public Class clsTaxWrittenDown
             Dim prmMonth As New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 4)
 
 
-            If Not gf_AuditTrialInsert(sFormName, , , , , , , , , , gCurrentYear, sFiscalMonth, customID, "Delete", False) Then
+            If Not gf_AuditTrialInsert(sFormName, "", "", "", "", "", "", "", "", "", gCurrentYear, sFiscalMonth, customID, "Delete", False) Then
                 gf_DeleteRecord = False
                 GoTo EndLine
             End If
@@ -128,7 +128,7 @@ Public Class clsTaxWrittenDown
 EndLine:
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_TaxWrittenDown) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object) As Boolean
         Try
             Dim sSql As String
             Dim sAction As String = ""
@@ -158,7 +158,7 @@ EndLine:
 
             End If
 
-            If Not gf_AuditTrialInsert(inForm.Name, , , , , , , , , , prmYear.Value, prmMonth.Value, customID, sAction, False) Then
+            If Not gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", "", "", "", prmYear.Value, prmMonth.Value, customID, sAction, False) Then
                 gf_SaveRecord = False
                 GoTo EndLine
             End If
@@ -195,7 +195,7 @@ EndLine:
 EndLine:
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_TaxWrittenDown, ByRef sFiscalMonth As String, ByRef sRetrieveOption As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sFiscalMonth As String, ByRef sRetrieveOption As String) As Boolean
         Try
             Dim dsTaxWrittenDown As DataSet
 
@@ -264,7 +264,7 @@ EndLine:
         End Try
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_TaxWrittenDown) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
 
         Dim blnDataOK As Boolean
         Try
@@ -277,7 +277,7 @@ EndLine:
 
     End Function
 
-    Private Function RetrieveBF(ByRef inform As Trx_TaxWrittenDown, ByRef sFiscalMonth As String) As Boolean
+    Private Function RetrieveBF(ByRef inform As Object, ByRef sFiscalMonth As String) As Boolean
         Try
             Dim prmCompany As New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
             Dim prmYear As New SqlParameter("@sYear", SqlDbType.NVarChar, 20)
@@ -306,7 +306,7 @@ EndLine:
         End Try
     End Function
 
-    Private Function RetrieveSum(ByRef inForm As Trx_TaxWrittenDown, ByRef sFiscalMonth As String) As Boolean
+    Private Function RetrieveSum(ByRef inForm As Object, ByRef sFiscalMonth As String) As Boolean
         Try
 
 
@@ -352,7 +352,7 @@ EndLine:
         End Try
     End Function
 
-    Private Function InitializeBFValue(ByRef inform As Trx_TaxWrittenDown) As Boolean
+    Private Function InitializeBFValue(ByRef inform As Object) As Boolean
 
         inform.txtBFQualiAdditions.Text = "0"
         inform.txtBFQualiDisposal.Text = "0"
@@ -372,7 +372,7 @@ EndLine:
 
     End Function
 
-    Private Sub CalculateGrandTotal(ByRef inform As Trx_TaxWrittenDown)
+    Private Sub CalculateGrandTotal(ByRef inform As Object)
         inform.txtTotQualiAdditions.Text = IsDBNumberNull(inform.txtBFQualiAdditions.Text) + IsDBNumberNull(inform.txtQualiAdditions.Text)
         inform.txtTotQualiDisposal.Text = IsDBNumberNull(inform.txtBFQualiDisposal.Text) + IsDBNumberNull(inform.txtQualiDisposal.Text)
 
@@ -391,7 +391,7 @@ EndLine:
 
     End Sub
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_TaxWrittenDown)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Try
 
             Dim ds As DataSet
@@ -431,7 +431,7 @@ EndLine:
         End Try
     End Sub
 
-    Public Function gf_CheckRow(ByRef inForm As Trx_TaxWrittenDown, ByRef sFiscalMonth As String) As Object
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sFiscalMonth As String) As Object
         Try
             Dim ds As DataSet
             Dim sSql As String

@@ -27,7 +27,7 @@ Public Class clsUnderOverProvision
     ''' <summary>
     ''' list year & months into combobox
     ''' </summary>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_UnderOverProvision) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Dim ObjDs As DataSet
         Try
@@ -76,7 +76,7 @@ Public Class clsUnderOverProvision
     End Function
 
 
-    Public Overloads Function gf_DeleteRecord(ByRef inform As Trx_UnderOverProvision) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inform As Object) As Boolean
         Dim ParamCompanyId, ParamFiscalYear, ParamFiscalMonth, ParamCode As SqlParameter
         Dim strProcedure As String
         Try
@@ -108,7 +108,7 @@ Public Class clsUnderOverProvision
     ''' </summary>
     ''' <returns>boolean</returns>
     ''' <remarks>function call by btnSave in form trxUnderOverProvision</remarks>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_UnderOverProvision, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sYear As String) As Boolean
 
         Dim ObjDs As DataSet
         Dim ParamCompanyId, ParamFiscalYear, ParamFiscalMonth, ParamCode As SqlParameter '-- Parameter Table ID
@@ -188,7 +188,7 @@ Public Class clsUnderOverProvision
     ''' </summary>
     ''' <returns>boolean</returns>
     ''' <remarks>function call by gdYearType_SelectedChange</remarks>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_UnderOverProvision, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sYear As String, ByRef sPeriod As String, Optional ByRef sRetType As String = "") As Boolean
         Dim ObjDs As DataSet
         Dim sSql As String
         Try
@@ -217,7 +217,7 @@ Public Class clsUnderOverProvision
     End Function
 
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_UnderOverProvision) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
 
         Try
             gf_Validate = True
@@ -232,7 +232,7 @@ Public Class clsUnderOverProvision
     ''' </summary>
     ''' <returns>string of row number</returns>
     ''' <remarks>functioned called by btnSave_Click in form trxUnderOverprovision</remarks>
-    Public Function gf_CheckRow(ByRef inForm As Trx_UnderOverProvision, ByRef sYear As String, ByRef sPeriod As String) As String
+    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sYear As String, ByRef sPeriod As String) As String
         Dim ObjDs As DataSet
         Dim sSql As String
         Try

@@ -31,7 +31,7 @@ Public Class clsUnderOverProvisionTaxation
     End Function
 
 
-    Public Overloads Function gf_Validate(ByRef inForm As Trx_UnderOverProvisionTaxation) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
 
         Try
 
@@ -43,7 +43,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_UnderOverProvisionTaxation) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
 
         Try
             Dim ds As DataSet
@@ -117,7 +117,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, _
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, _
                                         ByVal TransID As Integer, _
                                         ByVal sMonth As String) As Boolean
 
@@ -157,7 +157,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, ByRef TransID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef TransID As String) As Boolean
 
         Try
             'Declarations
@@ -233,7 +233,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Trx_UnderOverProvisionTaxation, _
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object, _
                                   ByVal TransID As Integer, _
                                   ByVal sFPeriod As Integer) As Boolean
 
@@ -275,7 +275,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Public Function gf_RetrieveRecordPeriodChanged(ByRef inForm As Trx_UnderOverProvisionTaxation, ByVal sFYear As String, _
+    Public Function gf_RetrieveRecordPeriodChanged(ByRef inForm As Object, ByVal sFYear As String, _
                                                   ByVal sFMonth As Integer, _
                                                   Optional ByRef sRetType As String = "") As Boolean
         Dim ds As DataSet
@@ -318,7 +318,7 @@ Public Class clsUnderOverProvisionTaxation
 
     End Function
 
-    Private Sub retrieveNextPeriod(ByRef inform As Trx_UnderOverProvisionTaxation)
+    Private Sub retrieveNextPeriod(ByRef inform As Object)
         Dim ds As DataSet
         Dim dt As DataTable
         Dim strSQL As String
@@ -365,7 +365,7 @@ Public Class clsUnderOverProvisionTaxation
     End Sub
 
     'Function to check if transaction already exist
-    Public Function gf_CheckTransID(ByRef inForm As Trx_UnderOverProvisionTaxation, ByVal sMonth As String) As String
+    Public Function gf_CheckTransID(ByRef inForm As Object, ByVal sMonth As String) As String
         Dim ds As DataSet
         Dim dt As DataTable
         Dim strSQL As String
