@@ -24,15 +24,6 @@ Public Class AllowanceTests
         db = fixture.Database
     End Sub
 
-    Private Function OpenCAEntry(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
-        Dim scr As New Screen(New FinDefTax.Trx_AR_CAEntry)
-        scr.Check("chkFilterOption")
-        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
-        scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
-        scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
-        Return scr
-    End Function
-
     <Fact>
     Public Sub AllowancesOfACAItemAndItsDisposalGiveTheBalancingAllowanceOrCharge()
         Dim intCA As Integer

@@ -101,14 +101,13 @@ Public Class AssetDatabase
     Public Function AddItem(ByVal sCode As String, ByVal sFinancing As String, ByVal dblPercentage As Double, ByVal intClass As Integer, ByRef intCAItem As Integer) As Integer
         Execute("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, " &
                 "DepreciationRatePercentage, DepreciationRateDenominator, DepreciationRateNumerator, TypeOfFinancingCode, ThresholdAmount, UseThreshold, RestrictCarryForward, " &
-                "NetBookValueRestriction, DateOfPurchase, Fin_AR_MainCategory_Code, Fin_Class_Code) " &
-                "VALUES (@p0, 1, @p1, @p2, 1, 1, 1, @p3, 0, 0, @p4, 0, 0, 0, 0, @p5, 1, @p6)",
-                CompanyID, sCode, "Asset " & sCode, dblPercentage, sFinancing, New Date(2026, 1, 1), intClass)
+                "NetBookValueRestriction) VALUES (@p0, 1, @p1, @p2, 1, 1, 1, @p3, 0, 0, @p4, 0, 0, 0, 0)",
+                CompanyID, sCode, "Asset " & sCode, dblPercentage, sFinancing)
         Dim intItem As Integer = CInt(Query("SELECT MAX(Fin_AR_Item_Code) FROM M_AR_AssetItem").Rows(0)(0))
         intCAItem = 0
         If sFinancing = "FINTYPE2" Then
-            Execute("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, DateOfPurchase, Fin_Class_Code, AnnualAllowanceRateFactor, Fin_AR_SubCategory_Code) " &
-                    "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0, 1)", CompanyID, "CA-" & sCode, "Allowance " & sCode, intItem, New Date(2026, 1, 1), intClass)
+            Execute("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, DateOfPurchase, Fin_Class_Code, AnnualAllowanceRateFactor) " &
+                    "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 0)", CompanyID, "CA-" & sCode, "Allowance " & sCode, intItem, New Date(2026, 1, 1), intClass)
             intCAItem = CInt(Query("SELECT MAX(Fin_AR_CAItem_Code) FROM M_AR_CAItem").Rows(0)(0))
         End If
         Return intItem

@@ -31,6 +31,16 @@ Public Module AssetSteps
         Return scr
     End Function
 
+    ''' <summary>Opens the capital-allowance entry of a CA item in a period (item list unfiltered).</summary>
+    Public Function OpenCAEntry(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_CAEntry)
+        scr.Check("chkFilterOption")
+        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+        scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
+        scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
+        Return scr
+    End Function
+
     ''' <summary>Runs Compute Depreciation for a period over every item the screen lists (all types, all categories).</summary>
     Public Function ComputeDepreciation(ByVal sPeriod As String) As List(Of String)
         Using scr As New Screen(New FinDefTax.Trx_AR_ComputeDepn)
@@ -112,5 +122,52 @@ Public Class DepreciationTests
             Assert.Equal(4000D, scr.Amount("txtADQualifyingBalCF"))
             Assert.Equal(150000D, scr.Amount("txtACVTotalBalCF"))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Every batch of a run goes in one transaction: an item whose rate of depreciation is beyond what
+    ''' the register holds (1E+30 %) fails the computation, and the charges already posted for the
+    ''' items before it in the run are taken back.
+    ''' </summary>
+    <Fact>
+    Public Sub ComputationOverSeveralItemsIsRolledBackWhenOneFails()
+        Dim intBig As Integer = db.AddItem("ZZZBIG", "FINTYPE1", 1.0E+30, 2, 0)
+
+        Dim lstMessages As List(Of String) = ComputeDepreciation("3")
+        Assert.True(lstMessages.Any(Function(s) s.Contains("could not be computed")), String.Join(" | ", lstMessages))
+        Assert.Equal(-1D, Charge(db, intMach, "3", "QUALIFYING"))
+        Assert.Equal(-1D, Charge(db, intVan, "3", "QUALIFYING"))
+
+        ' With a rate it can hold the same run posts every item.
+        db.Execute("UPDATE M_AR_AssetItem SET DepreciationRatePercentage = 10 WHERE Fin_AR_Item_Code = @p0", intBig)
+        ComputeDepreciation("3")
+        Assert.Equal(2000D, Charge(db, intMach, "3", "QUALIFYING"))
+        Assert.Equal(417D, Charge(db, intVan, "3", "QUALIFYING"))
+    End Sub
+
+    ''' <summary>
+    ''' A group without the right to save transactions is refused with its message and nothing is saved;
+    ''' an entry without a period is held on the screen.
+    ''' </summary>
+    <Fact>
+    Public Sub EntryIsRefusedWithoutTheRightToSaveOrWithoutAPeriod()
+        Dim intCount As Integer = db.Query("SELECT Fin_AR_Entry_Code FROM Trx_AR_Entry_Main").Rows.Count
+        Using scr As Screen = OpenEntry("4", intMach)
+            scr.Type("txtACVQualifyingAddition", "5000")
+            FinDefTax.clsData.UserGroupId = 99
+            Try
+                scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Finally
+                FinDefTax.clsData.UserGroupId = 2
+            End Try
+            Assert.True(scr.Messages.Count = 1 AndAlso scr.Messages(0).Contains("no right to save"), String.Join(" | ", scr.Messages))
+        End Using
+        Using scr As New Screen(New FinDefTax.Trx_AR_Entry)
+            scr.Check("chkFilterOption")
+            scr.Pick("cboAssetItem", CStr(intMach), "Fin_AR_Item_Code")
+            scr.Type("txtACVQualifyingAddition", "5000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Assert.Equal(intCount, db.Query("SELECT Fin_AR_Entry_Code FROM Trx_AR_Entry_Main").Rows.Count)
     End Sub
 End Class
