@@ -723,8 +723,8 @@ Exit_output:
 
     ''' <summary>
     ''' The backup's company profile as a new company: its row without the old CompanyID, which
-    ''' the new company takes in gCompanyID (all later tables are written under it), with the
-    ''' access rights the new-company wizard grants.
+    ''' the new company takes in gCompanyID (all later tables are written under it), open to the
+    ''' logins the new-company wizard grants (1 and 2) and to the user who restores it.
     ''' </summary>
     Private Function pf_CompanyProfile(ByVal ldataset As DataSet) As Boolean
         Dim dtProfile As DataTable
@@ -737,11 +737,12 @@ Exit_output:
             gCompanyName = IsDBStrNull(dtProfile.Rows(0).Item("CompanyName"))
             gCurrentYear = IsDBStrNull(dtProfile.Rows(0).Item("CurrentYear"))
 
-            clsConnection.gf_ExecuteDataset("INSERT INTO M_UserGroup_Access(GroupId, CompanyId, LoginId) VALUES ('1', '" & gCompanyID & "', '1')")
-            clsConnection.gf_ExecuteDataset("INSERT INTO M_UserGroup_Access(GroupId, CompanyId, LoginId) VALUES ('2', '" & gCompanyID & "', '2')")
-            If LoginId > 2 Then
-                clsConnection.gf_ExecuteDataset("INSERT INTO M_UserGroup_Access(GroupId, CompanyId, LoginId) VALUES ('" & UserGroupId & "', '" & gCompanyID & "', '" & LoginId & "')")
-            End If
+            For Each iLogin As Integer In New Integer() {1, 2, LoginId}.Distinct
+                If iLogin > 0 Then
+                    SqlHelper.ExecuteNonQuery(strConnection, CommandType.Text, "INSERT INTO M_UserGroup_Access (GroupId, CompanyId, LoginId) VALUES (@GroupId, @CompanyId, @LoginId)", _
+                                              New SqlParameter("@GroupId", If(iLogin = LoginId, UserGroupId, iLogin)), New SqlParameter("@CompanyId", gCompanyID), New SqlParameter("@LoginId", iLogin))
+                End If
+            Next
 
             Return True
         Catch ex As Exception

@@ -46,14 +46,8 @@ Public Class ScreenSteps
     Private Sub tmrMessages_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrMessages.Tick
         For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
             If frmOpen IsNot Form AndAlso frmOpen.Visible AndAlso frmOpen.Modal Then
-                Dim lstText As New List(Of String)
-                For Each fi As Reflection.FieldInfo In frmOpen.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                    If fi.FieldType Is GetType(String) AndAlso Len(fi.GetValue(frmOpen)) > 0 AndAlso CStr(fi.GetValue(frmOpen)) <> frmOpen.Text Then lstText.Add(CStr(fi.GetValue(frmOpen)))
-                Next
-                For Each lbl As Label In frmOpen.Controls.OfType(Of Label)()
-                    lstText.Add(lbl.Text)
-                Next
-                Messages.Add(String.Join(" ", lstText))
+                Dim fiText As Reflection.FieldInfo = frmOpen.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                Messages.Add(If(fiText Is Nothing, frmOpen.Text, CStr(fiText.GetValue(frmOpen))))
                 Dim btnReply As Button = frmOpen.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = sAnswer)
                 If btnReply IsNot Nothing Then
                     btnReply.PerformClick()

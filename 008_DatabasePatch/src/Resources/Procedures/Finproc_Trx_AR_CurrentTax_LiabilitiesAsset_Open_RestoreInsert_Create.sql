@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_CurrentTax_LiabilitiesAsset_Open_RestoreInsert
+AS
+RETURN

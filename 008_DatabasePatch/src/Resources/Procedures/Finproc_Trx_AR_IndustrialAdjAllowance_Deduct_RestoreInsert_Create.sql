@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_IndustrialAdjAllowance_Deduct_RestoreInsert
+AS
+RETURN

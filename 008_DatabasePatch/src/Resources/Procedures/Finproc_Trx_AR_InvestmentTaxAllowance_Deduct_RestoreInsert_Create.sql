@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_InvestmentTaxAllowance_Deduct_RestoreInsert
+AS
+RETURN

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_ReinvestmentAllowance_Deduct_RestoreInsert
+AS
+RETURN
