@@ -46,9 +46,9 @@ Public Class AssetSetupTests
                 scr.Press("btnSaveNNew")
                 Assert.Empty(scr.Messages.Messages)
             End Using
-            Dim tblSub As DataTable = Query("SELECT S.Fin_AR_AssetType_Code, T.Code AS TypeCode, M.Code AS MainCode FROM M_AR_SubCategory S " &
+            Dim tblSub As DataTable = Query("SELECT T.Code AS TypeCode, M.Code AS MainCode FROM M_AR_SubCategory S " &
                                             "INNER JOIN M_AR_MainCategory M ON S.Fin_AR_MainCategory_Code = M.Fin_AR_MainCategory_Code " &
-                                            "INNER JOIN M_AR_AssetsType T ON S.Fin_AR_AssetType_Code = T.Fin_AR_AssetType_Code WHERE S.Code = 'CAR'")
+                                            "INNER JOIN M_AR_AssetsType T ON M.Fin_AR_AssetType_Code = T.Fin_AR_AssetType_Code WHERE S.Code = 'CAR'")
             Assert.Equal("MV", tblSub.Rows(0)("MainCode"))
             Assert.Equal("PPE", tblSub.Rows(0)("TypeCode"))
 

@@ -103,7 +103,9 @@ Public Class Screen
 
     ''' <summary>Picks the row of a look-up by the value it shows.</summary>
     Public Sub Choose(ByVal sName As String, ByVal sShown As String)
-        Field(Of DrateTix.FMerge_LookUp)(sName).Text = sShown
+        Dim lk As DrateTix.FMerge_LookUp = Field(Of DrateTix.FMerge_LookUp)(sName)
+        ' As a pick from its list: the row is held before the shown text changes.
+        Messages.Run(Sub() lk.ReturnID(sShown, lk.ReturnValue))
     End Sub
 
     ''' <summary>The grid's Add label.</summary>

@@ -22,10 +22,9 @@ AS
 INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, Fin_AR_Location_Code,
     Fin_AR_Department_Code, DepreciationRatePercentage, DepreciationRateDenominator, DepreciationRateNumerator, TypeOfFinancingCode,
     ThresholdAmount, UseThreshold, RestrictCarryForward, NetBookValueRestriction, NetBookValueRestrictionType,
-    NetBookValueRestrictionAmt, IsDisposalItem, Fin_AR_MainCategory_Code)
-SELECT @CompanyID, @Fin_AR_SubCategory_Code, @Code, @Description, @Fin_AR_BizSource_Code, @Fin_AR_Location_Code,
+    NetBookValueRestrictionAmt, IsDisposalItem)
+VALUES (@CompanyID, @Fin_AR_SubCategory_Code, @Code, @Description, @Fin_AR_BizSource_Code, @Fin_AR_Location_Code,
     @Fin_AR_Department_Code, @DepreciationRatePercentage, @DepreciationRateDenominator, @DepreciationRateNumerator, @TypeOfFinancingCode,
     @ThresholdAmount, @UseThreshold, @RestrictCarryForward, @NetBookValueRestriction, @NetBookValueRestrictionType,
-    @NetBookValueRestrictionAmt, ISNULL(@IsDisposalItem, 0),
-    (SELECT Fin_AR_MainCategory_Code FROM M_AR_SubCategory WHERE Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code)
+    @NetBookValueRestrictionAmt, ISNULL(@IsDisposalItem, 0))
 SET @Fin_AR_M_ReturnCode = SCOPE_IDENTITY()

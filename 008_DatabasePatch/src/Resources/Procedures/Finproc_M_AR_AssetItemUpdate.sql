@@ -26,9 +26,5 @@ UPDATE M_AR_AssetItem SET Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code, Co
     TypeOfFinancingCode = @TypeOfFinancingCode, ThresholdAmount = @ThresholdAmount, UseThreshold = @UseThreshold,
     RestrictCarryForward = @RestrictCarryForward, NetBookValueRestriction = @NetBookValueRestriction,
     NetBookValueRestrictionType = @NetBookValueRestrictionType, NetBookValueRestrictionAmt = @NetBookValueRestrictionAmt,
-    IsDisposalItem = ISNULL(@IsDisposalItem, 0),
-    Fin_AR_MainCategory_Code = (SELECT Fin_AR_MainCategory_Code FROM M_AR_SubCategory WHERE Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code)
-WHERE CompanyID = @CompanyID AND Fin_AR_Item_Code = @Fin_AR_Item_Code
--- Its capital allowance items follow the asset item's sub category and type of financing.
-UPDATE M_AR_CAItem SET Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code, TypeOfFinancingCode = @TypeOfFinancingCode
+    IsDisposalItem = ISNULL(@IsDisposalItem, 0)
 WHERE CompanyID = @CompanyID AND Fin_AR_Item_Code = @Fin_AR_Item_Code

@@ -10,9 +10,7 @@ ALTER PROCEDURE Finproc_M_AR_CAItemInsert
     @Fin_AR_M_ReturnCode int = NULL OUTPUT
 AS
 INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, DateOfPurchase, Fin_Class_Code,
-    AnnualAllowanceRateFactor, IsDisposalItem, Fin_AR_SubCategory_Code, TypeOfFinancingCode)
-SELECT @CompanyID, @Code, @Description, @Fin_AR_Item_Code, @DateOfPurchase, @Fin_Class_Code,
-    @AnnualAllowanceRateFactor, ISNULL(@IsDisposalItem, 0),
-    (SELECT Fin_AR_SubCategory_Code FROM M_AR_AssetItem WHERE Fin_AR_Item_Code = @Fin_AR_Item_Code),
-    (SELECT TypeOfFinancingCode FROM M_AR_AssetItem WHERE Fin_AR_Item_Code = @Fin_AR_Item_Code)
+    AnnualAllowanceRateFactor, IsDisposalItem)
+VALUES (@CompanyID, @Code, @Description, @Fin_AR_Item_Code, @DateOfPurchase, @Fin_Class_Code,
+    @AnnualAllowanceRateFactor, ISNULL(@IsDisposalItem, 0))
 SET @Fin_AR_M_ReturnCode = SCOPE_IDENTITY()

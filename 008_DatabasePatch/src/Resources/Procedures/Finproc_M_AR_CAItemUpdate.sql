@@ -11,7 +11,5 @@ ALTER PROCEDURE Finproc_M_AR_CAItemUpdate
 AS
 UPDATE M_AR_CAItem SET Code = @Code, Description = @Description, Fin_AR_Item_Code = @Fin_AR_Item_Code,
     DateOfPurchase = @DateOfPurchase, Fin_Class_Code = @Fin_Class_Code, AnnualAllowanceRateFactor = @AnnualAllowanceRateFactor,
-    IsDisposalItem = ISNULL(@IsDisposalItem, 0),
-    Fin_AR_SubCategory_Code = (SELECT Fin_AR_SubCategory_Code FROM M_AR_AssetItem WHERE Fin_AR_Item_Code = @Fin_AR_Item_Code),
-    TypeOfFinancingCode = (SELECT TypeOfFinancingCode FROM M_AR_AssetItem WHERE Fin_AR_Item_Code = @Fin_AR_Item_Code)
+    IsDisposalItem = ISNULL(@IsDisposalItem, 0)
 WHERE CompanyID = @CompanyID AND Fin_AR_CAItem_Code = @Fin_AR_CAItem_Code

@@ -7,6 +7,3 @@ ALTER PROCEDURE Finproc_M_AR_MainCategoryUpdate
 AS
 UPDATE M_AR_MainCategory SET Code = @Code, Description = @Description, Fin_AR_AssetType_Code = @Fin_AR_AssetType_Code
 WHERE CompanyID = @CompanyID AND Fin_AR_MainCategory_Code = @Fin_AR_MainCategory_Code
--- Its sub categories follow the main category to its asset type.
-UPDATE M_AR_SubCategory SET Fin_AR_AssetType_Code = @Fin_AR_AssetType_Code
-WHERE CompanyID = @CompanyID AND Fin_AR_MainCategory_Code = @Fin_AR_MainCategory_Code

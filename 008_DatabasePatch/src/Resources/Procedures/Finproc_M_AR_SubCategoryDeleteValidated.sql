@@ -3,7 +3,6 @@ ALTER PROCEDURE Finproc_M_AR_SubCategoryDeleteValidated
     @CompanyID int,
     @iCountValidated int = 0 OUTPUT
 AS
--- The asset items and capital allowance items of the sub category.
+-- The asset items of the sub category (its capital allowance items hang on those).
 SET @iCountValidated = 0
 SELECT @iCountValidated = @iCountValidated + COUNT(*) FROM M_AR_AssetItem WHERE Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code
-SELECT @iCountValidated = @iCountValidated + COUNT(*) FROM M_AR_CAItem WHERE Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code

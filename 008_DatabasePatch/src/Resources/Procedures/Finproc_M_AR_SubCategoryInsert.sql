@@ -5,7 +5,6 @@ ALTER PROCEDURE Finproc_M_AR_SubCategoryInsert
     @Fin_AR_MainCategory_Code int,
     @Fin_AR_M_ReturnCode int = NULL OUTPUT
 AS
-INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code, Fin_AR_AssetType_Code)
-SELECT @CompanyID, @Code, @Description, @Fin_AR_MainCategory_Code,
-    (SELECT Fin_AR_AssetType_Code FROM M_AR_MainCategory WHERE Fin_AR_MainCategory_Code = @Fin_AR_MainCategory_Code)
+INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code)
+VALUES (@CompanyID, @Code, @Description, @Fin_AR_MainCategory_Code)
 SET @Fin_AR_M_ReturnCode = SCOPE_IDENTITY()

@@ -5,9 +5,5 @@ ALTER PROCEDURE Finproc_M_AR_SubCategoryUpdate
     @Fin_AR_MainCategory_Code int,
     @Fin_AR_SubCategory_Code int
 AS
-UPDATE M_AR_SubCategory SET Code = @Code, Description = @Description, Fin_AR_MainCategory_Code = @Fin_AR_MainCategory_Code,
-    Fin_AR_AssetType_Code = (SELECT Fin_AR_AssetType_Code FROM M_AR_MainCategory WHERE Fin_AR_MainCategory_Code = @Fin_AR_MainCategory_Code)
-WHERE CompanyID = @CompanyID AND Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code
--- Its asset items and capital allowance items follow the sub category to its main category.
-UPDATE M_AR_AssetItem SET Fin_AR_MainCategory_Code = @Fin_AR_MainCategory_Code
+UPDATE M_AR_SubCategory SET Code = @Code, Description = @Description, Fin_AR_MainCategory_Code = @Fin_AR_MainCategory_Code
 WHERE CompanyID = @CompanyID AND Fin_AR_SubCategory_Code = @Fin_AR_SubCategory_Code
