@@ -3,7 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The rules of the master screens: a code or description already used is refused, a record still used
-''' is not deleted, and the rights of the user's group (M_New_GroupAccess) decide what may be saved.
+''' is not deleted, the rights of the user's group (M_New_GroupAccess) decide what may be saved, and the
+''' toolbar's Up, Down and Save &amp; Close work on the list.
 ''' </summary>
 <Collection("Masters")>
 Public Class MasterRuleTests
@@ -66,5 +67,27 @@ Public Class MasterRuleTests
         Finally
             dbMasters.Database.Query("UPDATE M_New_GroupAccess SET GA_Save = 1 WHERE Fin_UserGroupCode = 2")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpDown_MoveThroughTheList_AndSaveAndCloseSavesAndCloses()
+        Using scr As New Screen(New FinDefTax.M_AR_Location)
+            AddLocation(scr, "A1", "Alor Setar")
+            AddLocation(scr, "B1", "Butterworth")
+            AddLocation(scr, "C1", "Cheras")
+            scr.Open("Code", "A1")
+            scr.Press("btnDown")
+            scr.Press("btnDown")
+            Assert.Equal("Cheras", scr.Field(Of Control)("txtDescription").Text)
+            scr.Press("btnUp")
+            Assert.Equal("Butterworth", scr.Field(Of Control)("txtDescription").Text)
+
+            scr.Type("txtDescription", "Bukit Mertajam")
+            scr.Press("btnSaveNClose")
+            Assert.True(scr.Form.IsDisposed OrElse Not scr.Form.Visible)
+            Assert.Empty(scr.Messages.Messages)
+        End Using
+        Assert.Equal("Bukit Mertajam", dbMasters.Database.Query("SELECT Description FROM M_AR_Location WHERE Code = 'B1'").Rows(0)(0))
+        dbMasters.Database.Query("DELETE FROM M_AR_Location")
     End Sub
 End Class
