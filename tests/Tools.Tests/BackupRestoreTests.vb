@@ -48,6 +48,9 @@ Public Class BackupRestoreTests
 
     <Fact>
     Public Sub BackupRestoredAsNewCompanyGivesTheSameRows()
+        ' An addition to the first car in March.
+        dbTools.Database.Query("INSERT INTO Trx_AR_Entry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code) SELECT CompanyID, '2026', '3', Fin_AR_Item_Code FROM M_AR_AssetItem WHERE Code = 'CAR01' AND CompanyID = " & dbTools.CompanyID)
+        dbTools.Database.Query("INSERT INTO Trx_AR_Entry_Detail (Fin_AR_Entry_Code, DataType, CodeType, HistoricalAdjustment, Addition, AdjImpairment) SELECT MAX(Fin_AR_Entry_Code), 'Cost', 'Q', 0, 5000, 0 FROM Trx_AR_Entry_Main")
         Dim sFile As String = Backup("")
         Assert.StartsWith("Tools Co-2026-", Path.GetFileName(sFile))
 
@@ -60,7 +63,7 @@ Public Class BackupRestoreTests
                                     "SELECT FiscalYear, FiscalMonth, StartDate, EndDate FROM M_Period WHERE CompanyID = @CompanyID ORDER BY FiscalYear, StartDate", _
                                     "SELECT I.Code, I.Description, S.Code, M.Code, B.Code FROM M_AR_AssetItem I INNER JOIN M_AR_SubCategory S ON S.Fin_AR_SubCategory_Code = I.Fin_AR_SubCategory_Code " & _
                                     "INNER JOIN M_AR_MainCategory M ON M.Fin_AR_MainCategory_Code = S.Fin_AR_MainCategory_Code INNER JOIN M_AR_BizSource B ON B.Fin_AR_BizSource_Code = I.Fin_AR_BizSource_Code " & _
-                                    "WHERE I.CompanyID = @CompanyID AND S.CompanyID = @CompanyID AND M.CompanyID = @CompanyID AND B.CompanyID = @CompanyID ORDER BY I.Code"}
+                                    "WHERE I.CompanyID = @CompanyID AND S.CompanyID = @CompanyID AND M.CompanyID = @CompanyID AND B.CompanyID = @CompanyID ORDER BY I.Code", "SELECT E.FiscalMonth, I.Code, D.DataType, D.Addition FROM Trx_AR_Entry_Main E INNER JOIN Trx_AR_Entry_Detail D ON D.Fin_AR_Entry_Code = E.Fin_AR_Entry_Code INNER JOIN M_AR_AssetItem I ON I.Fin_AR_Item_Code = E.Fin_AR_Item_Code WHERE E.CompanyID = @CompanyID AND I.CompanyID = @CompanyID", "SELECT FiscalYear, Amount FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID"}
             Assert.Equal(Rows(sSQL, dbTools.CompanyID), Rows(sSQL, sNewCompanyID))
         Next
         Assert.Equal(2, Rows("SELECT Code FROM M_AR_AssetItem WHERE CompanyID = @CompanyID", sNewCompanyID).Length)
