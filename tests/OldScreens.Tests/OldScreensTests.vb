@@ -31,6 +31,7 @@ Public Class OldScreensTests
         FinDefTax.clsData.UserGroupId = 2
         FinDefTax.clsError.resourcesError.InitializeResources()
         BaseDatabase.ProgramGlobal("gclsError") = New FinDefTax.clsError
+        BaseDatabase.ProgramGlobal("gclsHistoricalAdjPeriod") = New FinDefTax.clsHistoricalAdjPeriod
 
         dbOld.Query("INSERT INTO M_CompanyProfile (CompanyName, CurrentYear, ParameterID, CAValue1, CAValue2, DepValue1, DepValue2, DepAsset, DepDisposal) " &
                     "VALUES ('Old Screens Sdn Bhd', '2026', 'PERIOD', 1, 1, 1, 1, 1, 0)")
