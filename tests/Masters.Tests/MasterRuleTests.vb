@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The rules of the master screens: a code or description already used is refused, a record still used
-''' is not deleted, the rights of the user's group (M_New_GroupAccess) decide what may be saved, and the
+''' is not deleted, the rights of the user's group (M_New_GroupAccess) decide what may be saved or deleted, and the
 ''' toolbar's Up, Down and Save &amp; Close work on the list.
 ''' </summary>
 <Collection("Masters")>
@@ -89,5 +89,22 @@ Public Class MasterRuleTests
         End Using
         Assert.Equal("Bukit Mertajam", dbMasters.Database.Query("SELECT Description FROM M_AR_Location WHERE Code = 'B1'").Rows(0)(0))
         dbMasters.Database.Query("DELETE FROM M_AR_Location")
+    End Sub
+
+    <Fact>
+    Public Sub Delete_WithoutTheGroupsRightToDelete_IsRefused()
+        Using scr As New Screen(New FinDefTax.M_AR_Location)
+            AddLocation(scr, "SB", "Sibu")
+            dbMasters.Database.Query("UPDATE M_New_GroupAccess SET GA_Delete = 0 WHERE Fin_UserGroupCode = 2 AND UserPrivilege_DetailCode = 'MultiProfile'")
+            Try
+                scr.Open("Code", "SB")
+                scr.Press("btnDelete", "Yes")
+                Assert.Contains("You have no right to delete.", String.Join(" ", scr.Messages.Messages))
+                Assert.Equal({"SB"}, scr.GridValues("Code"))
+            Finally
+                dbMasters.Database.Query("UPDATE M_New_GroupAccess SET GA_Delete = 1 WHERE Fin_UserGroupCode = 2")
+                dbMasters.Database.Query("DELETE FROM M_AR_Location")
+            End Try
+        End Using
     End Sub
 End Class

@@ -36,7 +36,7 @@ Public Class MastersDatabase
                         For Each de As DictionaryEntry In rm.GetResourceSet(Globalization.CultureInfo.InvariantCulture, True, True)
                             If TypeOf de.Value Is String Then dicScripts(CStr(de.Key)) = CStr(de.Value)
                         Next
-                        For Each sName As String In dicScripts.Keys.Where(Function(s) s.StartsWith("Finproc_M_") AndAlso Not s.EndsWith("_Create")).OrderBy(Function(s) s)
+                        For Each sName As String In dicScripts.Keys.Where(Function(s) MasterScript(s) AndAlso Not s.EndsWith("_Create")).OrderBy(Function(s) s)
                             Dim blnExists As Boolean = DatabasePatch.clsExtended.CheckIsNewStoredProcExits(sName)
                             If Not blnExists AndAlso dicScripts.ContainsKey(sName & "_Create") Then
                                 Assert.True(DatabasePatch.clsConnection.gf_ExecuteSQL(dicScripts(sName & "_Create")), sName & "_Create: " & String.Join(" | ", mwPatch.Messages))
@@ -55,6 +55,11 @@ Public Class MastersDatabase
         Database.Query("INSERT INTO M_UserGroup_Access (GroupId, CompanyId, LoginId) VALUES (2, " & CompanyID & ", 2)")
         LogIn()
     End Sub
+
+    ''' <summary>The procedures of the master and user screens.</summary>
+    Private Shared Function MasterScript(ByVal sName As String) As Boolean
+        Return {"Finproc_M_AR_", "Finproc_M_New_", "Finproc_M_User", "Finproc_M_GroupAccess"}.Any(Function(sPrefix) sName.StartsWith(sPrefix))
+    End Function
 
     ''' <summary>The session of ADMIN in the test company, as the log-in and company selection leave it.</summary>
     Public Sub LogIn()
