@@ -89,6 +89,32 @@ Public Class ImportTests
         Assert.Equal(1, Count("SELECT COUNT(*) FROM M_AR_MainCategory WHERE CompanyID = " & dbExcel.CompanyID & " AND Code = 'MACH'"))
     End Sub
 
+    <Fact>
+    Public Sub ARItemImport_CellRulesListEachBadRowOnce()
+        Dim sPath As String = dbExcel.Workbook("ARItemRules.xlsx", "AR_Item_Setup", sItemHeadings, _
+            New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", "Presses", "P1", "Press one", "CA-P1", "Press one allowance", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                          "2026-02-01", Nothing, Nothing, 10, Nothing, Nothing, 1}, _
+            New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", "Presses", "P2", "Press two", "CA-P2", "Press two allowance", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                          "not a date", "PM", "Plant and machinery", 10, Nothing, Nothing, 1}, _
+            New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", "Presses", "P3", "Press three", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                          Nothing, Nothing, Nothing, 120, Nothing, Nothing, 2}, _
+            New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", "Presses", "P4", "Press four", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                          Nothing, Nothing, Nothing, 10, Nothing, Nothing, 2, Nothing, "N"}, _
+            New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", " Presses", "P5", "Press five", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                          Nothing, Nothing, Nothing, 10, Nothing, Nothing, 2})
+        Dim blnImported As Boolean = True
+        mwMessages.Run(Sub() blnImported = New FinDefTax.clsTARAutomationARItem().gf_ImportARCAItem(Location(sPath), New ErrorProvider, New ProgressBar, "T_AR_Automation_ARItem"))
+
+        Assert.False(blnImported)
+        Dim lstErrors As List(Of String()) = ExcelDatabase.Sheet(sPath, "ErrorList").Skip(1).ToList
+        Assert.Equal({"R2", "Q3", "T4", "Y5"}, lstErrors.Select(Function(r) r(1).Substring(r(1).LastIndexOf("!") + 1).TrimEnd(""""c, ")"c)).ToArray)
+        Assert.Equal("CA Class Code is missing", lstErrors(0)(2))
+        Assert.Equal("Please provide a valid date", lstErrors(1)(2))
+        Assert.Equal("Rate must not greather than 100", lstErrors(2)(2))
+        Assert.StartsWith("You are only allowed to define ""Y""", lstErrors(3)(2))
+        Assert.Equal(0, Count("SELECT COUNT(*) FROM M_AR_AssetItem WHERE CompanyID = " & dbExcel.CompanyID & " AND Code LIKE 'P%'"))
+    End Sub
+
     Private Shared ReadOnly sEntryHeadings() As String = {"Asset Item Code", "Asset Item Description", "CA Item Code", "CA Item Description", _
         "At Cost/Valuation - Historical Adj_(Total)", "At Cost/Valuation - Historical Adj_(Qualifying)", "At Cost/Valuation - Historical Adj_(Non-Qualifying)", _
         "At Cost/Valuation - Additions_(Total)", "At Cost/Valuation - Additions_(Qualifying)", "At Cost/Valuation - Additions_(Non-Qualifying)", _
