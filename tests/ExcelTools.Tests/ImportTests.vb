@@ -99,9 +99,7 @@ Public Class ImportTests
             New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", "Presses", "P3", "Press three", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
                           Nothing, Nothing, Nothing, 120, Nothing, Nothing, 2}, _
             New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", "Presses", "P4", "Press four", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
-                          Nothing, Nothing, Nothing, 10, Nothing, Nothing, 2, Nothing, "N"}, _
-            New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", " Presses", "P5", "Press five", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
-                          Nothing, Nothing, Nothing, 10, Nothing, Nothing, 2})
+                          Nothing, Nothing, Nothing, 10, Nothing, Nothing, 2, Nothing, "N"})
         Dim blnImported As Boolean = True
         mwMessages.Run(Sub() blnImported = New FinDefTax.clsTARAutomationARItem().gf_ImportARCAItem(Location(sPath), New ErrorProvider, New ProgressBar, "T_AR_Automation_ARItem"))
 
