@@ -443,7 +443,7 @@ Public Class clsCapitalAllowanceDetails
     End Function
     Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_CapitalAllowanceDetail, ByRef sRetrieveType As String, _
                                                 Optional ByRef sTrxID As String = "", Optional ByRef sItemNo As String = "", _
-                                                Optional ByRef sClassID As String = "", Optional ByRef sType As String = "", _
+                                                Optional ByVal sClassID As String = "", Optional ByRef sType As String = "", _
                                                 Optional ByRef DetPeriod As String = "", Optional ByRef sHeader As String = "", _
                                                 Optional ByRef sRetStatus As String = "") As Boolean
         Try
