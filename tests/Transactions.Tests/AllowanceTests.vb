@@ -79,4 +79,47 @@ Public Class AllowanceTests
             Assert.Equal(0D, scr.Amount("txtCAResidualBalBf"))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A hire-purchase instalment makes that much of the cost qualifying and earns its allowances.
+    ''' Worked example: CRANE (hire purchase, CA class "Plant and machinery": IA 20%, AA 14%), cost 50,000
+    ''' entered non-qualifying in period 1; instalment of principal 10,000 (interest in suspense 1,500) in
+    ''' period 2: the entry screen moves 10,000 from non-qualifying to qualifying; the CA entry screen takes
+    ''' it as expenditure with IA 20% x 10,000 = 2,000 and AA round(2/12 x 14% x 10,000) = 233; period 3
+    ''' brings forward expenditure 10,000 and residual 10,000 - 2,000 - 233 = 7,767.
+    ''' </summary>
+    <Fact>
+    Public Sub HirePurchaseInstalmentMakesCostQualifyingForAllowances()
+        Dim intCA As Integer
+        Dim intItem As Integer = db.AddItem("CRANE", "FINTYPE2", 20, 1, intCA)
+        Using scr As Screen = OpenEntry("1", intItem)
+            scr.Type("txtACVNonQualifyingAddition", "50000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As New Screen(New FinDefTax.Trx_AR_HirePurchase)
+            scr.Check("chkFilterOption")
+            scr.Pick("cboPeriod", "2", "FiscalMonth")
+            scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
+            scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
+            scr.Type("txtPrincipleQualifying", "10000")
+            scr.Type("txtInterestSuspenseQuali", "1500")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        Using scr As Screen = OpenEntry("2", intItem)
+            Assert.Equal(10000D, scr.Amount("txtACVQualifyingHPInstall"))
+            Assert.Equal(-10000D, scr.Amount("txtACVNonQualifyingHPInstall"))
+            Assert.Equal(10000D, scr.Amount("txtACVQualifyingBalCF"))
+            Assert.Equal(40000D, scr.Amount("txtACVNonQualifyingBalCF"))
+        End Using
+        Using scr As Screen = OpenCAEntry("2", intItem, intCA)
+            Assert.Equal(10000D, scr.Amount("txtCAExpenditureHPInstall"))
+            Assert.Equal(2000D, scr.Amount("txtCAIA"))
+            Assert.Equal(233D, scr.Amount("txtCAAA"))
+        End Using
+        Using scr As Screen = OpenCAEntry("3", intItem, intCA)
+            Assert.Equal(10000D, scr.Amount("txtCAExpdentireBalBf"))
+            Assert.Equal(7767D, scr.Amount("txtCAResidualBalBf"))
+        End Using
+    End Sub
 End Class
