@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_BusinessLoss_RestoreInsert
+AS
+RETURN
