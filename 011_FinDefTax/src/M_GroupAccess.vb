@@ -654,7 +654,7 @@ Public Class M_GroupAccess
             ' cboGroup is refilled before SelectedValue is set, so the id can be found in its
             ' list.
             Call .gf_IntializeForm(Me.dgvSummary, Me.cboGroup)       ' this step is used for intialize user groups.
-            Me.cboGroup.SelectedValue = sGroupID
+            Me.cboGroup.SelectedValue = CInt(sGroupID)
 
             Call .gf_IntializeDataTableData(sGroupID)
             Me.dgSubMenu.CurrentCell = Nothing

@@ -108,9 +108,9 @@ Public Class UserAdminTests
             ' The administrator gives the group every right of the multi-segment setup screens.
             dbMasters.LogIn()
             Using scr As New Screen(New FinDefTax.M_GroupAccess)
-                scr.Messages.Run(Sub() scr.Field(Of TabControl)("tabInfomation").SelectedIndex = 1)
+                scr.Open("GroupName", "Keepers")
                 Dim cboGroup As ComboBox = scr.Field(Of ComboBox)("cboGroup")
-                scr.Messages.Run(Sub() cboGroup.SelectedIndex = cboGroup.FindStringExact("Keepers"))
+                Assert.Equal(iGroup, CInt(cboGroup.SelectedValue))
                 Dim tvMenu As TreeView = scr.Form.Controls.Find("lvReports", True)(0).Controls.OfType(Of TreeView).First
                 tvMenu.SelectedNode = tvMenu.Nodes.Find("MultiSgmtProfile", True)(0)
                 scr.Field(Of CheckBox)("ChkSelectAll").Checked = True
