@@ -3,8 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Users, groups and rights: a group added, renamed and deleted on M_UserGroup; a user added on M_User in
-''' a group, who is given the company through M_UserGroup_Access (a user ID already used is refused); the
-''' rights a group is given on M_GroupAccess decide what its users may do on the master screens.
+''' a group, who is given the company through M_UserGroup_Access (a user ID already used is refused) and
+''' renamed; the rights a group is given on M_GroupAccess decide what its users may do on the master screens.
 ''' </summary>
 <Collection("Masters")>
 Public Class UserAdminTests
@@ -68,6 +68,12 @@ Public Class UserAdminTests
                 Next
                 Assert.Equal("This user ID already exists.", scr.ErrorOn("txtUserId"))
                 Assert.Contains("CLERK1", scr.GridValues("UserLogin"))
+
+                scr.Open("UserLogin", "CLERK1")
+                Assert.Equal(iGroup, CInt(scr.Field(Of ComboBox)("CmbUserGroup").SelectedValue))
+                scr.Type("txtUserName", "Clerk Uno")
+                scr.Press("btnSaveNNew")
+                Assert.Equal("Clerk Uno", dbMasters.Database.Query("SELECT UserName FROM M_User WHERE UserLogin = 'CLERK1'").Rows(0)(0))
             End Using
             Dim tblUser As DataTable = dbMasters.Database.Query("SELECT LoginId, UserName, UserPassword FROM M_User WHERE UserLogin = 'CLERK1'")
             Assert.Equal(1, tblUser.Rows.Count)
