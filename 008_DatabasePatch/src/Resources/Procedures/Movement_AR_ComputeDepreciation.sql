@@ -20,7 +20,7 @@
 --   cap       = the charge never exceeds cost carried forward less the accumulated depreciation already
 --               held (and less the minimum net book value on the side the item restricts), nor goes below 0.
 -- @IsRptData = 1 returns the charges (Fin_AR_Item_Code, DataType, Charge) without posting them.
--- @UserName is the user the computation is run for (the caller records it in the audit trail).
+-- @UserName (the user running it) is not needed here: the caller writes the audit trail itself.
 ALTER PROCEDURE Movement_AR_ComputeDepreciation
 (
     @sYear nvarchar(20),
