@@ -752,22 +752,19 @@ Exit_output:
     End Function
 
     Private Function QualifyingAndNonMain(ByVal ldataset As DataSet) As Boolean
-        Try
-            If ldataset.Tables.IndexOf("M_QualifyingAndNon_Main") >= 0 Then
-                pf_InsertRows(ldataset.Tables("M_QualifyingAndNon_Main"), "", False)
-            End If
-            Return True
-        Catch ex As Exception
-            gclsError.gf_ErrorHandler(ex, True)
-            Return False
-        End Try
+        Return pf_RestoreTable(ldataset, "M_QualifyingAndNon_Main", "")
     End Function
 
     ''' <summary>The transfers take new TransferIDs under the company.</summary>
     Private Function QualifyingAndNonDetails(ByVal ldataset As DataSet) As Boolean
+        Return pf_RestoreTable(ldataset, "M_QualifyingAndNon_Details", "TransferID")
+    End Function
+
+    ''' <summary>The backup's rows of the table, when it has the table, through pf_InsertRows.</summary>
+    Private Function pf_RestoreTable(ByVal ldataset As DataSet, ByVal sTableName As String, ByVal sIdentity As String) As Boolean
         Try
-            If ldataset.Tables.IndexOf("M_QualifyingAndNon_Details") >= 0 Then
-                pf_InsertRows(ldataset.Tables("M_QualifyingAndNon_Details"), "TransferID", False)
+            If ldataset.Tables.IndexOf(sTableName) >= 0 Then
+                pf_InsertRows(ldataset.Tables(sTableName), sIdentity, False)
             End If
             Return True
         Catch ex As Exception
