@@ -36,7 +36,7 @@ Public Class MastersDatabase
                         For Each de As DictionaryEntry In rm.GetResourceSet(Globalization.CultureInfo.InvariantCulture, True, True)
                             If TypeOf de.Value Is String Then dicScripts(CStr(de.Key)) = CStr(de.Value)
                         Next
-                        For Each sName As String In dicScripts.Keys.Where(Function(s) MasterScript(s) AndAlso Not s.EndsWith("_Create")).OrderBy(Function(s) s)
+                        For Each sName As String In dicScripts.Keys.Where(Function(s) s.StartsWith("Finproc_M_") AndAlso Not s.EndsWith("_Create")).OrderBy(Function(s) s)
                             Dim blnExists As Boolean = DatabasePatch.clsExtended.CheckIsNewStoredProcExits(sName)
                             If Not blnExists AndAlso dicScripts.ContainsKey(sName & "_Create") Then
                                 Assert.True(DatabasePatch.clsConnection.gf_ExecuteSQL(dicScripts(sName & "_Create")), sName & "_Create: " & String.Join(" | ", mwPatch.Messages))
@@ -50,16 +50,16 @@ Public Class MastersDatabase
 
         FinDefTax.clsError.resourcesError.InitializeResources()
         BaseDatabase.ProgramGlobal("gclsError") = New FinDefTax.clsError
-        Database.Query("INSERT INTO M_CompanyProfile (CompanyNo, CompanyName, CurrentYear) VALUES ('MASTERS', 'Masters Co', '2026')")
-        CompanyID = CStr(Database.Query("SELECT CompanyID FROM M_CompanyProfile WHERE CompanyNo = 'MASTERS'").Rows(0)(0))
+        ' The company, through the procedure the new-company wizard saves it with.
+        Dim prmCompanyID As New Data.SqlClient.SqlParameter("@CompanyIDRet", SqlDbType.NVarChar, 50) With {.Direction = ParameterDirection.Output}
+        FinDefTax.clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, "Finproc_M_CompanyProfileInsert",
+            New Data.SqlClient.SqlParameter("@CompanyNo", "MASTERS"), New Data.SqlClient.SqlParameter("@CompanyName", "Masters Co"),
+            New Data.SqlClient.SqlParameter("@CurrentYear", "2026"), prmCompanyID)
+        CompanyID = CStr(prmCompanyID.Value)
+        Assert.Equal("Masters Co", Database.Query("SELECT CompanyName FROM M_CompanyProfile WHERE CompanyID = " & CompanyID).Rows(0)(0))
         Database.Query("INSERT INTO M_UserGroup_Access (GroupId, CompanyId, LoginId) VALUES (2, " & CompanyID & ", 2)")
         LogIn()
     End Sub
-
-    ''' <summary>The procedures of the master and user screens.</summary>
-    Private Shared Function MasterScript(ByVal sName As String) As Boolean
-        Return {"Finproc_M_AR_", "Finproc_M_New_", "Finproc_M_User", "Finproc_M_GroupAccess"}.Any(Function(sPrefix) sName.StartsWith(sPrefix))
-    End Function
 
     ''' <summary>The session of ADMIN in the test company, as the log-in and company selection leave it.</summary>
     Public Sub LogIn()

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_M_QualifyingAndNon_Details_RestoreInsert
+AS
+RETURN

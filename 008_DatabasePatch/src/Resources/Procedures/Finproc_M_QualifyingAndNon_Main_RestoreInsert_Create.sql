@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_M_QualifyingAndNon_Main_RestoreInsert
+AS
+RETURN
