@@ -144,7 +144,12 @@ Partial Public Class Engine
                 Dim name = ct.SchemaObjectName.BaseIdentifier.Value
                 Dim temp = name.StartsWith("#")
                 Dim sql = "CREATE " & If(temp, "TEMP ", "") & "TABLE " & Translator.Quote(name) & " (" & ColumnDefinitions(s, ct.Definition, f) & "); "
-                If temp Then f.TempTables.Add(Translator.Quote(name))
+                If temp Then
+                    f.TempTables.Add(Translator.Quote(name))
+                    For Each cd In ct.Definition.ColumnDefinitions
+                        s.TempSpellings(cd.ColumnIdentifier.Value) = cd.ColumnIdentifier.Value
+                    Next
+                End If
                 If Not temp Then sql &= "COMMENT ON TABLE " & Translator.Quote(name) & " IS " & Lit(name) & "; " & CommentColumns(name, ct.Definition.ColumnDefinitions)
                 For Each ix In ct.Definition.Indexes
                     sql &= "CREATE " & If(ix.Unique, "UNIQUE ", "") & "INDEX " & Translator.Quote(name & "__" & ix.Name.Value) & " ON " & Translator.Quote(name) & " (" & ColumnNames(ix.Columns) & "); "
@@ -266,6 +271,29 @@ Partial Public Class Engine
                         procCache.Remove(s.Db & "|" & name)
                     End SyncLock
                 Next
+            Case TypeOf st Is FunctionStatementBody
+                ' a scalar function whose body returns one expression becomes a PostgreSQL SQL function dbo.name
+                Dim fn = CType(st, FunctionStatementBody)
+                Dim name = fn.Name.BaseIdentifier.Value
+                Dim body As IList(Of TSqlStatement) = If(fn.StatementList Is Nothing, Nothing, fn.StatementList.Statements)
+                If body IsNot Nothing AndAlso body.Count = 1 AndAlso TypeOf body(0) Is BeginEndBlockStatement Then body = CType(body(0), BeginEndBlockStatement).StatementList.Statements
+                If Not TypeOf fn.ReturnType Is ScalarFunctionReturnType OrElse body Is Nothing OrElse body.Count <> 1 OrElse Not TypeOf body(0) Is ReturnStatement Then
+                    Throw New TsqlException(40517, 16, "Only scalar functions returning one expression are supported by the SQL Server stand-in.")
+                End If
+                Dim exists = CLng(Catalog.Scalar(s.Conn, "SELECT count(*) FROM tsql_modules WHERE kind = 'F' AND name = " & Lit(name))) > 0
+                If TypeOf st Is CreateFunctionStatement AndAlso exists Then Throw New TsqlException(2714, 16, "There is already an object named '" & name & "' in the database.")
+                Dim ff As New Frame(s, Nothing)
+                Dim args As New List(Of String)
+                For Each prm In fn.Parameters
+                    args.Add(Translator.PgType(prm.DataType))
+                    ff.TableVars(prm.VariableName.Value) = "CAST($" & args.Count & " AS " & Translator.PgType(prm.DataType) & ")"
+                Next
+                Dim rt = Translator.PgType(CType(fn.ReturnType, ScalarFunctionReturnType).DataType)
+                Dim expr = Translator.Translate(CType(body(0), ReturnStatement).Expression, ff).Sql
+                Dim defText = Regex.Replace(SourceText(st), "^\s*(ALTER|CREATE\s+OR\s+ALTER)\s+FUNCTION", "CREATE FUNCTION", RegexOptions.IgnoreCase)
+                DdlExec(s, "CREATE SCHEMA IF NOT EXISTS ""dbo""; CREATE OR REPLACE FUNCTION ""dbo""." & Translator.Quote(name) & "(" & String.Join(", ", args) & ") RETURNS " & rt &
+                    " LANGUAGE sql STABLE AS $tsql$ SELECT CAST((" & expr & ") AS " & rt & ") $tsql$; DELETE FROM tsql_modules WHERE name = " & Lit(name) &
+                    "; INSERT INTO tsql_modules (name, kind, definition) VALUES (" & Lit(name) & ", 'F', " & Lit(defText) & ")")
             Case TypeOf st Is CreateTypeUddtStatement
                 Dim ct = CType(st, CreateTypeUddtStatement)
                 AddType(s, ct.Name.BaseIdentifier.Value, SourceText(ct.DataType).Trim())

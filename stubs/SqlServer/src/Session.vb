@@ -314,6 +314,7 @@ Partial Public Class Engine
                 End If
             End If
             If tr.Names.TryGetValue(pgName, s) Then Return s
+            If TempSpellings.TryGetValue(pgName, s) Then Return s
             If pgName = "?column?" OrElse pgName = "coalesce" OrElse pgName = "count" OrElse pgName = "sum" OrElse pgName = "max" OrElse pgName = "min" OrElse pgName = "avg" OrElse pgName = "case" Then Return ""
             Return pgName
         End Function
@@ -401,6 +402,9 @@ Partial Public Class Engine
                 Return If(r Is Nothing, Nothing, CStr(r))
             End Using
         End Function
+
+        ''' <summary>The declared spelling of the columns of table variables and #temp tables (PostgreSQL folds them).</summary>
+        Public ReadOnly TempSpellings As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
 
         Public Function NewTableVariableName(ByVal name As String) As String
             tvCounter += 1

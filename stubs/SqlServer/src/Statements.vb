@@ -63,6 +63,9 @@ Partial Public Class Engine
                 Dim pg = s.NewTableVariableName(b.VariableName.Value)
                 s.PgExec("CREATE TEMP TABLE " & pg & " (" & ColumnDefinitions(s, b.Definition, f) & ")")
                 f.TableVars(b.VariableName.Value) = pg
+                For Each cd In b.Definition.ColumnDefinitions
+                    s.TempSpellings(cd.ColumnIdentifier.Value) = cd.ColumnIdentifier.Value
+                Next
             Case TypeOf st Is SetVariableStatement
                 Dim sv = CType(st, SetVariableStatement)
                 Dim v = f.GetVariable(sv.Variable.Name)
@@ -320,7 +323,7 @@ Partial Public Class Engine
             Finally
                 s.Sink = old
             End Try
-            Dim pgTable = Translator.TranslateWith(target, f, Function(t) t.Emit(target)).Sql.Trim()
+            Dim pgTable = Translator.TranslateWith(spec.Target, f, Function(t) t.Emit(spec.Target)).Sql.Trim()
             Dim cols = If(spec.Columns.Count > 0, spec.Columns.Select(Function(c) c.MultiPartIdentifier.Identifiers.Last().Value).ToList(),
                           PgColumns(s, pgTable))
             Dim n = InsertRows(s, pgTable, cols, cap.Rows)
@@ -402,30 +405,46 @@ Partial Public Class Engine
         Return total
     End Function
 
-    Private Shared Function TargetRef(ByVal target As TableReference, ByVal from As FromClause, ByRef realTable As String) As String
-        Dim name = CType(target, NamedTableReference).SchemaObject.BaseIdentifier.Value
+    ''' <summary>The table an UPDATE/DELETE with FROM changes (PostgreSQL text) and the name its row is known by in
+    ''' the FROM clause: the alias of that name, else the table itself (a table variable too).</summary>
+    Private Shared Function TargetRef(ByVal target As TableReference, ByVal from As FromClause, ByVal f As Frame, ByRef realTable As String) As String
+        Dim name = BaseName(target)
         For Each n In AllNamed(from)
             If n.Alias IsNot Nothing AndAlso String.Equals(n.Alias.Value, name, StringComparison.OrdinalIgnoreCase) Then
-                realTable = n.SchemaObject.BaseIdentifier.Value
-                Return n.Alias.Value
+                realTable = PgTableName(n, f)
+                Return Translator.Quote(n.Alias.Value)
             End If
         Next
         For Each n In AllNamed(from)
-            If String.Equals(n.SchemaObject.BaseIdentifier.Value, name, StringComparison.OrdinalIgnoreCase) Then
-                realTable = name
-                Return If(n.Alias IsNot Nothing, n.Alias.Value, name)
+            If String.Equals(BaseName(n), name, StringComparison.OrdinalIgnoreCase) Then
+                realTable = PgTableName(n, f)
+                Return If(n.Alias IsNot Nothing, Translator.Quote(n.Alias.Value), realTable)
             End If
         Next
-        realTable = name
-        Return Nothing
+        realTable = PgTableName(target, f)
+        Return realTable
     End Function
 
-    Private Shared Iterator Function AllNamed(ByVal from As FromClause) As IEnumerable(Of NamedTableReference)
+    Private Shared Function BaseName(ByVal t As TableReference) As String
+        If TypeOf t Is VariableTableReference Then Return CType(t, VariableTableReference).Variable.Name
+        Return CType(t, NamedTableReference).SchemaObject.BaseIdentifier.Value
+    End Function
+
+    Private Shared Function PgTableName(ByVal t As TableReference, ByVal f As Frame) As String
+        If TypeOf t Is VariableTableReference Then
+            Dim tv = f.TableVariable(BaseName(t))
+            If tv Is Nothing Then Throw New TsqlException(1087, 15, "Must declare the table variable """ & BaseName(t) & """.")
+            Return tv
+        End If
+        Return Translator.Quote(BaseName(t))
+    End Function
+
+    Private Shared Iterator Function AllNamed(ByVal from As FromClause) As IEnumerable(Of TableReferenceWithAlias)
         Dim stack As New Stack(Of TableReference)(from.TableReferences.Reverse())
         While stack.Count > 0
             Dim t = stack.Pop()
-            If TypeOf t Is NamedTableReference Then
-                Yield CType(t, NamedTableReference)
+            If TypeOf t Is NamedTableReference OrElse TypeOf t Is VariableTableReference Then
+                Yield CType(t, TableReferenceWithAlias)
             ElseIf TypeOf t Is JoinTableReference Then
                 stack.Push(CType(t, JoinTableReference).SecondTableReference)
                 stack.Push(CType(t, JoinTableReference).FirstTableReference)
@@ -457,9 +476,9 @@ Partial Public Class Engine
                                                          Return sql
                                                      End If
                                                      Dim real As String = Nothing
-                                                     Dim ref = TargetRef(spec.Target, spec.FromClause, real)
-                                                     sql &= "UPDATE " & Translator.Quote(real) & " AS tsql_u SET " & String.Join(", ", sets) & " " & t.Emit(spec.FromClause)
-                                                     sql &= " WHERE tsql_u.ctid = " & If(ref Is Nothing, Translator.Quote(real), Translator.Quote(ref)) & ".ctid"
+                                                     Dim ref = TargetRef(spec.Target, spec.FromClause, f, real)
+                                                     sql &= "UPDATE " & real & " AS tsql_u SET " & String.Join(", ", sets) & " " & t.Emit(spec.FromClause)
+                                                     sql &= " WHERE tsql_u.ctid = " & ref & ".ctid"
                                                      If spec.WhereClause IsNot Nothing Then sql &= " AND (" & t.Emit(spec.WhereClause.SearchCondition) & ")"
                                                      Return sql
                                                  End Function)
@@ -477,10 +496,10 @@ Partial Public Class Engine
                                                          Return sql
                                                      End If
                                                      Dim real As String = Nothing
-                                                     Dim ref = TargetRef(spec.Target, spec.FromClause, real)
+                                                     Dim ref = TargetRef(spec.Target, spec.FromClause, f, real)
                                                      Dim fromText = t.Emit(spec.FromClause).Trim()
-                                                     sql &= "DELETE FROM " & Translator.Quote(real) & " AS tsql_u USING " & fromText.Substring(4)
-                                                     sql &= " WHERE tsql_u.ctid = " & If(ref Is Nothing, Translator.Quote(real), Translator.Quote(ref)) & ".ctid"
+                                                     sql &= "DELETE FROM " & real & " AS tsql_u USING " & fromText.Substring(4)
+                                                     sql &= " WHERE tsql_u.ctid = " & ref & ".ctid"
                                                      If spec.WhereClause IsNot Nothing Then sql &= " AND (" & t.Emit(spec.WhereClause.SearchCondition) & ")"
                                                      Return sql
                                                  End Function)

@@ -28,6 +28,8 @@ Public Class Translator
     Private ReadOnly repl As New Dictionary(Of Integer, List(Of TSqlFragment))
     Private ReadOnly busy As New HashSet(Of TSqlFragment)
     Private intoTarget As SchemaObjectName
+    Private ReadOnly unionOrder As New HashSet(Of TSqlFragment)
+    Private ReadOnly varParams As New Dictionary(Of String, String)
     Private insideInsert As Boolean
 
     Private Sub New(ByVal frag As TSqlFragment, ByVal scope As IVariableScope)
@@ -124,6 +126,15 @@ Public Class Translator
         End Sub
         Public Overrides Sub ExplicitVisit(ByVal node As SelectStatement)
             If node.Into IsNot Nothing Then t.intoTarget = node.Into
+            ' ORDER BY A.col after a UNION: SQL Server matches it to the result's column by name
+            If TypeOf node.QueryExpression Is BinaryQueryExpression AndAlso node.QueryExpression.OrderByClause IsNot Nothing Then
+                For Each o In node.QueryExpression.OrderByClause.OrderByElements
+                    Dim c = TryCast(o.Expression, ColumnReferenceExpression)
+                    If c IsNot Nothing AndAlso c.MultiPartIdentifier IsNot Nothing AndAlso c.MultiPartIdentifier.Count >= 2 Then
+                        t.unionOrder.Add(c) : t.AddRepl(c)
+                    End If
+                Next
+            End If
             MyBase.ExplicitVisit(node)
         End Sub
         Public Overrides Sub ExplicitVisit(ByVal node As SelectScalarExpression)
@@ -282,7 +293,14 @@ Public Class Translator
         Dim val = v.Value
         If TypeOf val Is Integer OrElse TypeOf val Is Long OrElse TypeOf val Is Short OrElse TypeOf val Is Decimal OrElse TypeOf val Is Double OrElse TypeOf val Is Single Then untyped = False
         If untyped AndAlso TypeOf val Is String AndAlso CStr(val) = "" AndAlso ComparedWithIntColumn(i) Then Return AddParam("0", v.Type, False)
-        Return AddParam(v.Value, v.Type, Not untyped)
+        ' the same variable in the same context is one parameter, so that PostgreSQL sees a GROUP BY expression as the SELECT's
+        Dim key = name.ToLowerInvariant() & "|" & untyped & "|" & If(p Is Nothing, "", p.Text) & "|" & If(n Is Nothing, "", n.Text)
+        Dim prm As String = Nothing
+        If Not varParams.TryGetValue(key, prm) Then
+            prm = AddParam(v.Value, v.Type, Not untyped)
+            varParams(key) = prm
+        End If
+        Return prm
     End Function
 
     Private Function ComparedWithIntColumn(ByVal i As Integer) As Boolean
@@ -407,6 +425,7 @@ Public Class Translator
         ElseIf TypeOf f Is ColumnReferenceExpression Then
             Dim c = CType(f, ColumnReferenceExpression)
             Dim ids = c.MultiPartIdentifier.Identifiers
+            If unionOrder.Contains(c) Then Return Ident(ids(ids.Count - 1).Value)
             Return Ident(ids(ids.Count - 2).Value) & "." & Ident(ids(ids.Count - 1).Value)
         ElseIf TypeOf f Is QuerySpecification Then
             Dim q = CType(f, QuerySpecification)

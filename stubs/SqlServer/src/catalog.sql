@@ -88,5 +88,7 @@ CREATE OR REPLACE FUNCTION charindex(text, text, integer) RETURNS integer IMMUTA
 CREATE OR REPLACE FUNCTION tsql_replace(text, text, text) RETURNS text IMMUTABLE LANGUAGE sql AS $$
   SELECT CASE WHEN $2 COLLATE "C" = '' THEN $1 ELSE regexp_replace($1 COLLATE "C", regexp_replace($2 COLLATE "C", '([.^$*+?()\[\]{}|\\])', '\\\1', 'g'),
     replace($3 COLLATE "C", '\', '\\'), 'gi') END $$;
+-- ISNUMERIC: a pattern match, which PostgreSQL runs only under a deterministic collation.
+CREATE OR REPLACE FUNCTION isnumeric(text) RETURNS integer IMMUTABLE LANGUAGE sql AS $$ SELECT CASE WHEN $1 COLLATE "C" ~ '^\s*[-+]?(\d+\.?\d*|\.\d+)([eE][-+]?\d+)?\s*$' THEN 1 ELSE 0 END $$;
 CREATE OR REPLACE FUNCTION patindex(text, text) RETURNS integer IMMUTABLE LANGUAGE sql AS $$
   SELECT coalesce((SELECT min(i) FROM generate_series(1, greatest(length($2), 1)) i WHERE substr($2 COLLATE "C", i) ILIKE trim(leading '%' from $1) COLLATE "C"), 0) $$;

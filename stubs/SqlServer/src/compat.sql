@@ -68,7 +68,6 @@ CREATE FUNCTION datepart(text, timestamp) RETURNS integer IMMUTABLE LANGUAGE sql
     ELSE extract(epoch FROM ($2 - date_trunc('day', $2))) * 0 + date_part(lower($1), $2) END::integer $$;
 CREATE FUNCTION round(double precision, integer) RETURNS numeric IMMUTABLE LANGUAGE sql AS $$ SELECT round($1::numeric, $2) $$;
 CREATE FUNCTION round(numeric, integer, integer) RETURNS numeric IMMUTABLE LANGUAGE sql AS $$ SELECT CASE WHEN $3 = 0 THEN round($1, $2) ELSE trunc($1, $2) END $$;
-CREATE FUNCTION isnumeric(text) RETURNS integer IMMUTABLE LANGUAGE sql AS $$ SELECT CASE WHEN $1 ~ '^\s*[-+]?(\d+\.?\d*|\.\d+)([eE][-+]?\d+)?\s*$' THEN 1 ELSE 0 END $$;
 CREATE FUNCTION space(integer) RETURNS text IMMUTABLE LANGUAGE sql AS $$ SELECT repeat(' ', $1) $$;
 CREATE FUNCTION replicate(text, integer) RETURNS text IMMUTABLE LANGUAGE sql AS $$ SELECT repeat($1, $2) $$;
 CREATE FUNCTION stuff(text, integer, integer, text) RETURNS text IMMUTABLE LANGUAGE sql AS $$ SELECT overlay($1 placing $4 from $2 for $3) $$;
