@@ -17,8 +17,5 @@ CREATE TABLE M_AR_AssetItem (
     NetBookValueRestriction bit NULL,
     NetBookValueRestrictionType nvarchar(50) NULL,
     NetBookValueRestrictionAmt numeric(22, 7) NULL,
-    DateOfPurchase datetime NULL,
-    Fin_AR_MainCategory_Code int NULL,
-    Fin_Class_Code int NULL,
     CONSTRAINT PK_M_AR_AssetItem PRIMARY KEY (Fin_AR_Item_Code)
 )

@@ -7,7 +7,5 @@ CREATE TABLE M_AR_CAItem (
     DateOfPurchase datetime NULL,
     Fin_Class_Code int NULL,
     AnnualAllowanceRateFactor bit NULL,
-    Fin_AR_SubCategory_Code int NULL,
-    TypeOfFinancingCode nvarchar(50) NULL,
     CONSTRAINT PK_M_AR_CAItem PRIMARY KEY (Fin_AR_CAItem_Code)
 )

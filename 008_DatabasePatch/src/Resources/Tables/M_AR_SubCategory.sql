@@ -4,6 +4,5 @@ CREATE TABLE M_AR_SubCategory (
     Code nvarchar(20) NULL,
     Description nvarchar(100) NULL,
     Fin_AR_MainCategory_Code int NULL,
-    Fin_AR_AssetType_Code int NULL,
     CONSTRAINT PK_M_AR_SubCategory PRIMARY KEY (Fin_AR_SubCategory_Code)
 )

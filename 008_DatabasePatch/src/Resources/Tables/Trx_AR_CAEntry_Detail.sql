@@ -4,6 +4,5 @@ CREATE TABLE Trx_AR_CAEntry_Detail (
     HistoricalAdjustment numeric(22, 7) NULL,
     Addition numeric(22, 7) NULL,
     AdjImpairment numeric(22, 7) NULL,
-    YearEndAmt numeric(22, 7) NULL,
-    CompanyID int NOT NULL
+    YearEndAmt numeric(22, 7) NULL
 )

@@ -4,6 +4,5 @@ CREATE TABLE Trx_AR_CAEntry_Main (
     FiscalYear nvarchar(20) NOT NULL,
     FiscalMonth nvarchar(20) NOT NULL,
     Fin_AR_CAItem_Code int NULL,
-    DataType nvarchar(50) NULL,
     CONSTRAINT PK_Trx_AR_CAEntry_Main PRIMARY KEY (Fin_AR_CAEntry_Code)
 )

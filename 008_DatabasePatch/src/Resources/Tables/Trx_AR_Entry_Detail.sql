@@ -4,6 +4,5 @@ CREATE TABLE Trx_AR_Entry_Detail (
     CodeType nvarchar(20) NULL,
     HistoricalAdjustment numeric(22, 7) NULL,
     Addition numeric(22, 7) NULL,
-    AdjImpairment numeric(22, 7) NULL,
-    CompanyID int NOT NULL
+    AdjImpairment numeric(22, 7) NULL
 )

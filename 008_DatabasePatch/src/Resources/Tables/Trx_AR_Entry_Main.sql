@@ -4,7 +4,5 @@ CREATE TABLE Trx_AR_Entry_Main (
     FiscalYear nvarchar(20) NOT NULL,
     FiscalMonth nvarchar(20) NOT NULL,
     Fin_AR_Item_Code int NULL,
-    CodeType nvarchar(50) NULL,
-    DataType nvarchar(50) NULL,
     CONSTRAINT PK_Trx_AR_Entry_Main PRIMARY KEY (Fin_AR_Entry_Code)
 )
