@@ -27,10 +27,7 @@ Public Class AccountCodeTests
 
     <Fact>
     Public Sub ExpenseOffsetAgainstAnIncomeCode_OneOptionOnly_AndTheIncomeCodeIsKept()
-        ' The income and expense categories of M_SystemAccCode the screen offers.
-        Query("INSERT INTO M_SystemAccCode (ParameterType, ParameterID, GroupType, Description) VALUES " &
-              "('IncomeExpenditure', 'NonBusinessIncome', 'Income', 'Non-business income'), " &
-              "('IncomeExpenditure', 'NonDeductExpensesPD', 'Expenses', 'Non-deductible expenses')")
+        ' The income and expense categories the screen offers are the patch's M_SystemAccCode rows.
         Try
             Using scr As New Screen(New FinDefTax.M_AR_AccCode)
                 EnterCode(scr, "NBI1", "Rental income", "Non-business income")
@@ -58,7 +55,6 @@ Public Class AccountCodeTests
             Assert.Equal("NBI1", rowExpense("Code"))
         Finally
             Query("DELETE FROM M_AR_AccCode")
-            Query("DELETE FROM M_SystemAccCode")
         End Try
     End Sub
 End Class
