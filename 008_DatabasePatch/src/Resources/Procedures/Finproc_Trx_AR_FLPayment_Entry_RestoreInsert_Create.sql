@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_FLPayment_Entry_RestoreInsert
+AS
+RETURN

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_HPEntry_RestoreInsert
+AS
+RETURN

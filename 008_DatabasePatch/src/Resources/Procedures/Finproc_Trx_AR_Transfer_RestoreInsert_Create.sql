@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_AR_Transfer_RestoreInsert
+AS
+RETURN
