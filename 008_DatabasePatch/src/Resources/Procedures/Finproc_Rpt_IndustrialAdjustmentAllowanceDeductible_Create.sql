@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Rpt_IndustrialAdjustmentAllowanceDeductible
+AS
+RETURN

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Rpt_InvestmentTaxAllowanceDeductible
+AS
+RETURN

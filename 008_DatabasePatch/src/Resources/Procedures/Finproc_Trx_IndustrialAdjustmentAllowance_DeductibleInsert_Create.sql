@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_IndustrialAdjustmentAllowance_DeductibleInsert
+AS
+RETURN

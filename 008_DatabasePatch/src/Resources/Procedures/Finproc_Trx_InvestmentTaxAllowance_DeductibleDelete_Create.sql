@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_InvestmentTaxAllowance_DeductibleDelete
+AS
+RETURN

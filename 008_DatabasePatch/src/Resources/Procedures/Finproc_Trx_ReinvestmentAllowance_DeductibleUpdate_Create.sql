@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_ReinvestmentAllowance_DeductibleUpdate
+AS
+RETURN

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Finproc_Trx_ReinvestmentAllowance_Deductible_Computation
+AS
+RETURN
