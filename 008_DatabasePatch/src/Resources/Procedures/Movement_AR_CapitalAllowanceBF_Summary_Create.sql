@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_AR_CapitalAllowanceBF_Summary
+AS
+RETURN

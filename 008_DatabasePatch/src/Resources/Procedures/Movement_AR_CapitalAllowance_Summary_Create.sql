@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_AR_CapitalAllowance_Summary
+AS
+RETURN

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_AR_ExpenditureUnrealizedGain
+AS
+RETURN

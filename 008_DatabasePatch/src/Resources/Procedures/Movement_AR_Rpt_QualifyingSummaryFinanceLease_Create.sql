@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_AR_Rpt_QualifyingSummaryFinanceLease
+AS
+RETURN

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_AR_Trx_BusinessLosses_Computation
+AS
+RETURN

@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_AR_Trx_CurrentTax_LiabilitiesAsset_Open_Computation
+AS
+RETURN

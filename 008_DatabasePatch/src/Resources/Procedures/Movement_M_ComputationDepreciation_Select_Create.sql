@@ -1,0 +1,3 @@
+CREATE PROCEDURE Movement_M_ComputationDepreciation_Select
+AS
+RETURN
