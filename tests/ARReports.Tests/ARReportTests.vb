@@ -16,10 +16,10 @@ Public Class EntriesFixture
     Inherits ReportDatabase
 
     Public Sub New()
-        Dim iLorry As Integer = Insert("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, DepreciationRatePercentage, TypeOfFinancingCode, Fin_AR_MainCategory_Code, Fin_Class_Code) VALUES (@p0, 1, 'A001', 'Lorry', 1, 10, 'FINTYPE1', 1, 1)", CompanyID)
-        Dim iVan As Integer = Insert("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, DepreciationRatePercentage, TypeOfFinancingCode, Fin_AR_MainCategory_Code, Fin_Class_Code) VALUES (@p0, 1, 'A002', 'Van', 1, 20, 'FINTYPE3', 1, 1)", CompanyID)
-        Dim iCALorry As Integer = Insert("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, Fin_Class_Code, Fin_AR_SubCategory_Code) VALUES (@p0, 'C001', 'Lorry', @p1, 1, 1)", CompanyID, iLorry)
-        Dim iCAVan As Integer = Insert("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, Fin_Class_Code, Fin_AR_SubCategory_Code) VALUES (@p0, 'C002', 'Van', @p1, 1, 1)", CompanyID, iVan)
+        Dim iLorry As Integer = Insert("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, DepreciationRatePercentage, TypeOfFinancingCode) VALUES (@p0, 1, 'A001', 'Lorry', 1, 10, 'FINTYPE1')", CompanyID)
+        Dim iVan As Integer = Insert("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, DepreciationRatePercentage, TypeOfFinancingCode) VALUES (@p0, 1, 'A002', 'Van', 1, 20, 'FINTYPE3')", CompanyID)
+        Dim iCALorry As Integer = Insert("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, Fin_Class_Code) VALUES (@p0, 'C001', 'Lorry', @p1, 1)", CompanyID, iLorry)
+        Dim iCAVan As Integer = Insert("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, Fin_Class_Code) VALUES (@p0, 'C002', 'Van', @p1, 1)", CompanyID, iVan)
 
         AssetEntry(iLorry, "2025", "12", 100000, 10000)
         AssetEntry(iVan, "2026", "6", 50000, 5000)
@@ -51,15 +51,15 @@ Public Class EntriesFixture
     ''' <summary>An asset register entry as the entry screen writes it: cost (CSR) and accumulated depreciation (AP), qualifying.</summary>
     Private Sub AssetEntry(ByVal iItem As Integer, ByVal sYear As String, ByVal sMonth As String, ByVal dCost As Decimal, ByVal dDepreciation As Decimal)
         Dim iEntry As Integer = Insert("INSERT INTO Trx_AR_Entry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code) VALUES (@p0, @p1, @p2, @p3)", CompanyID, sYear, sMonth, iItem)
-        Execute("INSERT INTO Trx_AR_Entry_Detail (Fin_AR_Entry_Code, DataType, CodeType, HistoricalAdjustment, Addition, AdjImpairment, CompanyID) VALUES (@p0, 'QUALIFYING', 'AP', 0, @p2, 0, @p3), (@p0, 'NONQUALIFYING', 'AP', 0, 0, 0, @p3), (@p0, 'QUALIFYING', 'CSR', 0, @p1, 0, @p3), (@p0, 'NONQUALIFYING', 'CSR', 0, 0, 0, @p3)",
-                iEntry, dCost, dDepreciation, CompanyID)
+        Execute("INSERT INTO Trx_AR_Entry_Detail (Fin_AR_Entry_Code, DataType, CodeType, HistoricalAdjustment, Addition, AdjImpairment) VALUES (@p0, 'QUALIFYING', 'AP', 0, @p2, 0), (@p0, 'NONQUALIFYING', 'AP', 0, 0, 0), (@p0, 'QUALIFYING', 'CSR', 0, @p1, 0), (@p0, 'NONQUALIFYING', 'CSR', 0, 0, 0)",
+                iEntry, dCost, dDepreciation)
     End Sub
 
     ''' <summary>A capital allowance entry as the CA entry screen writes it: expenditure and residual, both the cost.</summary>
     Private Sub CAEntry(ByVal iCAItem As Integer, ByVal sYear As String, ByVal sMonth As String, ByVal dCost As Decimal)
         Dim iEntry As Integer = Insert("INSERT INTO Trx_AR_CAEntry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_CAItem_Code) VALUES (@p0, @p1, @p2, @p3)", CompanyID, sYear, sMonth, iCAItem)
-        Execute("INSERT INTO Trx_AR_CAEntry_Detail (Fin_AR_CAEntry_Code, DataType, HistoricalAdjustment, Addition, AdjImpairment, YearEndAmt, CompanyID) VALUES (@p0, 'QUALIFYING', 0, @p1, 0, 0, @p2), (@p0, 'NONQUALIFYING', 0, @p1, 0, 0, @p2)",
-                iEntry, dCost, CompanyID)
+        Execute("INSERT INTO Trx_AR_CAEntry_Detail (Fin_AR_CAEntry_Code, DataType, HistoricalAdjustment, Addition, AdjImpairment, YearEndAmt) VALUES (@p0, 'QUALIFYING', 0, @p1, 0, 0), (@p0, 'NONQUALIFYING', 0, @p1, 0, 0)",
+                iEntry, dCost)
     End Sub
 End Class
 

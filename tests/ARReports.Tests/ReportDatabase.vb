@@ -64,7 +64,7 @@ Public Class ReportDatabase
         Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'TRD', 'Trading', 0)", CompanyID)
         Execute("INSERT INTO M_AR_AssetsType (CompanyID, Code, Description) VALUES (@p0, 'PPE', 'Plant and equipment')", CompanyID)
         Execute("INSERT INTO M_AR_MainCategory (CompanyID, Code, Description, Fin_AR_AssetType_Code) VALUES (@p0, 'MV', 'Motor vehicles', 1)", CompanyID)
-        Execute("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code, Fin_AR_AssetType_Code) VALUES (@p0, 'CV', 'Commercial vehicles', 1, 1)", CompanyID)
+        Execute("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code) VALUES (@p0, 'CV', 'Commercial vehicles', 1)", CompanyID)
         ' Capital allowance class: initial allowance 20%, annual allowance 20%.
         Execute("INSERT INTO M_AR_RateOfCapitalAllowance (CompanyID, Code, Description, InitialAllowanceRate, AnnualAllowanceRate) VALUES (@p0, 'MV', 'Motor vehicles', 20, 20)", CompanyID)
     End Sub

@@ -103,7 +103,7 @@ Public Class NewScreenTests
     Public Sub BatchDeleteAssetRegister_DeletesTheTickedItemsAndRefusesTheOneInUse()
         db.Execute("INSERT INTO M_AR_AssetsType (CompanyID, Code, Description) VALUES (1, 'PPE', 'Property, plant and equipment')")
         db.Execute("INSERT INTO M_AR_MainCategory (CompanyID, Code, Description, Fin_AR_AssetType_Code) VALUES (1, 'MV', 'Motor vehicles', 1)")
-        db.Execute("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code, Fin_AR_AssetType_Code) VALUES (1, 'CAR', 'Cars', 1, 1)")
+        db.Execute("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code) VALUES (1, 'CAR', 'Cars', 1)")
         For Each sItem As String In {"CAR-01", "CAR-02", "CAR-03"}
             db.Execute("INSERT INTO M_AR_AssetItem (CompanyID, Code, Description, Fin_AR_SubCategory_Code, TypeOfFinancingCode) VALUES (1, @p0, @p1, 1, 'FINTYPE1')", sItem, "Car " & sItem)
         Next

@@ -60,7 +60,7 @@ Public Class ToolsDatabase
         Dim sType As String = CStr(Database.Query("SELECT MAX(Fin_AR_AssetType_Code) FROM M_AR_AssetsType").Rows(0)(0))
         Database.Query("INSERT INTO M_AR_MainCategory (CompanyID, Code, Description, Fin_AR_AssetType_Code) VALUES (" & CompanyID & ", 'MV', 'Motor vehicles', " & sType & ")")
         Dim sMain As String = CStr(Database.Query("SELECT MAX(Fin_AR_MainCategory_Code) FROM M_AR_MainCategory").Rows(0)(0))
-        Database.Query("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code, Fin_AR_AssetType_Code) VALUES (" & CompanyID & ", 'CAR', 'Cars', " & sMain & ", " & sType & ")")
+        Database.Query("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code) VALUES (" & CompanyID & ", 'CAR', 'Cars', " & sMain & ")")
         Dim sSub As String = CStr(Database.Query("SELECT MAX(Fin_AR_SubCategory_Code) FROM M_AR_SubCategory").Rows(0)(0))
         Database.Query("INSERT INTO M_AR_BizSource (CompanyID, Code, Description) VALUES (" & CompanyID & ", 'BS1', 'Main business')")
         Dim sBiz As String = CStr(Database.Query("SELECT MAX(Fin_AR_BizSource_Code) FROM M_AR_BizSource").Rows(0)(0))
