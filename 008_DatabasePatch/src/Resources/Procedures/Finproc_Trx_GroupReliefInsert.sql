@@ -1,0 +1,21 @@
+CREATE OR ALTER PROCEDURE Finproc_Trx_GroupReliefInsert
+    @CompanyID nvarchar(20),
+    @FiscalYear nvarchar(20),
+    @GroupReliefType nvarchar(20),
+    @GroupReliefCode nvarchar(20),
+    @Description nvarchar(100),
+    @Amount nvarchar(100),
+    @AdjIncomeLosses nvarchar(100),
+    @ResultReturn nvarchar(20) = NULL OUTPUT
+AS
+DECLARE @Used numeric(22, 7)
+SELECT @Used = ISNULL(SUM(Amount), 0) FROM Trx_GroupRelief
+WHERE CompanyID = CAST(@CompanyID AS int) AND FiscalYear = @FiscalYear AND GroupReliefType = @GroupReliefType
+IF @Used + CAST(@Amount AS numeric(22, 7)) > CAST(@AdjIncomeLosses AS numeric(22, 7))
+BEGIN
+    SET @ResultReturn = '1'
+    RETURN
+END
+INSERT INTO Trx_GroupRelief (CompanyID, FiscalYear, GroupReliefType, Description, Amount, AdjIncomeLosses)
+VALUES (CAST(@CompanyID AS int), @FiscalYear, @GroupReliefType, @Description, CAST(@Amount AS numeric(22, 7)), CAST(@AdjIncomeLosses AS numeric(22, 7)))
+SET @ResultReturn = '0'
