@@ -4,10 +4,21 @@ Imports FMerge.Data
 ''' <summary>
 ''' The connection object the wizards are given (late-bound clsConnection): the program's two calls,
 ''' gf_ExecuteDataset and gf_ExecuteStoredProcedure, on SqlHelper against the SQL Server stand-in
-''' (stubs/SqlServer) holding the base database DETv1.1.
+''' (stubs/SqlServer) holding a copy of the base database DETv1.1 patched as Masters.Tests patches it.
 ''' </summary>
 Public Class StandInConnection
-    Public Const ConnectionString As String = "Data Source=127.0.0.1;Initial Catalog=DETv1.1;User ID=sa;Password=FinDefTax2026"
+    Private Shared ReadOnly dbPatched As New Lazy(Of MastersDatabase)(Function() New MastersDatabase)
+
+    Public Shared ReadOnly Property ConnectionString As String
+        Get
+            Return BaseDatabase.MasterConnection.Replace("master", dbPatched.Value.Database.DatabaseName)
+        End Get
+    End Property
+
+    ' The database is made before the wizard that is given this connection opens.
+    Public Sub New()
+        dbPatched.Value.Database.Query("SELECT 1")
+    End Sub
 
     Public Function gf_ExecuteDataset(ByVal strSQL As String) As DataSet
         Return SqlHelper.ExecuteDataset(ConnectionString, CommandType.Text, strSQL)
