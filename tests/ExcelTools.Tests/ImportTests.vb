@@ -157,9 +157,8 @@ Public Class ImportTests
 
     <Fact>
     Public Sub COAMapping_ImportedThenExportedThenImportedAgain()
-        dbExcel.Database.Query("IF NOT EXISTS (SELECT 1 FROM M_SystemAccCode WHERE ParameterID = 'NonDeductExpensesPD') INSERT INTO M_SystemAccCode (Description, GroupType, ParameterID, ParameterType) VALUES ('Non-Deductible Expenses', 'Expenses', 'NonDeductExpensesPD', 'IncomeExpenditure')")
         Dim sPath As String = dbExcel.Workbook("COA.xlsx", "COA", sMappingHeadings, _
-            New Object() {"6100", "Entertainment", "Profit/(Loss) Before Taxation", "Non-Deductible Expenses", "ENT", "Entertainment", Nothing, Nothing, Nothing}, _
+            New Object() {"6100", "Entertainment", "Profit/(Loss) Before Taxation", "Non-deductible expenses", "ENT", "Entertainment", Nothing, Nothing, Nothing}, _
             New Object() {"1000", "Cash at bank", "Statement of Financial Position"})
         Dim clsMapping As New FinDefTax.clsTARAutomationMapping
         Dim blnDone As Boolean
@@ -177,7 +176,7 @@ Public Class ImportTests
         Dim sExport As String = Path.Combine(sFolder, "Mapping.xls")
         Dim lstCOA As List(Of String()) = ExcelDatabase.Sheet(sExport, "COA")
         Assert.Equal(sMappingHeadings, lstCOA(0).Take(9).ToArray)
-        Assert.Equal({"6100", "Entertainment", "Profit/(Loss) Before Taxation", "Non-Deductible Expenses", "ENT", "Entertainment"}, lstCOA(2).Take(6).ToArray)
+        Assert.Equal({"6100", "Entertainment", "Profit/(Loss) Before Taxation", "Non-deductible expenses", "ENT", "Entertainment"}, lstCOA(2).Take(6).ToArray)
         Assert.NotNull(ExcelDatabase.Sheet(sExport, "AccType_List"))
         mwMessages.Run(Sub() blnDone = New FinDefTax.clsTARAutomationMapping().gf_ImportCOAMapping(Location(sExport), New ErrorProvider, New ProgressBar, "T_AR_Automation_Mapping"))
         Assert.True(blnDone, String.Join(" | ", mwMessages.Messages) & String.Join(" / ", If(ExcelDatabase.Sheet(sExport, "ErrorList"), New List(Of String())).Select(Function(r) String.Join(";", r))) & String.Join(" / ", ExcelDatabase.Sheet(sExport, "COA").Select(Function(r) String.Join(";", r))))
