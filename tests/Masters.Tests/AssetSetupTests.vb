@@ -83,6 +83,8 @@ Public Class AssetSetupTests
                 scr.Type("txtAARate", "140")
                 scr.Press("btnSaveNNew")
                 Assert.Equal("The percentage must be between 0 and 100.", scr.ErrorOn("txtAARate"))
+                ' The class list shows the rates cut to whole numbers (dbo.Fin_TruncateNumber).
+                Assert.Equal({"MV"}, scr.GridValues("Code"))
             End Using
             Dim tblClass As DataTable = Query("SELECT Code, InitialAllowanceRate, AnnualAllowanceRate FROM M_AR_RateOfCapitalAllowance")
             Assert.Equal(1, tblClass.Rows.Count)
