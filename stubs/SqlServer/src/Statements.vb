@@ -174,6 +174,7 @@ Partial Public Class Engine
             Case TypeOf st Is DbccStatement
                 Dim d = CType(st, DbccStatement)
                 If d.Command = DbccCommand.ShrinkDatabase AndAlso s.TranCount = 0 Then s.PgExec("VACUUM")
+                If d.Command = DbccCommand.CheckIdent Then CheckIdent(s, d, f)
             Case TypeOf st Is CreateDatabaseStatement
                 Catalog.CreateDatabase(CType(st, CreateDatabaseStatement).DatabaseName.Value)
             Case TypeOf st Is DropDatabaseStatement
@@ -186,6 +187,38 @@ Partial Public Class Engine
         End Select
         Return Flow.Normal
     End Function
+
+    ''' <summary>DBCC CHECKIDENT ('table' [, NORESEED | RESEED [, n]]): reports, or sets, the table's current identity value.
+    ''' The next row gets n + increment, or n itself when the table never had a row.</summary>
+    Private Shared Sub CheckIdent(ByVal s As Session, ByVal d As DbccStatement, ByVal f As Frame)
+        Dim args = d.Literals.Select(Function(l) SourceText(l.Value).Trim().Trim("'"c)).ToList()
+        Dim name = args(0).Split("."c).Last().Trim("["c, "]"c)
+        Dim table = Catalog.Table(s.Conn, s.Db, name)
+        If table Is Nothing Then Throw New TsqlException(2501, 16, "Cannot find a table or object with the name """ & name & """. Check the system catalog.")
+        If table.IdentityColumn Is Nothing Then Throw New TsqlException(7997, 16, "'" & table.Name & "' does not contain an identity column.")
+        Dim tn = Translator.Quote(table.PgName)
+        Dim seq = CStr(Catalog.Scalar(s.Conn, "SELECT pg_get_serial_sequence('" & tn.Replace("'", "''") & "', '" & table.IdentityColumn.PgName.Replace("'", "''") & "')"))
+        Dim hadRows = CBool(Catalog.Scalar(s.Conn, "SELECT is_called FROM " & seq))
+        Dim current = If(hadRows, Catalog.Scalar(s.Conn, "SELECT last_value FROM " & seq), Nothing)
+        Dim max = Catalog.Scalar(s.Conn, "SELECT max(" & Translator.Quote(table.IdentityColumn.PgName) & ") FROM " & tn)
+        Dim option0 = If(args.Count > 1, args(1).ToUpperInvariant(), "")
+        Dim value As Object = Nothing
+        If option0 = "RESEED" AndAlso args.Count > 2 Then
+            value = Convert.ToInt64(s.EvalScalar(d.Literals(2).Value, f))
+        ElseIf option0 <> "NORESEED" AndAlso Not TypeOf max Is DBNull AndAlso (current Is Nothing OrElse Convert.ToInt64(current) < Convert.ToInt64(max)) Then
+            value = Convert.ToInt64(max)
+        End If
+        Dim msg = "Checking identity information: current identity value '" & If(current Is Nothing, "NULL", current.ToString()) & "'"
+        If option0 <> "RESEED" Then msg &= ", current column value '" & If(value, If(TypeOf max Is DBNull, "NULL", max)).ToString() & "'"
+        If value IsNot Nothing Then
+            Dim v = CLng(value).ToString(CultureInfo.InvariantCulture)
+            Dim min = Convert.ToInt64(Catalog.Scalar(s.Conn, "SELECT min_value FROM pg_sequences WHERE format('%I.%I', schemaname, sequencename) = '" & seq.Replace("'", "''") & "'"))
+            If CLng(value) < min Then s.PgExec("ALTER SEQUENCE " & seq & " MINVALUE " & v)
+            s.PgExec("SELECT setval('" & seq.Replace("'", "''") & "', " & v & ", " & If(hadRows OrElse option0 <> "RESEED", "true", "false") & ")")
+        End If
+        s.Sink.SendError(0, 0, msg & ".", "", d.StartLine)
+        s.Sink.SendError(0, 0, "DBCC execution completed. If DBCC printed error messages, contact your system administrator.", "", d.StartLine)
+    End Sub
 
     Private Shared Function Combine(ByVal s As Session, ByVal f As Frame, ByVal v As Variable, ByVal kind As AssignmentKind, ByVal value As Object) As Object
         If v.Value Is Nothing OrElse TypeOf v.Value Is DBNull OrElse TypeOf value Is DBNull Then Return DBNull.Value
