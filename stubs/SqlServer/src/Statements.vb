@@ -367,6 +367,7 @@ Partial Public Class Engine
         Dim identityInsert = table IsNot Nothing AndAlso s.IdentityInsert IsNot Nothing AndAlso
             String.Equals(s.IdentityInsert, table.Name, StringComparison.OrdinalIgnoreCase)
         Dim tr = Translator.TranslateWith(st, f, Function(t)
+                                                     ConvertLiterals(t, spec, table)
                                                      Dim sql = If(st.WithCtesAndXmlNamespaces IsNot Nothing, t.Emit(st.WithCtesAndXmlNamespaces) & " ", "")
                                                      sql &= "INSERT INTO " & t.Emit(spec.Target)
                                                      If spec.Columns.Count > 0 Then
@@ -382,6 +383,34 @@ Partial Public Class Engine
         Dim res = s.RunPg(tr)
         AfterInsert(s, table, identityInsert, res.Affected)
         Done(s, f, res.Affected, CmdInsert)
+    End Sub
+
+    ''' <summary>String literals written into bit, int and datetime columns convert as SQL Server converts them:
+    ''' 'True'/'False', '' and numbers into a bit, '' into an int (0) or a datetime (1 Jan 1900).</summary>
+    Private Shared Sub ConvertLiterals(ByVal t As Translator, ByVal spec As InsertSpecification, ByVal table As TableInfo)
+        Dim src = TryCast(spec.InsertSource, ValuesInsertSource)
+        If src Is Nothing OrElse table Is Nothing Then Return
+        Dim cols = If(spec.Columns.Count > 0,
+                      spec.Columns.Select(Function(c) table.Columns.FirstOrDefault(Function(x) String.Equals(x.Name, c.MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase))).ToList(),
+                      table.Columns.Where(Function(c) Not c.IsIdentity).ToList())
+        For Each row In src.RowValues
+            For i = 0 To Math.Min(row.ColumnValues.Count, cols.Count) - 1
+                Dim lit = TryCast(row.ColumnValues(i), StringLiteral)
+                If lit Is Nothing OrElse cols(i) Is Nothing Then Continue For
+                Dim v = lit.Value.Trim()
+                Dim d As Decimal
+                Select Case True
+                    Case cols(i).PgType = "boolean" AndAlso v = ""
+                        t.ReplaceLiteral(lit, "false")
+                    Case cols(i).PgType = "boolean" AndAlso Decimal.TryParse(v, NumberStyles.Float, CultureInfo.InvariantCulture, d)
+                        t.ReplaceLiteral(lit, If(d <> 0, "true", "false"))
+                    Case v = "" AndAlso (cols(i).PgType = "integer" OrElse cols(i).PgType = "smallint" OrElse cols(i).PgType = "bigint")
+                        t.ReplaceLiteral(lit, "0")
+                    Case v = "" AndAlso cols(i).PgType.StartsWith("timestamp")
+                        t.ReplaceLiteral(lit, "'1900-01-01'")
+                End Select
+            Next
+        Next
     End Sub
 
     Public Shared Sub AfterInsert(ByVal s As Session, ByVal table As TableInfo, ByVal identityInsert As Boolean, ByVal affected As Integer)

@@ -31,6 +31,7 @@ Public Class Translator
     Private ReadOnly unionOrder As New HashSet(Of TSqlFragment)
     Private ReadOnly varParams As New Dictionary(Of String, String)
     Private insideInsert As Boolean
+    Private ReadOnly literals As New Dictionary(Of Integer, String)
 
     Private Sub New(ByVal frag As TSqlFragment, ByVal scope As IVariableScope)
         tokens = frag.ScriptTokenStream
@@ -57,6 +58,11 @@ Public Class Translator
         If f Is Nothing Then Return ""
         Return EmitRange(f.FirstTokenIndex, f.LastTokenIndex)
     End Function
+
+    ''' <summary>Writes a string literal as the given text (its value converted for the column it goes into).</summary>
+    Public Sub ReplaceLiteral(ByVal lit As StringLiteral, ByVal text As String)
+        literals(lit.FirstTokenIndex) = text
+    End Sub
 
     Private Sub Collect(ByVal frag As TSqlFragment)
         Dim v As New Collector(Me)
@@ -205,6 +211,10 @@ Public Class Translator
 
     Private Function EmitToken(ByVal sb As StringBuilder, ByVal i As Integer, ByVal last As Integer) As Integer
         Dim tok = tokens(i)
+        If literals.ContainsKey(i) Then
+            sb.Append(literals(i))
+            Return i + 1
+        End If
         Select Case tok.TokenType
             Case TSqlTokenType.SingleLineComment, TSqlTokenType.MultilineComment
                 sb.Append(" ")
