@@ -71,7 +71,7 @@ Partial Public Class Trx_AR_EquityComponent
 
     '--------------------------------------------------  Assets Register Form Control  ------------------------------------------------------ 
     '   Description : Populate the Asset Type lookup 
-    Private Sub cboAssetType_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs)
+    Private Sub cboAssetType_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles cboAssetType.DataCompleteBinding
         With cboAssetType.frmLookUpDGV.dgvLookUp
             .Columns.Item("Fin_AR_AssetType_Code").Visible = False
             .Columns.Item("Description").HeaderText = "Description" : .Columns.Item("Description").Width = 150
@@ -79,7 +79,7 @@ Partial Public Class Trx_AR_EquityComponent
     End Sub
 
     '   Description : On click of Asset Type lookup
-    Private Sub cboAssetType_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboAssetType_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboAssetType.TextChanged
         mdiMain.ErrorProvider.Clear()
         ' With the filter on, the category cascade is bypassed and the asset item list comes from
         ' gf_AssetItem using the checkbox.
@@ -94,7 +94,7 @@ Partial Public Class Trx_AR_EquityComponent
     End Sub
 
     '   Description : Populate the Main-Category lookup on the Assets Register Form
-    Private Sub cboMainCat_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs)
+    Private Sub cboMainCat_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles cboMainCat.DataCompleteBinding
         With cboMainCat.frmLookUpDGV.dgvLookUp
             .Columns.Item("Fin_AR_MainCategory_Code").Visible = False
             .Columns.Item("RowNo").Visible = False
@@ -104,7 +104,7 @@ Partial Public Class Trx_AR_EquityComponent
     End Sub
 
     '   Description : On click of Main-Category lookup on the Assets Register Form
-    Private Sub cboMainCat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboMainCat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboMainCat.TextChanged
         mdiMain.ErrorProvider.Clear()
         If chkFilterOption.Checked = False Then
             cboSubCat.Text = "" : cboAssetItem.Text = ""
@@ -115,7 +115,7 @@ Partial Public Class Trx_AR_EquityComponent
     End Sub
 
     '   Description : On Binding of Sub-Cat lookup
-    Private Sub cboSubCat_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs)
+    Private Sub cboSubCat_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles cboSubCat.DataCompleteBinding
         With cboSubCat.frmLookUpDGV.dgvLookUp
             .Columns.Item("Fin_AR_SubCategory_Code").Visible = False
             .Columns.Item("RowNo").Visible = False
@@ -125,7 +125,7 @@ Partial Public Class Trx_AR_EquityComponent
     End Sub
 
     '   Description : On Click of the Sub-Cat lookup
-    Private Sub cboSubCat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboSubCat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSubCat.TextChanged
         mdiMain.ErrorProvider.Clear()
         If chkFilterOption.Checked = False Then
             cboAssetItem.Text = ""
@@ -136,7 +136,7 @@ Partial Public Class Trx_AR_EquityComponent
     End Sub
 
     '   Description : On Databinding of Code lookup (Finance Code) [Parent Lookup 3]
-    Private Sub cboAssetItem_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs)
+    Private Sub cboAssetItem_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles cboAssetItem.DataCompleteBinding
         With cboAssetItem.frmLookUpDGV.dgvLookUp
             .Columns.Item("Fin_AR_Item_Code").Visible = False
             .Columns.Item("RowNo").Visible = False
@@ -145,17 +145,17 @@ Partial Public Class Trx_AR_EquityComponent
         End With
     End Sub
     '   Description : On Click of Code lookup (Finance Code) [Parent Lookup 3]
-    Private Sub cboAssetItem_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboAssetItem_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboAssetItem.TextChanged
         Call gs_RefreshForm()
     End Sub
 
     '   Description : On databinding of the Period lookup
-    Private Sub cboPeriod_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs)
+    Private Sub cboPeriod_DataCompleteBinding(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles cboPeriod.DataCompleteBinding
         Dim dtCboPeriod As DataGridView = cboPeriod.frmLookUpDGV.dgvLookUp
         dtCboPeriod.Columns.Item("FiscalMonth").HeaderText = "Period" : dtCboPeriod.Columns.Item("FiscalMonth").Width = 150
     End Sub
     '   Description : On Click of the period lookup 
-    Private Sub cboPeriod_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboPeriod_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPeriod.TextChanged
         Call gs_RefreshForm()
     End Sub
 
@@ -212,7 +212,7 @@ Partial Public Class Trx_AR_EquityComponent
     End Sub
 
     '   Description : On Click of the FilterOption checkbox
-    Private Sub chkFilterOption_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkFilterOption_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkFilterOption.CheckedChanged
         mdiMain.ErrorProvider.Clear()
         ' Checked: only the asset item lookup stays enabled. Unchecked: the cascade is rebuilt
         ' from the top, and each level is refilled and enabled only if its parent still has text.

@@ -56,11 +56,11 @@ Partial Public Class Trx_AR_EquityComponent
 
     End Sub
 
-    Private Sub txtPrevTaxRate_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtPrevTaxRate_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrevTaxRate.Validated
         txtPrevTaxRate.Text = clsExtend.gf_NumBoxFormatNumber(clsExtended.IsDBNumberNull(txtPrevTaxRate.Text))
     End Sub
 
-    Private Sub txtCurrentTaxRate_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtCurrentTaxRate_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCurrentTaxRate.Validated
         txtCurrentTaxRate.Text = clsExtend.gf_NumBoxFormatNumber(clsExtended.IsDBNumberNull(txtCurrentTaxRate.Text))
     End Sub
 #End Region

@@ -54,6 +54,7 @@ Public Class AllowanceTests
             scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
             scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
             scr.Press("btnQualiTWDVUpdate_Click")
+            WaitForProgress()
             Assert.Equal(117200D, scr.Amount("txtTWDV"))
             scr.Type("txtCostQualifying", "120000")
             scr.Type("txtDisposalProceedQualifying", "118000")

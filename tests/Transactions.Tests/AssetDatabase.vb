@@ -5,7 +5,7 @@ Imports System.IO
 ''' A copy of the base database DETv1.1 on the SQL Server stand-in with the patch's AR tables (010's
 ''' gf_CreateNewTable) and the procedures of the asset-register screens (the patch's script resources,
 ''' create script then full script, as 010 installs them); one company by period (12 periods of 2026,
-''' the year before ending in 2025), its AR profile, one asset type / main / sub category, two rates of
+''' the year before ending in 2025, both in M_Year), its AR profile, one asset type / main / sub category, two rates of
 ''' capital allowance and asset items with their CA items; the program's globals point at it.
 ''' </summary>
 Public Class AssetDatabase
@@ -82,6 +82,8 @@ Public Class AssetDatabase
             Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
                     CompanyID, FiscalYear, CStr(intMonth), CStr((intMonth + 2) \ 3), New Date(2026, intMonth, 1), New Date(2026, intMonth, 1).AddMonths(1).AddDays(-1))
         Next
+        Execute("INSERT INTO M_Year (CompanyID, FiscalYear, StartDate, EndDate) VALUES (@p0, '2025', @p1, @p2)", CompanyID, New Date(2025, 1, 1), New Date(2025, 12, 31))
+        Execute("INSERT INTO M_Year (CompanyID, FiscalYear, StartDate, EndDate) VALUES (@p0, @p1, @p2, @p3)", CompanyID, FiscalYear, New Date(2026, 1, 1), New Date(2026, 12, 31))
         Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'MAN', 'Manufacturing', 0)", CompanyID)
         Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'TRD', 'Trading', 0)", CompanyID)
         Execute("INSERT INTO M_AR_Location (CompanyID, Code, Description) VALUES (@p0, 'HQ', 'Head Office')", CompanyID)

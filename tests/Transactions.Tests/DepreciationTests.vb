@@ -22,21 +22,27 @@ End Class
 
 ''' <summary>Steps a user takes on the asset-register screens.</summary>
 Public Module AssetSteps
-    ''' <summary>Opens the addition/adjustment entry of an asset item in a period (item list unfiltered).</summary>
-    Public Function OpenEntry(ByVal sPeriod As String, ByVal intItem As Integer) As Screen
-        Dim scr As New Screen(New FinDefTax.Trx_AR_Entry)
+    ''' <summary>
+    ''' Opens a screen of an asset item in a period, the item picked from the unfiltered list; with blnAdd
+    ''' through the summary's Add, which shows the details tab.
+    ''' </summary>
+    Public Function OpenItem(ByVal frmScreen As Form, ByVal sPeriod As String, ByVal intItem As Integer, Optional ByVal blnAdd As Boolean = False) As Screen
+        Dim scr As New Screen(frmScreen)
+        If blnAdd Then scr.Press("dgvSummary_labelAdd")
         scr.Check("chkFilterOption")
         scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
         scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
         Return scr
     End Function
 
-    ''' <summary>Opens the capital-allowance entry of a CA item in a period (item list unfiltered).</summary>
+    ''' <summary>Opens the addition/adjustment entry of an asset item in a period.</summary>
+    Public Function OpenEntry(ByVal sPeriod As String, ByVal intItem As Integer) As Screen
+        Return OpenItem(New FinDefTax.Trx_AR_Entry, sPeriod, intItem)
+    End Function
+
+    ''' <summary>Opens the capital-allowance entry of a CA item in a period.</summary>
     Public Function OpenCAEntry(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
-        Dim scr As New Screen(New FinDefTax.Trx_AR_CAEntry)
-        scr.Check("chkFilterOption")
-        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
-        scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
+        Dim scr As Screen = OpenItem(New FinDefTax.Trx_AR_CAEntry, sPeriod, intItem)
         scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
         Return scr
     End Function
@@ -51,6 +57,7 @@ Public Module AssetSteps
             scr.Check("chkSelectAll", False)
             scr.Check("chkSelectAll")
             scr.Press("ProcessClick")
+            WaitForProgress()
             Return scr.Messages
         End Using
     End Function

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Runtime.CompilerServices
 Imports System.Windows.Forms
 
@@ -8,5 +9,57 @@ Public Module ScreenSteps
     Public Sub Check(ByVal scr As Screen, ByVal sBox As String, Optional ByVal blnChecked As Boolean = True)
         CType(scr.Control(sBox), CheckBox).Checked = blnChecked
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>Runs a handler of the screen whose question (Yes / No / Cancel) is answered with sAnswer.</summary>
+    <Extension>
+    Public Sub Answer(ByVal scr As Screen, ByVal sHandler As String, ByVal sAnswer As String)
+        Using tmrAnswer As New Timer With {.Interval = 50}
+            AddHandler tmrAnswer.Tick, Sub()
+                                           For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+                                               If frmOpen IsNot scr.Form AndAlso frmOpen.Visible Then
+                                                   Dim btnReply As Button = frmOpen.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = sAnswer)
+                                                   If btnReply IsNot Nothing Then btnReply.PerformClick()
+                                               End If
+                                           Next
+                                       End Sub
+            tmrAnswer.Start()
+            scr.Press(sHandler)
+        End Using
+    End Sub
+
+    ''' <summary>The error the screen marks on a field (the main window's ErrorProvider).</summary>
+    <Extension>
+    Public Function ErrorOn(ByVal scr As Screen, ByVal sName As String) As String
+        Dim flg As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim objForms As Object = GetType(FinDefTax.clsData).Assembly.GetType("FinDefTax.My.MyProject").GetProperty("Forms", flg).GetValue(Nothing)
+        Dim objMain As Object = objForms.GetType.GetProperty("mdiMain", flg).GetValue(objForms)
+        Return CType(objMain.GetType.GetProperty("ErrorProvider", flg).GetValue(objMain), ErrorProvider).GetError(scr.Control(sName))
+    End Function
+
+    ''' <summary>The rows of the screen's summary grid, one column's values.</summary>
+    <Extension>
+    Public Function SummaryValues(ByVal scr As Screen, ByVal sColumn As String) As String()
+        Return CType(scr.Control("dgvSummary"), DrateTix.FMerge_DataGridView_Ext).dgvData.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(sColumn).Value)).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Waits until the program's progress window (Animated, which BackgroundProcessBar shows on a thread
+    ''' of its own) has closed itself, as it does once the step clears its loading circle, so that no
+    ''' second window thread outlives the step (Mono's windowing is shared by every screen).
+    ''' </summary>
+    Public Sub WaitForProgress()
+        Dim dtEnd As Date = Now.AddSeconds(5)
+        Threading.Thread.Sleep(100)
+        Do
+            Dim lstOpen As List(Of FinDefTax.Animated) = Application.OpenForms.OfType(Of FinDefTax.Animated).Where(Function(f) f.Visible).ToList
+            If lstOpen.Count = 0 OrElse Now > dtEnd Then Exit Do
+            For Each frmProgress As FinDefTax.Animated In lstOpen
+                Dim objCircle As Object = GetType(FinDefTax.Animated).GetProperty("LoadingCircle1", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frmProgress)
+                objCircle.Active = False
+            Next
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
     End Sub
 End Module

@@ -1,0 +1,96 @@
+Imports Xunit
+
+''' <summary>
+''' Capital allowances of a business source moved to another on the transfer screen and set against
+''' its adjusted income on the utilisation screen.
+''' Worked example: business source SVC, its item SRV1 with a CA item of class "Plant and machinery"
+''' (initial 20%, annual 14%), CA addition 40,000 in period 1; profit before tax of SVC in period 1
+''' 10,000; 3,000 of allowances transferred from SVC to TRD in period 1:
+'''   utilisation of SVC, period 1: IA 20% x 40,000 = 8,000, AA (the year's, as the schedule of capital
+'''     allowances gives it) 14% x 40,000 = 5,600, transfer -3,000: subtotal 8,000 + 5,600 - 3,000 = 10,600;
+'''     net adjusted income 10,000 is less, so 10,000 is utilised; balance carried forward 600.
+'''   period 2: the year's utilised to date 10,000.
+''' </summary>
+<Collection("Asset register")>
+Public Class UtilisationTests
+    Private ReadOnly db As AssetDatabase
+
+    Public Sub New(ByVal fixture As AssetDatabaseFixture)
+        db = fixture.Database
+    End Sub
+
+    Private Shared Function OpenTransfer(ByVal sPeriod As String, ByVal intFrom As Integer, ByVal intTo As Integer) As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_TransferCA)
+        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+        scr.Pick("cboFromBizSource", CStr(intFrom), "Fin_AR_BizSource_Code")
+        scr.Pick("cboToBizSource", CStr(intTo), "Fin_AR_BizSource_Code")
+        Return scr
+    End Function
+
+    Private Shared Function OpenUtilisation(ByVal sPeriod As String, ByVal intSource As Integer) As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_UtilisationCA)
+        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+        scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
+        Return scr
+    End Function
+
+    <Fact>
+    Public Sub TransferredAllowancesAndIncomeSetTheAllowancesUtilised()
+        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'SVC', 'Services', 0)", AssetDatabase.CompanyID)
+        Dim intSvc As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'SVC'").Rows(0)(0))
+        Dim intTrd As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'TRD'").Rows(0)(0))
+        Dim intCA As Integer
+        Dim intItem As Integer = db.AddItem("SRV1", "FINTYPE2", 10, 1, intCA)
+        db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSvc, intItem)
+        Using scr As Screen = OpenEntry("1", intItem)
+            scr.Type("txtACVQualifyingAddition", "40000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenCAEntry("1", intItem, intCA)
+            scr.Type("txtCAExpenditureAddition", "40000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        db.Execute("INSERT INTO Trx_AR_PLBeforeTax (CompanyID, FiscalYear, FiscalMonth, Fin_AR_BizSource_Code, Amount) VALUES (@p0, @p1, '1', @p2, 10000)",
+                   AssetDatabase.CompanyID, AssetDatabase.FiscalYear, intSvc)
+
+        Using scr As Screen = OpenTransfer("1", intSvc, intSvc)
+            scr.Type("txtAmount", "3000")
+            ' A source cannot transfer to itself.
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.NotEqual("", scr.ErrorOn("cboToBizSource"))
+            scr.Pick("cboToBizSource", CStr(intTrd), "Fin_AR_BizSource_Code")
+            scr.Type("txtAmount", "3000")
+            scr.Type("txtRemarks", "to trading")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+            Assert.Equal({"SVC"}, scr.SummaryValues("FromBizSourceCode"))
+        End Using
+
+        Using scr As Screen = OpenUtilisation("1", intSvc)
+            Assert.Equal(8000D, scr.Amount("txtIA"))
+            Assert.Equal(5600D, scr.Amount("txtAA"))
+            Assert.Equal(-3000D, scr.Amount("txtTransferCA"))
+            Assert.Equal(10600D, scr.Amount("txtSubTotal"))
+            Assert.Equal(10000D, scr.Amount("txtNetAdjIncome"))
+            scr.Press("btnRefresh_Click")
+            Assert.Equal(10000D, scr.Amount("txtCurrentCAUtilised"))
+            Assert.Equal(600D, scr.Amount("txtBalCF"))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        Using scr As Screen = OpenUtilisation("2", intSvc)
+            Assert.Equal(10000D, scr.Amount("txtTotalCAUtilised"))
+        End Using
+
+        ' The transfer retrieved as saved, then deleted: the utilisation no longer sees it.
+        Using scr As Screen = OpenTransfer("1", intSvc, intTrd)
+            Assert.Equal(3000D, scr.Amount("txtAmount"))
+            Assert.Equal("to trading", scr.Control("txtRemarks").Text)
+            scr.Answer("tlbBsForm_ToolBarbtnDelete_Click", "Yes")
+        End Using
+        Using scr As Screen = OpenUtilisation("1", intSvc)
+            Assert.Equal(0D, scr.Amount("txtTransferCA"))
+            Assert.Equal(10000D, scr.Amount("txtCurrentCAUtilised"))
+        End Using
+    End Sub
+End Class
