@@ -132,6 +132,36 @@ Public Class DepreciationTests
     End Sub
 
     ''' <summary>
+    ''' The charge worked out on the entry screen through the rate dialog (M_AR_Percent).
+    ''' PRESS, 12% a year, depreciated on a threshold of 50,000: period 1 addition qualifying 80,000 and
+    ''' non-qualifying 10,000; the qualifying base is the threshold, 50,000, the non-qualifying base the
+    ''' rest, 80,000 + 10,000 - 50,000 = 40,000: charges 50,000 x 12% / 12 = 500 and 40,000 x 12% / 12 = 400.
+    ''' DIE, no percentage but the fraction 1 / 8 of a year: addition qualifying 50,000, the dialog's rate
+    ''' changed to 1 / 10: 50,000 x 1/10 / 12 = 416.67, charged 417.
+    ''' </summary>
+    <Fact>
+    Public Sub RateDialogComputesTheChargeOnTheThresholdOrByFraction()
+        Dim intPress As Integer = db.AddItem("PRESS", "FINTYPE1", 12, 1, 0)
+        db.Execute("UPDATE M_AR_AssetItem SET UseThreshold = 1, ThresholdAmount = 50000 WHERE Fin_AR_Item_Code = @p0", intPress)
+        Using scr As Screen = OpenEntry("1", intPress)
+            scr.Type("txtACVQualifyingAddition", "80000")
+            scr.Type("txtACVNonQualifyingAddition", "10000")
+            scr.ComputeWithRate("btnQualiPercent_Click")
+            Assert.Equal(500D, scr.Amount("txtADQualifyingCharrgePeriod"))
+            Assert.Equal(400D, scr.Amount("txtADNonQualifyingCharrgePeriod"))
+        End Using
+
+        Dim intDie As Integer = db.AddItem("DIE", "FINTYPE1", 0, 1, 0)
+        db.Execute("UPDATE M_AR_AssetItem SET DepreciationRateDenominator = 1, DepreciationRateNumerator = 8 WHERE Fin_AR_Item_Code = @p0", intDie)
+        Using scr As Screen = OpenEntry("1", intDie)
+            scr.Type("txtACVQualifyingAddition", "50000")
+            scr.ComputeWithRate("btnQualiPercent_Click", "txtNumerator", "10")
+            Assert.Equal(417D, scr.Amount("txtADQualifyingCharrgePeriod"))
+            Assert.Equal(0D, scr.Amount("txtADNonQualifyingCharrgePeriod"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Every batch of a run goes in one transaction: an item whose rate of depreciation is beyond what
     ''' the register holds (1E+30 %) fails the computation, and the charges already posted for the
     ''' items before it in the run are taken back.

@@ -62,4 +62,25 @@ Public Module ScreenSteps
             Threading.Thread.Sleep(20)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' Presses a button of the screen that asks for a rate in a dialog (M_AR_Percent): the dialog's
+    ''' boxes are filled (name, text pairs) and its Compute pressed.
+    ''' </summary>
+    <Extension>
+    Public Sub ComputeWithRate(ByVal scr As Screen, ByVal sHandler As String, ParamArray sBoxes() As String)
+        Using tmrDialog As New Timer With {.Interval = 50}
+            AddHandler tmrDialog.Tick, Sub()
+                                           Dim frmRate As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Name = "M_AR_Percent" AndAlso f.Visible)
+                                           If frmRate Is Nothing Then Exit Sub
+                                           tmrDialog.Stop()
+                                           For i As Integer = 0 To sBoxes.Length - 2 Step 2
+                                               frmRate.Controls.Find(sBoxes(i), True)(0).Text = sBoxes(i + 1)
+                                           Next
+                                           CType(frmRate.Controls.Find("btnCompute", True)(0), Button).PerformClick()
+                                       End Sub
+            tmrDialog.Start()
+            scr.Press(sHandler)
+        End Using
+    End Sub
 End Module
