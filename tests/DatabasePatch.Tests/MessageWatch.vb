@@ -28,7 +28,8 @@ Public Class MessageWatch
 
     Private Sub tmrMessages_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrMessages.Tick
         For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
-            If frmOpen IsNot frmWindow AndAlso frmOpen.Visible Then
+            ' A window of another thread (a progress window) closes itself.
+            If frmOpen IsNot frmWindow AndAlso frmOpen.Visible AndAlso Not frmOpen.InvokeRequired Then
                 Messages.Add(MessageText(frmOpen))
                 frmOpen.Close()
             End If
