@@ -127,6 +127,15 @@ END CATCH")
     End Sub
 
     <Fact>
+    Public Sub A_value_beyond_a_variables_precision_is_an_overflow_error()
+        clsConnection.gf_ExecuteSQL("CREATE PROCEDURE Finproc_Test_Overflow @nAmount numeric(22, 7) AS DECLARE @nTotal numeric(22, 7) SET @nTotal = @nAmount + @nAmount SELECT @nTotal AS Total")
+        Dim prm = Function(v As Decimal) New SqlParameter("@nAmount", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7, .Value = v}
+        Assert.Equal(414001D, CDec(clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.StoredProcedure, "Finproc_Test_Overflow", prm(207000.5D)).Tables(0).Rows(0)("Total")))
+        Dim ex = Assert.Throws(Of SqlException)(Sub() clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.StoredProcedure, "Finproc_Test_Overflow", prm(900000000000000D)))
+        Assert.Equal(8115, ex.Number)
+    End Sub
+
+    <Fact>
     Public Sub Try_catch_turns_a_duplicate_into_an_error_number()
         Dim code As New SqlParameter("@Fin_AR_Item_Code", SqlDbType.Int) With {.Direction = ParameterDirection.Output}
         Dim err As New SqlParameter("@iError", SqlDbType.Int) With {.Direction = ParameterDirection.Output}

@@ -162,7 +162,11 @@ Partial Public Class Engine
                 Case "decimal"
                     Dim d As Decimal
                     If TypeOf v Is String Then d = Decimal.Parse(CStr(v).Trim(), NumberStyles.Float, CultureInfo.InvariantCulture) Else d = Convert.ToDecimal(v)
-                    Return Math.Round(d, Math.Min(t.Scale, 28), MidpointRounding.AwayFromZero)
+                    d = Math.Round(d, Math.Min(t.Scale, 28), MidpointRounding.AwayFromZero)
+                    If t.Precision > t.Scale AndAlso t.Precision - t.Scale < 29 AndAlso Math.Abs(Math.Truncate(d)) >= CDec(10 ^ (t.Precision - t.Scale)) Then
+                        Throw New TsqlException(8115, 16, "Arithmetic overflow error converting numeric to data type numeric.")
+                    End If
+                    Return d
                 Case "float"
                     If TypeOf v Is String Then Return Double.Parse(CStr(v), CultureInfo.InvariantCulture)
                     Return Convert.ToDouble(v)

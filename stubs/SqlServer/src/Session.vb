@@ -238,6 +238,7 @@ Partial Public Class Engine
                 Case "42P07" : number = 2714 : msg = "There is already an object named '" & QuotedName(ex.MessageText) & "' in the database."
                 Case "22P02", "22007", "22008" : number = 245 : msg = "Conversion failed: " & ex.MessageText
                 Case "22012" : number = 8134 : msg = "Divide by zero error encountered."
+                Case "22003" : number = 8115 : msg = "Arithmetic overflow error: " & ex.MessageText
                 Case "22001" : number = 8152 : msg = "String or binary data would be truncated."
                 Case "42601" : number = 102 : msg = "Incorrect syntax: " & ex.MessageText
                 Case "42883" : number = 195 : msg = ex.MessageText
@@ -470,7 +471,7 @@ Partial Public Class Engine
 
         Public Shared Function ContinuesAfter(ByVal ex As TsqlException) As Boolean
             Select Case ex.Number
-                Case 2627, 2601, 547, 515, 8152, 8134, 3902, 3903, 50000 : Return True
+                Case 2627, 2601, 547, 515, 8152, 8134, 8115, 3902, 3903, 50000 : Return True
             End Select
             Return ex.Number >= 50000
         End Function

@@ -418,7 +418,10 @@ Partial Public Class Engine
         Dim idc = Translator.Quote(table.IdentityColumn.PgName)
         Dim tn = Translator.Quote(table.PgName)
         If identityInsert Then
-            s.PgExec("SELECT setval(pg_get_serial_sequence('" & tn.Replace("'", "''") & "', '" & table.IdentityColumn.PgName.Replace("'", "''") & "'), (SELECT max(" & idc & ") FROM " & tn & "))")
+            ' an explicit value above the current identity becomes the current one; a lower one leaves it (and the seed) as it was
+            s.PgExec("SELECT setval(q.seq, x.m) FROM (SELECT pg_get_serial_sequence('" & tn.Replace("'", "''") & "', '" & table.IdentityColumn.PgName.Replace("'", "''") & "') AS seq) q " &
+                     "JOIN pg_sequences p ON format('%I.%I', p.schemaname, p.sequencename) = q.seq, (SELECT max(" & idc & ") AS m FROM " & tn & ") x " &
+                     "WHERE x.m > COALESCE(p.last_value, p.start_value - p.increment_by)")
         Else
             Using cmd As New NpgsqlCommand("SELECT lastval()", s.Conn)
                 s.LastIdentity = Convert.ToInt64(cmd.ExecuteScalar())
