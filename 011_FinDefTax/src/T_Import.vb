@@ -14,6 +14,11 @@ Public Class T_Import
         End If
     End Sub
 
+    Private Sub T_Import_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' The company selection sets CreateNewCo for its own dialog; opened from the menu the restore is over the current company.
+        CreateNewCo = False
+    End Sub
+
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub

@@ -306,6 +306,7 @@ Public Class clsYearEnd
                     ' types so the data can be read back typed.
                     DSSample.WriteXml(sLocation & "\" & gCompanyName & "-" & gCurrentYear & "-" & System.DateTime.Now.ToString("yyyyMMddHHmm") & ".xml", XmlWriteMode.WriteSchema)
                 Else
+                    objExport.CheckFolderExists(sLocation & sBackupPath)
                     DSSample.WriteXml(sLocation & sBackupPath & "\" & gCompanyName & "-" & gCurrentYear & "-" & System.DateTime.Now.ToString("yyyyMMddHHmm") & ".xml", XmlWriteMode.WriteSchema)
                 End If
             End If

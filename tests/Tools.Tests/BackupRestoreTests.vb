@@ -32,8 +32,9 @@ Public Class BackupRestoreTests
         Return Directory.GetFiles(sFolder, "*.xml").Single
     End Function
 
-    Private Function Restore(ByVal sFile As String, ByVal sPassword As String) As String()
-        FinDefTax.T_Import.CreateNewCo = True
+    ''' <summary>The backup read back: as a new company (company selection) or over the current company (the menu).</summary>
+    Private Function Restore(ByVal sFile As String, ByVal sPassword As String, Optional ByVal bNewCompany As Boolean = True) As String()
+        FinDefTax.T_Import.CreateNewCo = bNewCompany
         Using scrImport As New ScreenSteps(New FinDefTax.T_Import)
             scrImport.Type("txtLocation", sFile)
             scrImport.Type("txtPassword", sPassword)
@@ -41,6 +42,15 @@ Public Class BackupRestoreTests
             Return scrImport.Messages.ToArray
         End Using
     End Function
+
+    ''' <summary>The company's profile, periods, items (with their category and business source), entries and payments.</summary>
+    Private Shared ReadOnly sCompanyRows() As String = {"SELECT CompanyName, CurrentYear FROM M_CompanyProfile WHERE CompanyID = @CompanyID", _
+        "SELECT FiscalYear, FiscalMonth, StartDate, EndDate FROM M_Period WHERE CompanyID = @CompanyID ORDER BY FiscalYear, StartDate", _
+        "SELECT I.Code, I.Description, S.Code, M.Code, B.Code FROM M_AR_AssetItem I INNER JOIN M_AR_SubCategory S ON S.Fin_AR_SubCategory_Code = I.Fin_AR_SubCategory_Code " & _
+        "INNER JOIN M_AR_MainCategory M ON M.Fin_AR_MainCategory_Code = S.Fin_AR_MainCategory_Code INNER JOIN M_AR_BizSource B ON B.Fin_AR_BizSource_Code = I.Fin_AR_BizSource_Code " & _
+        "WHERE I.CompanyID = @CompanyID AND S.CompanyID = @CompanyID AND M.CompanyID = @CompanyID AND B.CompanyID = @CompanyID ORDER BY I.Code", _
+        "SELECT E.FiscalMonth, I.Code, D.DataType, D.Addition FROM Trx_AR_Entry_Main E INNER JOIN Trx_AR_Entry_Detail D ON D.Fin_AR_Entry_Code = E.Fin_AR_Entry_Code INNER JOIN M_AR_AssetItem I ON I.Fin_AR_Item_Code = E.Fin_AR_Item_Code WHERE E.CompanyID = @CompanyID AND I.CompanyID = @CompanyID", _
+        "SELECT FiscalYear, Amount FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID"}
 
     Private Function Rows(ByVal sSQL As String, ByVal sCompanyID As String) As String()
         Return dbTools.Database.Query(sSQL.Replace("@CompanyID", sCompanyID)).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(o) Convert.ToString(o)))).ToArray
@@ -59,16 +69,26 @@ Public Class BackupRestoreTests
         Assert.Equal({"The import has been completed."}, sMessages)
         Dim sNewCompanyID As String = CStr(BaseDatabase.ProgramGlobal("gCompanyID"))
         Assert.NotEqual(dbTools.CompanyID, sNewCompanyID)
-        For Each sSQL As String In {"SELECT CompanyName, CurrentYear FROM M_CompanyProfile WHERE CompanyID = @CompanyID", _
-                                    "SELECT FiscalYear, FiscalMonth, StartDate, EndDate FROM M_Period WHERE CompanyID = @CompanyID ORDER BY FiscalYear, StartDate", _
-                                    "SELECT I.Code, I.Description, S.Code, M.Code, B.Code FROM M_AR_AssetItem I INNER JOIN M_AR_SubCategory S ON S.Fin_AR_SubCategory_Code = I.Fin_AR_SubCategory_Code " & _
-                                    "INNER JOIN M_AR_MainCategory M ON M.Fin_AR_MainCategory_Code = S.Fin_AR_MainCategory_Code INNER JOIN M_AR_BizSource B ON B.Fin_AR_BizSource_Code = I.Fin_AR_BizSource_Code " & _
-                                    "WHERE I.CompanyID = @CompanyID AND S.CompanyID = @CompanyID AND M.CompanyID = @CompanyID AND B.CompanyID = @CompanyID ORDER BY I.Code", "SELECT E.FiscalMonth, I.Code, D.DataType, D.Addition FROM Trx_AR_Entry_Main E INNER JOIN Trx_AR_Entry_Detail D ON D.Fin_AR_Entry_Code = E.Fin_AR_Entry_Code INNER JOIN M_AR_AssetItem I ON I.Fin_AR_Item_Code = E.Fin_AR_Item_Code WHERE E.CompanyID = @CompanyID AND I.CompanyID = @CompanyID", "SELECT FiscalYear, Amount FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID"}
+        For Each sSQL As String In sCompanyRows
             Assert.Equal(Rows(sSQL, dbTools.CompanyID), Rows(sSQL, sNewCompanyID))
         Next
         Assert.Equal(2, Rows("SELECT Code FROM M_AR_AssetItem WHERE CompanyID = @CompanyID", sNewCompanyID).Length)
         ' The new company is listed for the user at company selection.
         Assert.Single(Rows("SELECT CompanyId FROM M_UserGroup_Access WHERE CompanyId = @CompanyID AND LoginId = 2", sNewCompanyID))
+    End Sub
+
+    <Fact>
+    Public Sub BackupRestoredOverTheCurrentCompanyReplacesItsRows()
+        Dim sFile As String = Backup("")
+        Dim sBefore()() As String = sCompanyRows.Select(Function(sSQL) Rows(sSQL, dbTools.CompanyID)).ToArray
+        Dim iCompanies As Integer = dbTools.Database.Query("SELECT CompanyID FROM M_CompanyProfile").Rows.Count
+
+        Assert.Equal({"The import has been completed."}, Restore(sFile, "", False))
+
+        Assert.Equal(dbTools.CompanyID, CStr(BaseDatabase.ProgramGlobal("gCompanyID")))
+        Assert.Equal(iCompanies, dbTools.Database.Query("SELECT CompanyID FROM M_CompanyProfile").Rows.Count)
+        Assert.Equal(sBefore, sCompanyRows.Select(Function(sSQL) Rows(sSQL, dbTools.CompanyID)).ToArray)
+        Assert.Equal(2, Rows("SELECT Code FROM M_AR_AssetItem WHERE CompanyID = @CompanyID", dbTools.CompanyID).Length)
     End Sub
 
     <Fact>

@@ -4,8 +4,8 @@ Imports Xunit
 ''' <summary>
 ''' One copy of the base database for the tools: the patch's asset-register tables and columns (010
 ''' gf_CreateNewTable, gf_CreateNewColumn), the tables 008 creates that the tools read (M_SystemNetwork,
-''' M_UserGroup_Access), and the patch's procedure scripts the tools call, run as 010 runs them (the _Create
-''' script when the procedure is missing, then the script). A company "Tools Co" with its year 2026, twelve
+''' M_UserGroup_Access, the three *_Deductible tables the restore clears), and the patch's procedure scripts
+''' the tools call, run as 010 runs them (the _Create script when the procedure is missing, then the script). A company "Tools Co" with its year 2026, twelve
 ''' periods, an asset type, category, business source and two asset items; the program's globals are those
 ''' of ADMIN (group 2) in it.
 ''' </summary>
@@ -24,6 +24,9 @@ Public Class ToolsDatabase
         DatabasePatch.clsConnection.strConnection = FinDefTax.clsConnection.strConnection
         Database.Query("CREATE TABLE M_SystemNetwork (LogInKey nvarchar(100) NULL, LoginId int NULL, CompanyID int NULL)")
         Database.Query("CREATE TABLE M_UserGroup_Access (GroupId Int NULL, CompanyId Int NULL, LoginId Int NULL)")
+        For Each sDeductible As String In {"Trx_IndustrialAdjustmentAllowance", "Trx_InvestmentTaxAllowance", "Trx_ReinvestmentAllowance"}
+            Database.Query("CREATE TABLE " & sDeductible & "_Deductible (CompanyID Int NOT NULL, FiscalYear nvarchar(20) NOT NULL, FiscalMonth nvarchar(20) NOT NULL)")
+        Next
         Dim frmPatch As New DatabasePatch.Fin_DeferTaxPatch
         Dim mwPatch As New MessageWatch(frmPatch)
         mwPatch.Run(Sub()

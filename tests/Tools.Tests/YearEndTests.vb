@@ -3,7 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Year end (T_YearEnd, clsYearEnd, Finproc_YearEnd_Summary) as the user runs the wizard on the company's
-''' year 2026: the next year's periods and rates, the current tax balance carried forward, the year moved on.
+''' year 2026: the backup first, the next year's periods and rates, the current tax balance carried forward,
+''' the year moved on.
 ''' </summary>
 <Collection("Tools")>
 Public Class YearEndTests
@@ -19,6 +20,8 @@ Public Class YearEndTests
         Using scrYearEnd As New ScreenSteps(New FinDefTax.T_YearEnd)
             Assert.Equal("2027", scrYearEnd.Field(Of Control)("txtFiscalYear").Text)
             scrYearEnd.Click("btnWelcomeNext")
+            scrYearEnd.Field(Of CheckBox)("chkBackup").Checked = True
+            scrYearEnd.Type("txtLocation", IO.Path.Combine(dbTools.Folder, "YearEnd"))
             scrYearEnd.Click("btnPeriodSelNext")
             scrYearEnd.Type("txtFromTaxRate", "17.00")
             scrYearEnd.Click("btnYesDefPeriodNext")
@@ -30,6 +33,8 @@ Public Class YearEndTests
             Assert.True(scrYearEnd.Field(Of GroupBox)("grpbFinish").Visible)
         End Using
 
+        ' The company backed up first, into an Export folder under the chosen one, as of the year closed.
+        Assert.StartsWith("Tools Co-2026-", IO.Path.GetFileName(IO.Directory.GetFiles(IO.Path.Combine(dbTools.Folder, "YearEnd", "Export"), "*.xml").Single))
         Dim sCo As String = dbTools.CompanyID
         Assert.Equal("2027", BaseDatabase.ProgramGlobal("gCurrentYear"))
         Assert.Equal("2027", dbTools.Database.Query("SELECT CurrentYear FROM M_CompanyProfile WHERE CompanyID = " & sCo).Rows(0)(0))
