@@ -28,9 +28,12 @@ Public Class ProfileTests
                 scr.Choose("cboBizSource", "Trading")
                 scr.Choose("cboLocation", "Kuala Lumpur")
                 scr.Choose("cboDepartment", "Finance")
-                scr.Type("txtNonDeductExpPercentageOffset", "")
+                ' The percentages are on the Default Value tab.
+                scr.Field(Of TabControl)("TabDetails").SelectTab("tabpDefault")
+                scr.Type("txtNonDeductExpPercentageOffset", "0")
                 scr.Type("txtPioneerStatusPercentage", "70")
                 scr.Press("btnSaveNClose")
+                Assert.Equal("Please enter the non-deductible expenses offset percentage.", scr.ErrorOn("txtNonDeductExpPercentageOffset"))
                 Assert.Equal(0, Query("SELECT * FROM M_AR_Profile").Rows.Count)
 
                 scr.Type("txtNonDeductExpPercentageOffset", "50")

@@ -4,7 +4,8 @@ Imports Xunit
 ''' <summary>
 ''' Users, groups and rights: a group added, renamed and deleted on M_UserGroup; a user added on M_User in
 ''' a group, who is given the company through M_UserGroup_Access (a user ID already used is refused) and
-''' renamed; the rights a group is given on M_GroupAccess decide what its users may do on the master screens.
+''' renamed; a user is given a group of the company on M_UserUtility; the rights a group is given on M_GroupAccess
+''' decide what its users may do on the master screens.
 ''' </summary>
 <Collection("Masters")>
 Public Class UserAdminTests
@@ -17,10 +18,7 @@ Public Class UserAdminTests
 
     <Fact>
     Public Sub UserGroup_AddedRenamedDeleted()
-        ' Groups 1 to 5 are the built-in ones the screen keeps unchanged; the base database seeds 1 and 2 only.
-        For iGroup As Integer = CInt(dbMasters.Database.Query("SELECT MAX(Fin_UserGroupCode) FROM M_New_UserGroup").Rows(0)(0)) + 1 To 5
-            dbMasters.Database.Query("INSERT INTO M_New_UserGroup (GroupName, Description) VALUES ('Built-in " & iGroup & "', 'Built-in " & iGroup & "')")
-        Next
+        ' Groups 1 to 5 are built in (kept unchanged by the screen); a new one is numbered after them.
         Using scr As New Screen(New FinDefTax.M_UserGroup)
             scr.AddNew()
             scr.Type("txtGroupName", "Auditors")
@@ -134,6 +132,36 @@ Public Class UserAdminTests
             dbMasters.Database.Query("DELETE FROM M_AR_Location")
             RemoveGroup(iGroup)
             dbMasters.LogIn()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UserUtility_UserGivenAGroupOfTheCompany_IsShownInItWhenOpenedAgain()
+        Dim iGroup As Integer = AddGroup("Viewers")
+        dbMasters.Database.Query("INSERT INTO M_User (UserLogin, UserPassword, UserName, GroupId) VALUES ('VIEW1', 'pw', 'Viewer One', " & iGroup & ")")
+        Try
+            ' The tick and group as the user sets them, saved as the toolbar's Process saves them (it then restarts the program).
+            Using scr As New Screen(New FinDefTax.M_UserUtility)
+                Dim dgUsers As DataGridView = scr.Field(Of DataGridView)("dgUserUtility")
+                Dim rowUser As DataGridViewRow = dgUsers.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("UserLogin").Value) = "VIEW1")
+                rowUser.Cells("Group").Value = iGroup
+                rowUser.Cells("Select").Value = True
+                Dim clsUtility As FinDefTax.clsUserUtility = CType(scr.Form.GetType.GetField("pclsUserUtility", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(scr.Form), FinDefTax.clsUserUtility)
+                scr.Messages.Run(Sub()
+                                     Assert.True(clsUtility.gf_Validate(dgUsers))
+                                     Assert.True(clsUtility.gf_SaveRecord(dgUsers, "M_UserUtility"))
+                                 End Sub)
+                Assert.Empty(scr.Messages.Messages)
+            End Using
+            Using scr As New Screen(New FinDefTax.M_UserUtility)
+                Dim rowUser As DataGridViewRow = scr.Field(Of DataGridView)("dgUserUtility").Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("UserLogin").Value) = "VIEW1")
+                Assert.Equal(iGroup, CInt(rowUser.Cells("Group").Value))
+                Assert.True(CBool(rowUser.Cells("Select").Value))
+            End Using
+            Assert.Equal(1, dbMasters.Database.Query("SELECT * FROM M_UserGroup_Access WHERE GroupId = " & iGroup & " AND CompanyId = " & dbMasters.CompanyID).Rows.Count)
+        Finally
+            dbMasters.Database.Query("DELETE FROM M_User WHERE UserLogin = 'VIEW1'")
+            RemoveGroup(iGroup)
         End Try
     End Sub
 End Class
