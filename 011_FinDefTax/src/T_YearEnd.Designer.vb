@@ -198,6 +198,7 @@ Partial Class T_YearEnd
         Me.txtLocation.Location = New System.Drawing.Point(150, 152)
         Me.txtLocation.Size = New System.Drawing.Size(225, 20)
         Me.txtLocation.TabIndex = 8
+        Me.txtLocation.Enabled = False
         '
         'btnBrowse
         '
@@ -205,6 +206,7 @@ Partial Class T_YearEnd
         Me.btnBrowse.Location = New System.Drawing.Point(381, 150)
         Me.btnBrowse.Size = New System.Drawing.Size(75, 23)
         Me.btnBrowse.TabIndex = 9
+        Me.btnBrowse.Enabled = False
         Me.btnBrowse.Text = "Browse..."
         Me.btnBrowse.UseVisualStyleBackColor = True
         '
