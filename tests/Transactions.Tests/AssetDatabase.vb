@@ -122,7 +122,7 @@ Public Class AssetDatabase
         For Each de As DictionaryEntry In rm.GetResourceSet(Globalization.CultureInfo.InvariantCulture, True, True)
             Dim sName As String = CStr(de.Key)
             If Not sName.EndsWith("_Create") AndAlso Not sName.Contains("RestoreInsert") AndAlso
-               (Screens.Any(Function(s) sName.StartsWith("Finproc_Trx_AR_" & s)) OrElse sName = "Movement_AR_ComputeDepreciation" OrElse sName = "Movement_AR_Trx_ComputationDepreciation_Select") Then
+               (Screens.Any(Function(s) sName.StartsWith("Finproc_Trx_AR_" & s)) OrElse sName = "Movement_AR_ComputeDepreciation" OrElse sName = "Finproc_M_AR_ProfileSelect" OrElse sName = "Movement_AR_Trx_ComputationDepreciation_Select") Then
                 lstNames.Add(sName)
             End If
         Next
