@@ -44,6 +44,16 @@ Public Class ReportScreen
     Public Function Process() As DataTable
         Dim lstBefore As List(Of Form) = frmMain.MdiChildren.ToList
         Run(Sub() Form.GetType.GetMethod("ProcessClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form, Nothing))
+        ' The progress window runs on a thread of its own: it is stopped and gone before the next step, as a user
+        ' waits for it, and is not left spinning when it showed after the screen stopped it.
+        Dim dtEnd As Date = Now.AddSeconds(5)
+        Threading.Thread.Sleep(100)
+        Do While Application.OpenForms.OfType(Of FinDefTax.Animated).Any(Function(f) f.Visible) AndAlso Now < dtEnd
+            For Each frmProgress As FinDefTax.Animated In Application.OpenForms.OfType(Of FinDefTax.Animated).ToList
+                CallByName(frmProgress.GetType.GetProperty("LoadingCircle1", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frmProgress), "Active", CallType.Let, False)
+            Next
+            Threading.Thread.Sleep(20)
+        Loop
         For Each frmOpen As Form In frmMain.MdiChildren
             If TypeOf frmOpen Is FMergerReport.Rpt_Container AndAlso Not lstBefore.Contains(frmOpen) Then
                 ReportWindow = frmOpen
