@@ -50,6 +50,8 @@ Public Class PatchTests
                     End If
                 End If
             Next
+            ' The one seed row of Sys_SystemPatch comes with the table, and the second run adds none.
+            Assert.Equal(1, prg.Query("SELECT UserSecurities FROM Sys_SystemPatch").Rows.Count)
 
             ' The trial row moves forward 14 days once, and the licence carries the new version.
             Dim dsLicence As New DataSet
@@ -60,37 +62,6 @@ Public Class PatchTests
             Assert.Equal("3.1.0", dsLicence.Tables("M_Version").Rows(0)("DETVersion"))
             Assert.True(File.Exists(Path.Combine(prg.Folder, "Template", "ImportQualiAndNon.xls")))
             Assert.True(File.Exists(Path.Combine(prg.Folder, "FMergeControl.dll")))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub CreateNewTable_CreatesTheAssetRegisterTablesOnce()
-        Using prg As New PatchProgram
-            prg.WriteTheme(True)
-            prg.AttachBaseDatabase()
-            Dim tblSteps As New DatabasePatch.clsFinDeferTaxPatch_Table
-            prg.Connection.LoadConnectionInfomation(prg.Folder)
-            Dim blnCreated As Boolean
-            prg.Run(Sub() blnCreated = tblSteps.gf_CreateNewTable(prg.Window))
-
-            Assert.True(blnCreated)
-            Assert.Empty(prg.Messages)
-            Dim intTables As Integer = 0
-            For Each kvScript In PatchProgram.Scripts()
-                If kvScript.Value.TrimStart.StartsWith("CREATE TABLE", StringComparison.OrdinalIgnoreCase) Then
-                    Assert.True(prg.TableExists(kvScript.Key), "table " & kvScript.Key)
-                    intTables += 1
-                End If
-            Next
-            Assert.Equal(59, intTables)
-            ' The one seed row of Sys_SystemPatch comes with the table.
-            Assert.Equal(1, prg.Query("SELECT UserSecurities FROM Sys_SystemPatch").Rows.Count)
-
-            Dim lstBefore As List(Of String) = prg.Catalog
-            prg.Run(Sub() blnCreated = tblSteps.gf_CreateNewTable(prg.Window))
-            Assert.True(blnCreated)
-            Assert.Equal(lstBefore, prg.Catalog)
-            Assert.Equal(1, prg.Query("SELECT UserSecurities FROM Sys_SystemPatch").Rows.Count)
         End Using
     End Sub
 

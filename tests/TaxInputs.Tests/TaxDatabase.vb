@@ -10,14 +10,11 @@ Imports System.Windows.Forms
 ''' sources, locations, departments and account codes; the program's globals point at it.
 ''' </summary>
 Public Class TaxDatabase
-    Implements IDisposable
+    Inherits BaseDatabase
 
-    Public Const MasterConnection As String = "Data Source=127.0.0.1;Initial Catalog=master;User ID=sa;Password=FinDefTax2026"
     Public Const CompanyID As Integer = 1
     Public Const FiscalYear As String = "2026"
 
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath, "TaxInputs.Tests." & Guid.NewGuid.ToString("N"))
-    Public ReadOnly DatabaseName As String = "DETv1.1_Tax" & Guid.NewGuid.ToString("N").Substring(0, 8)
     Public ReadOnly Property ConnectionString As String
         Get
             Return MasterConnection.Replace("master", DatabaseName)
@@ -25,19 +22,6 @@ Public Class TaxDatabase
     End Property
 
     Public Sub New()
-        Directory.CreateDirectory(Folder)
-        Dim sFiles() As String = {Path.Combine(Folder, "DETv1.1.mdf"), Path.Combine(Folder, "DETv1.1_log.LDF")}
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DETv1.1.mdf"), sFiles(0))
-        Using cnn As New SqlConnection(MasterConnection)
-            cnn.Open()
-            Dim cmdAttach As New SqlCommand("sp_attach_db", cnn)
-            cmdAttach.CommandType = CommandType.StoredProcedure
-            cmdAttach.Parameters.AddWithValue("@dbname", DatabaseName)
-            cmdAttach.Parameters.AddWithValue("@filename1", sFiles(0))
-            cmdAttach.Parameters.AddWithValue("@filename2", sFiles(1))
-            cmdAttach.ExecuteNonQuery()
-        End Using
-
         ' The session table the patch's first part makes (008 clsFinDeferTaxPatch), then its table steps in order.
         Execute("CREATE TABLE M_SystemNetwork (LogInKey nvarchar(100) NULL)")
         DatabasePatch.clsConnection.strConnection = ConnectionString
@@ -115,35 +99,5 @@ Public Class TaxDatabase
             Next
             cmd.ExecuteNonQuery()
         End Using
-    End Sub
-
-    Public Function Query(ByVal sSQL As String) As DataTable
-        Using cnn As New SqlConnection(ConnectionString)
-            Dim dsResult As New DataSet
-            Call New SqlDataAdapter(sSQL, cnn).Fill(dsResult)
-            Return If(dsResult.Tables.Count > 0, dsResult.Tables(0), Nothing)
-        End Using
-    End Function
-
-    ''' <summary>A global of the program (FinDefTax globalModule, which the program keeps to itself).</summary>
-    Public Shared Property ProgramGlobal(ByVal sName As String) As Object
-        Get
-            Return GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).GetValue(Nothing)
-        End Get
-        Set(ByVal value As Object)
-            GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).SetValue(Nothing, value)
-        End Set
-    End Property
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        SqlConnection.ClearAllPools()
-        Using cnn As New SqlConnection(MasterConnection)
-            cnn.Open()
-            Dim cmdDetach As New SqlCommand("sp_detach_db", cnn)
-            cmdDetach.CommandType = CommandType.StoredProcedure
-            cmdDetach.Parameters.AddWithValue("@dbname", DatabaseName)
-            cmdDetach.ExecuteNonQuery()
-        End Using
-        Directory.Delete(Folder, True)
     End Sub
 End Class
