@@ -8,7 +8,8 @@ AS
 -- One row per asset item and CA item, with the columns of the AR_Item_Entry sheet. With
 -- @IncludeData the amounts already entered for the period are filled in (AR entries split by
 -- CodeType CSR/AP and DataType QUALIFYING/NONQUALIFYING, CA entries as the expenditure and
--- residual historical adjustments), otherwise they are blank.
+-- residual historical adjustments), otherwise they are blank. With @ExcludeDisposal the rows whose
+-- asset item or CA item is marked as a disposed item are left out.
 SELECT I.Code AS AssetItemCode, I.Description AS AssetItem, C.Code AS CAItemCode, C.Description AS CAItem,
     CASE WHEN @IncludeData = 1 THEN ISNULL(E.CSRQH, 0) + ISNULL(E.CSRNH, 0) END AS CSRHistAdjTotal,
     CASE WHEN @IncludeData = 1 THEN ISNULL(E.CSRQH, 0) END AS CSRQualiHistoricalAdjustment,
@@ -54,4 +55,5 @@ LEFT JOIN (SELECT A.Fin_AR_CAItem_Code,
     WHERE A.CompanyID = @CompanyID AND A.FiscalYear = @sYear AND A.FiscalMonth = @sPeriod
     GROUP BY A.Fin_AR_CAItem_Code) X ON X.Fin_AR_CAItem_Code = C.Fin_AR_CAItem_Code
 WHERE I.CompanyID = @CompanyID
+  AND (@ExcludeDisposal = 0 OR (ISNULL(I.IsDisposalItem, 0) = 0 AND ISNULL(C.IsDisposalItem, 0) = 0))
 ORDER BY I.Code, C.Code
