@@ -6,6 +6,6 @@ Public Class Trx_AR_DeferredIncomeTD
     Inherits Trx_AR_TemporaryDifference
 
     Public Sub New()
-        MyBase.New(New clsTrxARDeferredIncomeTD, "Trx_AR_DeferredIncomeTD", "Trx_AR_DeferredIncomeTD", "Deferred Income")
+        MyBase.New(New clsTrxARDeferredIncomeTD, "Trx_AR_DeferredIncomeTD", "Fin_AR_DeferIncomeTD_Code", "Trx_AR_DeferredIncomeTD", "Deferred Income")
     End Sub
 End Class

@@ -6,6 +6,6 @@ Public Class Trx_AR_ExpenditureUnrealizedGain
     Inherits Trx_AR_TemporaryDifference
 
     Public Sub New()
-        MyBase.New(New clsTrxARExpenditureUnrealizedGain, "Trx_AR_ExpenditureUnrealizedGain", "Trx_AR_ExpenditureUnrealizedGain", "Deferred Expenditure/Unrealized Gains")
+        MyBase.New(New clsTrxARExpenditureUnrealizedGain, "Trx_AR_ExpenditureUnrealizedGain", "Fin_AR_ExpenditureUnrealGain_Code", "Trx_AR_ExpenditureUnrealizedGain", "Deferred Expenditure/Unrealized Gains")
     End Sub
 End Class

@@ -179,7 +179,7 @@ Public Class Trx_AR_GroupRelief
     Private Sub dgvSummary_DoubleClick() Handles dgvSummary.DGV_Ext_CellDoubleClick
         ' An empty grid has no CurrentRow to read the code from.
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
-        sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_PaymentCurrentTax_Code").Value
+        sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_GroupReliefCode").Value
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
@@ -418,7 +418,7 @@ Public Class Trx_AR_GroupRelief
             ' iCurRow moves only after the row's code is read and retrieved. A swallowed exception
             ' leaves the position unchanged.
             If iCurRow > 0 Then
-                sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_PaymentCurrentTax_Code").Value
+                sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_GroupReliefCode").Value
                 RetrieveFormData()
                 mblnDirty = clsData.Modified.Clean
                 iCurRow -= 1
@@ -432,7 +432,7 @@ Public Class Trx_AR_GroupRelief
         Try
             ' With 10 rows the last reachable index is 9.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
-                sFinCode = dgvSummary.dgvData.Rows(iCurRow + 1).Cells("Fin_AR_PaymentCurrentTax_Code").Value
+                sFinCode = dgvSummary.dgvData.Rows(iCurRow + 1).Cells("Fin_AR_GroupReliefCode").Value
                 RetrieveFormData()
                 mblnDirty = clsData.Modified.Clean
                 iCurRow += 1

@@ -6,6 +6,6 @@ Public Class Trx_AR_NonDeductExpensesTD
     Inherits Trx_AR_TemporaryDifference
 
     Public Sub New()
-        MyBase.New(New clsTrxARNonDeductExpensesTD, "Trx_AR_NonDeductableExpensesTD", "Trx_AR_NonDeductExpensesTD", "Non-Deductible Expenses (Temporary Difference)")
+        MyBase.New(New clsTrxARNonDeductExpensesTD, "Trx_AR_NonDeductableExpensesTD", "Fin_AR_NonDeductExpTD_Code", "Trx_AR_NonDeductExpensesTD", "Non-Deductible Expenses (Temporary Difference)")
     End Sub
 End Class

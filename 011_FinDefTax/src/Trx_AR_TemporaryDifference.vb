@@ -18,12 +18,15 @@ Public Class Trx_AR_TemporaryDifference
     ''' The screen's table, for the field lengths.
     ''' </summary>
     Dim sTableName As String
+    ' The summary grid's key column (the controller's first SELECT column), read on double-click and Up/Down.
+    Dim sCodeColumn As String
 
-    Protected Sub New(ByVal clsController As clsData, ByVal sTable As String, ByVal sFormName As String, ByVal sTitle As String)
+    Protected Sub New(ByVal clsController As clsData, ByVal sTable As String, ByVal sCode As String, ByVal sFormName As String, ByVal sTitle As String)
         MyBase.New()
         InitializeComponent()
         pclsTrxARTemporaryDifference = clsController
         sTableName = sTable
+        sCodeColumn = sCode
         Me.Name = sFormName
         Me.Text = sFormName
         lblRule.Text = sTitle
@@ -267,7 +270,7 @@ Public Class Trx_AR_TemporaryDifference
             Exit Sub
         End If
 
-        sFinCode = CStr(dgvSummary.dgvData.CurrentRow.Cells.Item("Fin_AR_NonBusinessIncome_Code").Value)
+        sFinCode = CStr(dgvSummary.dgvData.CurrentRow.Cells.Item(sCodeColumn).Value)
         RetrieveFormData()
         tabInfomation.SelectTab("tabpDetails")
         If gTransactionYearType = "YEAR" Then
@@ -489,7 +492,7 @@ Public Class Trx_AR_TemporaryDifference
             ' Bounds are checked against the summary grid rows. iCurRow changes only after the
             ' retrieve succeeds, so an error leaves it unchanged.
             If iCurRow <= 0 Then Exit Sub
-            sFinCode = CStr(dgvSummary.dgvData.Rows(iCurRow - 1).Cells.Item("Fin_AR_NonBusinessIncome_Code").Value)
+            sFinCode = CStr(dgvSummary.dgvData.Rows(iCurRow - 1).Cells.Item(sCodeColumn).Value)
             RetrieveFormData()
             mblnDirty = clsData.Modified.Clean
             iCurRow = iCurRow - 1
@@ -501,7 +504,7 @@ Public Class Trx_AR_TemporaryDifference
         Try
             ' The last valid row index is Rows.Count - 1, so moving down stops there.
             If iCurRow >= dgvSummary.dgvData.Rows.Count - 1 Then Exit Sub
-            sFinCode = CStr(dgvSummary.dgvData.Rows(iCurRow + 1).Cells.Item("Fin_AR_NonBusinessIncome_Code").Value)
+            sFinCode = CStr(dgvSummary.dgvData.Rows(iCurRow + 1).Cells.Item(sCodeColumn).Value)
             RetrieveFormData()
             mblnDirty = clsData.Modified.Clean
             iCurRow = iCurRow + 1
