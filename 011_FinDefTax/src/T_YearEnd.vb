@@ -12,11 +12,8 @@ Public Class T_YearEnd
 
         pclsYearEnd.gf_IntializeForm(Me)
 
-        dtYear = New DataTable
-        Using cmdYear As New SqlClient.SqlCommand("SELECT FiscalYear FROM M_Year WHERE CompanyID = @CompanyID ORDER BY FiscalYear", New SqlClient.SqlConnection(clsConnection.strConnection))
-            cmdYear.Parameters.AddWithValue("@CompanyID", gCompanyID)
-            Call New SqlClient.SqlDataAdapter(cmdYear).Fill(dtYear)
-        End Using
+        dtYear = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT FiscalYear FROM M_Year WHERE CompanyID = @CompanyID ORDER BY FiscalYear", _
+                                                                New SqlClient.SqlParameter("@CompanyID", gCompanyID)).Tables(0)
         cmbFinYear.DataSource = dtYear
         cmbFinYear.DisplayMember = "FiscalYear"
         cmbFinYear.ValueMember = "FiscalYear"
