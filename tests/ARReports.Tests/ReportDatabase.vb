@@ -71,23 +71,7 @@ Public Class ReportDatabase
 
     ''' <summary>Runs one statement on the database with the values as @p0, @p1, …; returns the new identity.</summary>
     Public Function Insert(ByVal sSQL As String, ParamArray oValues() As Object) As Integer
-        Return CInt(Run(sSQL & " SELECT CAST(SCOPE_IDENTITY() AS int)", oValues).Rows(0)(0))
-    End Function
-
-    Public Sub Execute(ByVal sSQL As String, ParamArray oValues() As Object)
-        Run(sSQL, oValues)
-    End Sub
-
-    Private Function Run(ByVal sSQL As String, ByVal oValues() As Object) As DataTable
-        Using cnn As New SqlConnection(FinDefTax.clsConnection.strConnection)
-            Dim cmd As New SqlCommand(sSQL, cnn)
-            For i As Integer = 0 To oValues.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, oValues(i))
-            Next
-            Dim dsResult As New DataSet
-            Call New SqlDataAdapter(cmd).Fill(dsResult)
-            Return If(dsResult.Tables.Count > 0, dsResult.Tables(0), Nothing)
-        End Using
+        Return CInt(Query(sSQL & " SELECT CAST(SCOPE_IDENTITY() AS int)", oValues).Rows(0)(0))
     End Function
 
     Public Overloads Sub Dispose() Implements IDisposable.Dispose

@@ -30,13 +30,29 @@ Public Class BaseDatabase
         FinDefTax.clsConnection.strConnection = MasterConnection.Replace("master", DatabaseName)
     End Sub
 
-    ''' <summary>Runs one statement on the attached database and returns its first table.</summary>
-    Public Function Query(ByVal sSQL As String) As DataTable
+    ''' <summary>Runs one statement on the attached database with the values as @p0, @p1, …; returns its first table.</summary>
+    Public Function Query(ByVal sSQL As String, ParamArray oValues() As Object) As DataTable
         Using cnn As New SqlConnection(FinDefTax.clsConnection.strConnection)
             Dim dsResult As New DataSet
-            Call New SqlDataAdapter(sSQL, cnn).Fill(dsResult)
+            Call New SqlDataAdapter(Command(sSQL, cnn, oValues)).Fill(dsResult)
             Return If(dsResult.Tables.Count > 0, dsResult.Tables(0), Nothing)
         End Using
+    End Function
+
+    ''' <summary>Runs one statement (or a script) on the attached database with the values as @p0, @p1, …</summary>
+    Public Sub Execute(ByVal sSQL As String, ParamArray oValues() As Object)
+        Using cnn As New SqlConnection(FinDefTax.clsConnection.strConnection)
+            cnn.Open()
+            Command(sSQL, cnn, oValues).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Command(ByVal sSQL As String, ByVal cnn As SqlConnection, ByVal oValues() As Object) As SqlCommand
+        Dim cmd As New SqlCommand(sSQL, cnn)
+        For i As Integer = 0 To oValues.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, oValues(i))
+        Next
+        Return cmd
     End Function
 
     ''' <summary>A global of the program (FinDefTax globalModule, which the program keeps to itself).</summary>

@@ -89,15 +89,4 @@ Public Class TaxDatabase
     Private Shared ReadOnly TaxScreens() As String = {"PLBeforeTax", "NonDeductableExpenses", "DoubleDeductNonTaxPD", "NonBusinessIncome", "BusinessLoss",
         "PioneerLoss", "ExemptedPioneerIncome", "IndustrialAdj", "InvestmentTaxAllowance", "ReinvestmentAllowance", "CurrentTax_LiabilitiesAsset_Open",
         "PaymentCurrentTax", "UnderOverProv", "DefferedTaxAssetsNotRecog", "ExpenditureUnrealizedGain", "DeferredIncomeTD", "GroupRelief"}
-
-    Public Sub Execute(ByVal sSQL As String, ParamArray oValues() As Object)
-        Using cnn As New SqlConnection(ConnectionString)
-            cnn.Open()
-            Dim cmd As New SqlCommand(sSQL, cnn)
-            For i As Integer = 0 To oValues.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, oValues(i))
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
 End Class

@@ -9,14 +9,11 @@ Imports System.IO
 ''' capital allowance and asset items with their CA items; the program's globals point at it.
 ''' </summary>
 Public Class AssetDatabase
-    Implements IDisposable
+    Inherits BaseDatabase
 
-    Public Const MasterConnection As String = "Data Source=127.0.0.1;Initial Catalog=master;User ID=sa;Password=FinDefTax2026"
     Public Const CompanyID As Integer = 1
     Public Const FiscalYear As String = "2026"
 
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath, "Transactions.Tests." & Guid.NewGuid.ToString("N"))
-    Public ReadOnly DatabaseName As String = "DETv1.1_Trx" & Guid.NewGuid.ToString("N").Substring(0, 8)
     Public ReadOnly Property ConnectionString As String
         Get
             Return MasterConnection.Replace("master", DatabaseName)
@@ -24,19 +21,6 @@ Public Class AssetDatabase
     End Property
 
     Public Sub New()
-        Directory.CreateDirectory(Folder)
-        Dim sFiles() As String = {Path.Combine(Folder, "DETv1.1.mdf"), Path.Combine(Folder, "DETv1.1_log.LDF")}
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DETv1.1.mdf"), sFiles(0))
-        Using cnn As New SqlConnection(MasterConnection)
-            cnn.Open()
-            Dim cmdAttach As New SqlCommand("sp_attach_db", cnn)
-            cmdAttach.CommandType = CommandType.StoredProcedure
-            cmdAttach.Parameters.AddWithValue("@dbname", DatabaseName)
-            cmdAttach.Parameters.AddWithValue("@filename1", sFiles(0))
-            cmdAttach.Parameters.AddWithValue("@filename2", sFiles(1))
-            cmdAttach.ExecuteNonQuery()
-        End Using
-
         ' The patch's table steps, as the patch program runs them: the tables, then the columns it adds.
         DatabasePatch.clsConnection.strConnection = ConnectionString
         Using frmPatch As New DatabasePatch.Fin_DeferTaxPatch, mwPatch As New MessageWatch(frmPatch)
@@ -131,49 +115,4 @@ Public Class AssetDatabase
 
     Private Shared ReadOnly Screens() As String = {"Entry_", "CAEntry_", "Transfer_", "Disposal_", "HPEntry_", "FLEntry_", "FLPayment_Entry_", "ComputationDepreciation_",
         "EquityComponents_", "TransferCA", "UtilisationCA"}
-
-    Public Sub Execute(ByVal sSQL As String, ParamArray oValues() As Object)
-        Using cnn As New SqlConnection(ConnectionString)
-            cnn.Open()
-            Dim cmd As New SqlCommand(sSQL, cnn)
-            For i As Integer = 0 To oValues.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, oValues(i))
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Public Function Query(ByVal sSQL As String, ParamArray oValues() As Object) As DataTable
-        Using cnn As New SqlConnection(ConnectionString)
-            Dim cmd As New SqlCommand(sSQL, cnn)
-            For i As Integer = 0 To oValues.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, oValues(i))
-            Next
-            Dim dsResult As New DataSet
-            Call New SqlDataAdapter(cmd).Fill(dsResult)
-            Return If(dsResult.Tables.Count > 0, dsResult.Tables(0), Nothing)
-        End Using
-    End Function
-
-    ''' <summary>A global of the program (FinDefTax globalModule, which the program keeps to itself).</summary>
-    Public Shared Property ProgramGlobal(ByVal sName As String) As Object
-        Get
-            Return GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).GetValue(Nothing)
-        End Get
-        Set(ByVal value As Object)
-            GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.globalModule").GetField(sName).SetValue(Nothing, value)
-        End Set
-    End Property
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        SqlConnection.ClearAllPools()
-        Using cnn As New SqlConnection(MasterConnection)
-            cnn.Open()
-            Dim cmdDetach As New SqlCommand("sp_detach_db", cnn)
-            cmdDetach.CommandType = CommandType.StoredProcedure
-            cmdDetach.Parameters.AddWithValue("@dbname", DatabaseName)
-            cmdDetach.ExecuteNonQuery()
-        End Using
-        Directory.Delete(Folder, True)
-    End Sub
 End Class
