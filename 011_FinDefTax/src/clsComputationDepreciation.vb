@@ -13,7 +13,8 @@ Public Class clsComputationDepreciation
                                             ByRef dPercentage As Double, ByRef dDenominator As Double, ByRef dNumerator As Double)
         Dim objDS As DataSet
         Try
-            objDS = clsConnection.gf_ExecuteDataset("Select * From M_SubCategory Where CompanyID ='" & gCompanyID & "' AND SubCategoryID ='" & Convert.ToString(sSubCatId).Replace("'", "''") & "'")
+            objDS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select * From M_SubCategory Where CompanyID = @CompanyID AND SubCategoryID = @SubCategoryID",
+                                                                New SqlClient.SqlParameter("@CompanyID", gCompanyID), New SqlClient.SqlParameter("@SubCategoryID", Convert.ToString(sSubCatId)))
             If objDS.Tables(0).Rows.Count > 0 Then
                 With objDS.Tables(0).Rows(0)
                     bUseThreshold = clsExtended.IsDBBitNull(.Item("UseThreshold"))
@@ -37,8 +38,9 @@ Public Class clsComputationDepreciation
         Try
             iRestricType = 0
             dRestricAmt = 0
-            objDS = clsConnection.gf_ExecuteDataset("SELECT NetBookValueRestriction, NetBookValueRestrictionType, NetBookValueRestrictionAmt FROM M_SubCategory WITH (NOLOCK) " & _
-                                                    "WHERE CompanyID ='" & gCompanyID & "' AND SubCategoryID ='" & Convert.ToString(sSubCatId).Replace("'", "''") & "'")
+            objDS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT NetBookValueRestriction, NetBookValueRestrictionType, NetBookValueRestrictionAmt FROM M_SubCategory WITH (NOLOCK) " & _
+                                                    "WHERE CompanyID = @CompanyID AND SubCategoryID = @SubCategoryID",
+                                                    New SqlClient.SqlParameter("@CompanyID", gCompanyID), New SqlClient.SqlParameter("@SubCategoryID", Convert.ToString(sSubCatId)))
             If objDS.Tables(0).Rows.Count > 0 Then
                 With objDS.Tables(0).Rows(0)
                     If clsExtended.IsDBBitNull(.Item("NetBookValueRestriction")) Then

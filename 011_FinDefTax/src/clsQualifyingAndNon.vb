@@ -43,8 +43,8 @@ Public Class clsQualifyingAndNon
         End With
     End Function
 
-    Private Shared Sub Bind(ByVal cmb As ComboBox, ByVal sSQL As String)
-        Dim DS As DataSet = clsConnection.gf_ExecuteDataset(sSQL)
+    Private Shared Sub Bind(ByVal cmb As ComboBox, ByVal sSQL As String, ByVal ParamArray Params As SqlParameter())
+        Dim DS As DataSet = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, sSQL, Params)
         With cmb
             .DropDownStyle = ComboBoxStyle.DropDownList
             .DataSource = DS.Tables(0)
@@ -57,16 +57,17 @@ Public Class clsQualifyingAndNon
     Public Overloads Function gf_IntializeForm(ByRef inForm As M_QualifyingAndNon) As Boolean
         Dim sPeriods As String
         Try
-            sPeriods = "Select FiscalMonth From M_Period Where CompanyID ='" & gCompanyID & "' AND FiscalYear ='" & gCurrentYear & "' Order by CAST(FiscalMonth AS int)"
+            sPeriods = "Select FiscalMonth From M_Period Where CompanyID = @CompanyID AND FiscalYear = @FiscalYear Order by CAST(FiscalMonth AS int)"
             With inForm
-                Bind(.cmbMainCat, "Select CategoryID, Description From M_MainCategory Where CompanyID ='" & gCompanyID & "' ORDER BY Description")
-                Bind(.cboMCat, "Select CategoryID, Description From M_MainCategory Where CompanyID ='" & gCompanyID & "' ORDER BY Description")
+                Bind(.cmbMainCat, "Select CategoryID, Description From M_MainCategory Where CompanyID = @CompanyID ORDER BY Description", New SqlParameter("@CompanyID", gCompanyID))
+                Bind(.cboMCat, "Select CategoryID, Description From M_MainCategory Where CompanyID = @CompanyID ORDER BY Description", New SqlParameter("@CompanyID", gCompanyID))
                 gf_RetrieveRecord(inForm, , , 1, "SubCategory")
-                Bind(.cboSCat, "Select SubCategoryID, Description From M_SubCategory Where CompanyID ='" & gCompanyID & "' AND CategoryID ='" & SqlLiteral(.cboMCat.SelectedValue) & "' ORDER BY Description")
-                Bind(.cmbType, "Select DISTINCT TypeOfFinancingCode From M_SubCategory Where CompanyID ='" & gCompanyID & "' AND TypeOfFinancingCode IS NOT NULL")
-                Bind(.cmbYear, "Select FiscalYear From M_Year Where CompanyID ='" & gCompanyID & "' AND FiscalYear ='" & gCurrentYear & "'")
-                Bind(.cmbPeriod, sPeriods)
-                Bind(.cboPeriod, sPeriods)
+                Bind(.cboSCat, "Select SubCategoryID, Description From M_SubCategory Where CompanyID = @CompanyID AND CategoryID = @CategoryID ORDER BY Description",
+                     New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@CategoryID", Convert.ToString(.cboMCat.SelectedValue)))
+                Bind(.cmbType, "Select DISTINCT TypeOfFinancingCode From M_SubCategory Where CompanyID = @CompanyID AND TypeOfFinancingCode IS NOT NULL", New SqlParameter("@CompanyID", gCompanyID))
+                Bind(.cmbYear, "Select FiscalYear From M_Year Where CompanyID = @CompanyID AND FiscalYear = @FiscalYear", New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear))
+                Bind(.cmbPeriod, sPeriods, New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear))
+                Bind(.cboPeriod, sPeriods, New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear))
                 .cmbType.Enabled = False
                 .cmbYear.Enabled = False
                 ' Year-type companies have one period: the year's last.
@@ -91,12 +92,24 @@ Public Class clsQualifyingAndNon
     Public Sub SummarySelectTab(ByRef inForm As M_QualifyingAndNon, ByVal iType As Integer)
         Dim sSQL As String
         Dim sWhere As String
+        Dim Params As New List(Of SqlParameter)
         Try
-            sWhere = "A.CompanyID ='" & gCompanyID & "' AND A.FiscalYear ='" & gCurrentYear & "' AND A.CodeType = 'CSR'"
+            sWhere = "A.CompanyID = @CompanyID AND A.FiscalYear = @FiscalYear AND A.CodeType = 'CSR'"
+            Params.Add(New SqlParameter("@CompanyID", gCompanyID))
+            Params.Add(New SqlParameter("@FiscalYear", gCurrentYear))
             With inForm
-                If iType = 1 Or iType = 3 Or iType = 5 Then sWhere &= " AND A.FiscalMonth ='" & SqlLiteral(.cboPeriod.SelectedValue) & "'"
-                If iType = 3 Or iType = 4 Then sWhere &= " AND S.CategoryID ='" & SqlLiteral(.cboMCat.SelectedValue) & "'"
-                If iType = 5 Or iType = 6 Then sWhere &= " AND A.SubCategoryID ='" & SqlLiteral(.cboSCat.SelectedValue) & "'"
+                If iType = 1 Or iType = 3 Or iType = 5 Then
+                    sWhere &= " AND A.FiscalMonth = @FiscalMonth"
+                    Params.Add(New SqlParameter("@FiscalMonth", Convert.ToString(.cboPeriod.SelectedValue)))
+                End If
+                If iType = 3 Or iType = 4 Then
+                    sWhere &= " AND S.CategoryID = @CategoryID"
+                    Params.Add(New SqlParameter("@CategoryID", Convert.ToString(.cboMCat.SelectedValue)))
+                End If
+                If iType = 5 Or iType = 6 Then
+                    sWhere &= " AND A.SubCategoryID = @SubCategoryID"
+                    Params.Add(New SqlParameter("@SubCategoryID", Convert.ToString(.cboSCat.SelectedValue)))
+                End If
             End With
             sSQL = "SELECT C.Description AS MainCategory, A.SubCategoryID, S.Description AS SubCategory, S.TypeOfFinancingCode, " &
                    "SUM(CASE WHEN A.DataType = 'QUALIFYING' THEN ISNULL(A.HistoricalAdjustment, 0) + ISNULL(A.Addition, 0) - ISNULL(A.Disposal, 0) ELSE 0 END) AS Qualifying, " &
@@ -107,7 +120,7 @@ Public Class clsQualifyingAndNon
                    " GROUP BY C.Description, A.SubCategoryID, S.Description, S.TypeOfFinancingCode, A.FiscalYear, A.FiscalMonth " &
                    "ORDER BY S.Description, CAST(A.FiscalMonth AS int)"
             With inForm.dgNonDeductibleExpenses
-                .DataSource = clsConnection.gf_ExecuteDataset(sSQL).Tables(0)
+                .DataSource = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, sSQL, Params.ToArray()).Tables(0)
                 .Columns("MainCategory").HeaderText = "Main Category"
                 .Columns("SubCategoryID").Visible = False
                 .Columns("SubCategory").HeaderText = "Sub Category"
@@ -131,13 +144,15 @@ Public Class clsQualifyingAndNon
         Try
             With inForm
                 If sRetrieve = "SubCategory" Then
-                    Bind(.cmbSubCat, "Select SubCategoryID, Description From M_SubCategory Where CompanyID ='" & gCompanyID & "' AND CategoryID ='" & SqlLiteral(.cmbMainCat.SelectedValue) & "' ORDER BY Description")
+                    Bind(.cmbSubCat, "Select SubCategoryID, Description From M_SubCategory Where CompanyID = @CompanyID AND CategoryID = @CategoryID ORDER BY Description",
+                         New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@CategoryID", Convert.ToString(.cmbMainCat.SelectedValue)))
                     Return True
                 End If
                 If sSubCat = "" Then Return False
 
                 If iClick = 0 Then
-                    DS = clsConnection.gf_ExecuteDataset("Select CategoryID, TypeOfFinancingCode From M_SubCategory Where SubCategoryID ='" & SqlLiteral(sSubCat) & "'")
+                    DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select CategoryID, TypeOfFinancingCode From M_SubCategory Where SubCategoryID = @SubCategoryID",
+                                                                        New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
                     If DS.Tables(0).Rows.Count > 0 Then
                         .cmbMainCat.SelectedValue = DS.Tables(0).Rows(0)("CategoryID")
                         gf_RetrieveRecord(inForm, , , 1, "SubCategory")
@@ -145,14 +160,16 @@ Public Class clsQualifyingAndNon
                     End If
                 End If
                 If sRetType = "NextPeriod" Then
-                    DS = clsConnection.gf_ExecuteDataset("Select MAX(CAST(FiscalMonth AS int)) From M_QualifyingAndNon_Main Where CompanyID ='" & gCompanyID & "' AND FiscalYear ='" & gCurrentYear & "' AND SubCategoryID ='" & SqlLiteral(sSubCat) & "'")
+                    DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select MAX(CAST(FiscalMonth AS int)) From M_QualifyingAndNon_Main Where CompanyID = @CompanyID AND FiscalYear = @FiscalYear AND SubCategoryID = @SubCategoryID",
+                                                                        New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
                     sPeriod = "1"
                     If Not IsDBNull(DS.Tables(0).Rows(0)(0)) Then sPeriod = CStr(Math.Min(CInt(DS.Tables(0).Rows(0)(0)) + 1, CInt(clsExtended.retrieveMaxPeriod(""))))
                 End If
                 If sPeriod <> "" AndAlso CStr(.cmbPeriod.SelectedValue) <> sPeriod Then .cmbPeriod.SelectedValue = sPeriod
                 sPeriod = CStr(.cmbPeriod.SelectedValue)
 
-                DS = clsConnection.gf_ExecuteDataset("Select TypeOfFinancingCode From M_SubCategory Where SubCategoryID ='" & SqlLiteral(sSubCat) & "'")
+                DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select TypeOfFinancingCode From M_SubCategory Where SubCategoryID = @SubCategoryID",
+                                                                    New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
                 If DS.Tables(0).Rows.Count > 0 Then .cmbType.SelectedValue = IsDBStrNull(DS.Tables(0).Rows(0)(0))
 
                 For Each sDataType As String In New String() {"QUALIFYING", "NONQUALIFYING"}
@@ -175,20 +192,26 @@ Public Class clsQualifyingAndNon
         Dim dBF, dHist, dAdd, dTransfer, dDisposal As Double
         Dim DS As DataSet
 
-        sKey = "CompanyID ='" & gCompanyID & "' AND SubCategoryID ='" & SqlLiteral(sSubCat) & "' AND DataType ='" & sDataType & "' AND CodeType ='" & sCodeType & "'"
-        DS = clsConnection.gf_ExecuteDataset("SELECT ISNULL(SUM(HistoricalAdjustment), 0) + ISNULL(SUM(Addition), 0) - ISNULL(SUM(Disposal), 0) FROM Select_QualifyingandNon WHERE " & sKey &
-                                             " AND (FiscalYear < '" & gCurrentYear & "' OR (FiscalYear = '" & gCurrentYear & "' AND CAST(FiscalMonth AS int) < " & CInt(Val(sPeriod)) & "))")
+        sKey = "CompanyID = @CompanyID AND SubCategoryID = @SubCategoryID AND DataType = @DataType AND CodeType = @CodeType"
+        DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT ISNULL(SUM(HistoricalAdjustment), 0) + ISNULL(SUM(Addition), 0) - ISNULL(SUM(Disposal), 0) FROM Select_QualifyingandNon WHERE " & sKey &
+                                             " AND (FiscalYear < @FiscalYear OR (FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) < @Period))",
+                                             New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)), New SqlParameter("@DataType", sDataType),
+                                             New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@Period", CObj(CInt(Val(sPeriod)))))
         dBF = IsDBNumberNull(DS.Tables(0).Rows(0)(0))
-        DS = clsConnection.gf_ExecuteDataset("SELECT HistoricalAdjustment, Addition, Disposal FROM M_QualifyingAndNon_Main WHERE " & sKey &
-                                             " AND FiscalYear = '" & gCurrentYear & "' AND FiscalMonth = '" & SqlLiteral(sPeriod) & "'")
+        DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT HistoricalAdjustment, Addition, Disposal FROM M_QualifyingAndNon_Main WHERE " & sKey &
+                                             " AND FiscalYear = @FiscalYear AND FiscalMonth = @FiscalMonth",
+                                             New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)), New SqlParameter("@DataType", sDataType),
+                                             New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@FiscalMonth", Convert.ToString(sPeriod)))
         If DS.Tables(0).Rows.Count > 0 Then
             dHist = IsDBNumberNull(DS.Tables(0).Rows(0)("HistoricalAdjustment"))
             dAdd = IsDBNumberNull(DS.Tables(0).Rows(0)("Addition"))
             dDisposal = IsDBNumberNull(DS.Tables(0).Rows(0)("Disposal"))
         End If
-        DS = clsConnection.gf_ExecuteDataset("SELECT ISNULL(SUM(CASE WHEN ToSubCategoryID ='" & SqlLiteral(sSubCat) & "' AND ToType ='" & sDataType & "' THEN Amount ELSE 0 END), 0) - " &
-                                             "ISNULL(SUM(CASE WHEN FromSubCategoryID ='" & SqlLiteral(sSubCat) & "' AND FromType ='" & sDataType & "' THEN Amount ELSE 0 END), 0) " &
-                                             "FROM M_QualifyingAndNon_Details WHERE CompanyID ='" & gCompanyID & "' AND CodeType ='" & sCodeType & "' AND FiscalYear = '" & gCurrentYear & "' AND FiscalMonth = '" & SqlLiteral(sPeriod) & "'")
+        DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT ISNULL(SUM(CASE WHEN ToSubCategoryID = @SubCategoryID AND ToType = @DataType THEN Amount ELSE 0 END), 0) - " &
+                                             "ISNULL(SUM(CASE WHEN FromSubCategoryID = @SubCategoryID AND FromType = @DataType THEN Amount ELSE 0 END), 0) " &
+                                             "FROM M_QualifyingAndNon_Details WHERE CompanyID = @CompanyID AND CodeType = @CodeType AND FiscalYear = @FiscalYear AND FiscalMonth = @FiscalMonth",
+                                             New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)), New SqlParameter("@DataType", sDataType), New SqlParameter("@CompanyID", gCompanyID),
+                                             New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@FiscalMonth", Convert.ToString(sPeriod)))
         dTransfer = IsDBNumberNull(DS.Tables(0).Rows(0)(0))
 
         txtBoxes(0).Text = clsExtended.FormatNumber(dBF, False)
@@ -238,8 +261,10 @@ Public Class clsQualifyingAndNon
     End Function
 
     Public Function gf_CheckRow(ByRef inForm As M_QualifyingAndNon, ByVal sSubCat As String, ByVal sPeriod As String) As Integer
-        Dim DS As DataSet = clsConnection.gf_ExecuteDataset("SELECT COUNT(*) FROM M_QualifyingAndNon_Main WHERE CompanyID ='" & gCompanyID & "' AND FiscalYear ='" & gCurrentYear &
-                                                          "' AND FiscalMonth ='" & SqlLiteral(sPeriod) & "' AND SubCategoryID ='" & SqlLiteral(sSubCat) & "'")
+        Dim DS As DataSet = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT COUNT(*) FROM M_QualifyingAndNon_Main WHERE CompanyID = @CompanyID AND FiscalYear = @FiscalYear " &
+                                                          "AND FiscalMonth = @FiscalMonth AND SubCategoryID = @SubCategoryID",
+                                                          New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear),
+                                                          New SqlParameter("@FiscalMonth", Convert.ToString(sPeriod)), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
         Return CInt(DS.Tables(0).Rows(0)(0))
     End Function
 
@@ -266,9 +291,5 @@ Public Class clsQualifyingAndNon
             gclsError.gf_ErrorHandler(ex, False)
             gf_ValidateUserSecurities = False
         End Try
-    End Function
-
-    Private Shared Function SqlLiteral(ByVal value As Object) As String
-        Return Convert.ToString(value).Replace("'", "''")
     End Function
 End Class

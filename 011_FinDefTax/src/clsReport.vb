@@ -42,7 +42,8 @@ Public Class clsReport
             clsCloseButtonRemove.Disable(inForm)
 
             ' Casting to int orders periods numerically, so "10" follows "9" rather than "1".
-            DS = clsConnection.gf_ExecuteDataset("Select FiscalMonth From M_Period Where CompanyID ='" & gCompanyID & "' AND FiscalYear ='" & gCurrentYear & "'Order by CAST(FiscalMonth AS int)")
+            DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select FiscalMonth From M_Period Where CompanyID = @CompanyID AND FiscalYear = @FiscalYear Order by CAST(FiscalMonth AS int)",
+                                                     New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear))
             cmbPeriod = inForm.Controls.Find("cmbFromPeriod", True)(0)
             With cmbPeriod
                 .DropDownStyle = ComboBoxStyle.DropDownList
@@ -61,7 +62,8 @@ Public Class clsReport
             sTable = ItemTable(inForm.Name)
             If sTable <> "" Then
                 For Each sName As String In New String() {"cmbItemDescription1", "cmbItemDescription2"}
-                    DS = clsConnection.gf_ExecuteDataset("Select DISTINCT B.Description From " & sTable & " A INNER JOIN M_AccCode B ON A.AccCode = B.AccCode Where A.CompanyID ='" & gCompanyID & "' AND A.FiscalYear ='" & gCurrentYear & "' ORDER BY B.Description")
+                    DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select DISTINCT B.Description From " & sTable & " A INNER JOIN M_AccCode B ON A.AccCode = B.AccCode Where A.CompanyID = @CompanyID AND A.FiscalYear = @FiscalYear ORDER BY B.Description",
+                                                             New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear))
                     cmbItem = inForm.Controls.Find(sName, True)(0)
                     With cmbItem
                         .DropDownStyle = ComboBoxStyle.DropDownList
