@@ -110,10 +110,10 @@ Public Class clsExtended
     Public Shared Function CheckIsNewViewExits(ByRef sObjectName As String) As Boolean
         Try
             Dim sSQL As String
-            sSQL = "SELECT * FROM DBO.SYSOBJECTS WHERE ID = OBJECT_ID('" & sObjectName & "')"
+            sSQL = "SELECT * FROM DBO.SYSOBJECTS WHERE ID = OBJECT_ID(@ObjectName)"
 
             Dim dsCheck As New DataSet
-            dsCheck = clsConnection.gf_ExecuteDataset(sSQL)
+            dsCheck = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, sSQL, New SqlClient.SqlParameter("@ObjectName", sObjectName))
 
             If dsCheck.Tables(0).Rows.Count > 0 Then
                 CheckIsNewViewExits = True
@@ -139,10 +139,10 @@ Public Class clsExtended
     Public Shared Function CheckIsIndexSTATISTICSExits(ByRef sIndexName As String, ByRef sTableName As String) As Boolean
         Try
             Dim sSQL As String
-            sSQL = "SELECT * FROM sys.stats WHERE name = '" & sIndexName & "' AND object_id = OBJECT_ID('" & sTableName & "')"
+            sSQL = "SELECT * FROM sys.stats WHERE name = @IndexName AND object_id = OBJECT_ID(@TableName)"
 
             Dim dsCheck As New DataSet
-            dsCheck = clsConnection.gf_ExecuteDataset(sSQL)
+            dsCheck = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, sSQL, New SqlClient.SqlParameter("@IndexName", sIndexName), New SqlClient.SqlParameter("@TableName", sTableName))
 
             If dsCheck.Tables(0).Rows.Count > 0 Then
                 CheckIsIndexSTATISTICSExits = True
