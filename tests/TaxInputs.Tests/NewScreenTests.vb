@@ -63,6 +63,16 @@ Public Class NewScreenTests
             scr.Pick("cboTypeGroupRelief", "SURRENDER", "ParameterID")
             Assert.Equal(20000D, scr.Amount("txtAmount"))
             Assert.Equal("Sister Company Sdn Bhd SURRENDER", scr.Control("txtSurrenderOrClaimCom").Text)
+
+            ' A double-click on a summary row opens that row's record.
+            Dim dgvData As Windows.Forms.DataGridView = CType(scr.Control("dgvSummary"), DrateTix.FMerge_DataGridView_Ext).dgvData
+            Dim lstOpened As New List(Of Decimal)
+            For Each rowSummary As Windows.Forms.DataGridViewRow In dgvData.Rows
+                dgvData.CurrentCell = rowSummary.Cells(0)
+                scr.Press("dgvSummary_DoubleClick")
+                lstOpened.Add(scr.Amount("txtAmount"))
+            Next
+            Assert.Equal({7500D, 20000D}, lstOpened.OrderBy(Function(d) d))
         End Using
     End Sub
 
