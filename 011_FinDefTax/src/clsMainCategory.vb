@@ -24,7 +24,7 @@ Public Class clsMainCategory
     ''' <summary>
     ''' Loads the company's main categories into the grid.
     ''' </summary>
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As M_MainCategory) As Boolean
 
         Dim dtSet As DataSet
 
@@ -104,7 +104,7 @@ Public Class clsMainCategory
     ''' <summary>
     ''' Inserts or updates one main category and writes its audit trail first.
     ''' </summary>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sCategoryID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As M_MainCategory, ByRef sCategoryID As String) As Boolean
 
         Try
 
@@ -187,7 +187,7 @@ Public Class clsMainCategory
 
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sCategoryID As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As M_MainCategory, ByRef sCategoryID As String) As Boolean
 
         Try
 
@@ -267,7 +267,7 @@ Public Class clsMainCategory
 
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Object, ByVal sCategoryID As String) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As M_MainCategory, ByVal sCategoryID As String) As Boolean
 
         Dim strSql As String
         Dim ds As DataSet

@@ -27,7 +27,7 @@ Public Class clsTaxWrittenDown
     End Function
 #End Region
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As Trx_TaxWrittenDown) As Boolean
         Try
 
             Dim dsTaxWrittenDown As DataSet
@@ -128,7 +128,7 @@ Public Class clsTaxWrittenDown
 EndLine:
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Object) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As Trx_TaxWrittenDown) As Boolean
         Try
             Dim sSql As String
             Dim sAction As String = ""
@@ -195,7 +195,7 @@ EndLine:
 EndLine:
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sFiscalMonth As String, ByRef sRetrieveOption As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Trx_TaxWrittenDown, ByRef sFiscalMonth As String, ByRef sRetrieveOption As String) As Boolean
         Try
             Dim dsTaxWrittenDown As DataSet
 
@@ -244,6 +244,8 @@ EndLine:
                     Next
 
                 Else
+                    inForm.txtQualiHistoricalAdj.Text = 0
+                    inForm.txtResidualHistoricalAdj.Text = 0
                     inForm.txtQualiAdditions.Text = 0
                     inForm.txtQualiDisposal.Text = 0
                     inForm.txtResidualAdditions.Text = 0
@@ -264,7 +266,7 @@ EndLine:
         End Try
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As Trx_TaxWrittenDown) As Boolean
 
         Dim blnDataOK As Boolean
         Try
@@ -277,7 +279,7 @@ EndLine:
 
     End Function
 
-    Private Function RetrieveBF(ByRef inform As Object, ByRef sFiscalMonth As String) As Boolean
+    Private Function RetrieveBF(ByRef inform As Trx_TaxWrittenDown, ByRef sFiscalMonth As String) As Boolean
         Try
             Dim prmCompany As New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
             Dim prmYear As New SqlParameter("@sYear", SqlDbType.NVarChar, 20)
@@ -306,7 +308,7 @@ EndLine:
         End Try
     End Function
 
-    Private Function RetrieveSum(ByRef inForm As Object, ByRef sFiscalMonth As String) As Boolean
+    Private Function RetrieveSum(ByRef inForm As Trx_TaxWrittenDown, ByRef sFiscalMonth As String) As Boolean
         Try
 
 
@@ -352,7 +354,7 @@ EndLine:
         End Try
     End Function
 
-    Private Function InitializeBFValue(ByRef inform As Object) As Boolean
+    Private Function InitializeBFValue(ByRef inform As Trx_TaxWrittenDown) As Boolean
 
         inform.txtBFQualiAdditions.Text = "0"
         inform.txtBFQualiDisposal.Text = "0"
@@ -372,7 +374,7 @@ EndLine:
 
     End Function
 
-    Private Sub CalculateGrandTotal(ByRef inform As Object)
+    Private Sub CalculateGrandTotal(ByRef inform As Trx_TaxWrittenDown)
         inform.txtTotQualiAdditions.Text = IsDBNumberNull(inform.txtBFQualiAdditions.Text) + IsDBNumberNull(inform.txtQualiAdditions.Text)
         inform.txtTotQualiDisposal.Text = IsDBNumberNull(inform.txtBFQualiDisposal.Text) + IsDBNumberNull(inform.txtQualiDisposal.Text)
 
@@ -391,7 +393,7 @@ EndLine:
 
     End Sub
 
-    Private Sub retrieveNextPeriod(ByRef inform As Object)
+    Private Sub retrieveNextPeriod(ByRef inform As Trx_TaxWrittenDown)
         Try
 
             Dim ds As DataSet
@@ -431,7 +433,7 @@ EndLine:
         End Try
     End Sub
 
-    Public Function gf_CheckRow(ByRef inForm As Object, ByRef sFiscalMonth As String) As Object
+    Public Function gf_CheckRow(ByRef inForm As Trx_TaxWrittenDown, ByRef sFiscalMonth As String) As Object
         Try
             Dim ds As DataSet
             Dim sSql As String

@@ -1,10 +1,12 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
 ''' The old-generation screens the program reaches: the disposal screen the work-flow wizard opens
 ''' (Trx_BalancingAllowanceCharges with clsBalancingAllowanceCharges) and the qualifying / non-qualifying
-''' master's depreciation by percentage (M_QualifyingAndNon with M_Percent).
+''' master's depreciation by percentage (M_QualifyingAndNon with M_Percent), and the Easy Guide's main
+''' categories (M_MainCategory) and capital allowance data entry (Trx_TaxWrittenDown).
 ''' </summary>
 Public Class OldScreensTests
     Implements IDisposable
@@ -12,14 +14,15 @@ Public Class OldScreensTests
     Private ReadOnly dbOld As New BaseDatabase
 
     ''' <summary>
-    ''' The base database with what the patch program leaves before these screens run (its audit-trail table and previous-year
-    ''' procedure), one company by period (the twelve periods of 2026), one main category with its
+    ''' The base database with what the patch program leaves before these screens run (its audit-trail table, previous-year
+    ''' procedure and tax-written-down brought-forward computation), one company by period (the twelve periods of 2026), one main category with its
     ''' sub-category; the program's globals point at them.
     ''' </summary>
     Public Sub New()
         Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
         dbOld.Query(rm.GetString("Movement_prevFiscalYear"))
         dbOld.Query(rm.GetString("Sys_Audit_Trial"))
+        dbOld.Query(rm.GetString("Finproc_Trx_TaxWrittenDown_Computation"))
         BaseDatabase.ProgramGlobal("gCompanyID") = "1"
         BaseDatabase.ProgramGlobal("gCurrentYear") = "2026"
         BaseDatabase.ProgramGlobal("gTransactionYearType") = "PERIOD"
@@ -57,6 +60,91 @@ Public Class OldScreensTests
                 End Sub)
     End Sub
 
+
+    ''' <summary>Double-clicks the summary row whose column holds the value (opens it on the entry tab).</summary>
+    Private Shared Sub OpenRow(ByVal scr As Screen, ByVal sGrid As String, ByVal sColumn As String, ByVal sValue As String)
+        Dim dgSummary As DataGridView = CType(scr.Control(sGrid), DataGridView)
+        Dim rowOpen As DataGridViewRow = dgSummary.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(sColumn).Value) = sValue)
+        scr.Run(Sub()
+                    dgSummary.CurrentCell = rowOpen.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                    GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgSummary, {New DataGridViewCellEventArgs(dgSummary.CurrentCell.ColumnIndex, rowOpen.Index)})
+                    Application.DoEvents()
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MainCategory_TwoEnteredOneEdited_BlankAndDuplicateRefused()
+        Using scr As New Screen(New FinDefTax.M_MainCategory)
+            For Each sDescription As String In {"Motor vehicles", "Office equipment"}
+                Click(scr, "tsMainCategory", "NewToolStripButton")
+                scr.Type("txtItemDescription", sDescription)
+                Click(scr, "tsMainCategory", "SaveToolStripButton")
+            Next
+            OpenRow(scr, "dgMainCategory", "Description", "Motor vehicles")
+            Assert.Equal("Motor vehicles", scr.Control("txtItemDescription").Text)
+            scr.Type("txtItemDescription", "Motor vehicles and lorries")
+            Click(scr, "tsMainCategory", "SaveToolStripButton")
+
+            ' A blank description, and one another category has, are refused and marked on the box.
+            For Each sDescription As String In {"", "Office equipment"}
+                Click(scr, "tsMainCategory", "NewToolStripButton")
+                scr.Type("txtItemDescription", sDescription)
+                Click(scr, "tsMainCategory", "SaveToolStripButton")
+                Assert.NotEqual("", scr.ErrorOn("txtItemDescription"))
+            Next
+            Assert.Empty(scr.Messages)
+        End Using
+
+        Dim dtSaved As DataTable = dbOld.Query("SELECT Description FROM M_MainCategory WHERE CompanyID = 1 ORDER BY Description")
+        Assert.Equal({"Motor vehicles and lorries", "Office equipment", "Plant and machinery"}, dtSaved.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Description"))).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub TaxWrittenDown_TwoPeriodsEnteredOneEdited_EarlierPeriodsBroughtForward()
+        Using scr As New Screen(New FinDefTax.Trx_TaxWrittenDown)
+            Dim cmbPeriod As ComboBox = CType(scr.Control("cmbPeriod"), ComboBox)
+            ' The entry tab opens on the period after the last one saved: 1, then 2.
+            scr.Run(Sub() CType(scr.Control("tabTaxWrittenDown"), TabControl).SelectedIndex = 1)
+            Assert.Equal("1", CStr(cmbPeriod.SelectedValue))
+            scr.Type("txtQualiHistoricalAdj", "200")
+            scr.Type("txtQualiAdditions", "1000")
+            scr.Type("txtResidualAdditions", "500")
+            scr.Type("txtResidualIA", "100")
+            Click(scr, "tsTaxWrittenDown", "SaveToolStripButton")
+            scr.Run(Sub() CType(scr.Control("tabTaxWrittenDown"), TabControl).SelectedIndex = 1)
+            Assert.Equal("2", CStr(cmbPeriod.SelectedValue))
+            scr.Type("txtQualiAdditions", "300")
+            scr.Type("txtQualiDisposal", "50")
+            Click(scr, "tsTaxWrittenDown", "SaveToolStripButton")
+
+            OpenRow(scr, "dgTaxWrittenDown", "FiscalMonth", "1")
+            Assert.Equal(1000D, scr.Amount("txtQualiAdditions"))
+            scr.Type("txtQualiAdditions", "1200")
+            Click(scr, "tsTaxWrittenDown", "SaveToolStripButton")
+
+            ' Period 2 adds to what period 1 brings: additions 1,200 + 300; qualifying balance 1,500 - 50 (period
+            ' 1's historical adjustment stays in its own period); residual 500 - 100 of initial allowance.
+            OpenRow(scr, "dgTaxWrittenDown", "FiscalMonth", "2")
+            Assert.Equal(1200D, scr.Amount("txtBFQualiAdditions"))
+            Assert.Equal(1500D, scr.Amount("txtTotQualiAdditions"))
+            Assert.Equal(1450D, scr.Amount("txtQualiGroupTot2"))
+            Assert.Equal(400D, scr.Amount("txtResidualGrandTot3"))
+            ' A period with nothing saved shows none of the amounts of the period shown before it.
+            scr.Run(Sub() cmbPeriod.SelectedValue = "1")
+            scr.Run(Sub() cmbPeriod.SelectedValue = "3")
+            Assert.Equal(0D, scr.Amount("txtQualiHistoricalAdj"))
+
+            ' Without a period nothing is saved.
+            scr.Run(Sub() cmbPeriod.SelectedIndex = -1)
+            Click(scr, "tsTaxWrittenDown", "SaveToolStripButton")
+            Assert.Empty(scr.Messages)
+        End Using
+
+        Dim dtSaved As DataTable = dbOld.Query("SELECT FiscalMonth, DataType, HistoricalAdjustment, Additions, Disposal, InitialAllowance FROM Trx_TaxWrittenDown ORDER BY FiscalMonth, DataType")
+        Assert.Equal({"1 EXPENDITURE 200 1200 0 0", "1 RESIDUAL 0 500 0 100", "2 EXPENDITURE 0 300 50 0", "2 RESIDUAL 0 0 0 0"},
+                     dtSaved.Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r("FiscalMonth"), r("DataType"), CDec(r("HistoricalAdjustment")).ToString("0"),
+                                                                                  CDec(r("Additions")).ToString("0"), CDec(r("Disposal")).ToString("0"), CDec(r("InitialAllowance")).ToString("0"))).ToArray)
+    End Sub
 
     <Fact>
     Public Sub Disposal_BalancingChargeLimitedToAllowancesGiven_SavedIntoTheMovement()
