@@ -111,7 +111,6 @@ Partial Class M_MainCategory
         '
         Me.dgMainCategory.AllowUserToAddRows = False
         Me.dgMainCategory.AllowUserToDeleteRows = False
-        Me.dgMainCategory.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.dgMainCategory.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgMainCategory.Name = "dgMainCategory"
         Me.dgMainCategory.ReadOnly = True

@@ -98,7 +98,7 @@ Partial Class Trx_TaxWrittenDown
         Me.tsTaxWrittenDown.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewToolStripButton, Me.SaveToolStripButton, Me.DeleteToolStripButton, Me.toolStripSeparator, Me.CloseToolStripButton, Me.toolStripSeparator1, Me.HelpToolStripButton})
         Me.tsTaxWrittenDown.Location = New System.Drawing.Point(0, 0)
         Me.tsTaxWrittenDown.Name = "tsTaxWrittenDown"
-        Me.tsTaxWrittenDown.Size = New System.Drawing.Size(880, 25)
+        Me.tsTaxWrittenDown.Size = New System.Drawing.Size(815, 25)
         Me.tsTaxWrittenDown.TabIndex = 0
         '
         'NewToolStripButton
@@ -143,7 +143,7 @@ Partial Class Trx_TaxWrittenDown
         Me.tabTaxWrittenDown.Location = New System.Drawing.Point(0, 28)
         Me.tabTaxWrittenDown.Name = "tabTaxWrittenDown"
         Me.tabTaxWrittenDown.SelectedIndex = 0
-        Me.tabTaxWrittenDown.Size = New System.Drawing.Size(880, 370)
+        Me.tabTaxWrittenDown.Size = New System.Drawing.Size(815, 345)
         Me.tabTaxWrittenDown.TabIndex = 1
         Me.tabTaxWrittenDown.TabStop = False
         Me.tabTaxWrittenDown.ToolBar = Me.tsTaxWrittenDown
@@ -235,7 +235,7 @@ Partial Class Trx_TaxWrittenDown
         Me.grpbQualifying.Controls.Add(Me.txtQualiGroupTot2)
         Me.grpbQualifying.Location = New System.Drawing.Point(6, 42)
         Me.grpbQualifying.Name = "grpbQualifying"
-        Me.grpbQualifying.Size = New System.Drawing.Size(430, 185)
+        Me.grpbQualifying.Size = New System.Drawing.Size(395, 185)
         Me.grpbQualifying.TabIndex = 4
         Me.grpbQualifying.TabStop = False
         Me.grpbQualifying.Text = "Qualifying Expenditure"
@@ -270,34 +270,34 @@ Partial Class Trx_TaxWrittenDown
         Me.grpbResidual.Controls.Add(Me.txtTotResidualAA)
         Me.grpbResidual.Controls.Add(Me.lblResidualBalCF)
         Me.grpbResidual.Controls.Add(Me.txtResidualGrandTot3)
-        Me.grpbResidual.Location = New System.Drawing.Point(440, 42)
+        Me.grpbResidual.Location = New System.Drawing.Point(407, 42)
         Me.grpbResidual.Name = "grpbResidual"
-        Me.grpbResidual.Size = New System.Drawing.Size(430, 266)
+        Me.grpbResidual.Size = New System.Drawing.Size(395, 266)
         Me.grpbResidual.TabIndex = 5
         Me.grpbResidual.TabStop = False
         Me.grpbResidual.Text = "Residual Expenditure"
         '
         'lblQualifyingEarlier
         '
-        Me.lblQualifyingEarlier.Location = New System.Drawing.Point(130, 18)
+        Me.lblQualifyingEarlier.Location = New System.Drawing.Point(122, 18)
         Me.lblQualifyingEarlier.Name = "lblQualifyingEarlier"
-        Me.lblQualifyingEarlier.Size = New System.Drawing.Size(95, 20)
+        Me.lblQualifyingEarlier.Size = New System.Drawing.Size(85, 20)
         Me.lblQualifyingEarlier.TabIndex = 0
         Me.lblQualifyingEarlier.Text = "Earlier Periods"
         '
         'lblQualifyingThis
         '
-        Me.lblQualifyingThis.Location = New System.Drawing.Point(230, 18)
+        Me.lblQualifyingThis.Location = New System.Drawing.Point(212, 18)
         Me.lblQualifyingThis.Name = "lblQualifyingThis"
-        Me.lblQualifyingThis.Size = New System.Drawing.Size(95, 20)
+        Me.lblQualifyingThis.Size = New System.Drawing.Size(85, 20)
         Me.lblQualifyingThis.TabIndex = 1
         Me.lblQualifyingThis.Text = "This Period"
         '
         'lblQualifyingTotal
         '
-        Me.lblQualifyingTotal.Location = New System.Drawing.Point(330, 18)
+        Me.lblQualifyingTotal.Location = New System.Drawing.Point(302, 18)
         Me.lblQualifyingTotal.Name = "lblQualifyingTotal"
-        Me.lblQualifyingTotal.Size = New System.Drawing.Size(95, 20)
+        Me.lblQualifyingTotal.Size = New System.Drawing.Size(85, 20)
         Me.lblQualifyingTotal.TabIndex = 2
         Me.lblQualifyingTotal.Text = "Total"
         '
@@ -305,16 +305,16 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblQualiBalBF.Location = New System.Drawing.Point(10, 45)
         Me.lblQualiBalBF.Name = "lblQualiBalBF"
-        Me.lblQualiBalBF.Size = New System.Drawing.Size(118, 20)
+        Me.lblQualiBalBF.Size = New System.Drawing.Size(110, 20)
         Me.lblQualiBalBF.TabIndex = 3
         Me.lblQualiBalBF.Text = "Balance B/F"
         '
         'txtQualiBalBF
         '
         Me.txtQualiBalBF.Enabled = False
-        Me.txtQualiBalBF.Location = New System.Drawing.Point(330, 42)
+        Me.txtQualiBalBF.Location = New System.Drawing.Point(302, 42)
         Me.txtQualiBalBF.Name = "txtQualiBalBF"
-        Me.txtQualiBalBF.Size = New System.Drawing.Size(95, 21)
+        Me.txtQualiBalBF.Size = New System.Drawing.Size(85, 21)
         Me.txtQualiBalBF.TabIndex = 4
         Me.txtQualiBalBF.Text = "0"
         Me.txtQualiBalBF.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -323,15 +323,15 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblQualiHistoricalAdj.Location = New System.Drawing.Point(10, 72)
         Me.lblQualiHistoricalAdj.Name = "lblQualiHistoricalAdj"
-        Me.lblQualiHistoricalAdj.Size = New System.Drawing.Size(118, 20)
+        Me.lblQualiHistoricalAdj.Size = New System.Drawing.Size(110, 20)
         Me.lblQualiHistoricalAdj.TabIndex = 5
         Me.lblQualiHistoricalAdj.Text = "Historical Adjustment"
         '
         'txtQualiHistoricalAdj
         '
-        Me.txtQualiHistoricalAdj.Location = New System.Drawing.Point(230, 69)
+        Me.txtQualiHistoricalAdj.Location = New System.Drawing.Point(212, 69)
         Me.txtQualiHistoricalAdj.Name = "txtQualiHistoricalAdj"
-        Me.txtQualiHistoricalAdj.Size = New System.Drawing.Size(95, 21)
+        Me.txtQualiHistoricalAdj.Size = New System.Drawing.Size(85, 21)
         Me.txtQualiHistoricalAdj.TabIndex = 6
         Me.txtQualiHistoricalAdj.Text = "0"
         Me.txtQualiHistoricalAdj.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -339,9 +339,9 @@ Partial Class Trx_TaxWrittenDown
         'txtQualiGroupTot1
         '
         Me.txtQualiGroupTot1.Enabled = False
-        Me.txtQualiGroupTot1.Location = New System.Drawing.Point(330, 69)
+        Me.txtQualiGroupTot1.Location = New System.Drawing.Point(302, 69)
         Me.txtQualiGroupTot1.Name = "txtQualiGroupTot1"
-        Me.txtQualiGroupTot1.Size = New System.Drawing.Size(95, 21)
+        Me.txtQualiGroupTot1.Size = New System.Drawing.Size(85, 21)
         Me.txtQualiGroupTot1.TabIndex = 7
         Me.txtQualiGroupTot1.Text = "0"
         Me.txtQualiGroupTot1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -350,25 +350,25 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblQualiAdditions.Location = New System.Drawing.Point(10, 99)
         Me.lblQualiAdditions.Name = "lblQualiAdditions"
-        Me.lblQualiAdditions.Size = New System.Drawing.Size(118, 20)
+        Me.lblQualiAdditions.Size = New System.Drawing.Size(110, 20)
         Me.lblQualiAdditions.TabIndex = 8
         Me.lblQualiAdditions.Text = "Additions"
         '
         'txtBFQualiAdditions
         '
         Me.txtBFQualiAdditions.Enabled = False
-        Me.txtBFQualiAdditions.Location = New System.Drawing.Point(130, 96)
+        Me.txtBFQualiAdditions.Location = New System.Drawing.Point(122, 96)
         Me.txtBFQualiAdditions.Name = "txtBFQualiAdditions"
-        Me.txtBFQualiAdditions.Size = New System.Drawing.Size(95, 21)
+        Me.txtBFQualiAdditions.Size = New System.Drawing.Size(85, 21)
         Me.txtBFQualiAdditions.TabIndex = 9
         Me.txtBFQualiAdditions.Text = "0"
         Me.txtBFQualiAdditions.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'txtQualiAdditions
         '
-        Me.txtQualiAdditions.Location = New System.Drawing.Point(230, 96)
+        Me.txtQualiAdditions.Location = New System.Drawing.Point(212, 96)
         Me.txtQualiAdditions.Name = "txtQualiAdditions"
-        Me.txtQualiAdditions.Size = New System.Drawing.Size(95, 21)
+        Me.txtQualiAdditions.Size = New System.Drawing.Size(85, 21)
         Me.txtQualiAdditions.TabIndex = 10
         Me.txtQualiAdditions.Text = "0"
         Me.txtQualiAdditions.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -376,9 +376,9 @@ Partial Class Trx_TaxWrittenDown
         'txtTotQualiAdditions
         '
         Me.txtTotQualiAdditions.Enabled = False
-        Me.txtTotQualiAdditions.Location = New System.Drawing.Point(330, 96)
+        Me.txtTotQualiAdditions.Location = New System.Drawing.Point(302, 96)
         Me.txtTotQualiAdditions.Name = "txtTotQualiAdditions"
-        Me.txtTotQualiAdditions.Size = New System.Drawing.Size(95, 21)
+        Me.txtTotQualiAdditions.Size = New System.Drawing.Size(85, 21)
         Me.txtTotQualiAdditions.TabIndex = 11
         Me.txtTotQualiAdditions.Text = "0"
         Me.txtTotQualiAdditions.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -387,25 +387,25 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblQualiDisposal.Location = New System.Drawing.Point(10, 126)
         Me.lblQualiDisposal.Name = "lblQualiDisposal"
-        Me.lblQualiDisposal.Size = New System.Drawing.Size(118, 20)
+        Me.lblQualiDisposal.Size = New System.Drawing.Size(110, 20)
         Me.lblQualiDisposal.TabIndex = 12
         Me.lblQualiDisposal.Text = "Disposal"
         '
         'txtBFQualiDisposal
         '
         Me.txtBFQualiDisposal.Enabled = False
-        Me.txtBFQualiDisposal.Location = New System.Drawing.Point(130, 123)
+        Me.txtBFQualiDisposal.Location = New System.Drawing.Point(122, 123)
         Me.txtBFQualiDisposal.Name = "txtBFQualiDisposal"
-        Me.txtBFQualiDisposal.Size = New System.Drawing.Size(95, 21)
+        Me.txtBFQualiDisposal.Size = New System.Drawing.Size(85, 21)
         Me.txtBFQualiDisposal.TabIndex = 13
         Me.txtBFQualiDisposal.Text = "0"
         Me.txtBFQualiDisposal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'txtQualiDisposal
         '
-        Me.txtQualiDisposal.Location = New System.Drawing.Point(230, 123)
+        Me.txtQualiDisposal.Location = New System.Drawing.Point(212, 123)
         Me.txtQualiDisposal.Name = "txtQualiDisposal"
-        Me.txtQualiDisposal.Size = New System.Drawing.Size(95, 21)
+        Me.txtQualiDisposal.Size = New System.Drawing.Size(85, 21)
         Me.txtQualiDisposal.TabIndex = 14
         Me.txtQualiDisposal.Text = "0"
         Me.txtQualiDisposal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -413,9 +413,9 @@ Partial Class Trx_TaxWrittenDown
         'txtTotQualiDisposal
         '
         Me.txtTotQualiDisposal.Enabled = False
-        Me.txtTotQualiDisposal.Location = New System.Drawing.Point(330, 123)
+        Me.txtTotQualiDisposal.Location = New System.Drawing.Point(302, 123)
         Me.txtTotQualiDisposal.Name = "txtTotQualiDisposal"
-        Me.txtTotQualiDisposal.Size = New System.Drawing.Size(95, 21)
+        Me.txtTotQualiDisposal.Size = New System.Drawing.Size(85, 21)
         Me.txtTotQualiDisposal.TabIndex = 15
         Me.txtTotQualiDisposal.Text = "0"
         Me.txtTotQualiDisposal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -424,41 +424,41 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblQualiBalCF.Location = New System.Drawing.Point(10, 153)
         Me.lblQualiBalCF.Name = "lblQualiBalCF"
-        Me.lblQualiBalCF.Size = New System.Drawing.Size(118, 20)
+        Me.lblQualiBalCF.Size = New System.Drawing.Size(110, 20)
         Me.lblQualiBalCF.TabIndex = 16
         Me.lblQualiBalCF.Text = "Balance C/F"
         '
         'txtQualiGroupTot2
         '
         Me.txtQualiGroupTot2.Enabled = False
-        Me.txtQualiGroupTot2.Location = New System.Drawing.Point(330, 150)
+        Me.txtQualiGroupTot2.Location = New System.Drawing.Point(302, 150)
         Me.txtQualiGroupTot2.Name = "txtQualiGroupTot2"
-        Me.txtQualiGroupTot2.Size = New System.Drawing.Size(95, 21)
+        Me.txtQualiGroupTot2.Size = New System.Drawing.Size(85, 21)
         Me.txtQualiGroupTot2.TabIndex = 17
         Me.txtQualiGroupTot2.Text = "0"
         Me.txtQualiGroupTot2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'lblResidualEarlier
         '
-        Me.lblResidualEarlier.Location = New System.Drawing.Point(130, 18)
+        Me.lblResidualEarlier.Location = New System.Drawing.Point(122, 18)
         Me.lblResidualEarlier.Name = "lblResidualEarlier"
-        Me.lblResidualEarlier.Size = New System.Drawing.Size(95, 20)
+        Me.lblResidualEarlier.Size = New System.Drawing.Size(85, 20)
         Me.lblResidualEarlier.TabIndex = 0
         Me.lblResidualEarlier.Text = "Earlier Periods"
         '
         'lblResidualThis
         '
-        Me.lblResidualThis.Location = New System.Drawing.Point(230, 18)
+        Me.lblResidualThis.Location = New System.Drawing.Point(212, 18)
         Me.lblResidualThis.Name = "lblResidualThis"
-        Me.lblResidualThis.Size = New System.Drawing.Size(95, 20)
+        Me.lblResidualThis.Size = New System.Drawing.Size(85, 20)
         Me.lblResidualThis.TabIndex = 1
         Me.lblResidualThis.Text = "This Period"
         '
         'lblResidualTotal
         '
-        Me.lblResidualTotal.Location = New System.Drawing.Point(330, 18)
+        Me.lblResidualTotal.Location = New System.Drawing.Point(302, 18)
         Me.lblResidualTotal.Name = "lblResidualTotal"
-        Me.lblResidualTotal.Size = New System.Drawing.Size(95, 20)
+        Me.lblResidualTotal.Size = New System.Drawing.Size(85, 20)
         Me.lblResidualTotal.TabIndex = 2
         Me.lblResidualTotal.Text = "Total"
         '
@@ -466,16 +466,16 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualBalBF.Location = New System.Drawing.Point(10, 45)
         Me.lblResidualBalBF.Name = "lblResidualBalBF"
-        Me.lblResidualBalBF.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualBalBF.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualBalBF.TabIndex = 3
         Me.lblResidualBalBF.Text = "Balance B/F"
         '
         'txtResidualBalBF
         '
         Me.txtResidualBalBF.Enabled = False
-        Me.txtResidualBalBF.Location = New System.Drawing.Point(330, 42)
+        Me.txtResidualBalBF.Location = New System.Drawing.Point(302, 42)
         Me.txtResidualBalBF.Name = "txtResidualBalBF"
-        Me.txtResidualBalBF.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualBalBF.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualBalBF.TabIndex = 4
         Me.txtResidualBalBF.Text = "0"
         Me.txtResidualBalBF.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -484,15 +484,15 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualHistoricalAdj.Location = New System.Drawing.Point(10, 72)
         Me.lblResidualHistoricalAdj.Name = "lblResidualHistoricalAdj"
-        Me.lblResidualHistoricalAdj.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualHistoricalAdj.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualHistoricalAdj.TabIndex = 5
         Me.lblResidualHistoricalAdj.Text = "Historical Adjustment"
         '
         'txtResidualHistoricalAdj
         '
-        Me.txtResidualHistoricalAdj.Location = New System.Drawing.Point(230, 69)
+        Me.txtResidualHistoricalAdj.Location = New System.Drawing.Point(212, 69)
         Me.txtResidualHistoricalAdj.Name = "txtResidualHistoricalAdj"
-        Me.txtResidualHistoricalAdj.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualHistoricalAdj.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualHistoricalAdj.TabIndex = 6
         Me.txtResidualHistoricalAdj.Text = "0"
         Me.txtResidualHistoricalAdj.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -500,9 +500,9 @@ Partial Class Trx_TaxWrittenDown
         'txtResidualGrandTot1
         '
         Me.txtResidualGrandTot1.Enabled = False
-        Me.txtResidualGrandTot1.Location = New System.Drawing.Point(330, 69)
+        Me.txtResidualGrandTot1.Location = New System.Drawing.Point(302, 69)
         Me.txtResidualGrandTot1.Name = "txtResidualGrandTot1"
-        Me.txtResidualGrandTot1.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualGrandTot1.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualGrandTot1.TabIndex = 7
         Me.txtResidualGrandTot1.Text = "0"
         Me.txtResidualGrandTot1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -511,25 +511,25 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualAdditions.Location = New System.Drawing.Point(10, 99)
         Me.lblResidualAdditions.Name = "lblResidualAdditions"
-        Me.lblResidualAdditions.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualAdditions.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualAdditions.TabIndex = 8
         Me.lblResidualAdditions.Text = "Additions"
         '
         'txtBFResidualAdditions
         '
         Me.txtBFResidualAdditions.Enabled = False
-        Me.txtBFResidualAdditions.Location = New System.Drawing.Point(130, 96)
+        Me.txtBFResidualAdditions.Location = New System.Drawing.Point(122, 96)
         Me.txtBFResidualAdditions.Name = "txtBFResidualAdditions"
-        Me.txtBFResidualAdditions.Size = New System.Drawing.Size(95, 21)
+        Me.txtBFResidualAdditions.Size = New System.Drawing.Size(85, 21)
         Me.txtBFResidualAdditions.TabIndex = 9
         Me.txtBFResidualAdditions.Text = "0"
         Me.txtBFResidualAdditions.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'txtResidualAdditions
         '
-        Me.txtResidualAdditions.Location = New System.Drawing.Point(230, 96)
+        Me.txtResidualAdditions.Location = New System.Drawing.Point(212, 96)
         Me.txtResidualAdditions.Name = "txtResidualAdditions"
-        Me.txtResidualAdditions.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualAdditions.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualAdditions.TabIndex = 10
         Me.txtResidualAdditions.Text = "0"
         Me.txtResidualAdditions.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -537,9 +537,9 @@ Partial Class Trx_TaxWrittenDown
         'txtTotResidualAdditions
         '
         Me.txtTotResidualAdditions.Enabled = False
-        Me.txtTotResidualAdditions.Location = New System.Drawing.Point(330, 96)
+        Me.txtTotResidualAdditions.Location = New System.Drawing.Point(302, 96)
         Me.txtTotResidualAdditions.Name = "txtTotResidualAdditions"
-        Me.txtTotResidualAdditions.Size = New System.Drawing.Size(95, 21)
+        Me.txtTotResidualAdditions.Size = New System.Drawing.Size(85, 21)
         Me.txtTotResidualAdditions.TabIndex = 11
         Me.txtTotResidualAdditions.Text = "0"
         Me.txtTotResidualAdditions.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -548,25 +548,25 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualDisposal.Location = New System.Drawing.Point(10, 126)
         Me.lblResidualDisposal.Name = "lblResidualDisposal"
-        Me.lblResidualDisposal.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualDisposal.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualDisposal.TabIndex = 12
         Me.lblResidualDisposal.Text = "Disposal"
         '
         'txtBFResidualDisposal
         '
         Me.txtBFResidualDisposal.Enabled = False
-        Me.txtBFResidualDisposal.Location = New System.Drawing.Point(130, 123)
+        Me.txtBFResidualDisposal.Location = New System.Drawing.Point(122, 123)
         Me.txtBFResidualDisposal.Name = "txtBFResidualDisposal"
-        Me.txtBFResidualDisposal.Size = New System.Drawing.Size(95, 21)
+        Me.txtBFResidualDisposal.Size = New System.Drawing.Size(85, 21)
         Me.txtBFResidualDisposal.TabIndex = 13
         Me.txtBFResidualDisposal.Text = "0"
         Me.txtBFResidualDisposal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'txtResidualDisposal
         '
-        Me.txtResidualDisposal.Location = New System.Drawing.Point(230, 123)
+        Me.txtResidualDisposal.Location = New System.Drawing.Point(212, 123)
         Me.txtResidualDisposal.Name = "txtResidualDisposal"
-        Me.txtResidualDisposal.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualDisposal.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualDisposal.TabIndex = 14
         Me.txtResidualDisposal.Text = "0"
         Me.txtResidualDisposal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -574,9 +574,9 @@ Partial Class Trx_TaxWrittenDown
         'txtTotResidualDisposal
         '
         Me.txtTotResidualDisposal.Enabled = False
-        Me.txtTotResidualDisposal.Location = New System.Drawing.Point(330, 123)
+        Me.txtTotResidualDisposal.Location = New System.Drawing.Point(302, 123)
         Me.txtTotResidualDisposal.Name = "txtTotResidualDisposal"
-        Me.txtTotResidualDisposal.Size = New System.Drawing.Size(95, 21)
+        Me.txtTotResidualDisposal.Size = New System.Drawing.Size(85, 21)
         Me.txtTotResidualDisposal.TabIndex = 15
         Me.txtTotResidualDisposal.Text = "0"
         Me.txtTotResidualDisposal.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -585,16 +585,16 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualSubTotal.Location = New System.Drawing.Point(10, 153)
         Me.lblResidualSubTotal.Name = "lblResidualSubTotal"
-        Me.lblResidualSubTotal.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualSubTotal.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualSubTotal.TabIndex = 16
         Me.lblResidualSubTotal.Text = "Sub Total"
         '
         'txtResidualGrandTot2
         '
         Me.txtResidualGrandTot2.Enabled = False
-        Me.txtResidualGrandTot2.Location = New System.Drawing.Point(330, 150)
+        Me.txtResidualGrandTot2.Location = New System.Drawing.Point(302, 150)
         Me.txtResidualGrandTot2.Name = "txtResidualGrandTot2"
-        Me.txtResidualGrandTot2.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualGrandTot2.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualGrandTot2.TabIndex = 17
         Me.txtResidualGrandTot2.Text = "0"
         Me.txtResidualGrandTot2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -603,25 +603,25 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualIA.Location = New System.Drawing.Point(10, 180)
         Me.lblResidualIA.Name = "lblResidualIA"
-        Me.lblResidualIA.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualIA.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualIA.TabIndex = 18
         Me.lblResidualIA.Text = "Initial Allowance"
         '
         'txtBFResidualIA
         '
         Me.txtBFResidualIA.Enabled = False
-        Me.txtBFResidualIA.Location = New System.Drawing.Point(130, 177)
+        Me.txtBFResidualIA.Location = New System.Drawing.Point(122, 177)
         Me.txtBFResidualIA.Name = "txtBFResidualIA"
-        Me.txtBFResidualIA.Size = New System.Drawing.Size(95, 21)
+        Me.txtBFResidualIA.Size = New System.Drawing.Size(85, 21)
         Me.txtBFResidualIA.TabIndex = 19
         Me.txtBFResidualIA.Text = "0"
         Me.txtBFResidualIA.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'txtResidualIA
         '
-        Me.txtResidualIA.Location = New System.Drawing.Point(230, 177)
+        Me.txtResidualIA.Location = New System.Drawing.Point(212, 177)
         Me.txtResidualIA.Name = "txtResidualIA"
-        Me.txtResidualIA.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualIA.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualIA.TabIndex = 20
         Me.txtResidualIA.Text = "0"
         Me.txtResidualIA.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -629,9 +629,9 @@ Partial Class Trx_TaxWrittenDown
         'txtTotResidualIA
         '
         Me.txtTotResidualIA.Enabled = False
-        Me.txtTotResidualIA.Location = New System.Drawing.Point(330, 177)
+        Me.txtTotResidualIA.Location = New System.Drawing.Point(302, 177)
         Me.txtTotResidualIA.Name = "txtTotResidualIA"
-        Me.txtTotResidualIA.Size = New System.Drawing.Size(95, 21)
+        Me.txtTotResidualIA.Size = New System.Drawing.Size(85, 21)
         Me.txtTotResidualIA.TabIndex = 21
         Me.txtTotResidualIA.Text = "0"
         Me.txtTotResidualIA.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -640,25 +640,25 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualAA.Location = New System.Drawing.Point(10, 207)
         Me.lblResidualAA.Name = "lblResidualAA"
-        Me.lblResidualAA.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualAA.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualAA.TabIndex = 22
         Me.lblResidualAA.Text = "Annual Allowance"
         '
         'txtBFResidualAA
         '
         Me.txtBFResidualAA.Enabled = False
-        Me.txtBFResidualAA.Location = New System.Drawing.Point(130, 204)
+        Me.txtBFResidualAA.Location = New System.Drawing.Point(122, 204)
         Me.txtBFResidualAA.Name = "txtBFResidualAA"
-        Me.txtBFResidualAA.Size = New System.Drawing.Size(95, 21)
+        Me.txtBFResidualAA.Size = New System.Drawing.Size(85, 21)
         Me.txtBFResidualAA.TabIndex = 23
         Me.txtBFResidualAA.Text = "0"
         Me.txtBFResidualAA.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'txtResidualAA
         '
-        Me.txtResidualAA.Location = New System.Drawing.Point(230, 204)
+        Me.txtResidualAA.Location = New System.Drawing.Point(212, 204)
         Me.txtResidualAA.Name = "txtResidualAA"
-        Me.txtResidualAA.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualAA.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualAA.TabIndex = 24
         Me.txtResidualAA.Text = "0"
         Me.txtResidualAA.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -666,9 +666,9 @@ Partial Class Trx_TaxWrittenDown
         'txtTotResidualAA
         '
         Me.txtTotResidualAA.Enabled = False
-        Me.txtTotResidualAA.Location = New System.Drawing.Point(330, 204)
+        Me.txtTotResidualAA.Location = New System.Drawing.Point(302, 204)
         Me.txtTotResidualAA.Name = "txtTotResidualAA"
-        Me.txtTotResidualAA.Size = New System.Drawing.Size(95, 21)
+        Me.txtTotResidualAA.Size = New System.Drawing.Size(85, 21)
         Me.txtTotResidualAA.TabIndex = 25
         Me.txtTotResidualAA.Text = "0"
         Me.txtTotResidualAA.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -677,16 +677,16 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.lblResidualBalCF.Location = New System.Drawing.Point(10, 234)
         Me.lblResidualBalCF.Name = "lblResidualBalCF"
-        Me.lblResidualBalCF.Size = New System.Drawing.Size(118, 20)
+        Me.lblResidualBalCF.Size = New System.Drawing.Size(110, 20)
         Me.lblResidualBalCF.TabIndex = 26
         Me.lblResidualBalCF.Text = "Balance C/F"
         '
         'txtResidualGrandTot3
         '
         Me.txtResidualGrandTot3.Enabled = False
-        Me.txtResidualGrandTot3.Location = New System.Drawing.Point(330, 231)
+        Me.txtResidualGrandTot3.Location = New System.Drawing.Point(302, 231)
         Me.txtResidualGrandTot3.Name = "txtResidualGrandTot3"
-        Me.txtResidualGrandTot3.Size = New System.Drawing.Size(95, 21)
+        Me.txtResidualGrandTot3.Size = New System.Drawing.Size(85, 21)
         Me.txtResidualGrandTot3.TabIndex = 27
         Me.txtResidualGrandTot3.Text = "0"
         Me.txtResidualGrandTot3.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
@@ -695,7 +695,7 @@ Partial Class Trx_TaxWrittenDown
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(880, 398)
+        Me.ClientSize = New System.Drawing.Size(815, 373)
         Me.Controls.Add(Me.tabTaxWrittenDown)
         Me.Controls.Add(Me.tsTaxWrittenDown)
         Me.Name = "Trx_TaxWrittenDown"
