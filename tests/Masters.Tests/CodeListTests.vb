@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The code lists of the asset register (department, location, asset type, business source): code and
-''' description entered on the details tab, saved with Save &amp; New, listed on the summary tab.
+''' description entered in the boxes beside their labels on the details tab, saved with Save &amp; New, listed on the summary tab.
 ''' </summary>
 <Collection("Masters")>
 Public Class CodeListTests
@@ -30,6 +30,12 @@ Public Class CodeListTests
     Public Sub TwoAdded_OneEdited_OneDeleted_BlankCodeRefused(ByVal sScreen As String, ByVal sTable As String)
         Using scr As New Screen(NewScreen(sScreen))
             scr.AddNew()
+            ' Each box where the user sees it: on its label's row, right of the label, below the toolbar.
+            For Each sBox As String In {"MainCategoryCode", "Description"}
+                Dim lblBox As Control = scr.Field(Of Control)("lbl" & sBox), txtBox As Control = scr.Field(Of Control)("txt" & sBox)
+                Assert.True(lblBox.Text <> "" AndAlso txtBox.Left > lblBox.Left AndAlso Math.Abs(txtBox.Top - lblBox.Top) < txtBox.Height AndAlso
+                            txtBox.Top >= scr.Field(Of Control)("tlbBsForm").Bottom, sBox & " at " & txtBox.Location.ToString & ", its label at " & lblBox.Location.ToString)
+            Next
             scr.Type("txtMainCategoryCode", "HQ")
             scr.Type("txtDescription", "Head office")
             scr.Press("btnSaveNNew")
