@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Users, groups and rights: a group added, renamed and deleted on M_UserGroup; a user added on M_User in
 ''' a group, who is given the company through M_UserGroup_Access (a user ID already used is refused) and
-''' renamed; a user is given a group of the company on M_UserUtility; the rights a group is given on M_GroupAccess
+''' renamed, and then logs in; a user is given a group of the company on M_UserUtility; the rights a group is given on M_GroupAccess
 ''' decide what its users may do on the master screens.
 ''' </summary>
 <Collection("Masters")>
@@ -51,7 +51,7 @@ Public Class UserAdminTests
     End Sub
 
     <Fact>
-    Public Sub User_AddedInAGroup_GetsTheCompany_AndASecondWithTheSameIdIsRefused()
+    Public Sub User_AddedInAGroup_GetsTheCompany_AndLogsIn_AndASecondWithTheSameIdIsRefused()
         Dim iGroup As Integer = AddGroup("Clerks")
         Try
             Using scr As New Screen(New FinDefTax.M_User)
@@ -79,9 +79,18 @@ Public Class UserAdminTests
             Dim tblAccess As DataTable = dbMasters.Database.Query("SELECT GroupId, CompanyId FROM M_UserGroup_Access WHERE LoginId = " & CInt(tblUser.Rows(0)("LoginId")))
             Assert.Equal(iGroup, CInt(tblAccess.Rows(0)("GroupId")))
             Assert.Equal(dbMasters.CompanyID, CStr(tblAccess.Rows(0)("CompanyId")))
+
+            ' The log-in's OK with the user's password: the session becomes the user's, then the company list
+            ' opens (closed here unread).
+            BaseDatabase.ProgramGlobal("gActivationKey") = "THIS-PC"
+            Dim frmLogin As New FinDefTax.M_Login
+            Call New MessageWatch(frmLogin).Run(Sub() Call New FinDefTax.clsLogin().gf_RetrieveRecord(frmLogin, "CLERK1", "pw1"))
+            Assert.Equal(CStr(tblUser.Rows(0)("LoginId")), CStr(BaseDatabase.ProgramGlobal("gLoginId")))
+            Assert.Equal("Clerk Uno", CStr(BaseDatabase.ProgramGlobal("gLoginName")))
         Finally
             dbMasters.Database.Query("DELETE FROM M_User WHERE UserLogin = 'CLERK1'")
             RemoveGroup(iGroup)
+            dbMasters.LogIn()
         End Try
     End Sub
 
