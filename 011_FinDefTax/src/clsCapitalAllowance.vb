@@ -27,7 +27,7 @@ Public Class clsCapitalAllowance
     'Purpose        :   Intialize Default value when form load
     'Input          :   inform - as form
     'Output         :   Boolean
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As FinDefTax.M_CapitalAllowance) As Boolean
         Try
             Dim MyDataset As DataSet
 
@@ -115,7 +115,7 @@ Public Class clsCapitalAllowance
     ''' <purpose>
     ''' Insert or Update Record Data
     ''' </purpose>
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sClassID As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As M_CapitalAllowance, ByRef sClassID As String) As Boolean
         Try
             Dim param1, param2, param3, param4, param5, param6, param7 As SqlParameter
             Dim sEvent As String
@@ -219,7 +219,7 @@ Public Class clsCapitalAllowance
     ''' <param name="sClassID">ID Class Of Capital Allowance</param>
     ''' <returns>True - False</returns>
     ''' <purpose>Show Data Record</purpose>
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sClassID As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As M_CapitalAllowance, ByRef sClassID As String) As Boolean
         Try
             Dim sSQLString As String
             Dim MyDataset As DataSet
@@ -248,7 +248,7 @@ Public Class clsCapitalAllowance
     ''' <purpose>
     ''' Check Logic Before Save Or Delete
     ''' </purpose>
-    Public Overloads Function gf_Validate(ByRef inForm As Object, ByRef bIsDelete As Boolean, ByRef sClassID As String) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As M_CapitalAllowance, ByRef bIsDelete As Boolean, ByRef sClassID As String) As Boolean
         Dim sSql As String
         Dim MyDataset As DataSet
         Dim sDes As String

@@ -21,7 +21,7 @@ Public Class clsTaxRate
 
     End Function
 
-    Public Overloads Function gf_IntializeForm(ByRef inForm As Object) As Boolean
+    Public Overloads Function gf_IntializeForm(ByRef inForm As M_TaxRate) As Boolean
         Try
             Dim sPrevYear As String = ""
             Dim ds As DataSet = New DataSet
@@ -94,7 +94,7 @@ Public Class clsTaxRate
 
     End Function
 
-    Public Overloads Function gf_DeleteRecord(ByRef inForm As Object, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_DeleteRecord(ByRef inForm As M_TaxRate, ByRef sYear As String) As Boolean
         Try
             Dim prmCompanyID, pmrYear As SqlClient.SqlParameter
             Dim sStoredProc As String
@@ -115,7 +115,7 @@ Public Class clsTaxRate
         End Try
     End Function
 
-    Public Overloads Function gf_SaveRecord(ByRef inForm As Object, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_SaveRecord(ByRef inForm As M_TaxRate, ByRef sYear As String) As Boolean
         Try
             Dim rd As DataSet
             Dim prmCompanyID, prmFiscalYear, prmFromChargeIncome, prmAboveChargeIncome, prmAboveTaxRate, prmAverageTaxRate, prmFromTaxRate, prmToChargeIncome, prmRA, prmITA, prmIAA As SqlClient.SqlParameter
@@ -184,7 +184,7 @@ Public Class clsTaxRate
         End Try
     End Function
 
-    Public Overloads Function gf_RetrieveRecord(ByRef inForm As Object, ByRef sYear As String) As Boolean
+    Public Overloads Function gf_RetrieveRecord(ByRef inForm As M_TaxRate, ByRef sYear As String) As Boolean
         Try
             Dim ds As DataSet
             Dim strSQL As String
@@ -228,7 +228,7 @@ Public Class clsTaxRate
         End Try
     End Function
 
-    Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
+    Public Overloads Function gf_Validate(ByRef inForm As M_TaxRate) As Boolean
         Try
             gf_Validate = True
             ' Errors from an earlier run are cleared first, so only the current failures are
