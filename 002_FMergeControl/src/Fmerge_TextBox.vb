@@ -30,6 +30,17 @@ Public Class Fmerge_TextBox
         End Set
     End Property
 
+    ' clsData.gf_SetMaxlength hands on a column's DataColumn.MaxLength, which is -1 for a column
+    ' with no maximum known: the box then takes text of any length.
+    Public Overrides Property MaxLength() As Integer
+        Get
+            Return MyBase.MaxLength
+        End Get
+        Set(ByVal Value As Integer)
+            MyBase.MaxLength = If(Value < 0, 32767, Value)
+        End Set
+    End Property
+
     Private Sub Fmerge_TextBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
         Me.SelectAll()
     End Sub

@@ -150,6 +150,8 @@ Public Class OldScreensTests
     Public Sub Disposal_BalancingChargeLimitedToAllowancesGiven_SavedIntoTheMovement()
         Using scr As New Screen(New FinDefTax.Trx_BalancingAllowanceCharges)
             scr.Run(Sub() CType(scr.Control("tabBalanceAllowanceCharges"), TabControl).SelectedIndex = 1)
+            ' A box tagged with its column takes typed text: the column's MaxLength is -1 (not known) after Load.
+            Assert.True(CType(scr.Control("txtItemDesc"), TextBox).MaxLength > 0)
             scr.Run(Sub() CType(scr.Control("cmbCatOfAsset"), ComboBox).SelectedIndex = 0)
             scr.Run(Sub() CType(scr.Control("cmbPeriod"), ComboBox).SelectedValue = "3")
             scr.Type("cmbItemDesc", "Lathe")

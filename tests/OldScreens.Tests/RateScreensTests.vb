@@ -9,21 +9,6 @@ Imports Xunit
 ''' </summary>
 Partial Public Class OldScreensTests
 
-    ''' <summary>Double-clicks the summary row whose column holds the value (opens it on the entry tab).</summary>
-    Private Shared Sub OpenRow(ByVal scr As Screen, ByVal sGrid As String, ByVal sColumn As String, ByVal sValue As String)
-        Dim dgvSummary As DataGridView = CType(scr.Control(sGrid), DataGridView)
-        Dim rowOpen As DataGridViewRow = dgvSummary.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(sColumn).Value) = sValue)
-        scr.Run(Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgvSummary, {New DataGridViewCellEventArgs(0, rowOpen.Index)}))
-    End Sub
-
-    ''' <summary>The error the screen marks on a field (the main window's ErrorProvider).</summary>
-    Private Shared Function ErrorOn(ByVal scr As Screen, ByVal sName As String) As String
-        Dim flg As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
-        Dim objForms As Object = GetType(FinDefTax.clsData).Assembly.GetType("FinDefTax.My.MyProject").GetProperty("Forms", flg).GetValue(Nothing)
-        Dim objMain As Object = objForms.GetType.GetProperty("mdiMain", flg).GetValue(objForms)
-        Return CType(objMain.GetType.GetProperty("ErrorProvider", flg).GetValue(objMain), ErrorProvider).GetError(scr.Control(sName))
-    End Function
-
     Private Shared Sub TypeRates(ByVal scr As Screen, ByVal sUpTo As String, ByVal sRate As String, ByVal sAverage As String)
         scr.Type("txtToChargeIncome", sUpTo)
         scr.Type("txtFromTaxRate", sRate)
