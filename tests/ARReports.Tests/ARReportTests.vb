@@ -137,12 +137,13 @@ Public Class ARReportTests
         Assert.Equal(217000D, Line(dtComputation, "Adjusted income / (loss)", "Total"))
         ' + balancing charge 10,000 - capital allowances utilised 20,000
         Assert.Equal(207000D, Line(dtComputation, "Statutory income", "Total"))
-        ' + non-business income 3,000; tax at 20% (all within the first band)
-        Assert.Equal(210000D, Line(dtComputation, "Chargeable income", "Total"))
-        Assert.Equal(42000D, Line(dtComputation, "Tax charge for the year", "Total"))
+        ' + non-business income as its screen takes it: 3,000 earned less the 3,500 receivable at the end, -500; tax
+        ' at 20% (all within the first band)
+        Assert.Equal(206500D, Line(dtComputation, "Chargeable income", "Total"))
+        Assert.Equal(41300D, Line(dtComputation, "Tax charge for the year", "Total"))
 
         ' The liability: the year's charge less the 30,000 paid.
-        Assert.Equal(12000D, Line(RunReport("Rpt_AR_CurrentTaxationLiabilities"), "Balance at end of the period: liabilities / (assets)"))
+        Assert.Equal(11300D, Line(RunReport("Rpt_AR_CurrentTaxationLiabilities"), "Balance at end of the period: liabilities / (assets)"))
     End Sub
 
     <Fact>
@@ -158,11 +159,11 @@ Public Class ARReportTests
         Assert.Equal(-30000D, CDec(drResidual("ClosingDifference")))
         Assert.Equal(-3600D, dtMovement.Rows.Cast(Of DataRow).Sum(Function(dr) CDec(dr("Movement"))))
 
-        ' Tax expense: current tax 42,000 less the deferred tax released, 3,600; tax at 24% on the profit 48,000.
+        ' Tax expense: current tax 41,300 less the deferred tax released, 3,600; tax at 24% on the profit 48,000.
         Dim dtReconciliation As DataTable = RunReport("Rpt_AR_Schedule0")
         Assert.Equal(48000D, Line(dtReconciliation, "Tax at the statutory rate"))
         Assert.Equal(1200D, Line(dtReconciliation, "Tax effect of expenses not deductible"))
-        Assert.Equal(38400D, Line(dtReconciliation, "Tax expense"))
+        Assert.Equal(37700D, Line(dtReconciliation, "Tax expense"))
     End Sub
 
     <Fact>

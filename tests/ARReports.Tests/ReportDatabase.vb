@@ -27,6 +27,11 @@ Public Class ReportDatabase
             If Not blnCreated OrElse mwPatch.Messages.Count > 0 Then Throw New InvalidOperationException("table step: " & String.Join(" | ", mwPatch.Messages))
         End Using
         Execute("ALTER TABLE M_AR_BizSource ADD IsSystem BIT")
+        ' The business-loss computation of the patch, which the computation of chargeable income calls (create
+        ' script, then full script, as 010 installs it).
+        Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
+        Execute(rm.GetString("Finproc_Trx_AR_BusinessLosses_Computation_Create"))
+        Execute(rm.GetString("Finproc_Trx_AR_BusinessLosses_Computation"))
 
         ' The program's globals: this company and year, periods by month, the administrators' group, its messages.
         ProgramGlobal("gCompanyID") = CStr(CompanyID)

@@ -48,6 +48,20 @@ Public Class Screen
         mwMessages.Run(Sub() Control(sBox).Text = sText)
     End Sub
 
+    ''' <summary>Types the text into a box key by key (its own key filter decides what goes in), then leaves the box.</summary>
+    Public Sub TypeKeys(ByVal sBox As String, ByVal sText As String)
+        mwMessages.Run(Sub()
+                           Dim txtBox As TextBox = CType(Control(sBox), TextBox)
+                           txtBox.Text = ""
+                           For Each chKey As Char In sText
+                               Dim e As New KeyPressEventArgs(chKey)
+                               GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(txtBox, {e})
+                               If Not e.Handled Then txtBox.SelectedText = chKey
+                           Next
+                           GetType(Control).GetMethod("OnValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(txtBox, {EventArgs.Empty})
+                       End Sub)
+    End Sub
+
     Public Function Amount(ByVal sBox As String) As Decimal
         Dim sText As String = Control(sBox).Text.Replace(",", "").Trim
         If sText.StartsWith("(") Then sText = "-" & sText.Trim("("c, ")"c)

@@ -59,6 +59,8 @@ Public Class TaxDatabase
         For Each sSource As String In {"Manufacturing", "Trading"}
             Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", CompanyID, sSource.Substring(0, 3).ToUpper, sSource)
         Next
+        ' The system source the new-company wizard gives every company, on which some screens stand.
+        Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'system', 'Combine', 1)", CompanyID)
         Execute("INSERT INTO M_AR_Location (CompanyID, Code, Description) VALUES (@p0, 'HQ', 'Head Office')", CompanyID)
         Execute("INSERT INTO M_AR_Department (CompanyID, Code, Description) VALUES (@p0, 'ADM', 'Administration')", CompanyID)
         For Each sType As String In {"NonDeductExpensesPD", "NonBusinessIncome", "DoubleDeductNonTaxPD", "ExpendUnrealGainTD", "NonDeductExpensesTD", "DeferredIncomeTD"}

@@ -3,7 +3,8 @@ Imports Xunit
 ''' <summary>
 ''' The figures the screens compute from what was entered on the others: allowances and losses used
 ''' only as far as there is income for them, the current tax provision with the under/over provision
-''' and payments entered, and the exempt share of pioneer income. Business source 2, one period each.
+''' and payments entered, and the exempt share of pioneer income. Business source 2, one period each; business source 1 and the
+''' system source Combine (3) in periods 1 to 3.
 ''' </summary>
 Public Class TaxRuleTests
     Implements IClassFixture(Of TaxDatabaseFixture)
@@ -14,10 +15,10 @@ Public Class TaxRuleTests
         db = fx.Database
     End Sub
 
-    ''' <summary>Profit before tax of a period of business source 2, as its screen saves it.</summary>
-    Private Sub EnterProfit(ByVal sPeriod As String, ByVal sAmount As String)
+    ''' <summary>Profit before tax of a period of a business source (2 unless given), as its screen saves it.</summary>
+    Private Sub EnterProfit(ByVal sPeriod As String, ByVal sAmount As String, Optional ByVal sBizSource As String = "2")
         Using scr As New Screen(New FinDefTax.Trx_AR_PLBeforeTax)
-            Choose(scr, sPeriod, "2", Nothing, True)
+            Choose(scr, sPeriod, sBizSource, Nothing, True)
             Fill(scr, "txtPL", sAmount)
             SaveNew(scr)
             Assert.Empty(scr.Messages)
@@ -126,7 +127,7 @@ Public Class TaxRuleTests
             Fill(scr, "txtPercentageExempted", "70")
             Assert.Equal(250000D, scr.Amount("txtAdjustedIncome"))
             Assert.Equal(175000D, scr.Amount("txtStatutoryPioneerIncome"))
-            Fill(scr, "txtUtilisationPioneerTotal", "-20000")
+            scr.TypeKeys("txtUtilisationPioneerTotal", "-20000")
             Assert.Equal(155000D, scr.Amount("txtExemptedPioneerIncome"))
             SaveNew(scr)
             Assert.Empty(scr.Messages)
@@ -141,5 +142,82 @@ Public Class TaxRuleTests
             Assert.Equal(-20000D, scr.Amount("txtOffsetPioneer"))
             Assert.Equal(20000D, scr.Amount("txtBalanceCF"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ComputationOfChargeableIncome_TakesTheLossesAndTheNonBusinessIncomeAsTheirScreensShowThem()
+        ' Period 1: losses of 300,000 brought in, 20,000 of them forfeited (the Business Losses screen stands on
+        ' Combine); profit 500,000 of business source 1; non-business income 40,000, 5,000 of it still receivable.
+        Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
+            Choose(scr, "1", "3")
+            Fill(scr, "txtHistAdj", "300000", "txtForfeited", "20000")
+            Assert.Equal(280000D, scr.Amount("txtTotal"))
+            SaveNew(scr)
+        End Using
+        EnterProfit("1", "500000", "1")
+        Using scr As New Screen(New FinDefTax.Trx_AR_NonBusinessIncome)
+            Choose(scr, "1", "1", AccountNonBusinessIncome, True)
+            Fill(scr, "txtCurrent", "40000", "txtClosingBalance", "5000")
+            Assert.Equal(35000D, scr.Amount("txtTaxable"))
+            SaveNew(scr)
+            Assert.Empty(scr.Messages)
+        End Using
+
+        ' The report for period 1, all business sources, with the parameters its screen passes.
+        Dim dtComputation As DataTable = FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
+            New SqlClient.SqlParameter("@sYear", "2026"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
+            New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
+        Dim fnLine = Function(sDescription As String, sColumn As String) CDec(dtComputation.Select("Description = '" & sDescription & "'").Single()(sColumn))
+        ' Statutory income: 500,000 less the non-business income in it, 40,000.
+        Assert.Equal(460000D, fnLine("Statutory income", "Total"))
+        ' The 280,000 left after the forfeiture, all set off (the aggregate income, 460,000 + 40,000, is larger).
+        Assert.Equal(-280000D, fnLine("Less: Business losses utilised", "Amount"))
+        ' 40,000 less the 5,000 receivable at the end, as the screen's taxable figure.
+        Assert.Equal(35000D, fnLine("Add: Non-business income", "Amount"))
+        ' 460,000 - 280,000 + 35,000 = 215,000, taxed at 20%: 43,000.
+        Assert.Equal(215000D, fnLine("Chargeable income", "Total"))
+        Assert.Equal(43000D, fnLine("Tax charge for the year", "Total"))
+    End Sub
+
+    <Fact>
+    Public Sub CurrentTaxAndBusinessLosses_OnTheSystemSourceTakeEverySource()
+        ' Business source 1: a loss of 30,000 in period 2, a profit of 100,000 in period 3; 5,000 of tax paid in
+        ' period 3 (the payment screen stands on Combine too).
+        EnterProfit("2", "-30000", "1")
+        EnterProfit("3", "100000", "1")
+        Using scr As New Screen(New FinDefTax.Trx_AR_PaymentCurrentTax)
+            Choose(scr, "3", "3")
+            Fill(scr, "txtAmount", "5000", "txtRemarks", "instalment")
+            SaveNew(scr)
+        End Using
+        Using scr As New Screen(New FinDefTax.Trx_AR_CurrentTax_LiabilitiesAsset_Open)
+            Choose(scr, "3", "3")
+            ' 20% of 100,000.
+            Assert.Equal(20000D, scr.Amount("txtCurrentYrProvision"))
+            Assert.Equal(-5000D, scr.Amount("txtPaymentRecovery"))
+            Assert.Equal(scr.Amount("txtBF") + 20000D - 5000D, scr.Amount("txtBalCF"))
+        End Using
+        ' Period 2's loss is brought forward to period 3 and set off in full against its income.
+        Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
+            Choose(scr, "3", "3")
+            Assert.Equal(30000D, scr.Amount("txtBF"))
+            Assert.Equal(-30000D, scr.Amount("txtChargeableIncome"))
+            Assert.Equal(0D, scr.Amount("txtBalCF"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PioneerLoss_AForfeitureIsTypedAndSavedAsANegativeAmount()
+        ' Period 1 of business source 1: 8,000 of pioneer losses brought in, 5,000 of them forfeited (typed with its
+        ' minus, as the screen asks for it): 3,000 carried forward.
+        Using scr As New Screen(New FinDefTax.Trx_AR_PioneerLoss)
+            Choose(scr, "1", "1")
+            scr.TypeKeys("txtHistoricalAdjustment", "8000")
+            scr.TypeKeys("txtPioneerForfeited", "-5000")
+            Assert.Equal(3000D, scr.Amount("txtBalanceCF"))
+            SaveNew(scr)
+            Assert.Empty(scr.Messages)
+        End Using
+        Assert.Equal(-5000D, CDec(db.Query("SELECT Forfeited FROM Trx_AR_PioneerLoss WHERE Fin_AR_BizSource_Code = 1 AND FiscalMonth = '1'").Rows(0)(0)))
     End Sub
 End Class

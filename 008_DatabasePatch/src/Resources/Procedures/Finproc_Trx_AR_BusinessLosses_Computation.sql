@@ -14,13 +14,16 @@ BEGIN
     SET NOCOUNT ON
     DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
+    -- The screen stands on the system source (Combine), under which no entry is made: it and 0 take every source.
+    IF EXISTS (SELECT 1 FROM M_AR_BizSource WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND IsSystem = 1)
+        SET @Fin_AR_BizSource_Code = 0
     DECLARE @HistAdj numeric(22, 7), @Forfeited numeric(22, 7), @CA numeric(22, 7), @AggregateIncome numeric(22, 7)
     -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
     -- deductions / non-taxable income and the non-business income taken out of it.
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
     SET @AdjIncome = @PL + @NDE - @DD - @NBI
     -- Losses brought forward: period by period from the company's first, each period's losses
     -- entered less forfeited, with its adjusted loss, less what its aggregate income used.
@@ -39,14 +42,14 @@ BEGIN
             BREAK
         SET @Y = @NextY
         SET @M = @NextM
-        SELECT @Used = ISNULL(SUM(CASE WHEN Code = 'BUSSINESSFORFEITED' THEN -Amount ELSE Amount END), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Used = ISNULL(SUM(CASE WHEN Code = 'BUSSINESSFORFEITED' THEN -Amount ELSE Amount END), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @nBalanceBF = @nBalanceBF + @Used
-        SELECT @Used = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Used = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @Used = @Used + @AggregateIncome
-        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @Used = @Used - @AggregateIncome
-        SELECT @AggregateIncome = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @AggregateIncome = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @Used = @Used - @AggregateIncome
         -- @Used holds the period's adjusted income here: a loss joins the balance; an income, after
         -- the allowances and with the non-business income, is what the balance is set off against.
@@ -55,7 +58,7 @@ BEGIN
             SET @nBalanceBF = @nBalanceBF - @Used
             SET @Used = 0.0
         END
-        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @Used = @Used - @CA
         IF @Used < 0
             SET @Used = 0.0
@@ -67,14 +70,14 @@ BEGIN
             SET @nBalanceBF = @nBalanceBF - @Used
         END
     END
-    SELECT @HistAdj = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSINESSLOSSESS'
-    SELECT @Forfeited = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSSINESSFORFEITED'
+    SELECT @HistAdj = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSINESSLOSSESS'
+    SELECT @Forfeited = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSSINESSFORFEITED'
     -- Losses available: brought forward, adjusted and forfeited this period, and this period's adjusted loss.
     SET @nAggregate = @nBalanceBF + @HistAdj - @Forfeited
     IF @AdjIncome < 0
         SET @nAggregate = @nAggregate - @AdjIncome
     -- Aggregate income: statutory business income (after capital and industrial building allowances) and non-business income.
-    SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
     SET @AggregateIncome = @AdjIncome - @CA
     IF @AggregateIncome < 0
         SET @AggregateIncome = 0.0

@@ -18,6 +18,9 @@ BEGIN
     DECLARE @CA numeric(22, 7), @Incentive numeric(22, 7), @Chargeable numeric(22, 7), @Band numeric(22, 7), @BandRate numeric(22, 7), @AboveRate numeric(22, 7)
     DECLARE @Open numeric(22, 7), @Y nvarchar(20), @M nvarchar(20), @NextY nvarchar(20), @NextM nvarchar(20), @Last int
     SET @CompanyID = CAST(@sCompanyID AS int)
+    -- The screen stands on the system source (Combine), under which no entry is made: it and 0 take every source.
+    IF EXISTS (SELECT 1 FROM M_AR_BizSource WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND IsSystem = 1)
+        SET @Fin_AR_BizSource_Code = 0
     SET @nBalanceBF = 0.0
     SET @Last = 0
     SET @Y = NULL
@@ -45,18 +48,18 @@ BEGIN
 
         -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
         -- deductions / non-taxable income and the non-business income taken out of it.
-        SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @AdjIncome = @PL + @NDE - @DD - @NBI
         -- Chargeable income: statutory income after capital allowances and the incentives utilised, and non-business income.
-        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_IndustrialAdjustmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_IndustrialAdjustmentAllowance WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @Chargeable = @AdjIncome - @CA - @Incentive
-        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_InvestmentTaxAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_InvestmentTaxAllowance WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @Chargeable = @Chargeable - @Incentive
-        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_ReinvestmentAllowance WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_ReinvestmentAllowance WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @Chargeable = @Chargeable - @Incentive
         IF @Chargeable < 0
             SET @Chargeable = 0.0
@@ -78,12 +81,12 @@ BEGIN
         -- No AR table holds tax deducted at source: nothing is set against the liability for it.
         SET @nTaxAtSource = 0.0
         -- Payments reduce the liability, recoveries (negative payments) raise it.
-        SELECT @nPaymentRecovery = -ISNULL(SUM(Amount), 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @nUnderOver = ISNULL(SUM(Amount), 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @nPaymentRecovery = -ISNULL(SUM(Amount), 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @nUnderOver = ISNULL(SUM(Amount), 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         IF @Last = 1
             BREAK
         -- An earlier period: its opening adjustment and its movements are brought forward.
-        SELECT @Open = ISNULL(SUM(Amount), 0) FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Open = ISNULL(SUM(Amount), 0) FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
         SET @nBalanceBF = @nBalanceBF + @Open + @nCurrentProvision + @nTaxAtSource + @nPaymentRecovery + @nUnderOver
     END
 END
