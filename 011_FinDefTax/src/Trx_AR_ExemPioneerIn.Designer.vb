@@ -259,7 +259,7 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtAdjIncomeNonPioneerBizTotal
         '
-        Me.txtAdjIncomeNonPioneerBizTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtAdjIncomeNonPioneerBizTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
         Me.txtAdjIncomeNonPioneerBizTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtAdjIncomeNonPioneerBizTotal.DecimalPoint = 0
         Me.txtAdjIncomeNonPioneerBizTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -283,7 +283,7 @@ Partial Class Trx_AR_ExemPioneerIn
         '
         'txtUtilisationPioneerTotal
         '
-        Me.txtUtilisationPioneerTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtUtilisationPioneerTotal.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
         Me.txtUtilisationPioneerTotal.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtUtilisationPioneerTotal.DecimalPoint = 0
         Me.txtUtilisationPioneerTotal.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -438,7 +438,7 @@ Partial Class Trx_AR_PioneerLoss
         '
         'txtPioneerForfeited
         '
-        Me.txtPioneerForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.No
+        Me.txtPioneerForfeited.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
         Me.txtPioneerForfeited.DataType = DrateTix.FMerge_NumberBox.intDataType.[Integer]
         Me.txtPioneerForfeited.DecimalPoint = 0
         Me.txtPioneerForfeited.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
