@@ -48,13 +48,7 @@ Public Class AllowanceTests
         End Using
 
         ' The disposal screen fetches the tax written-down value and sets the proceeds against it.
-        Using scr As New Screen(New FinDefTax.Trx_AR_Disposal)
-            scr.Check("chkFilterOption")
-            scr.Pick("cboPeriod", "3", "FiscalMonth")
-            scr.Pick("cboAssetItem", CStr(intItem), "Fin_AR_Item_Code")
-            scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
-            scr.Press("btnQualiTWDVUpdate_Click")
-            WaitForProgress()
+        Using scr As Screen = OpenDisposal("3", intItem, intCA)
             Assert.Equal(117200D, scr.Amount("txtTWDV"))
             scr.Type("txtCostQualifying", "120000")
             scr.Type("txtDisposalProceedQualifying", "118000")

@@ -47,6 +47,23 @@ Public Module AssetSteps
         Return scr
     End Function
 
+    ''' <summary>Opens the disposal of a CA item in a period, its tax written-down value fetched.</summary>
+    Public Function OpenDisposal(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
+        Dim scr As Screen = OpenItem(New FinDefTax.Trx_AR_Disposal, sPeriod, intItem)
+        scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
+        scr.Press("btnQualiTWDVUpdate_Click")
+        WaitForProgress()
+        Return scr
+    End Function
+
+    ''' <summary>Opens the utilisation of capital allowances of a business source in a period.</summary>
+    Public Function OpenUtilisation(ByVal sPeriod As String, ByVal intSource As Integer) As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_UtilisationCA)
+        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+        scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
+        Return scr
+    End Function
+
     ''' <summary>Runs Compute Depreciation for a period over every item the screen lists (all types, all categories).</summary>
     Public Function ComputeDepreciation(ByVal sPeriod As String) As List(Of String)
         Using scr As New Screen(New FinDefTax.Trx_AR_ComputeDepn)
@@ -92,7 +109,7 @@ Public Class DepreciationTests
         db = fixture.Database
         If intMach = 0 OrElse db.Query("SELECT 1 FROM M_AR_AssetItem WHERE Code = 'MACH'").Rows.Count = 0 Then
             intMach = db.AddItem("MACH", "FINTYPE2", 20, 1, intMachCA)
-            intVan = db.AddItem("VAN", "FINTYPE1", 10, 2, 0)
+            intVan = db.AddItem("VAN", "FINTYPE2", 10, 2, 0)
             Using scr As Screen = OpenEntry("1", intMach)
                 scr.Type("txtACVQualifyingAddition", "120000")
                 scr.Type("txtACVNonQualifyingAddition", "30000")
@@ -141,7 +158,7 @@ Public Class DepreciationTests
     ''' </summary>
     <Fact>
     Public Sub RateDialogComputesTheChargeOnTheThresholdOrByFraction()
-        Dim intPress As Integer = db.AddItem("PRESS", "FINTYPE1", 12, 1, 0)
+        Dim intPress As Integer = db.AddItem("PRESS", "FINTYPE2", 12, 1, 0)
         db.Execute("UPDATE M_AR_AssetItem SET UseThreshold = 1, ThresholdAmount = 50000 WHERE Fin_AR_Item_Code = @p0", intPress)
         Using scr As Screen = OpenEntry("1", intPress)
             scr.Type("txtACVQualifyingAddition", "80000")
@@ -151,7 +168,7 @@ Public Class DepreciationTests
             Assert.Equal(400D, scr.Amount("txtADNonQualifyingCharrgePeriod"))
         End Using
 
-        Dim intDie As Integer = db.AddItem("DIE", "FINTYPE1", 0, 1, 0)
+        Dim intDie As Integer = db.AddItem("DIE", "FINTYPE2", 0, 1, 0)
         db.Execute("UPDATE M_AR_AssetItem SET DepreciationRateDenominator = 1, DepreciationRateNumerator = 8 WHERE Fin_AR_Item_Code = @p0", intDie)
         Using scr As Screen = OpenEntry("1", intDie)
             scr.Type("txtACVQualifyingAddition", "50000")
@@ -168,7 +185,7 @@ Public Class DepreciationTests
     ''' </summary>
     <Fact>
     Public Sub ComputationOverSeveralItemsIsRolledBackWhenOneFails()
-        Dim intBig As Integer = db.AddItem("ZZZBIG", "FINTYPE1", 1.0E+30, 2, 0)
+        Dim intBig As Integer = db.AddItem("ZZZBIG", "FINTYPE2", 1.0E+30, 2, 0)
 
         Dim lstMessages As List(Of String) = ComputeDepreciation("3")
         Assert.True(lstMessages.Any(Function(s) s.Contains("could not be computed")), String.Join(" | ", lstMessages))

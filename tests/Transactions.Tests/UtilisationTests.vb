@@ -27,13 +27,6 @@ Public Class UtilisationTests
         Return scr
     End Function
 
-    Private Shared Function OpenUtilisation(ByVal sPeriod As String, ByVal intSource As Integer) As Screen
-        Dim scr As New Screen(New FinDefTax.Trx_AR_UtilisationCA)
-        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
-        scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
-        Return scr
-    End Function
-
     <Fact>
     Public Sub TransferredAllowancesAndIncomeSetTheAllowancesUtilised()
         db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'SVC', 'Services', 0)", AssetDatabase.CompanyID)

@@ -26,7 +26,7 @@ FROM Trx_AR_Disposal_Main A
 INNER JOIN Trx_AR_Disposal_Detail D ON A.Fin_AR_Disposal_Code = D.Fin_AR_Disposal_Code AND D.DataType = 'QUALIFYING'
 INNER JOIN M_Period P ON P.CompanyID = A.CompanyID AND P.FiscalYear = A.FiscalYear AND P.FiscalMonth = A.FiscalMonth
 LEFT JOIN M_AR_CAItem C ON C.Fin_AR_CAItem_Code = A.Fin_AR_CAItem_Code
-LEFT JOIN M_AR_AssetItem I ON I.Fin_AR_Item_Code = ISNULL(A.Fin_AR_Item_Code, C.Fin_AR_Item_Code)
+LEFT JOIN M_AR_AssetItem I ON I.Fin_AR_Item_Code = ISNULL(NULLIF(A.Fin_AR_Item_Code, 0), C.Fin_AR_Item_Code)
 LEFT JOIN M_AR_BizSource B ON B.Fin_AR_BizSource_Code = I.Fin_AR_BizSource_Code
 LEFT JOIN M_AR_SubCategory S ON S.Fin_AR_SubCategory_Code = I.Fin_AR_SubCategory_Code
 WHERE A.CompanyID = @CoID AND A.FiscalYear = @sYear AND P.EndDate <= @PeriodEnd

@@ -10,7 +10,8 @@ BEGIN
     SET NOCOUNT ON
     SELECT A.FiscalYear, A.FiscalMonth, B.Code, B.Description, C.Description AS TypeFinancingDesc
     FROM Trx_AR_Disposal_Main A
-         INNER JOIN M_AR_AssetItem B ON A.Fin_AR_Item_Code = B.Fin_AR_Item_Code
+         LEFT JOIN M_AR_CAItem K ON K.Fin_AR_CAItem_Code = A.Fin_AR_CAItem_Code
+         INNER JOIN M_AR_AssetItem B ON B.Fin_AR_Item_Code = ISNULL(NULLIF(A.Fin_AR_Item_Code, 0), K.Fin_AR_Item_Code)
          LEFT JOIN M_SystemParameter C ON B.TypeOfFinancingCode = C.ParameterID AND C.ParameterType = 'FINANCINGTYPE'
     WHERE A.CompanyID = CAST(@sCompanyID AS int) AND A.Fin_AR_Disposal_Code = @Fin_AR_Disposal_Code
 END

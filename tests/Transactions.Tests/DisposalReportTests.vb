@@ -1,0 +1,94 @@
+Imports Xunit
+
+''' <summary>
+''' A hire-purchase item disposed of in the year, entered through the screens (its disposal saved against its CA item,
+''' the asset item code 0), as the reports and the utilisation screen then show it.
+''' Worked example: an item of its own business source, CA class "Plant and machinery" (initial 20%, annual 14%, 12
+''' periods), cost 30,000 in period 1 (register and CA expenditure); sold in period 3 for 20,000:
+'''   tax written-down value (the disposal screen) = 30,000 - AA of periods 1 and 2 (350 + 350) = 29,300, the IA
+'''   6,000 given back as the AR profile does not let it be claimed on a disposal (ClaimIADispose off);
+'''   balancing allowance 29,300 - 20,000 = 9,300.
+''' </summary>
+<Collection("Asset register")>
+Public Class DisposalReportTests
+    Private ReadOnly db As AssetDatabase
+
+    Public Sub New(ByVal fixture As AssetDatabaseFixture)
+        db = fixture.Database
+    End Sub
+
+    ''' <summary>Enters the item, its cost and CA expenditure and its disposal; returns its business source (and its CA item).</summary>
+    Private Function DisposedItem(ByVal sCode As String, ByRef intCA As Integer) As Integer
+        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", AssetDatabase.CompanyID, sCode, "Source " & sCode)
+        Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
+        Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 20, 1, intCA)
+        db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem)
+        Using scr As Screen = OpenEntry("1", intItem)
+            scr.Type("txtACVQualifyingAddition", "30000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenCAEntry("1", intItem, intCA)
+            scr.Type("txtCAExpenditureAddition", "30000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenDisposal("3", intItem, intCA)
+            Assert.Equal(29300D, scr.Amount("txtTWDV"))
+            scr.Type("txtCostQualifying", "30000")
+            scr.Type("txtDisposalProceedQualifying", "20000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Assert.Equal(0, CInt(db.Query("SELECT Fin_AR_Item_Code FROM Trx_AR_Disposal_Main WHERE Fin_AR_CAItem_Code = @p0", intCA).Rows(0)(0)))
+        Return intSource
+    End Function
+
+    ''' <summary>
+    ''' The reports reach the disposed item through its CA item: balancing allowance 9,300 of the item and its business
+    ''' source; the qualifying summary takes its cost 30,000 off (carried forward 0); the deferred-tax movement no longer
+    ''' holds its carrying amount 30,000 (no depreciation charged) at the period's end.
+    ''' </summary>
+    <Fact>
+    Public Sub DisposalOfAHirePurchaseItemReachesTheReportsThroughItsCAItem()
+        Dim intCA As Integer
+        Dim intSource As Integer = DisposedItem("HPD1", intCA)
+        Using scr As Screen = OpenUtilisation("3", intSource)
+            Assert.Equal(9300D, scr.Amount("txtNetBalancing"))
+        End Using
+
+        ' As the balancing allowance report (all items) calls it.
+        Dim drAllowance As DataRow = db.Query("EXEC Finproc_Rpt_AR_BalancingAllowanceCharges @p0, '3', @p1, '1', 'zzzzzzzzzzzzzzzzzzzz', 1", AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID)).
+            Select("CAItemCode = 'CA-HPD1'").Single
+        Assert.Equal("HPD1", drAllowance("ItemCode"))
+        Assert.Equal("Source HPD1", drAllowance("BizSource"))
+        Assert.Equal(9300D, CDec(drAllowance("BalancingAllowance")))
+
+        ' As the qualifying / non-qualifying summary calls it, by item, for the item's business source.
+        Dim drQualifying As DataRow = db.Query("EXEC Finproc_Rpt_AR_QualifyingSummary_V2 @p0, '3', @p1, '2', 1, @p2, '9999999999', '9999999999', '9999999999'",
+                                                AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), CStr(intSource)).Select("DataType = 'QUALIFYING'").Single
+        Assert.Equal(30000D, CDec(drQualifying("CostDisposal")))
+        Assert.Equal(0D, CDec(drQualifying("CostCF")))
+
+        ' The deferred-tax movement of the item's business source: its net carrying amount at the period's end.
+        Dim drCarrying As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleP1 @p0, '3', @p1, @p2, 1", AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), intSource).Select("Seq = 1").Single
+        Assert.Equal(0D, CDec(drCarrying("ClosingDifference")))
+    End Sub
+
+    ''' <summary>
+    ''' With the AR profile's "claim IA for item disposed" off, the item disposed of in the year gets no initial
+    ''' allowance (it was 20% x 30,000 = 6,000, given back in the tax written-down value of its disposal): the schedule
+    ''' of capital allowances and the utilisation screen show IA 0, and its residual 30,000 is all disposed of.
+    ''' </summary>
+    <Fact>
+    Public Sub NoInitialAllowanceOnAnItemDisposedOfInTheYearWhenTheProfileDoesNotClaimIt()
+        Dim intCA As Integer
+        Dim intSource As Integer = DisposedItem("HPD2", intCA)
+        ' As the schedule of capital allowances calls it, for the item's business source.
+        Dim drSchedule As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleCapitalAllowances_V2 @p0, '3', @p1, NULL, @p2, '9999999999', '9999999999', '9999999999'",
+                                              AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), CStr(intSource)).Rows.Cast(Of DataRow).Single
+        Assert.Equal("CA-HPD2", drSchedule("CAItemCode"))
+        Assert.Equal(0D, CDec(drSchedule("InitialAllowance")))
+        Assert.Equal(30000D, CDec(drSchedule("REDisposal")))
+        Using scr As Screen = OpenUtilisation("3", intSource)
+            Assert.Equal(0D, scr.Amount("txtIA"))
+        End Using
+    End Sub
+End Class
