@@ -136,7 +136,7 @@ Public Class ImportTests
 
     <Fact>
     Public Sub AREntryImport_SavesTheAssetAndCAEntriesOfThePeriod()
-        AssetItem("CAR", "FINTYPE1")
+        AssetItem("CAR", "FINTYPE3")
         AssetItem("VAN", "FINTYPE2", "CA-VAN")
         Dim sPath As String = dbExcel.Workbook("AREntry.xlsx", "AR_Item_Entry", sEntryHeadings, _
             New Object() {"CAR", "Item CAR", Nothing, Nothing, Nothing, Nothing, Nothing, 5000, 5000, 0}, _

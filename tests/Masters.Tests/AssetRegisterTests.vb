@@ -40,7 +40,7 @@ Public Class AssetRegisterTests
     Private Sub EnterAssetItem(ByVal scr As Screen)
         scr.AddNew()
         For Each sChoice As String In {"cboAssetType|Plant", "cboMainCat|Motor vehicles", "cboSubCat|Cars", "cboBizSource|Trading",
-                                       "cboLocation|Kuala Lumpur", "cboDepartment|Finance", "cboTypeofFinance|Hire Purchase"}
+                                       "cboLocation|Kuala Lumpur", "cboDepartment|Finance", "cboTypeofFinance|Own/Hire Purchase"}
             scr.Choose(sChoice.Split("|"c)(0), sChoice.Split("|"c)(1))
         Next
         scr.Type("txtAssetCode", "CAR001")
@@ -48,6 +48,19 @@ Public Class AssetRegisterTests
         scr.Field(Of RadioButton)("rbtnPercentage").Checked = True
         scr.Type("txtDepreciationRate", "20")
         scr.Press("btnSaveNNew")
+    End Sub
+
+    ''' <summary>
+    ''' The types of financing the asset register offers are the two the program handles: an item owned or on hire
+    ''' purchase gets capital allowance items (FINTYPE2), a finance lease its lease entries (FINTYPE3); no other.
+    ''' </summary>
+    <Fact>
+    Public Sub TypeOfFinancing_OffersOwnOrHirePurchaseAndFinanceLeaseOnly()
+        Using scr As New Screen(New FinDefTax.M_AR_AssetRegister)
+            Dim lkFinance As DrateTix.FMerge_LookUp = scr.Field(Of DrateTix.FMerge_LookUp)("cboTypeofFinance")
+            Dim dtOffered As DataTable = Query(lkFinance.SetQuerry & " " & lkFinance.WhereClause & " " & lkFinance.OrderBy)
+            Assert.Equal({"FINTYPE2 Own/Hire Purchase", "FINTYPE3 Finance Lease"}, dtOffered.Rows.Cast(Of DataRow).Select(Function(r) r("ParameterID") & " " & r("Description")).ToArray)
+        End Using
     End Sub
 
     <Fact>

@@ -43,7 +43,7 @@ Public Class OldScreensTests
         dbOld.Query("INSERT INTO M_MainCategory (CompanyID, Description) VALUES (1, 'Plant and machinery')")
         dbOld.Query("INSERT INTO M_SubCategory (CompanyID, CategoryID, Description, TypeOfFinancingCode, DepreciationRatePercentage, DepreciationRateDenominator, " &
                     "DepreciationRateNumerator, ThresholdAmount, UseThreshold, RestrictCarryForward, NetBookValueRestriction, NetBookValueRestrictionType, NetBookValueRestrictionAmt) " &
-                    "VALUES (1, 1, 'Machinery', 'FINTYPE1', 10, 0, 0, 0, 0, 0, 0, '', 0)")
+                    "VALUES (1, 1, 'Machinery', 'FINTYPE2', 10, 0, 0, 0, 0, 0, 0, '', 0)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -115,7 +115,7 @@ Public Class NewScreenTests
         db.Execute("INSERT INTO M_AR_MainCategory (CompanyID, Code, Description, Fin_AR_AssetType_Code) VALUES (1, 'MV', 'Motor vehicles', 1)")
         db.Execute("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code) VALUES (1, 'CAR', 'Cars', 1)")
         For Each sItem As String In {"CAR-01", "CAR-02", "CAR-03"}
-            db.Execute("INSERT INTO M_AR_AssetItem (CompanyID, Code, Description, Fin_AR_SubCategory_Code, TypeOfFinancingCode) VALUES (1, @p0, @p1, 1, 'FINTYPE1')", sItem, "Car " & sItem)
+            db.Execute("INSERT INTO M_AR_AssetItem (CompanyID, Code, Description, Fin_AR_SubCategory_Code, TypeOfFinancingCode) VALUES (1, @p0, @p1, 1, 'FINTYPE2')", sItem, "Car " & sItem)
         Next
         ' CAR-01 has a capital allowance item: it is in use.
         db.Execute("INSERT INTO M_AR_RateOfCapitalAllowance (CompanyID, Code, Description, InitialAllowanceRate, AnnualAllowanceRate) VALUES (1, 'MV', 'Motor vehicles', 20, 20)")
@@ -143,7 +143,7 @@ Public Class NewScreenTests
 
     <Fact>
     Public Sub BatchDeleteCAItem_DeletesTheTickedItemsAndRefusesTheOneInUse()
-        db.Execute("INSERT INTO M_AR_AssetItem (CompanyID, Code, Description, TypeOfFinancingCode) VALUES (1, 'PC-01', 'Computer', 'FINTYPE1')")
+        db.Execute("INSERT INTO M_AR_AssetItem (CompanyID, Code, Description, TypeOfFinancingCode) VALUES (1, 'PC-01', 'Computer', 'FINTYPE2')")
         db.Execute("INSERT INTO M_AR_RateOfCapitalAllowance (CompanyID, Code, Description, InitialAllowanceRate, AnnualAllowanceRate) VALUES (1, 'IT', 'Computers', 20, 40)")
         Dim iItem As Integer = CInt(db.Query("SELECT Fin_AR_Item_Code FROM M_AR_AssetItem WHERE Code = 'PC-01'").Rows(0)(0))
         Dim iClass As Integer = CInt(db.Query("SELECT Fin_Class_Code FROM M_AR_RateOfCapitalAllowance WHERE Code = 'IT'").Rows(0)(0))

@@ -22,7 +22,7 @@ Public Class EquityComponentTests
 
     <Fact>
     Public Sub EquityComponentLiabilityFromCarryingAmountsAndTaxRates()
-        Dim intItem As Integer = db.AddItem("EQUIP", "FINTYPE1", 10, 1, 0)
+        Dim intItem As Integer = db.AddItem("EQUIP", "FINTYPE2", 10, 1, 0)
         db.Execute("INSERT INTO M_TaxRate (CompanyID, FiscalYear, AboveTaxRate) VALUES (@p0, @p1, 25)", AssetDatabase.CompanyID, AssetDatabase.FiscalYear)
         Using scr As Screen = OpenItem(New FinDefTax.Trx_AR_EquityComponent, "1", intItem, True)
             Assert.True(scr.Control("txtHACarryingAmount").Visible)

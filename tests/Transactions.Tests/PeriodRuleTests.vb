@@ -16,7 +16,7 @@ Public Class PeriodRuleTests
 
     <Fact>
     Public Sub ComputationRefusedDuringYearEndAndHistoricalAdjustmentOnlyInTheFirstOpenPeriod()
-        Dim intItem As Integer = db.AddItem("YE1", "FINTYPE1", 10, 2, 0)
+        Dim intItem As Integer = db.AddItem("YE1", "FINTYPE2", 10, 2, 0)
         db.Execute("UPDATE M_SystemSetting SET Fin_YearEnd = 1")
         Try
             Dim lstMessages As List(Of String) = ComputeDepreciation("5")
