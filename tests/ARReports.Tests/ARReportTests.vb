@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The entries the reports are checked against (company 1, years 2025 and 2026, monthly periods):
-''' - Lorry (asset A001, CA item C001, cash, depreciation 10%): bought December 2025 for 100,000 (qualifying
+''' - Lorry (asset A001, CA item C001, owned, depreciation 10%): bought December 2025 for 100,000 (qualifying
 '''   and residual expenditure 100,000; depreciation 10,000 in 2025 and 10,000 in December 2026); sold December
 '''   2026 for 70,000 at a tax written down value of 60,000 (100,000 less 2025's allowances 20,000 + 20,000).
 ''' - Van (asset A002, CA item C002, finance lease, depreciation 20%): bought June 2026 for 50,000, depreciation
@@ -16,7 +16,7 @@ Public Class EntriesFixture
     Inherits ReportDatabase
 
     Public Sub New()
-        Dim iLorry As Integer = Insert("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, DepreciationRatePercentage, TypeOfFinancingCode) VALUES (@p0, 1, 'A001', 'Lorry', 1, 10, 'FINTYPE1')", CompanyID)
+        Dim iLorry As Integer = Insert("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, DepreciationRatePercentage, TypeOfFinancingCode) VALUES (@p0, 1, 'A001', 'Lorry', 1, 10, 'FINTYPE2')", CompanyID)
         Dim iVan As Integer = Insert("INSERT INTO M_AR_AssetItem (CompanyID, Fin_AR_SubCategory_Code, Code, Description, Fin_AR_BizSource_Code, DepreciationRatePercentage, TypeOfFinancingCode) VALUES (@p0, 1, 'A002', 'Van', 1, 20, 'FINTYPE3')", CompanyID)
         Dim iCALorry As Integer = Insert("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, Fin_Class_Code) VALUES (@p0, 'C001', 'Lorry', @p1, 1)", CompanyID, iLorry)
         Dim iCAVan As Integer = Insert("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, Fin_Class_Code) VALUES (@p0, 'C002', 'Van', @p1, 1)", CompanyID, iVan)
@@ -27,7 +27,8 @@ Public Class EntriesFixture
         CAEntry(iCALorry, "2025", "12", 100000)
         CAEntry(iCAVan, "2026", "6", 50000)
 
-        Dim iDisposal As Integer = Insert("INSERT INTO Trx_AR_Disposal_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code, Fin_AR_CAItem_Code, Remarks, Clawback) VALUES (@p0, '2026', '12', @p1, @p2, 'Sold', 0)", CompanyID, iLorry, iCALorry)
+        ' The disposal screen saves a disposal of a CA item with the asset item code 0.
+        Dim iDisposal As Integer = Insert("INSERT INTO Trx_AR_Disposal_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code, Fin_AR_CAItem_Code, Remarks, Clawback) VALUES (@p0, '2026', '12', 0, @p1, 'Sold', 0)", CompanyID, iCALorry)
         Execute("INSERT INTO Trx_AR_Disposal_Detail (Fin_AR_Disposal_Code, DataType, DisposalProceed, Cost, AccumulatedDepreciation, TWDV, NotionAllowance, FLCreditor) VALUES (@p0, 'QUALIFYING', 70000, 100000, 20000, 60000, 0, 0), (@p0, 'NONQUALIFYING', 0, 0, 0, 0, 0, 0)", iDisposal)
 
         Dim iLease As Integer = Insert("INSERT INTO Trx_AR_FLEntry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code) VALUES (@p0, '2026', '6', @p1)", CompanyID, iVan)
@@ -46,13 +47,6 @@ Public Class EntriesFixture
         Dim iManufacturing As Integer = Insert("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'MFG', 'Manufacturing', 0)", CompanyID)
         Execute("INSERT INTO Trx_AR_TransferCA (CompanyID, FiscalYear, FiscalMonth, Fin_AR_From_BizSource_Code, Fin_AR_To_BizSource_Code, Amount, Remarks) VALUES (@p0, '2026', '12', 1, @p1, 2000, 'Group')", CompanyID, iManufacturing)
         Execute("INSERT INTO Trx_AR_PaymentCurrentTax (CompanyID, FiscalYear, FiscalMonth, Fin_AR_BizSource_Code, Remark, Amount) VALUES (@p0, '2026', '12', 1, 'Instalments', 30000)", CompanyID)
-    End Sub
-
-    ''' <summary>An asset register entry as the entry screen writes it: cost (CSR) and accumulated depreciation (AP), qualifying.</summary>
-    Private Sub AssetEntry(ByVal iItem As Integer, ByVal sYear As String, ByVal sMonth As String, ByVal dCost As Decimal, ByVal dDepreciation As Decimal)
-        Dim iEntry As Integer = Insert("INSERT INTO Trx_AR_Entry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code) VALUES (@p0, @p1, @p2, @p3)", CompanyID, sYear, sMonth, iItem)
-        Execute("INSERT INTO Trx_AR_Entry_Detail (Fin_AR_Entry_Code, DataType, CodeType, HistoricalAdjustment, Addition, AdjImpairment) VALUES (@p0, 'QUALIFYING', 'AP', 0, @p2, 0), (@p0, 'NONQUALIFYING', 'AP', 0, 0, 0), (@p0, 'QUALIFYING', 'CSR', 0, @p1, 0), (@p0, 'NONQUALIFYING', 'CSR', 0, 0, 0)",
-                iEntry, dCost, dDepreciation)
     End Sub
 
     ''' <summary>A capital allowance entry as the CA entry screen writes it: expenditure and residual, both the cost.</summary>

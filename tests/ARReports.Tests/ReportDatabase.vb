@@ -74,6 +74,13 @@ Public Class ReportDatabase
         Return CInt(Query(sSQL & " SELECT CAST(SCOPE_IDENTITY() AS int)", oValues).Rows(0)(0))
     End Function
 
+    ''' <summary>An asset register entry as the entry screen writes it: cost (CSR) and accumulated depreciation (AP), qualifying.</summary>
+    Public Sub AssetEntry(ByVal iItem As Integer, ByVal sYear As String, ByVal sMonth As String, ByVal dCost As Decimal, ByVal dDepreciation As Decimal)
+        Dim iEntry As Integer = Insert("INSERT INTO Trx_AR_Entry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code) VALUES (@p0, @p1, @p2, @p3)", CompanyID, sYear, sMonth, iItem)
+        Execute("INSERT INTO Trx_AR_Entry_Detail (Fin_AR_Entry_Code, DataType, CodeType, HistoricalAdjustment, Addition, AdjImpairment) VALUES (@p0, 'QUALIFYING', 'AP', 0, @p2, 0), (@p0, 'NONQUALIFYING', 'AP', 0, 0, 0), (@p0, 'QUALIFYING', 'CSR', 0, @p1, 0), (@p0, 'NONQUALIFYING', 'CSR', 0, 0, 0)",
+                iEntry, dCost, dDepreciation)
+    End Sub
+
     Public Overloads Sub Dispose() Implements IDisposable.Dispose
         MyBase.Dispose()
         If bytOldLicence Is Nothing Then
