@@ -87,6 +87,16 @@ Public Class ImportTests
         Assert.Equal(1, dtCA.Rows.Count)
         Assert.Equal("L2", CStr(dtCA.Rows(0)("Item")))
         Assert.Equal(1, Count("SELECT COUNT(*) FROM M_AR_MainCategory WHERE CompanyID = " & dbExcel.CompanyID & " AND Code = 'MACH'"))
+
+        ' Exported with its data, each item's type of financing is the number the import took it from: L2 (with its CA
+        ' item) 1, L1 2.
+        Dim sFolder As String = Path.Combine(dbExcel.Folder, "itemexport")
+        Directory.CreateDirectory(sFolder)
+        mwMessages.Run(Sub() blnImported = clsItem.gf_ExportTemplate(Location(sFolder), New DrateTix.FMerge_TextBox With {.Text = "Items"}, New CheckBox, "T_AR_Automation_ARItem", New CheckBox With {.Checked = True}))
+        Assert.True(blnImported, String.Join(" | ", mwMessages.Messages))
+        Dim lstExport As List(Of String()) = ExcelDatabase.Sheet(Path.Combine(sFolder, "Items.xls"), "AR_Item_Setup")
+        Dim iFinancing As Integer = Array.IndexOf(lstExport(0), "Type of Financing")
+        Assert.Equal({"L1 2", "L2 1"}, lstExport.Where(Function(r) r.Length > iFinancing AndAlso {"L1", "L2"}.Contains(r(6))).Select(Function(r) r(6) & " " & r(iFinancing)).ToArray)
     End Sub
 
     <Fact>
