@@ -51,6 +51,7 @@ Public Class T_AR_Automation_AREntry
 
     Private Sub T_AR_Automation_AREntry_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
+        Me.tabInfomation.SelectedTab = Me.tabpDetails
         Me.tabInfomation.TabPages.Remove(Me.tabpSummary)
         pclsTARAutomationAREntry.gf_IntializeForm(Me.txtYear, Me.cboPeriod, Me.lblPeriod)
         Me.chkIncludeData.Checked = False

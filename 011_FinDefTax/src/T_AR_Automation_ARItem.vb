@@ -19,6 +19,7 @@ Public Class T_AR_Automation_ARItem
 
     Private Sub T_AR_Automation_ARItem_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Only the details tab remains visible.
+        tabInfomation.SelectedTab = tabpDetails
         tabInfomation.TabPages.Remove(tabpSummary)
 
         rbtnImport.Checked = True

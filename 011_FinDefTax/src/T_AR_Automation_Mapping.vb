@@ -17,6 +17,7 @@ Public Class T_AR_Automation_Mapping
 
     Private Sub T_AR_Automation_Mapping_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Set defaults
+        tabInfomation.SelectedTab = tabpDetails
         tabInfomation.TabPages.Remove(tabpSummary)
         ' Setting Checked runs the shared radio handler, which switches to import mode and clears
         ' the fields. Those changes mark the form Dirty, so the next line has to come after it.

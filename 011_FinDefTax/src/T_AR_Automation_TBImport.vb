@@ -21,6 +21,7 @@ Public Class T_AR_Automation_TBImport
     End Sub
 
     Private Sub T_AR_Automation_TBImport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.tabInfomation.SelectedTab = Me.tabpDetails
         tabInfomation.TabPages.Remove(Me.tabpSummary)
 
         pclsTARAutomationAREntry.gf_IntializeForm(Me.txtYear, Me.cboPeriod, Me.lblPeriod)
