@@ -114,7 +114,9 @@ Public Class ScreenTests
             Dim lstItems As List(Of String()) = ExcelDatabase.Sheet(sExport, "AR_Item_Setup")
             Assert.Equal(sItemHeadings.Take(10).ToArray, lstItems(0).Take(10).ToArray)
             Assert.Equal({"L1", "L2", "L3"}, lstItems.Skip(1).Where(Function(r) r.Length > 6 AndAlso r(6).StartsWith("L")).Select(Function(r) r(6)).OrderBy(Function(s) s).ToArray)
-            Assert.Contains(lstItems, Function(r) r.Length > 9 AndAlso r(6) = "L2" AndAlso r(8) = "CA-L2" AndAlso r(4) = "LATHE")
+            Assert.Contains(lstItems, Function(r) r.Length > 22 AndAlso r(6) = "L2" AndAlso r(8) = "CA-L2" AndAlso r(4) = "LATHE" AndAlso r(22) = "1")
+            ' The type of financing as the import reads it: 1 hire purchase (with its CA item), 2 finance lease.
+            Assert.Contains(lstItems, Function(r) r.Length > 22 AndAlso r(6) = "L1" AndAlso r(22) = "2")
         End Using
     End Sub
 

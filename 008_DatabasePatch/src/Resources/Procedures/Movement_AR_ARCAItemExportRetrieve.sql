@@ -10,9 +10,8 @@ SELECT T.Code AS AssetTypeCode, T.Description AS AssetType, M.Code AS MainCatCod
     CAST(ISNULL(I.DepreciationRatePercentage, 0) AS decimal(22, 7)) AS DepreciationRate,
     CAST(ISNULL(I.DepreciationRateNumerator, 0) AS decimal(22, 7)) AS Numerator,
     CAST(ISNULL(I.DepreciationRateDenominator, 0) AS decimal(22, 7)) AS Denominator,
-    -- The sheet gives the type of financing as its number (FINTYPE1 or 1: 1, and so on).
-    CASE WHEN I.TypeOfFinancingCode IN ('1', '2', '3', 'FINTYPE1', 'FINTYPE2', 'FINTYPE3')
-        THEN CAST(RIGHT(I.TypeOfFinancingCode, 1) AS decimal(22, 7)) END AS TypeofFinancing,
+    -- The sheet's type of financing as the import reads it back: 1 hire purchase (FINTYPE2), 2 finance lease (FINTYPE3).
+    CAST(CASE I.TypeOfFinancingCode WHEN 'FINTYPE2' THEN 1 WHEN 'FINTYPE3' THEN 2 END AS decimal(22, 7)) AS TypeofFinancing,
     CAST(ISNULL(I.ThresholdAmount, 0) AS decimal(22, 7)) AS ThresholdAmount,
     CASE WHEN I.UseThreshold = 1 THEN 'Y' ELSE '' END AS UseThreshold,
     CASE WHEN I.RestrictCarryForward = 1 THEN 'Y' ELSE '' END AS RestrictCarryForward,
