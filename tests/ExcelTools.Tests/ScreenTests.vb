@@ -253,21 +253,15 @@ Public Class ScreenTests
         Using scr As New Screen(New FinDefTax.T_AR_Automation_TBImport)
             Assert.True(scr.Control("tabpDetails").Visible)
             scr.Pick("cboPeriod", "2", "FiscalMonth")
-            scr.Type("txtDefaultLoc", sPath)
-            Dim sMessages As String = Process(scr)
+            Assert.Equal("Please assign chart of account mapping", RefusedAt(scr, sPath, "'TB'!A4"))
             Dim lstMissing As List(Of String()) = ExcelDatabase.Sheet(sPath, "Missing_COA")
-            Assert.True(lstMissing IsNot Nothing, sMessages)
             Assert.Contains(lstMissing, Function(r) r.Length >= 2 AndAlso r(0) = "9999" AndAlso r(1) = "Suspense")
             Assert.DoesNotContain(lstMissing, Function(r) r.Length >= 1 AndAlso r(0) = "2000")
-            Dim lstErrors As List(Of String()) = ExcelDatabase.Sheet(sPath, "ErrorList")
-            Assert.Equal(2, lstErrors.Count)
-            Assert.Contains("'TB'!A4", lstErrors(1)(1))
-            Assert.Equal("Please assign chart of account mapping", lstErrors(1)(2))
             Assert.Equal(0, Count("SELECT COUNT(*) FROM Trx_AR_TBImport WHERE CompanyID = " & dbExcel.CompanyID))
 
             ' The suspense row taken out, the period's balances are saved.
             Mend(sPath, "TB", Sub(ws) ws.RemoveRow(ws.GetRow(3)))
-            sMessages = Process(scr)
+            Dim sMessages As String = Process(scr)
             Dim dtTB As DataTable = dbExcel.Database.Query("SELECT TBCode, FiscalMonth, Debit, Credit FROM Trx_AR_TBImport WHERE CompanyID = " & dbExcel.CompanyID & " ORDER BY TBCode")
             Assert.True({"2000 2 0 1500", "4000 2 1500 0"}.SequenceEqual(dtTB.Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0} {1} {2:0} {3:0}", r.ItemArray))), sMessages)
         End Using
