@@ -8,6 +8,7 @@ Partial Public Class clsImport
 
     Dim dtMARAssetType As DataTable
     Dim dtMARMainCategory As DataTable
+    Dim dKeys As New Dictionary(Of String, Dictionary(Of String, Object))
 
 #Region "Data Import"
     Private Function ImportData(ByRef inForm As T_Import, ByVal ldataset As DataSet, ByRef bCreateCo As Boolean) As Boolean
@@ -21,6 +22,7 @@ Partial Public Class clsImport
         sDatePattern = dtCurInfo.ShortDatePattern
 
         ImportData = True
+        dKeys.Clear()
 
         gs_UpdateM_SystemSetting(True)
         Try
@@ -504,6 +506,11 @@ Partial Public Class clsImport
                         Dim lColumnCounter As Integer
                         For lTableCounter = 0 To ldataset.Tables.Count - 1
                             If ldataset.Tables(lTableCounter).TableName = lrsGs.Tables(0).Rows(li_maxTable).Item("Fin_TableName") Then
+                                If bCreateCo Then
+                                    ' A new company: the identity tables' rows (their key the first column) take new keys, which the later rows follow.
+                                    pf_InsertRows(ldataset.Tables(lTableCounter), IIf(lrsGs.Tables(0).Rows(li_maxTable).Item("Fin_Identity"), ldataset.Tables(lTableCounter).Columns(0).ColumnName, ""), lrsGs.Tables(0).Rows(li_maxTable).Item("Fin_Identity"))
+                                    Exit For
+                                End If
                                 For lRowCount = 0 To ldataset.Tables(lTableCounter).Rows.Count - 1
 
                                     lstrSql = ""
@@ -776,12 +783,17 @@ Exit_output:
     ''' <summary>
     ''' Inserts each row of the table into the table of the same name under gCompanyID, the values
     ''' as parameters, leaving out sIdentity (the table's identity column, which takes a new
-    ''' value). bReturnIdentity gives the new identity of the last row.
+    ''' value). bReturnIdentity gives the new identity of the last row and keeps each row's new key
+    ''' in dKeys, which the columns of that name (From/ToSubCategoryID are SubCategoryIDs) of the
+    ''' rows inserted later take instead of the backup's key.
     ''' </summary>
     Private Function pf_InsertRows(ByVal dtbl As DataTable, ByVal sIdentity As String, ByVal bReturnIdentity As Boolean) As Object
         Dim sColumns As String = ""
         Dim sValues As String = ""
         Dim oIdentity As Object = Nothing
+        Dim sKey As String
+
+        If bReturnIdentity Then dKeys(sIdentity) = New Dictionary(Of String, Object)
 
         For Each dc As DataColumn In dtbl.Columns
             If dc.ColumnName <> sIdentity Then
@@ -798,10 +810,12 @@ Exit_output:
                         If dc.ColumnName = "CompanyID" Then
                             cmd.Parameters.AddWithValue("@p" & dc.Ordinal, gCompanyID)
                         ElseIf dc.ColumnName <> sIdentity Then
-                            cmd.Parameters.AddWithValue("@p" & dc.Ordinal, dr(dc))
+                            sKey = System.Text.RegularExpressions.Regex.Replace(dc.ColumnName, "^(From|To)(?=SubCategoryID$)", "")
+                            cmd.Parameters.AddWithValue("@p" & dc.Ordinal, If(dKeys.ContainsKey(sKey) AndAlso dKeys(sKey).ContainsKey(dr(dc).ToString), dKeys(sKey)(dr(dc).ToString), dr(dc)))
                         End If
                     Next
                     oIdentity = cmd.ExecuteScalar()
+                    If bReturnIdentity Then dKeys(sIdentity)(dr(sIdentity).ToString) = oIdentity
                 End Using
             Next
         End Using

@@ -50,7 +50,11 @@ Public Class BackupRestoreTests
         "INNER JOIN M_AR_MainCategory M ON M.Fin_AR_MainCategory_Code = S.Fin_AR_MainCategory_Code INNER JOIN M_AR_BizSource B ON B.Fin_AR_BizSource_Code = I.Fin_AR_BizSource_Code " & _
         "WHERE I.CompanyID = @CompanyID AND S.CompanyID = @CompanyID AND M.CompanyID = @CompanyID AND B.CompanyID = @CompanyID ORDER BY I.Code", _
         "SELECT E.FiscalMonth, I.Code, D.DataType, D.Addition FROM Trx_AR_Entry_Main E INNER JOIN Trx_AR_Entry_Detail D ON D.Fin_AR_Entry_Code = E.Fin_AR_Entry_Code INNER JOIN M_AR_AssetItem I ON I.Fin_AR_Item_Code = E.Fin_AR_Item_Code WHERE E.CompanyID = @CompanyID AND I.CompanyID = @CompanyID", _
-        "SELECT FiscalYear, Amount FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID"}
+        "SELECT FiscalYear, Amount FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @CompanyID", _
+        "SELECT A.Description, N.Amount FROM Trx_NonDeductableExpensesPD N INNER JOIN M_AccCode A ON A.AccCode = N.AccCode WHERE N.CompanyID = @CompanyID AND A.CompanyID = @CompanyID", _
+        "SELECT M.Description, S.Description, B.Description, D.DisposalProceed FROM Trx_BalanceAllowanceCharges_Details D INNER JOIN Trx_BalanceAllowanceCharges_Main B ON B.TrxID = D.TrxID " & _
+        "INNER JOIN M_SubCategory S ON S.SubCategoryID = B.SubCategoryID AND S.SubCategoryID = D.SubCategoryID INNER JOIN M_MainCategory M ON M.CategoryID = S.CategoryID " & _
+        "WHERE D.CompanyID = @CompanyID AND B.CompanyID = @CompanyID AND S.CompanyID = @CompanyID AND M.CompanyID = @CompanyID"}
 
     Private Function Rows(ByVal sSQL As String, ByVal sCompanyID As String) As String()
         Return dbTools.Database.Query(sSQL.Replace("@CompanyID", sCompanyID)).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(o) Convert.ToString(o)))).ToArray
@@ -61,6 +65,14 @@ Public Class BackupRestoreTests
         ' An addition to the first car in March.
         dbTools.Database.Query("INSERT INTO Trx_AR_Entry_Main (CompanyID, FiscalYear, FiscalMonth, Fin_AR_Item_Code) SELECT CompanyID, '2026', '3', Fin_AR_Item_Code FROM M_AR_AssetItem WHERE Code = 'CAR01' AND CompanyID = " & dbTools.CompanyID)
         dbTools.Database.Query("INSERT INTO Trx_AR_Entry_Detail (Fin_AR_Entry_Code, DataType, CodeType, HistoricalAdjustment, Addition, AdjImpairment) SELECT MAX(Fin_AR_Entry_Code), 'Cost', 'Q', 0, 5000, 0 FROM Trx_AR_Entry_Main")
+        ' Old-generation rows under identity keys, and the rows that refer to them: the source company keeps these keys.
+        dbTools.Database.Query("INSERT INTO M_AccCode (CompanyID, Description, GroupType) VALUES (" & dbTools.CompanyID & ", 'Entertainment', 'PD')")
+        dbTools.Database.Query("INSERT INTO Trx_NonDeductableExpensesPD (CompanyID, FiscalYear, FiscalMonth, AccCode, Amount) SELECT CompanyID, '2026', '3', MAX(AccCode), 700 FROM M_AccCode WHERE CompanyID = " & dbTools.CompanyID & " GROUP BY CompanyID")
+        dbTools.Database.Query("INSERT INTO M_MainCategory (CompanyID, Description) VALUES (" & dbTools.CompanyID & ", 'Plant')")
+        dbTools.Database.Query("INSERT INTO M_SubCategory (CompanyID, CategoryID, Description) SELECT CompanyID, MAX(CategoryID), 'Lathes' FROM M_MainCategory WHERE CompanyID = " & dbTools.CompanyID & " GROUP BY CompanyID")
+        dbTools.Database.Query("INSERT INTO Trx_BalanceAllowanceCharges_Main (CompanyID, SubCategoryID, Description) SELECT CompanyID, MAX(SubCategoryID), 'Lathe 1' FROM M_SubCategory WHERE CompanyID = " & dbTools.CompanyID & " GROUP BY CompanyID")
+        dbTools.Database.Query("INSERT INTO Trx_BalanceAllowanceCharges_Details (TrxID, CompanyID, SubCategoryID, FiscalYear, FiscalMonth, DataType, DisposalProceed) " & _
+                               "SELECT TrxID, CompanyID, SubCategoryID, '2026', '3', 'QUALIFYING', 900 FROM Trx_BalanceAllowanceCharges_Main WHERE CompanyID = " & dbTools.CompanyID)
         Dim sFile As String = Backup("")
         Assert.StartsWith("Tools Co-2026-", Path.GetFileName(sFile))
 
