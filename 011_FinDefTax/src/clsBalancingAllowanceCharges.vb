@@ -1484,7 +1484,7 @@ Public Class clsBalancingAllowanceCharges
     ''' Returns the Description for the given TrxID and period, used as the old value in the audit
     ''' trail. It returns "" when there is no row or any error.
     ''' </summary>
-    Private Overloads Function gf_RetrieveRecord(ByRef sFinCode As String, ByRef sFiscalMonth As String) As String
+    Private Overloads Function gf_RetrieveRecord(ByVal sFinCode As String, ByVal sFiscalMonth As String) As String
         Dim sSQL As String
         Dim DS As DataSet
         Try

@@ -92,6 +92,49 @@ Public Class OldScreensTests
         Assert.Equal({400D, 1000D}, dtMovement.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("Disposal"))).ToArray)
     End Sub
 
+    ''' <summary>The disposal of a lathe in March sold for the proceeds, entered on its tab and saved.</summary>
+    Private Shared Sub SaveLathe(ByVal scr As Screen, ByVal sProceeds As String)
+        scr.Run(Sub() CType(scr.Control("tabBalanceAllowanceCharges"), TabControl).SelectedIndex = 1)
+        scr.Run(Sub() CType(scr.Control("cmbCatOfAsset"), ComboBox).SelectedIndex = 0)
+        scr.Run(Sub() CType(scr.Control("cmbPeriod"), ComboBox).SelectedValue = "3")
+        scr.Type("cmbItemDesc", "Lathe")
+        scr.Type("txtQualiCost", "1000")
+        scr.Type("txtQualiAccDepreciation", "400")
+        scr.Type("txtQualiNotional", "0")
+        scr.Type("txtQualiTWDV", "600")
+        scr.Type("txtQualiDisposal", sProceeds)
+        scr.Press("txtQualiAccDepreciation_Validated")
+        Click(scr, "tsBalAllChanges", "SaveToolStripButton")
+    End Sub
+
+    <Fact>
+    Public Sub Disposal_EditedThenDeleted_TheDatabaseAgrees()
+        Using scr As New Screen(New FinDefTax.Trx_BalancingAllowanceCharges)
+            SaveLathe(scr, "900")
+            ' Saved again for the same sub-category, period and item: the record is updated.
+            SaveLathe(scr, "800")
+            Assert.Empty(scr.Messages)
+            Dim dtDetail As DataTable = dbOld.Query("SELECT SubCategoryID, DisposalProceed FROM Trx_BalanceAllowanceCharges_Details WHERE DataType = 'QUALIFYING'")
+            Assert.Equal(800D, CDec(Assert.Single(dtDetail.Rows.Cast(Of DataRow))("DisposalProceed")))
+            Assert.Equal(1, CInt(dtDetail.Rows(0)("SubCategoryID")))
+
+            ' The toolbar's Delete (after its Yes) through the form's controller, the record chosen on its tab.
+            Dim frmDisposal As FinDefTax.Trx_BalancingAllowanceCharges = CType(scr.Form, FinDefTax.Trx_BalancingAllowanceCharges)
+            scr.Run(Sub() CType(scr.Control("tabBalanceAllowanceCharges"), TabControl).SelectedIndex = 1)
+            scr.Run(Sub() CType(scr.Control("cmbCatOfAsset"), ComboBox).SelectedIndex = 0)
+            scr.Run(Sub() CType(scr.Control("cmbPeriod"), ComboBox).SelectedValue = "3")
+            scr.Type("cmbItemDesc", "Lathe")
+            Dim cmbPeriod As ComboBox = CType(scr.Control("cmbPeriod"), ComboBox)
+            Dim clsDisposal As New FinDefTax.clsBalancingAllowanceCharges
+            scr.Run(Sub()
+                        clsDisposal.CheckTransIDSelectPeriod(frmDisposal, CType(scr.Control("cmbCatOfAsset"), ComboBox).SelectedValue, cmbPeriod.Text, "Lathe")
+                        clsDisposal.gf_DeleteRecord(frmDisposal, "1", CInt(clsDisposal.sTrxID), cmbPeriod.SelectedValue, frmDisposal.Name)
+                    End Sub)
+            Assert.Empty(scr.Messages)
+        End Using
+        Assert.Equal(0, dbOld.Query("SELECT TrxID FROM Trx_BalanceAllowanceCharges_Details UNION ALL SELECT TrxID FROM Trx_BalanceAllowanceCharges_Main").Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub QualifyingAndNon_DepreciationAtTheSubCategoryPercentage_SpreadOverThePeriods()
         Using scr As New Screen(New FinDefTax.M_QualifyingAndNon)
