@@ -15,7 +15,7 @@ Public Class M_CompanySelection
     Private sLoginId As String
     Private sForm As New mdiMain
 
-    Private menu As New M_Menu
+    Private menu As M_Menu = mdiMain.M_Menu
     Private pclsMenu As New clsMenu
     Private pclsLogin As New clsLogin
 
@@ -49,8 +49,8 @@ Public Class M_CompanySelection
                     pclsCompanySelection.gf_RetrieveRecord(Me, sCompanyID)
                     Me.Close()
 
-                    ' The same menu instance is reused for each company opened, so old tabs are
-                    ' cleared before CreateMenu rebuilds them.
+                    ' The main window's one menu window is reused for each company opened, so old
+                    ' tabs are cleared before CreateMenu rebuilds them.
                     menu.TabMenu.TabPages.Clear()
                     ShowForm(menu, mdiMain)
 

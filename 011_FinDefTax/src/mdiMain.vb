@@ -216,6 +216,14 @@ Public Class mdiMain
         plntab.Visible = StatusBarToolStripMenuItem.Checked 'Update Status Bar
     End Sub
 
+    Private Sub SideBarToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SideBarToolStripMenuItem.Click
+        '****************************************
+        'Purpose: This event handles the click event of Side Bar menu item under the View Menu of the Main form.
+        'Returns : none
+        '****************************************
+        M_Menu.Visible = SideBarToolStripMenuItem.Checked AndAlso M_Menu.MdiParent Is Me 'Update Side Bar (the menu window, once a company is open)
+    End Sub
+
     Private Sub CascadeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CascadeToolStripMenuItem.Click
         '****************************************
         'Purpose: This event handles the click event of Cascade menu item under the Windows Menu of the Main form.

@@ -1,12 +1,13 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
 ''' The rules of the start chain through the program's own classes on a copy of the base database: the
 ''' network seat count, the version check in network mode, the companies a user may open, and the
-''' company that opening one makes current.
+''' company that opening one makes current, with the main window's one menu window.
 ''' </summary>
 Public Class StartChainTests
     Implements IDisposable
@@ -138,6 +139,44 @@ Public Class StartChainTests
         Assert.Equal(6.0, CDbl(BaseDatabase.ProgramGlobal("gDepValue2")))
         Assert.Equal(2, FinDefTax.clsData.UserGroupId)
         Assert.Equal(CInt(sCompanyID), CInt(dbBase.Query("SELECT CompanyID FROM M_SystemNetwork WHERE LogInKey = 'THIS-PC'").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub OpeningACompany_ShowsTheMainWindowsOneMenu_WhichHomeKeepsAndSideBarHidesAndShows()
+        AddCompany("Alpha", 2)
+        BaseDatabase.ProgramGlobal("gLoginId") = "2"
+        BaseDatabase.ProgramGlobal("gActivationKey") = "THIS-PC"
+        dbBase.Query("INSERT INTO M_SystemNetwork (LogInKey, LoginId, CompanyID) VALUES ('THIS-PC', 2, 0)")
+        ' The program's main window (mdiMain's default instance in My.Forms) with its Home tab, made and not
+        ' shown, so its start-up (log-in) does not run; its children then stay out of the message watch.
+        Dim oForms As Object = GetType(FinDefTax.clsLogin).Assembly.GetType("FinDefTax.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Dim frmMain As FinDefTax.mdiMain = CType(oForms.GetType.GetProperty("mdiMain").GetValue(oForms), FinDefTax.mdiMain)
+        frmMain.AddPanel("Home", "Home")
+        Dim mwMessages As New MessageWatch(frmMain)
+        Dim miClick As MethodInfo = GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic)
+
+        ' Open on the company's row of the company selection.
+        Dim frmSelection As New FinDefTax.M_CompanySelection
+        Dim mwSelection As New MessageWatch(frmSelection)
+        mwSelection.Run(Sub()
+                            frmSelection.Show()
+                            Dim dgCompanies As DataGridView = CType(frmSelection.Controls.Find("dgCoSelection", True)(0), DataGridView)
+                            dgCompanies.CurrentCell = dgCompanies.Rows(0).Cells(4)
+                            GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dgCompanies, {New DataGridViewCellEventArgs(4, 0)})
+                        End Sub)
+        Assert.Same(frmMain.M_Menu, frmMain.MdiChildren.Single(Function(f) TypeOf f Is FinDefTax.M_Menu))
+        mwMessages.Run(Sub() miClick.Invoke(frmMain.Controls.Find("Home", True)(0), {EventArgs.Empty}))
+        Assert.Same(frmMain.M_Menu, frmMain.MdiChildren.Single(Function(f) TypeOf f Is FinDefTax.M_Menu))
+
+        ' View -> Side Bar, on the main window shown (without its start-up).
+        GetType(Form).GetEvent("Load").RemoveEventHandler(frmMain, [Delegate].CreateDelegate(GetType(EventHandler), frmMain, "mdiMain_Load"))
+        frmMain.Show()
+        Dim miSideBar As ToolStripMenuItem = CType(CType(CType(frmMain.Controls.Find("MenuStrip", True)(0), MenuStrip).Items("ViewMenu"), ToolStripMenuItem).DropDownItems("SideBarToolStripMenuItem"), ToolStripMenuItem)
+        miSideBar.PerformClick()
+        Assert.False(frmMain.M_Menu.Visible)
+        miSideBar.PerformClick()
+        Assert.True(frmMain.M_Menu.Visible)
+        frmMain.Hide()
     End Sub
 
     <Fact>
