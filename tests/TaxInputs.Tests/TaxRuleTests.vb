@@ -4,7 +4,7 @@ Imports Xunit
 ''' The figures the screens compute from what was entered on the others: allowances and losses used
 ''' only as far as there is income for them, the current tax provision with the under/over provision
 ''' and payments entered, and the exempt share of pioneer income. Business source 2, one period each; business source 1 and the
-''' system source Combine (3) in periods 1 to 3.
+''' system source Combine (3) in periods 1 to 3; the current tax of period 9 on a business source of its own (4).
 ''' </summary>
 Public Class TaxRuleTests
     Implements IClassFixture(Of TaxDatabaseFixture)
@@ -82,31 +82,32 @@ Public Class TaxRuleTests
 
     <Fact>
     Public Sub CurrentTax_ProvisionUnderOverProvisionAndPaymentsMakeTheBalance()
-        ' Period 9: profit 600,000 taxed 20% on the first 500,000 and 25% above; 3,000 under
-        ' provided; 50,000 paid.
-        EnterProfit("9", "600000")
+        ' Period 9 of a business source of its own (4; the provision is the year to date's tax charge less the
+        ' earlier periods'): profit 600,000 taxed 20% on the first 500,000 and 25% above; 3,000 under provided; 50,000 paid.
+        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (1, 'SER', 'Services', 0)")
+        EnterProfit("9", "600000", "4")
         Using scr As New Screen(New FinDefTax.Trx_AR_UnderOverProvCurrentTax)
-            Choose(scr, "9", "2")
+            Choose(scr, "9", "4")
             Fill(scr, "txtAmount", "3000", "txtRemarks", "prior year assessment")
             SaveNew(scr)
         End Using
         Using scr As New Screen(New FinDefTax.Trx_AR_PaymentCurrentTax)
-            Choose(scr, "9", "2")
+            Choose(scr, "9", "4")
             Fill(scr, "txtAmount", "50000", "txtRemarks", "instalments")
             SaveNew(scr)
         End Using
         Using scr As New Screen(New FinDefTax.Trx_AR_CurrentTax_LiabilitiesAsset_Open)
-            Choose(scr, "9", "2")
+            Choose(scr, "9", "4")
             Fill(scr, "txtHistAdj", "1000")
             Assert.Equal(125000D, scr.Amount("txtCurrentYrProvision"))
             Assert.Equal(3000D, scr.Amount("txtUnderProvision"))
             Assert.Equal(-50000D, scr.Amount("txtPaymentRecovery"))
-            ' Brought forward: what the other tests of this class entered for earlier periods of the source.
+            ' Brought forward: nothing entered for earlier periods of the source.
             Dim decBF As Decimal = scr.Amount("txtBF")
             Assert.Equal(decBF + 1000D + 125000D + 3000D - 50000D, scr.Amount("txtBalCF"))
             SaveNew(scr)
             ' Period 10 brings forward period 9's balance carried forward.
-            Choose(scr, "10", "2")
+            Choose(scr, "10", "4")
             Assert.Equal(decBF + 1000D + 125000D + 3000D - 50000D, scr.Amount("txtBF"))
             Assert.Equal(0D, scr.Amount("txtCurrentYrProvision"))
         End Using
@@ -145,7 +146,7 @@ Public Class TaxRuleTests
     End Sub
 
     <Fact>
-    Public Sub ComputationOfChargeableIncome_TakesTheLossesAndTheNonBusinessIncomeAsTheirScreensShowThem()
+    Public Sub ComputationOfChargeableIncomeAndCurrentTax_TakeTheLossesAndTheNonBusinessIncomeAsTheirScreensShowThem()
         ' Period 1: losses of 300,000 brought in, 20,000 of them forfeited (the Business Losses screen stands on
         ' Combine); profit 500,000 of business source 1; non-business income 40,000, 5,000 of it still receivable.
         Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
@@ -177,26 +178,28 @@ Public Class TaxRuleTests
         ' 460,000 - 280,000 + 35,000 = 215,000, taxed at 20%: 43,000.
         Assert.Equal(215000D, fnLine("Chargeable income", "Total"))
         Assert.Equal(43000D, fnLine("Tax charge for the year", "Total"))
-    End Sub
 
-    <Fact>
-    Public Sub CurrentTaxAndBusinessLosses_OnTheSystemSourceTakeEverySource()
-        ' Business source 1: a loss of 30,000 in period 2, a profit of 100,000 in period 3; 5,000 of tax paid in
-        ' period 3 (the payment screen stands on Combine too).
-        EnterProfit("2", "-30000", "1")
-        EnterProfit("3", "100000", "1")
+        ' The Current Tax Liabilities/(Assets) screen (on Combine, every source) provides that same tax charge, not
+        ' 20% of the 500,000 profit; with 20,000 paid in the period and nothing brought forward to the first
+        ' period, 43,000 - 20,000 = 23,000 is carried forward.
         Using scr As New Screen(New FinDefTax.Trx_AR_PaymentCurrentTax)
-            Choose(scr, "3", "3")
-            Fill(scr, "txtAmount", "5000", "txtRemarks", "instalment")
+            Choose(scr, "1", "3")
+            Fill(scr, "txtAmount", "20000", "txtRemarks", "instalment")
             SaveNew(scr)
         End Using
         Using scr As New Screen(New FinDefTax.Trx_AR_CurrentTax_LiabilitiesAsset_Open)
-            Choose(scr, "3", "3")
-            ' 20% of 100,000.
-            Assert.Equal(20000D, scr.Amount("txtCurrentYrProvision"))
-            Assert.Equal(-5000D, scr.Amount("txtPaymentRecovery"))
-            Assert.Equal(scr.Amount("txtBF") + 20000D - 5000D, scr.Amount("txtBalCF"))
+            Choose(scr, "1", "3")
+            Assert.Equal(43000D, scr.Amount("txtCurrentYrProvision"))
+            Assert.Equal(-20000D, scr.Amount("txtPaymentRecovery"))
+            Assert.Equal(23000D, scr.Amount("txtBalCF"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub BusinessLosses_OnTheSystemSourceTakeEverySource()
+        ' Business source 1: a loss of 30,000 in period 2, a profit of 100,000 in period 3.
+        EnterProfit("2", "-30000", "1")
+        EnterProfit("3", "100000", "1")
         ' Period 2's loss is brought forward to period 3 and set off in full against its income.
         Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
             Choose(scr, "3", "3")

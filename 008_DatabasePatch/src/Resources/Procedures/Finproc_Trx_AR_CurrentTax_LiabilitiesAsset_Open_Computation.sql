@@ -14,8 +14,7 @@ ALTER PROCEDURE Finproc_Trx_AR_CurrentTax_LiabilitiesAsset_Open_Computation
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
-    DECLARE @CA numeric(22, 7), @Incentive numeric(22, 7), @Chargeable numeric(22, 7), @Band numeric(22, 7), @BandRate numeric(22, 7), @AboveRate numeric(22, 7)
+    DECLARE @CompanyID int, @Tax numeric(22, 7), @YearTax numeric(22, 7), @YearOf nvarchar(20)
     DECLARE @Open numeric(22, 7), @Y nvarchar(20), @M nvarchar(20), @NextY nvarchar(20), @NextM nvarchar(20), @Last int
     SET @CompanyID = CAST(@sCompanyID AS int)
     -- The screen stands on the system source (Combine), under which no entry is made: it and 0 take every source.
@@ -46,38 +45,12 @@ BEGIN
             SET @M = @NextM
         END
 
-        -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
-        -- deductions / non-taxable income and the non-business income taken out of it.
-        SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SET @AdjIncome = @PL + @NDE - @DD - @NBI
-        -- Chargeable income: statutory income after capital allowances and the incentives utilised, and non-business income.
-        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_IndustrialAdjustmentAllowance WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SET @Chargeable = @AdjIncome - @CA - @Incentive
-        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_InvestmentTaxAllowance WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SET @Chargeable = @Chargeable - @Incentive
-        SELECT @Incentive = ISNULL(SUM(Utilised), 0) FROM Trx_AR_ReinvestmentAllowance WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SET @Chargeable = @Chargeable - @Incentive
-        IF @Chargeable < 0
-            SET @Chargeable = 0.0
-        SET @Chargeable = @Chargeable + @NBI
-        -- Tax on it at the year's rates: the first band at its rate, the rest at the rate above it.
-        SET @Band = NULL
-        SELECT @Band = ISNULL(ToChargeableIncome, 0), @BandRate = ISNULL(FromTaxRate, 0), @AboveRate = ISNULL(AboveTaxRate, 0)
-          FROM M_TaxRate WHERE CompanyID = @CompanyID AND FiscalYear = @Y
-        IF @Band IS NULL
-        BEGIN
-            SET @Band = 0.0
-            SET @BandRate = 0.0
-            SET @AboveRate = 0.0
-        END
-        IF @Chargeable <= @Band
-            SET @nCurrentProvision = @Chargeable * @BandRate / 100.0
-        ELSE
-            SET @nCurrentProvision = @Band * @BandRate / 100.0 + (@Chargeable - @Band) * @AboveRate / 100.0
+        -- The provision: the tax charge of the computation of chargeable income (as the reports take it), year
+        -- to date, less what the year's earlier periods provided.
+        EXEC Finproc_Rpt_AR_ComputationIncome @Y, @M, @sCompanyID, @Fin_AR_BizSource_Code, 0, @TaxCharge = @Tax OUTPUT
+        SET @nCurrentProvision = @Tax - CASE WHEN @Y = @YearOf THEN @YearTax ELSE 0.0 END
+        SET @YearOf = @Y
+        SET @YearTax = @Tax
         -- No AR table holds tax deducted at source: nothing is set against the liability for it.
         SET @nTaxAtSource = 0.0
         -- Payments reduce the liability, recoveries (negative payments) raise it.
