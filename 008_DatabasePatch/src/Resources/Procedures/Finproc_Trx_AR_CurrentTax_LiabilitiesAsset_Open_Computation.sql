@@ -46,11 +46,17 @@ BEGIN
         END
 
         -- The provision: the tax charge of the computation of chargeable income (as the reports take it), year
-        -- to date, less what the year's earlier periods provided.
-        EXEC Finproc_Rpt_AR_ComputationIncome @Y, @M, @sCompanyID, @Fin_AR_BizSource_Code, 0, @TaxCharge = @Tax OUTPUT
-        SET @nCurrentProvision = @Tax - CASE WHEN @Y = @YearOf THEN @YearTax ELSE 0.0 END
-        SET @YearOf = @Y
-        SET @YearTax = @Tax
+        -- to date, less what the year's earlier periods provided. An earlier period with another of its year after
+        -- it, before the period asked for, leaves its share to that one (the balance brought forward is the same).
+        SET @nCurrentProvision = 0.0
+        IF @Last = 1 OR NOT EXISTS (SELECT 1 FROM M_Period WHERE CompanyID = @CompanyID AND FiscalYear = @Y AND CAST(FiscalMonth AS int) > CAST(@M AS int)
+                                    AND (FiscalYear <> @sYear OR CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+        BEGIN
+            EXEC Finproc_Rpt_AR_ComputationIncome @Y, @M, @sCompanyID, @Fin_AR_BizSource_Code, 0, @TaxCharge = @Tax OUTPUT
+            SET @nCurrentProvision = @Tax - CASE WHEN @Y = @YearOf THEN @YearTax ELSE 0.0 END
+            SET @YearOf = @Y
+            SET @YearTax = @Tax
+        END
         -- No AR table holds tax deducted at source: nothing is set against the liability for it.
         SET @nTaxAtSource = 0.0
         -- Payments reduce the liability, recoveries (negative payments) raise it.
