@@ -310,7 +310,8 @@ Public Class clsMenu
 
     ''' <summary>
     ''' Opens the focused item. The W_WorkFlow code launches the asset wizard as a modal dialog; any
-    ''' other code goes through ShowForm, with a panel as the fallback when no file path comes back.
+    ''' other code goes through ShowForm (as the screen ScreenOf names), with a panel as the fallback when no
+    ''' file path comes back.
     ''' </summary>
     Public Sub Lv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
@@ -341,15 +342,50 @@ Public Class clsMenu
                     .ShowDialog()
                 End With
             Else
-                pclsMain.ShowForm(lvItem.SubItems(1).Text, mdiMain, lvItem.SubItems(0).Text, strFilePath, My.Forms.M_Menu)
+                Dim sScreen As String = ScreenOf(lvItem.SubItems(1).Text)
+                pclsMain.ShowForm(sScreen, mdiMain, lvItem.SubItems(0).Text, strFilePath, My.Forms.M_Menu)
 
                 If strFilePath = "" Then
-                    ' The panel gets the same code and description that were passed to ShowForm.
-                    mdiMain.AddPanel(lvItem.SubItems(1).Text, lvItem.SubItems(0).Text)
+                    ' The panel gets the same screen name and description that were passed to ShowForm.
+                    mdiMain.AddPanel(sScreen, lvItem.SubItems(0).Text)
                 End If
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' The screen a menu code opens: a code of the older menu (the Easy Guide) that selectIcon pairs
+    ''' with a current screen opens that screen; any other code is its screen's class name.
+    ''' </summary>
+    Public Shared Function ScreenOf(ByVal sCode As String) As String
+        Select Case sCode
+            Case "M_Transfer" : Return "Trx_AR_Transfer"
+            Case "M_FinanceLeaseCreditor" : Return "Trx_AR_FLEntry"
+            Case "Trx_RepaymentSettlement" : Return "Trx_AR_FLPayment_Entry"
+            Case "Trx_ProfitLossBeforeTax" : Return "Trx_AR_PLBeforeTax"
+            Case "Trx_DoubleDeductNonTax" : Return "Trx_AR_DoubleDeductNonTaxPD"
+            Case "Trx_NonBusinessIncome" : Return "Trx_AR_NonBusinessIncome"
+            Case "Trx_NonDeductibleExpensesTD" : Return "Trx_AR_NonDeductExpensesTD"
+            Case "Trx_DeferredIncome" : Return "Trx_AR_DeferredIncomeTD"
+            Case "Trx_ExpendituresUnrealisedGain" : Return "Trx_AR_ExpenditureUnrealizedGain"
+            Case "Trx_IndustrialAdjustmentAllowance" : Return "Trx_AR_IndustrialAdjustmentAllowance"
+            Case "Trx_InvestmentTaxAllowance" : Return "Trx_AR_InvestmentTaxAllowance"
+            Case "Trx_ReinvestmentAllowance" : Return "Trx_AR_ReinvestmentAllowance"
+            Case "Trx_CapitalAllowanceSum" : Return "Trx_AR_UtilisationCA"
+            Case "Trx_BusinessLosses" : Return "Trx_AR_BusinessLoss"
+            Case "Trx_UnderOverProvisionTaxation" : Return "Trx_AR_UnderOverProvCurrentTax"
+            Case "Trx_DefferedTaxAssets" : Return "Trx_AR_DefferedTaxAssetsNotRecog"
+            Case "Trx_UnderOverProvision" : Return "Trx_AR_UnderOverProvDeferTax"
+            Case "Rpt_QualifyingAndNon" : Return "Rpt_AR_QualifyingAndNon"
+            Case "Rpt_FinanceLeaseCreditor" : Return "Rpt_AR_FinanceLeaseCreditor"
+            Case "M_ComputationDepreciation" : Return "Trx_AR_ComputeDepn"
+            Case "Trx_IndustrialAdjustmentAllowance_Deductible" : Return "Trx_AR_IndustrialAdjAllowance_Deduct"
+            Case "Trx_InvestmentTaxAllowance_Deductible" : Return "Trx_AR_InvestmentTaxAllowance_Deduct"
+            Case "Trx_ReinvestmentAllowance_Deductible" : Return "Trx_AR_ReinvestmentAllowance_Deduct"
+            Case "T_CapitalAllowanceDetail" : Return "Trx_AR_CAEntry"
+            Case Else : Return sCode
+        End Select
+    End Function
 
     ''' <summary>
     ''' Builds an image list and returns the index of the icon for a menu code. Each index in the
