@@ -162,6 +162,10 @@ Public Class clsReport
                     sReportPath = inForm.Name & ".rdlc"
                     Params.Add(New SqlParameter("@sFromItemDesc", inForm.Controls.Find("cmbItemDescription1", True)(0).Text))
                     Params.Add(New SqlParameter("@sToItemDesc", inForm.Controls.Find("cmbItemDescription2", True)(0).Text))
+                Case "T_ErrorReport"
+                    sProcedure = "Finproc_Process_ErrorReport"
+                    sReportName = inForm.Text
+                    sReportPath = inForm.Name & ".rdlc"
                 Case Else
                     ' Section 108, tax written down and the incentive summaries: Rpt_X(Summary) runs Finproc_Rpt_X.
                     sProcedure = "Finproc_" & inForm.Name.Replace("Summary", "")

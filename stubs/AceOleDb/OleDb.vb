@@ -15,7 +15,8 @@
 ' named Fn); HDR=No names the columns F1, F2... from the range's first column. IMEX=1: a column
 ' whose cells are all numbers comes back as Double, all dates as DateTime, all True/False as
 ' Boolean; any other column as text, each cell as the sheet shows it. Empty cells are DBNull.
-' WHERE takes IsNull([col]) and IsEmpty([col]) compared with True or False, joined by AND.
+' WHERE takes IsNull([col]) and IsEmpty([col]) compared with True or False, and [col] <> '' (a cell that is
+' neither empty nor blank text), joined by AND.
 Imports System.Data.Common
 Imports System.Text.RegularExpressions
 Imports NPOI.SS.UserModel
@@ -98,6 +99,7 @@ Namespace FinDefTax.OleDb
     Public Class OleDbDataAdapter
 
         Private Shared ReadOnly rxSelect As New Regex("^\s*SELECT\s+(?<list>.+?)\s+FROM\s+\[(?<sheet>[^\]]*)\$(?<range>[^\]]*)\]\s*(WHERE\s+(?<where>.*?))?\s*$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+        Private Shared ReadOnly rxNotBlank As New Regex("^\s*\[(?<column>[^\]]+)\]\s*<>\s*''\s*$")
         Private Shared ReadOnly rxCondition As New Regex("^\s*(?<test>IsNull|IsEmpty)\s*\(\s*\[?(?<column>[^\]\)]+)\]?\s*\)\s*=\s*(?<value>True|False)\s*$", RegexOptions.IgnoreCase)
 
         Public Property SelectCommand As OleDbCommand
@@ -143,13 +145,18 @@ Namespace FinDefTax.OleDb
             If mQuery.Groups("where").Success Then
                 For Each sCondition As String In Regex.Split(mQuery.Groups("where").Value, "\s+AND\s+", RegexOptions.IgnoreCase)
                     Dim mCondition As Match = rxCondition.Match(sCondition)
+                    If Not mCondition.Success Then mCondition = rxNotBlank.Match(sCondition)
                     If Not mCondition.Success Then Throw New InvalidOperationException("The workbook reader does not take this condition: " & sCondition)
                     Dim dcTest As DataColumn = dtSheet.Columns(mCondition.Groups("column").Value.Trim)
                     If dcTest Is Nothing Then Throw New InvalidOperationException("No column " & mCondition.Groups("column").Value & " in " & mQuery.Groups("sheet").Value & ".")
                     Dim blnWanted As Boolean = String.Equals(mCondition.Groups("value").Value, "True", StringComparison.OrdinalIgnoreCase)
                     For Each drSheet As DataRow In dtSheet.Select()
-                        ' Empty cells are already DBNull, so IsEmpty and IsNull agree.
-                        If (drSheet(dcTest) Is DBNull.Value) <> blnWanted Then dtSheet.Rows.Remove(drSheet)
+                        ' Empty cells are already DBNull, so IsEmpty and IsNull agree; <> '' also leaves out blank text.
+                        If Not mCondition.Groups("test").Success Then
+                            If drSheet(dcTest) Is DBNull.Value OrElse CStr(drSheet(dcTest)) = "" Then dtSheet.Rows.Remove(drSheet)
+                        ElseIf (drSheet(dcTest) Is DBNull.Value) <> blnWanted Then
+                            dtSheet.Rows.Remove(drSheet)
+                        End If
                     Next
                 Next
             End If
