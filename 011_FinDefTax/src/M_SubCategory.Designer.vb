@@ -103,7 +103,7 @@ Partial Class M_SubCategory
         Me.chkNBVRestriction.Location = New System.Drawing.Point(12, 413)
         Me.chkNBVRestriction.Name = "chkNBVRestriction"
         Me.chkNBVRestriction.Size = New System.Drawing.Size(155, 20)
-        Me.chkNBVRestriction.Text = "Net Book Value Restriction"
+        Me.chkNBVRestriction.Text = "NBV Restriction"
         Me.cmbNBVType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbNBVType.Location = New System.Drawing.Point(170, 413)
         Me.cmbNBVType.Name = "cmbNBVType"

@@ -42,6 +42,9 @@ Public Class M_SubCategory
         dgvSubCategory.Columns("SubCategory").HeaderText = "Sub Category"
         dgvSubCategory.Columns("TypeOfFinancingCode").HeaderText = "Type of Financing"
         dgvSubCategory.Columns("DepreciationRatePercentage").HeaderText = "Depreciation Rate (%)"
+        For Each sAmount As String In New String() {"DepreciationRatePercentage", "ThresholdAmount", "NetBookValueRestrictionAmt"}
+            dgvSubCategory.Columns(sAmount).DefaultCellStyle.Format = "#,##0.00"
+        Next
     End Sub
 
     Private Sub ClearRecord()
