@@ -47,7 +47,7 @@ Partial Public Class OldScreensTests
     Public Sub SubCategory_TwoEnteredOneEditedABlankOneRefused_KeptAndListed()
         InstallPatchScript(dbOld, "Finproc_M_SubCategoryReport")
         Using scr As New Screen(New FinDefTax.M_SubCategory)
-            For Each sValues As String() In {New String() {"Computers", "FINTYPE1", "20"}, New String() {"Motor vehicles", "FINTYPE2", "12.5"}}
+            For Each sValues As String() In {New String() {"Computers", "FINTYPE3", "20"}, New String() {"Motor vehicles", "FINTYPE2", "12.5"}}
                 Click(scr, "tsSubCategory", "NewToolStripButton")
                 scr.Type("txtDescription", sValues(0))
                 scr.Run(Sub() CType(scr.Control("cmbType"), ComboBox).SelectedValue = sValues(1))
@@ -75,7 +75,7 @@ Partial Public Class OldScreensTests
         Dim dtKept As DataTable = dbOld.Query("SELECT Description, CategoryID, TypeOfFinancingCode, DepreciationRatePercentage, UseThreshold, ThresholdAmount FROM M_SubCategory ORDER BY Description")
         Assert.Equal({"Computers", "Machinery", "Motor vehicles"}, dtKept.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Description"))).ToArray)
         Assert.Equal({25D, 10D, 12.5D}, dtKept.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("DepreciationRatePercentage"))).ToArray)
-        Assert.Equal({"FINTYPE1", "FINTYPE1", "FINTYPE2"}, dtKept.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("TypeOfFinancingCode"))).ToArray)
+        Assert.Equal({"FINTYPE3", "FINTYPE2", "FINTYPE2"}, dtKept.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("TypeOfFinancingCode"))).ToArray)
         Assert.True(CBool(dtKept.Rows(0)("UseThreshold")))
         Assert.Equal(1000D, CDec(dtKept.Rows(0)("ThresholdAmount")))
         Assert.Equal(1, CInt(dtKept.Rows(2)("CategoryID")))
@@ -127,7 +127,7 @@ Partial Public Class OldScreensTests
         Dim dtKept As DataTable = dbOld.Query("SELECT CodeType, DataType, HistoricalAdjustment, Addition, Disposal, FinanceType FROM M_QualifyingAndNon_Main WHERE FiscalMonth = '2' AND SubCategoryID = 1 ORDER BY CodeType DESC, DataType DESC")
         Assert.Equal({"CSR QUALIFYING 100 5000 200", "CSR NONQUALIFYING 10 500 20", "AP QUALIFYING 30 400 50", "AP NONQUALIFYING 3 40 5"},
                      dtKept.Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0} {1} {2:0} {3:0} {4:0}", r(0), r(1), r(2), r(3), r(4))).ToArray)
-        Assert.Equal("FINTYPE1", CStr(dtKept.Rows(0)("FinanceType")))
+        Assert.Equal("FINTYPE2", CStr(dtKept.Rows(0)("FinanceType")))
     End Sub
 
     <Fact>
