@@ -4,7 +4,8 @@ Imports Xunit
 ''' The figures the screens compute from what was entered on the others: allowances and losses used
 ''' only as far as there is income for them, the current tax provision with the under/over provision
 ''' and payments entered, and the exempt share of pioneer income. Business source 2, one period each; business source 1 and the
-''' system source Combine (3) in periods 1 to 3; the current tax of period 9 on a business source of its own (4).
+''' system source Combine (3) in periods 1 to 3; the current tax of period 9 on a business source of its own (4);
+''' business source 2 in a year of its own, 2027.
 ''' </summary>
 Public Class TaxRuleTests
     Implements IClassFixture(Of TaxDatabaseFixture)
@@ -207,6 +208,33 @@ Public Class TaxRuleTests
             Assert.Equal(-30000D, scr.Amount("txtChargeableIncome"))
             Assert.Equal(0D, scr.Amount("txtBalCF"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ComputationOfChargeableIncome_TheYearsOwnLossIsNettedInTheAdjustedIncomeNotUtilisedAgain()
+        ' A year of its own (2027), business source 2: a loss of 30,000 in period 2, a profit of 100,000 in period 3.
+        For intMonth As Integer = 1 To 3
+            db.Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (1, '2027', @p0, '1', @p1, @p2)",
+                       CStr(intMonth), New Date(2027, intMonth, 1), New Date(2027, intMonth, 1).AddMonths(1).AddDays(-1))
+        Next
+        db.Execute("INSERT INTO M_TaxRate (CompanyID, FiscalYear, FromChargeableIncome, ToChargeableIncome, FromTaxRate, AboveChargeableIncome, AboveTaxRate, AverageTaxRate, RA, ITA, IAA) VALUES (1, '2027', 0, 500000, 20, 500000, 25, 24, 0, 0, 0)")
+        TaxDatabase.ProgramGlobal("gCurrentYear") = "2027"
+        Try
+            EnterProfit("2", "-30000")
+            EnterProfit("3", "100000")
+        Finally
+            TaxDatabase.ProgramGlobal("gCurrentYear") = TaxDatabase.FiscalYear
+        End Try
+        Dim dtComputation As DataTable = FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
+            New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "3"), New SqlClient.SqlParameter("@sCompanyID", "1"),
+            New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 2), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
+        Dim fnLine = Function(sDescription As String, sColumn As String) CDec(dtComputation.Select("Description = '" & sDescription & "'").Single()(sColumn))
+        ' Year to date: -30,000 + 100,000 = 70,000, period 2's loss already netted in it; no losses come from an
+        ' earlier year, so none is utilised: 70,000 chargeable, tax at 20% 14,000 (not 40,000 and 8,000).
+        Assert.Equal(70000D, fnLine("Adjusted income / (loss)", "Total"))
+        Assert.Equal(0D, fnLine("Less: Business losses utilised", "Amount"))
+        Assert.Equal(70000D, fnLine("Chargeable income", "Total"))
+        Assert.Equal(14000D, fnLine("Tax charge for the year", "Total"))
     End Sub
 
     <Fact>
