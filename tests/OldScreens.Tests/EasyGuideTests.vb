@@ -142,6 +142,16 @@ Partial Public Class OldScreensTests
         Next
         dbOld.Execute("INSERT INTO Trx_NonBusinessIncome (CompanyID, FiscalYear, FiscalMonth, AccCode, HistoricalAdjustment, IncomeCurrentYear, ClosingBalance) VALUES (1, '2026', '2', 1, 100, 500, 650), (1, '2026', '2', 2, 0, 70, 70)")
 
+        ' The report window reads the registered company from LanleTor.lic beside the program (here the test host).
+        Dim sLicencePath As String = IO.Path.Combine(Application.StartupPath, "LanleTor.lic")
+        Dim dsLicence As New DataSet("NewDataSet")
+        Dim dtLicence As DataTable = dsLicence.Tables.Add("M_SecurityInformation")
+        For Each sColumn As String In {"CompanyName", "CompanyRegister", "RegisterUser", "RegisterEmail", "RegisterUnique", "RegisterKey", "ProductID", "TrialVersion", "ActivationKey"}
+            dtLicence.Columns.Add(sColumn, GetType(String))
+        Next
+        dtLicence.Rows.Add("Old Screens Sdn Bhd", "12345-X", "Tester", "tester@example.com", "U1", "K1", "P1", "True", "")
+        dsLicence.WriteXml(sLicencePath)
+
         Using scr As New Screen(New FinDefTax.T_ErrorReport)
             scr.Run(Sub() CType(scr.Control("cmbFromPeriod"), ComboBox).Text = "3")
             Dim frmMain As Form = CType(scr.Form.GetType.Assembly.GetType("FinDefTax.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing).mdiMain, Form)
@@ -154,6 +164,7 @@ Partial Public Class OldScreensTests
                          dtShown.Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0} {1} {2} {3:0} {4:0}", r("Schedule"), r("FiscalMonth"), r("Description"), r("Expected"), r("Recorded"))).ToArray)
             frmReport.Dispose()
         End Using
+        IO.File.Delete(sLicencePath)
     End Sub
 
     Private Shared Function AllControls(ByVal ctlParent As Control) As IEnumerable(Of Control)
