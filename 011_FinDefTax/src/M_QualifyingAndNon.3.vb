@@ -267,6 +267,8 @@ Partial Public Class M_QualifyingAndNon
     ''' validated.
     ''' </summary>
     Private Sub txtQualiACBalCF_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtQualiACAdditions.Validated, txtQualiACDisposal.Validated, txtQualiACHistoricalAdj.Validated
+        ' Mono validates every box on close, also those of a tab never shown (still ""): such a box is left alone.
+        If sender IsNot Nothing AndAlso Not CType(sender, Control).Visible Then Exit Sub
         ' A negative addition has its sign flipped before the sum, so -250 is stored and added as
         ' 250.
         If CDbl(txtQualiACAdditions.Text) < 0 Then
@@ -283,6 +285,7 @@ Partial Public Class M_QualifyingAndNon
                                IIf(txtQualiACDisposal.Text <> "", CDbl(txtQualiACDisposal.Text), 0)
     End Sub
     Private Sub txtNonQualiACBalCF_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNonQualiACAdditions.Validated, txtNonQualiACDisposal.Validated, txtNonQualiACHistoricalAdj.Validated
+        If sender IsNot Nothing AndAlso Not CType(sender, Control).Visible Then Exit Sub ' see txtQualiACBalCF_Validated
         If CDbl(txtNonQualiACAdditions.Text) < 0 Then
             txtNonQualiACAdditions.Text = CDbl(txtNonQualiACAdditions.Text) * (-1)
         End If
@@ -294,6 +297,7 @@ Partial Public Class M_QualifyingAndNon
                                IIf(txtNonQualiACDisposal.Text <> "", CDbl(txtNonQualiACDisposal.Text), 0)
     End Sub
     Private Sub txtQualiDepBalCF_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtQualiDepHistoricalAdj.Validated, txtQualiDepAdditions.Validated, txtQualiDepDisposal.Validated
+        If sender IsNot Nothing AndAlso Not CType(sender, Control).Visible Then Exit Sub ' see txtQualiACBalCF_Validated
         If CDbl(txtQualiDepAdditions.Text) < 0 Then
             txtQualiDepAdditions.Text = CDbl(txtQualiDepAdditions.Text) * (-1)
         End If
@@ -305,6 +309,7 @@ Partial Public Class M_QualifyingAndNon
                                 IIf(txtQualiDepDisposal.Text <> "", CDbl(txtQualiDepDisposal.Text), 0)
     End Sub
     Private Sub txtNonQualiDepBalCF_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNonQualiDepHistoricalAdj.Validated, txtNonQualiDepAdditions.Validated, txtNonQualiDepDisposal.Validated
+        If sender IsNot Nothing AndAlso Not CType(sender, Control).Visible Then Exit Sub ' see txtQualiACBalCF_Validated
         If CDbl(txtNonQualiDepAdditions.Text) < 0 Then
             txtNonQualiDepAdditions.Text = CDbl(txtNonQualiDepAdditions.Text) * (-1)
         End If
