@@ -129,7 +129,7 @@ Public Class T_AR_Automation_AREntry
                             End If
                         End If
                     Else
-                        ' If the export folder does not exist, nothing is exported and no success
+                        ' If the export folder can't be made, nothing is exported and no success
                         ' message is shown.
                         If clsExtended.CheckFolderExists(txtDefaultLoc.Text) = True Then
                             If pclsTARAutomationAREntry.gf_ExportTemplate(txtDefaultLoc, Me.txtFileName, Me.chkDefaultName, Me.Name, Me.chkIncludeData, Me.chkARCAOnly, Me.chkExcludeDisposal, cboPeriod) = True Then

@@ -90,7 +90,7 @@ Public Class T_AR_Automation_TBImport
                             End If
                         Else
 
-                            ' If the export folder does not exist, nothing happens and no message
+                            ' If the export folder can't be made, nothing happens and no message
                             ' is shown here.
                             If clsExtended.CheckFolderExists(txtDefaultLoc.Text) Then
                                 If .gf_ExportTemplate(Me.txtDefaultLoc, Me.txtFileName, Me.cboPeriod, Me.chkDefaultName, Me.Name) = True Then

@@ -476,7 +476,7 @@ Public Class clsExtended
                 Return True
             Catch ex As Exception
                 Dim sErr As String = ex.ToString
-                Return False
+                Return IO.Directory.Exists(sDBPath)
             End Try
 
         End If

@@ -365,6 +365,7 @@ Public Class clsMenu
             Case "Trx_ProfitLossBeforeTax" : Return "Trx_AR_PLBeforeTax"
             Case "Trx_DoubleDeductNonTax" : Return "Trx_AR_DoubleDeductNonTaxPD"
             Case "Trx_NonBusinessIncome" : Return "Trx_AR_NonBusinessIncome"
+            Case "Trx_NonDeductibleExpensesPD" : Return "Trx_AR_NonDeductExpensesPD"
             Case "Trx_NonDeductibleExpensesTD" : Return "Trx_AR_NonDeductExpensesTD"
             Case "Trx_DeferredIncome" : Return "Trx_AR_DeferredIncomeTD"
             Case "Trx_ExpendituresUnrealisedGain" : Return "Trx_AR_ExpenditureUnrealizedGain"

@@ -183,7 +183,7 @@ Public Class mdiMain
                 If objectButton.Name = "Home" Then
                     If Me.M_Menu.Visible Then
                         Me.M_Menu.BringToFront()
-                        SideBarToolStripMenuItem.Checked = False
+                        SideBarToolStripMenuItem.Checked = True
                     Else
                         SideBarToolStripMenuItem.Checked = True
 

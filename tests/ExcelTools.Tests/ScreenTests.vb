@@ -52,10 +52,9 @@ Public Class ScreenTests
         Return CInt(dbExcel.Database.Query(sSQL).Rows(0)(0))
     End Function
 
+    ''' <summary>A folder not made yet, as Browse gives it (the chosen folder and "\Export"): the export makes it.</summary>
     Private Function ExportFolder(ByVal sName As String) As String
-        Dim sFolder As String = Path.Combine(dbExcel.Folder, sName)
-        Directory.CreateDirectory(sFolder)
-        Return sFolder
+        Return Path.Combine(dbExcel.Folder, sName, "Export")
     End Function
 
     ''' <summary>Changes a sheet of a saved workbook, as the user mends it.</summary>
@@ -109,7 +108,7 @@ Public Class ScreenTests
             scr.Type("txtDefaultLoc", ExportFolder("item-export"))
             Check(scr, "chkIncludeData", True)
             sMessages = Process(scr)
-            Dim sExport As String = Path.Combine(dbExcel.Folder, "item-export", "FinDeferTax - AR_CA_Item_Setup.xls")
+            Dim sExport As String = Path.Combine(ExportFolder("item-export"), "FinDeferTax - AR_CA_Item_Setup.xls")
             Assert.True(File.Exists(sExport), sMessages)
             Dim lstItems As List(Of String()) = ExcelDatabase.Sheet(sExport, "AR_Item_Setup")
             Assert.Equal(sItemHeadings.Take(10).ToArray, lstItems(0).Take(10).ToArray)
@@ -194,7 +193,7 @@ Public Class ScreenTests
             scr.Pick("cboPeriod", "1", "FiscalMonth")
             Check(scr, "chkIncludeData", True)
             sMessages = Process(scr)
-            Dim sExport As String = Directory.GetFiles(Path.Combine(dbExcel.Folder, "entry-export")).SingleOrDefault
+            Dim sExport As String = Directory.GetFiles(ExportFolder("entry-export")).SingleOrDefault
             Assert.True(sExport IsNot Nothing, sMessages)
             Dim lstEntries As List(Of String()) = ExcelDatabase.Sheet(sExport, "AR_Item_Entry")
             Assert.Equal(sEntryHeadings.Take(4).ToArray, lstEntries(0).Take(4).ToArray)
@@ -228,7 +227,7 @@ Public Class ScreenTests
             Check(scr, "chkDefaultName", False)
             scr.Type("txtFileName", "Mapping")
             sMessages = Process(scr)
-            Dim sExport As String = Path.Combine(dbExcel.Folder, "coa-export", "Mapping.xls")
+            Dim sExport As String = Path.Combine(ExportFolder("coa-export"), "Mapping.xls")
             Assert.True(File.Exists(sExport), sMessages)
             Dim lstCOA As List(Of String()) = ExcelDatabase.Sheet(sExport, "COA")
             Assert.Equal(sMappingHeadings, lstCOA(0).Take(9).ToArray)

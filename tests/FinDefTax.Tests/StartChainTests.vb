@@ -168,9 +168,10 @@ Public Class StartChainTests
         mwMessages.Run(Sub() miClick.Invoke(frmMain.Controls.Find("Home", True)(0), {EventArgs.Empty}))
         Assert.Same(frmMain.M_Menu, frmMain.MdiChildren.Single(Function(f) TypeOf f Is FinDefTax.M_Menu))
 
-        ' View -> Side Bar, on the main window shown (without its start-up).
+        ' View -> Side Bar, on the main window shown (without its start-up), after Home with the menu window shown.
         GetType(Form).GetEvent("Load").RemoveEventHandler(frmMain, [Delegate].CreateDelegate(GetType(EventHandler), frmMain, "mdiMain_Load"))
         frmMain.Show()
+        miClick.Invoke(frmMain.Controls.Find("Home", True)(0), {EventArgs.Empty})
         Dim miSideBar As ToolStripMenuItem = CType(CType(CType(frmMain.Controls.Find("MenuStrip", True)(0), MenuStrip).Items("ViewMenu"), ToolStripMenuItem).DropDownItems("SideBarToolStripMenuItem"), ToolStripMenuItem)
         miSideBar.PerformClick()
         Assert.False(frmMain.M_Menu.Visible)

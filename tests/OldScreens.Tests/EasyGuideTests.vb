@@ -40,7 +40,8 @@ Partial Public Class OldScreensTests
             End Try
         Next
         Assert.Equal(New String() {}, lstFailing.ToArray)
-        Assert.Equal("Trx_AR_PLBeforeTax", FinDefTax.clsMenu.ScreenOf("Trx_ProfitLossBeforeTax"))
+        ' Step 5's items (income and expenditure data entry) open the current screens, whose entries the reports read.
+        Assert.All(dbOld.Query("SELECT Code FROM M_MENU WHERE Parent = 'PPEWorkFlow7'").Rows.Cast(Of DataRow), Sub(r) Assert.StartsWith("Trx_AR_", FinDefTax.clsMenu.ScreenOf(CStr(r("Code")))))
     End Sub
 
     <Fact>
