@@ -1,10 +1,14 @@
-' Stand-in for Microsoft.Reporting.WinForms.LocalReport (ReportViewer). There are no .rdlc
-' layouts: the report is its bound data tables and its parameters. Render("Excel") writes that
-' data as a real .xls workbook through NPOI: one sheet per data source, the column names in
-' row 1 and the rows below. A report with one data source names its sheet after the report
-' file (ReportEmbeddedResource "FMergerReport.COAMissingList.rdlc" gives "COAMissingList");
-' several data sources give Sheet1, Sheet2 and so on, in the order they were added.
+' Stand-in for Microsoft.Reporting.WinForms.LocalReport (ReportViewer): the report is its bound
+' data tables and its parameters. Render("Excel") writes that data as a real .xls workbook
+' through NPOI: one sheet per data source, the headings in row 1 and the rows below. Where the
+' embedded .rdlc layout (ReportEmbeddedResource, in any loaded assembly) has a table over the
+' data set, the headings are its first row's and each column the field of the cell below;
+' else the data table's column captions over its columns. A report with one data source names
+' its sheet after the report file (ReportEmbeddedResource "FMergerReport.COAMissingList.rdlc"
+' gives "COAMissingList"); several data sources give Sheet1, Sheet2 and so on, in the order
+' they were added.
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports NPOI.SS.UserModel
 Imports NPOI.HSSF.UserModel
 
@@ -44,6 +48,28 @@ Namespace Microsoft.Reporting.WinForms
             End Get
         End Property
 
+        ''' <summary>
+        ''' The table over data set sDataSet in the embedded layout: each heading of its first row
+        ''' with the data column of the field its second row shows below it. Nothing without one.
+        ''' </summary>
+        Private Function LayoutColumns(ByVal sDataSet As String) As List(Of (Heading As String, Column As String))
+            Dim oAssembly As System.Reflection.Assembly = AppDomain.CurrentDomain.GetAssemblies.FirstOrDefault( _
+                Function(a) Not a.IsDynamic AndAlso a.GetManifestResourceInfo(If(ReportEmbeddedResource, "")) IsNot Nothing)
+            If oAssembly Is Nothing Then Return Nothing
+            Dim xReport As XElement
+            Using oStream As Stream = oAssembly.GetManifestResourceStream(ReportEmbeddedResource)
+                xReport = XElement.Load(oStream)
+            End Using
+            Dim ns As XNamespace = xReport.Name.Namespace
+            Dim xTable As XElement = xReport.Descendants(ns + "Tablix").FirstOrDefault(Function(t) CStr(t.Element(ns + "DataSetName")) = sDataSet)
+            If xTable Is Nothing Then Return Nothing
+            Dim dicFields As Dictionary(Of String, String) = xReport.Descendants(ns + "DataSet").First(Function(d) d.@Name = sDataSet) _
+                .Descendants(ns + "Field").ToDictionary(Function(f) f.@Name, Function(f) CStr(f.Element(ns + "DataField")))
+            Dim lstRows = xTable.Descendants(ns + "TablixRow").Take(2).Select(Function(r) r.Descendants(ns + "TablixCell") _
+                .Select(Function(c) c.Descendants(ns + "Value").First.Value).ToList).ToList
+            Return lstRows(0).Select(Function(sHeading, i) (sHeading, dicFields(Regex.Match(lstRows(1)(i), "Fields!(\w+)\.Value").Groups(1).Value))).ToList
+        End Function
+
         Public Function Render(ByVal format As String, ByVal deviceInfo As String, ByRef mimeType As String, ByRef encoding As String, _
                                ByRef fileNameExtension As String, ByRef streams As String(), ByRef warnings As Warning()) As Byte()
             If Not String.Equals(format, "Excel", StringComparison.OrdinalIgnoreCase) Then
@@ -64,17 +90,19 @@ Namespace Microsoft.Reporting.WinForms
                 Dim dtData As DataTable = p_DataSources(iSource).Value
                 If dtData Is Nothing Then Continue For
 
+                Dim oColumns As List(Of (Heading As String, Column As String)) = If(LayoutColumns(p_DataSources(iSource).Name), _
+                    dtData.Columns.Cast(Of DataColumn).Select(Function(c) (c.Caption, c.ColumnName)).ToList)
                 Dim oRow As IRow = oSheet.CreateRow(0)
-                For iCol As Integer = 0 To dtData.Columns.Count - 1
+                For iCol As Integer = 0 To oColumns.Count - 1
                     Dim oCell As ICell = oRow.CreateCell(iCol)
-                    oCell.SetCellValue(dtData.Columns(iCol).Caption)
+                    oCell.SetCellValue(oColumns(iCol).Heading)
                     oCell.CellStyle = oHeadStyle
                 Next
 
                 For iRow As Integer = 0 To dtData.Rows.Count - 1
                     oRow = oSheet.CreateRow(iRow + 1)
-                    For iCol As Integer = 0 To dtData.Columns.Count - 1
-                        Dim oValue As Object = dtData.Rows(iRow)(iCol)
+                    For iCol As Integer = 0 To oColumns.Count - 1
+                        Dim oValue As Object = dtData.Rows(iRow)(oColumns(iCol).Column)
                         If oValue Is DBNull.Value Then Continue For
                         Dim oCell As ICell = oRow.CreateCell(iCol)
                         Select Case Type.GetTypeCode(oValue.GetType)

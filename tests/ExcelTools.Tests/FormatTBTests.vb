@@ -67,4 +67,54 @@ Public Class FormatTBTests
         End Using
     End Sub
 
+    ''' <summary>The screen's toolbar Process button, pressed.</summary>
+    Private Shared Sub Process(ByVal scr As Screen)
+        Dim btnProcess As Control = scr.Control("tlbBsForm").Controls.Find("btnProcess", True)(0)
+        scr.Run(Sub() btnProcess.GetType.GetMethod("PerformClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(btnProcess, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub FormatTB_ClientsTrialBalance_ThenImportTrialBalance_PostsItThroughTheMapping()
+        Dim db As BaseDatabase = dbExcel.Database
+        Dim sCo As String = dbExcel.CompanyID
+        db.Query("INSERT INTO M_AR_AccCode (CompanyID, Code, Description, DataType) VALUES (" & sCo & ", 'GIFT', 'Gifts', 'NonDeductExpensesPD')")
+        db.Query("INSERT INTO Trx_AR_COAMapping (CompanyID, Code, Description, AccType, AccCat, Fin_AR_AccCode) SELECT " & sCo & ", '5200', 'Gifts', 'Pb4tax', 'NonDeductExpensesPD', MAX(Fin_AR_AccCode) FROM M_AR_AccCode WHERE Code = 'GIFT'")
+        db.Query("INSERT INTO Trx_AR_COAMapping (CompanyID, Code, Description, AccType, AccCat, Fin_AR_AccCode) VALUES (" & sCo & ", '3100', 'Retained profits', 'SOFP', NULL, 0)")
+        Dim sImport As String = Path.Combine(dbExcel.Folder, "client-in")
+        Dim sExport As String = Path.Combine(dbExcel.Folder, "client-out")
+        Directory.CreateDirectory(sImport)
+        Directory.CreateDirectory(sExport)
+        ' The client's ledger: the name before the account, the credit before the debit.
+        dbExcel.Workbook("client-in/Client.xlsx", "Ledger", {"Client trial balance"}, _
+            New Object() {"Name", "Account", "Cr", "Dr"}, _
+            New Object() {"Gifts", "52 00", Nothing, 820.25}, _
+            New Object() {"Retained profits", "3100", 820.25, Nothing})
+
+        Using scr As New Screen(New FinDefTax.T_AR_FormatTB)
+            For Each kv As KeyValuePair(Of String, String) In New Dictionary(Of String, String) From {{"txtImportLocation", sImport}, {"txtExportLocation", sExport}, _
+                {"txtAccCode", "B"}, {"txtDesc", "A"}, {"txtDr", "D"}, {"txtCr", "C"}, {"txtStartRow", "3"}, {"txtPrefix", "TB"}}
+                scr.Type(kv.Key, kv.Value)
+            Next
+            scr.Run(Sub() CType(scr.Control("BtnImport"), Button).PerformClick())
+            CType(scr.Control("dgExcel"), DataGridView).Rows(0).Cells(4).Value = True
+            Process(scr)
+        End Using
+        Dim sFormatted As String = Path.Combine(sExport, "TB_Client.xls")
+
+        Try
+            Using scr As New Screen(New FinDefTax.T_AR_Automation_TBImport)
+                scr.Pick("cboPeriod", "3", "FiscalMonth")
+                scr.Type("txtDefaultLoc", sFormatted)
+                Process(scr)
+                Dim dtTB As DataTable = db.Query("SELECT TBCode, Debit, Credit FROM Trx_AR_TBImport WHERE CompanyID = " & sCo & " AND FiscalMonth = '3' ORDER BY TBCode")
+                Assert.True({"3100 0.00 820.25", "5200 820.25 0.00"}.SequenceEqual(dtTB.Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0} {1:0.00} {2:0.00}", r.ItemArray))), String.Join(" | ", scr.Messages))
+            End Using
+            Dim dtPosted As DataTable = db.Query("SELECT A.Code, N.Amount FROM Trx_AR_NonDeductableExpensesPD N INNER JOIN M_AR_AccCode A ON A.Fin_AR_AccCode = N.Fin_AR_AccCode WHERE N.CompanyID = " & sCo & " AND N.FiscalMonth = '3'")
+            Assert.Equal({"GIFT 820.25"}, dtPosted.Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0} {1:0.00}", r.ItemArray)).ToArray)
+        Finally
+            ' The screen tests count the company's imported trial balance from none.
+            db.Query("DELETE FROM Trx_AR_TBImport WHERE CompanyID = " & sCo & " AND FiscalMonth = '3'")
+        End Try
+    End Sub
+
 End Class
