@@ -206,7 +206,7 @@ Partial Public Class M_QualifyingAndNon
                 chkMainCategory.Checked = blnFilterMainCat
                 chkAllPeriod.Checked = blnFilterPeriod
 
-                cboMCat.SelectedValue = IsDBStrNull(sFilterMainCategoryID)
+                cboMCat.SelectedValue = If(sFilterMainCategoryID, "")
 
                 ' The sub-category list is rebuilt for the restored main category before the saved
                 ' sub-category is reselected, so that the saved ID can be found in the list.
@@ -221,7 +221,7 @@ Partial Public Class M_QualifyingAndNon
                 cboSCat.DisplayMember = dsMainData.Tables(0).Columns(1).ToString
                 cboSCat.ValueMember = dsMainData.Tables(0).Columns(0).ToString
 
-                cboSCat.SelectedValue = IsDBStrNull(sFilterSubCategoryID)
+                cboSCat.SelectedValue = If(sFilterSubCategoryID, "")
 
                 cboPeriod.SelectedValue = sFilterPeriodID
                 ' This is called with Nothing arguments, so that handler must not depend on sender
@@ -332,7 +332,8 @@ Partial Public Class M_QualifyingAndNon
         If gf_CloseForm(mblnDirty) = DialogResult.Yes Then
             ToolBar_Click(SaveToolStripButton, e)
         End If
-        mblnDirty = clsData.Modified.Dirty
+        ' Asked once: the next Leave (Mono raises a second one for the focus) and Close find nothing changed.
+        mblnDirty = clsData.Modified.Clean
     End Sub
 #End Region
 

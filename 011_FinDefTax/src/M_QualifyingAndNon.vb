@@ -104,10 +104,11 @@ Partial Public Class M_QualifyingAndNon
     Private blnFilterPeriod As Boolean
     ''' <summary>
     ''' These filter IDs start as Nothing, not as empty strings. Code that reads them before a
-    ''' filter is chosen must allow for Nothing.
+    ''' filter is chosen must allow for Nothing. The category IDs keep the combos' own (Int32)
+    ''' values: under Mono a String matches no Int32 value when put back.
     ''' </summary>
-    Private sFilterMainCategoryID As String
-    Private sFilterSubCategoryID As String
+    Private sFilterMainCategoryID As Object
+    Private sFilterSubCategoryID As Object
     Private sFilterPeriodID As String
 
 #End Region

@@ -136,7 +136,8 @@ Public Class clsQualifyingAndNon
     ''' <summary>
     ''' "SubCategory" refills the sub-categories of the chosen main category. "FormData" shows the
     ''' movements of the sub-category and period (iClick 0: chosen from the summary, so the lists are set
-    ''' to it first); with sRetType "NextPeriod" the period after the last one kept for the sub-category.
+    ''' to it first); with sRetType "NextPeriod" the period after the last one kept for the sub-category
+    ''' (a yearly company's one period: the year's last).
     ''' </summary>
     Public Overloads Function gf_RetrieveRecord(ByRef inForm As M_QualifyingAndNon, Optional ByVal sSubCat As String = "", Optional ByVal sPeriod As String = "", _
                                                 Optional ByVal iClick As Integer = 1, Optional ByVal sRetrieve As String = "FormData", Optional ByVal sRetType As String = "") As Boolean
@@ -162,7 +163,7 @@ Public Class clsQualifyingAndNon
                 If sRetType = "NextPeriod" Then
                     DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select MAX(CAST(FiscalMonth AS int)) From M_QualifyingAndNon_Main Where CompanyID = @CompanyID AND FiscalYear = @FiscalYear AND SubCategoryID = @SubCategoryID",
                                                                         New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
-                    sPeriod = "1"
+                    sPeriod = If(gTransactionYearType = "YEAR", clsExtended.retrieveMaxPeriod(""), "1")
                     If Not IsDBNull(DS.Tables(0).Rows(0)(0)) Then sPeriod = CStr(Math.Min(CInt(DS.Tables(0).Rows(0)(0)) + 1, CInt(clsExtended.retrieveMaxPeriod(""))))
                 End If
                 If sPeriod <> "" AndAlso CStr(.cmbPeriod.SelectedValue) <> sPeriod Then .cmbPeriod.SelectedValue = sPeriod
