@@ -204,6 +204,20 @@ Public Class FMerge_NumberBox
             End Try
         End With
     End Sub
+    ' Windows validates a box when focus leaves it or the form closes while it has it; Mono's
+    ' Form.Close validates every child, so a box never entered would be reformatted then.
+    Dim blnEntered As Boolean
+
+    Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+        blnEntered = True
+        MyBase.OnEnter(e)
+    End Sub
+
+    Protected Overrides Sub OnValidated(ByVal e As EventArgs)
+        If blnEntered Then MyBase.OnValidated(e)
+        blnEntered = False
+    End Sub
+
     Private Sub DralaNor_NumberBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Validated
         With Me
             Try

@@ -8,6 +8,7 @@ Public Class DrateTixNumberBoxTests
     Private Class EditedNumberBox
         Inherits DrateTix.FMerge_NumberBox
         Public Sub Leave()
+            Me.OnEnter(EventArgs.Empty)
             Me.OnValidated(EventArgs.Empty)
         End Sub
         Public Sub Enter()

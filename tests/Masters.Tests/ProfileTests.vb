@@ -20,14 +20,8 @@ Public Class ProfileTests
 
     <Fact>
     Public Sub Profile_SavedAndShownAgain_AndAZeroPercentageIsRefused()
-        Query("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem, PioneerStatus) VALUES (" & dbMasters.CompanyID & ", 'B1', 'Trading', 0, 0)")
-        Query("INSERT INTO M_AR_Location (CompanyID, Code, Description) VALUES (" & dbMasters.CompanyID & ", 'L1', 'Kuala Lumpur')")
-        Query("INSERT INTO M_AR_Department (CompanyID, Code, Description) VALUES (" & dbMasters.CompanyID & ", 'D1', 'Finance')")
         Try
-            Using scr As New Screen(New FinDefTax.M_AR_Profile)
-                scr.Choose("cboBizSource", "Trading")
-                scr.Choose("cboLocation", "Kuala Lumpur")
-                scr.Choose("cboDepartment", "Finance")
+            Using scr As Screen = ScreenDefaultsChosen()
                 ' The percentages are on the Default Value tab.
                 scr.Field(Of TabControl)("TabDetails").SelectTab("tabpDefault")
                 scr.Type("txtNonDeductExpPercentageOffset", "0")
@@ -52,10 +46,49 @@ Public Class ProfileTests
                 Assert.True(scr.Field(Of CheckBox)("chkClaimIADispose").Checked)
             End Using
         Finally
-            Query("DELETE FROM M_AR_Profile")
-            Query("DELETE FROM M_AR_BizSource")
-            Query("DELETE FROM M_AR_Location")
-            Query("DELETE FROM M_AR_Department")
+            RemoveProfile()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' "Save the changes?" comes only after a change: not on Save And Close, nor on closing the saved profile
+    ''' opened again unchanged (Mono's Form.Close validates every box; Windows only the one with the focus).
+    ''' </summary>
+    <Fact>
+    Public Sub Profile_SavedAndClosed_ThenOpenedAndClosedUnchanged_AsksNothing()
+        Try
+            Using scr As Screen = ScreenDefaultsChosen()
+                scr.Press("btnSaveNClose")
+                Assert.Empty(scr.Messages.Messages)
+                Assert.True(scr.Form.IsDisposed)
+            End Using
+            Assert.Equal(1, Query("SELECT * FROM M_AR_Profile").Rows.Count)
+            Using scr As New Screen(New FinDefTax.M_AR_Profile)
+                scr.Press("btnClose")
+                Assert.Empty(scr.Messages.Messages)
+                Assert.True(scr.Form.IsDisposed)
+            End Using
+        Finally
+            RemoveProfile()
+        End Try
+    End Sub
+
+    ''' <summary>The profile screen with a business source, location and department of the company chosen.</summary>
+    Private Function ScreenDefaultsChosen() As Screen
+        Query("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem, PioneerStatus) VALUES (" & dbMasters.CompanyID & ", 'B1', 'Trading', 0, 0)")
+        Query("INSERT INTO M_AR_Location (CompanyID, Code, Description) VALUES (" & dbMasters.CompanyID & ", 'L1', 'Kuala Lumpur')")
+        Query("INSERT INTO M_AR_Department (CompanyID, Code, Description) VALUES (" & dbMasters.CompanyID & ", 'D1', 'Finance')")
+        Dim scr As New Screen(New FinDefTax.M_AR_Profile)
+        scr.Choose("cboBizSource", "Trading")
+        scr.Choose("cboLocation", "Kuala Lumpur")
+        scr.Choose("cboDepartment", "Finance")
+        Return scr
+    End Function
+
+    Private Sub RemoveProfile()
+        Query("DELETE FROM M_AR_Profile")
+        Query("DELETE FROM M_AR_BizSource")
+        Query("DELETE FROM M_AR_Location")
+        Query("DELETE FROM M_AR_Department")
     End Sub
 End Class

@@ -144,6 +144,25 @@ Public Class UserAdminTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A user whose group may not view the asset register is refused it, and the screen closes without asking
+    ''' "Save the changes?" (Mono's Form.Close validates every box; Windows only the one with the focus).
+    ''' </summary>
+    <Fact>
+    Public Sub AssetRegister_RefusedToAGroupWithoutRights_ClosesWithoutAQuestion()
+        Dim iGroup As Integer = AddGroup("Outsiders")
+        FinDefTax.clsData.UserGroupId = iGroup
+        Try
+            Using scr As New Screen(New FinDefTax.M_AR_AssetRegister)
+                Assert.Equal({"You have no right to view this screen."}, scr.Messages.Messages)
+                Assert.True(scr.Form.IsDisposed)
+            End Using
+        Finally
+            RemoveGroup(iGroup)
+            dbMasters.LogIn()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub UserUtility_UserGivenAGroupOfTheCompany_IsShownInItWhenOpenedAgain()
         Dim iGroup As Integer = AddGroup("Viewers")

@@ -52,6 +52,7 @@ Public Class Screen
     Public Sub TypeKeys(ByVal sBox As String, ByVal sText As String)
         mwMessages.Run(Sub()
                            Dim txtBox As TextBox = CType(Control(sBox), TextBox)
+                           GetType(Control).GetMethod("OnEnter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(txtBox, {EventArgs.Empty})
                            txtBox.Text = ""
                            For Each chKey As Char In sText
                                Dim e As New KeyPressEventArgs(chKey)
