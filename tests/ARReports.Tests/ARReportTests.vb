@@ -171,9 +171,12 @@ Public Class ARReportTests
 
     <Fact>
     Public Sub ErrorTrackingListsTheEntriesThatDisagree()
-        ' The van's 5,000 against 20% of 50,000 for the year; the lorry's 10,000 is 10% of its cost.
-        Dim drVan As DataRow = RunReport("Rpt_AR_DepnETReport").Rows.Cast(Of DataRow).Single
-        Assert.Equal("A002", drVan("ItemCode"))
+        ' The van's 5,000 against 20% of 50,000 for the year; the lorry's 10,000 against 10% of its cost 100,000 for
+        ' January to November, none for December, the period of its disposal (as Compute Depreciation charges it):
+        ' 100,000 x 10% x 11 / 12 = 9,166.67.
+        Dim dtReport As DataTable = RunReport("Rpt_AR_DepnETReport")
+        Assert.Equal(833.33D, CDec(Row(dtReport, "ItemCode", "A001")("Difference")))
+        Dim drVan As DataRow = Row(dtReport, "ItemCode", "A002")
         Assert.Equal(10000D, CDec(drVan("DepreciationExpected")))
         Assert.Equal(-5000D, CDec(drVan("Difference")))
 

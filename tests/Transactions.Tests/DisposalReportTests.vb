@@ -17,22 +17,26 @@ Public Class DisposalReportTests
         db = fixture.Database
     End Sub
 
-    ''' <summary>Enters the item, its cost and CA expenditure and its disposal; returns its business source (and its CA item).</summary>
-    Private Function DisposedItem(ByVal sCode As String, ByRef intCA As Integer) As Integer
+    ''' <summary>
+    ''' Enters the item, its cost and CA expenditure 30,000 (period sBought) and its disposal for 20,000 (period
+    ''' sDisposed, the tax written-down value the screen retrieves checked); returns its business source (and its CA item).
+    ''' </summary>
+    Friend Shared Function DisposedItem(ByVal db As AssetDatabase, ByVal sCode As String, ByRef intCA As Integer,
+                                        Optional ByVal sBought As String = "1", Optional ByVal sDisposed As String = "3", Optional ByVal decTWDV As Decimal = 29300D) As Integer
         db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", AssetDatabase.CompanyID, sCode, "Source " & sCode)
         Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
         Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 20, 1, intCA)
         db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem)
-        Using scr As Screen = OpenEntry("1", intItem)
+        Using scr As Screen = OpenEntry(sBought, intItem)
             scr.Type("txtACVQualifyingAddition", "30000")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
         End Using
-        Using scr As Screen = OpenCAEntry("1", intItem, intCA)
+        Using scr As Screen = OpenCAEntry(sBought, intItem, intCA)
             scr.Type("txtCAExpenditureAddition", "30000")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
         End Using
-        Using scr As Screen = OpenDisposal("3", intItem, intCA)
-            Assert.Equal(29300D, scr.Amount("txtTWDV"))
+        Using scr As Screen = OpenDisposal(sDisposed, intItem, intCA)
+            Assert.Equal(decTWDV, scr.Amount("txtTWDV"))
             scr.Type("txtCostQualifying", "30000")
             scr.Type("txtDisposalProceedQualifying", "20000")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
@@ -49,7 +53,7 @@ Public Class DisposalReportTests
     <Fact>
     Public Sub DisposalOfAHirePurchaseItemReachesTheReportsThroughItsCAItem()
         Dim intCA As Integer
-        Dim intSource As Integer = DisposedItem("HPD1", intCA)
+        Dim intSource As Integer = DisposedItem(db, "HPD1", intCA)
         Using scr As Screen = OpenUtilisation("3", intSource)
             Assert.Equal(9300D, scr.Amount("txtNetBalancing"))
         End Using
@@ -80,7 +84,7 @@ Public Class DisposalReportTests
     <Fact>
     Public Sub NoInitialAllowanceOnAnItemDisposedOfInTheYearWhenTheProfileDoesNotClaimIt()
         Dim intCA As Integer
-        Dim intSource As Integer = DisposedItem("HPD2", intCA)
+        Dim intSource As Integer = DisposedItem(db, "HPD2", intCA)
         ' As the schedule of capital allowances calls it, for the item's business source.
         Dim drSchedule As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleCapitalAllowances_V2 @p0, '3', @p1, NULL, @p2, '9999999999', '9999999999', '9999999999'",
                                               AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), CStr(intSource)).Rows.Cast(Of DataRow).Single
