@@ -136,8 +136,9 @@ Public Class ARReportTests
         Assert.Equal(206500D, Line(dtComputation, "Chargeable income", "Total"))
         Assert.Equal(41300D, Line(dtComputation, "Tax charge for the year", "Total"))
 
-        ' The liability: the year's charge less the 30,000 paid.
-        Assert.Equal(11300D, Line(RunReport("Rpt_AR_CurrentTaxationLiabilities"), "Balance at end of the period: liabilities / (assets)"))
+        ' The liability: 2025's charge brought forward (its depreciation 10,000 added back, no allowance utilised, at
+        ' 20%: 2,000), the year's charge less the 30,000 paid.
+        Assert.Equal(13300D, Line(RunReport("Rpt_AR_CurrentTaxationLiabilities"), "Balance at end of the period: liabilities / (assets)"))
     End Sub
 
     <Fact>

@@ -27,11 +27,14 @@ Public Class ReportDatabase
             If Not blnCreated OrElse mwPatch.Messages.Count > 0 Then Throw New InvalidOperationException("table step: " & String.Join(" | ", mwPatch.Messages))
         End Using
         Execute("ALTER TABLE M_AR_BizSource ADD IsSystem BIT")
-        ' The business-loss computation of the patch, which the computation of chargeable income calls (create
-        ' script, then full script, as 010 installs it).
+        ' The business-loss computation of the patch, which the computation of chargeable income calls, and the
+        ' current tax computation, which the current taxation report brings its balance forward with (create
+        ' script, then full script, as 010 installs them).
         Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
-        Execute(rm.GetString("Finproc_Trx_AR_BusinessLosses_Computation_Create"))
-        Execute(rm.GetString("Finproc_Trx_AR_BusinessLosses_Computation"))
+        For Each sName As String In {"Finproc_Trx_AR_BusinessLosses_Computation", "Finproc_Trx_AR_CurrentTax_LiabilitiesAsset_Open_Computation"}
+            Execute(rm.GetString(sName & "_Create"))
+            Execute(rm.GetString(sName))
+        Next
 
         ' The program's globals: this company and year, periods by month, the administrators' group, its messages.
         ProgramGlobal("gCompanyID") = CStr(CompanyID)

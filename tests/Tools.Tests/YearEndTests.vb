@@ -43,8 +43,8 @@ Public Class YearEndTests
         Assert.Equal(New Date(2027, 1, 1), dtPeriods.Rows(0)("StartDate"))
         Assert.Equal(New Date(2027, 12, 31), dtPeriods.Rows(11)("EndDate"))
         Assert.Equal(17D, CDec(dbTools.Database.Query("SELECT FromTaxRate FROM M_TaxRate WHERE CompanyID = " & sCo & " AND FiscalYear = '2027'").Rows(0)(0)))
-        ' 1000 brought into 2026, 400 paid in 2026: 600 brought into 2027.
-        Assert.Equal(600D, CDec(dbTools.Database.Query("SELECT SUM(Amount) FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = " & sCo & " AND FiscalYear = '2027'").Rows(0)(0)))
+        ' 1000 brought into 2026, 400 paid in 2026: the current taxation report begins 2027 at 600.
+        Assert.Equal(600D, CDec(dbTools.Database.Query("EXEC Finproc_Rpt_AR_CurrentTaxationLiabilities '2027', '12', '" & sCo & "', 0, 1").Select("Seq = 1")(0)("Amount")))
     End Sub
 
     <Fact>

@@ -17,14 +17,9 @@ AS
 DECLARE @iCompanyID int
 SET @iCompanyID = CAST(@CompanyID AS int)
 -- Year end of @FiscalYear (clsYearEnd.ProcessYearEnd, after the new year''s periods are written):
--- the new year''s tax rates, the capital allowance rates carried to it, the current tax balance
--- brought forward (opening of the closed year, plus its under/over provision, less its payments,
--- by business source), and the company''s current year moved on.
-DECLARE @FirstMonth nvarchar(20)
-
-SELECT @FirstMonth = MIN(FiscalMonth) FROM M_Period WHERE CompanyID = @iCompanyID AND FiscalYear = @NewFiscalYear AND StartDate = (SELECT MIN(StartDate) FROM M_Period WHERE CompanyID = @iCompanyID AND FiscalYear = @NewFiscalYear)
-IF @FirstMonth IS NULL SET @FirstMonth = ''1''
-
+-- the new year''s tax rates, the capital allowance rates carried to it, and the company''s current
+-- year moved on. The current tax balance is not written into the new year: the current tax screen and
+-- report bring the closed year''s closing balance forward themselves.
 DELETE FROM M_TaxRate WHERE CompanyID = @iCompanyID AND FiscalYear = @NewFiscalYear
 INSERT INTO M_TaxRate (CompanyID, FiscalYear, FromChargeableIncome, ToChargeableIncome, FromTaxRate, AboveChargeableIncome, AboveTaxRate, AverageTaxRate, RA, ITA, IAA)
 VALUES (@iCompanyID, @NewFiscalYear, @FromChargeableIncome, @ToChargeableIncome, @FromTaxRate, @AboveChargeableIncome, @AboveTaxRate, @AverageTaxRate, @RA, @ITA, @IAA)
@@ -34,15 +29,5 @@ SELECT A.AnnualAllowanceRate, A.CompanyID, A.Fin_AR_CAItem_Code, @NewFiscalYear,
 FROM Trx_AR_RateOfCapitalAllowance A
 WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @FiscalYear
   AND NOT EXISTS (SELECT 1 FROM Trx_AR_RateOfCapitalAllowance B WHERE B.CompanyID = A.CompanyID AND B.Fin_AR_CAItem_Code = A.Fin_AR_CAItem_Code AND B.FiscalYear = @NewFiscalYear)
-
-DELETE FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = @iCompanyID AND FiscalYear = @NewFiscalYear
-INSERT INTO Trx_AR_CurrentTax_LiabilitiesAsset_Open (CompanyID, FiscalYear, FiscalMonth, Fin_AR_BizSource_Code, Amount)
-SELECT @iCompanyID, @NewFiscalYear, @FirstMonth, T.Fin_AR_BizSource_Code, SUM(T.Amount)
-FROM (SELECT Fin_AR_BizSource_Code, ISNULL(Amount, 0) AS Amount FROM Trx_AR_CurrentTax_LiabilitiesAsset_Open WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear
-      UNION ALL
-      SELECT Fin_AR_BizSource_Code, ISNULL(Amount, 0) FROM Trx_AR_UnderOverProvCurrentTax WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear
-      UNION ALL
-      SELECT Fin_AR_BizSource_Code, -ISNULL(Amount, 0) FROM Trx_AR_PaymentCurrentTax WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear) T
-GROUP BY T.Fin_AR_BizSource_Code
 
 UPDATE M_CompanyProfile SET CurrentYear = @NewFiscalYear WHERE CompanyID = @iCompanyID')
