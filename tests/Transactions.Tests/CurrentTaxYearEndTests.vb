@@ -54,11 +54,10 @@ Public Class CurrentTaxYearEndTests
         Return {decScreen(0), decScreen(1), CDec(dtReport.Select("Seq = 1")(0)("Amount")), CDec(dtReport.Select("Seq = 5")(0)("Amount"))}
     End Function
 
-    ''' <summary>Opens a current tax screen through its Add (a yearly company's period 12) on the company's business source.</summary>
+    ''' <summary>Opens a current tax screen through its Add: a yearly company's period 12, the system source the screen keeps (Combine).</summary>
     Private Function Choose(ByVal frmScreen As Windows.Forms.Form) As Screen
         Dim scr As New Screen(frmScreen)
         scr.Press("dgvSummary_labelAdd")
-        scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
         Return scr
     End Function
 
@@ -76,7 +75,7 @@ Public Class CurrentTaxYearEndTests
     Public Sub YearEndTwice_ScreenAndReportBringForwardTheClosingBalanceOnce()
         db.Execute("INSERT INTO M_CompanyProfile (CompanyName, CurrentYear, ParameterID, CAValue1, CAValue2, DepValue1, DepValue2, DepAsset, DepDisposal) VALUES ('Yearly Tax Sdn Bhd', '2026', 'YEAR', 1, 1, 1, 1, 1, 0)")
         intCompany = CInt(db.Query("SELECT MAX(CompanyID) FROM M_CompanyProfile").Rows(0)(0))
-        ' The system source the new-company wizard gives every company, on which the screens open, and one of its own.
+        ' The system source the new-company wizard gives every company, under which the screens enter, and one of its own.
         db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'system', 'Combine', 1), (@p0, 'YTX', 'Yearly trading', 0)", intCompany)
         intSource = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'YTX'").Rows(0)(0))
         db.Execute("INSERT INTO M_AR_Profile (CompanyID, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, ClaimIADispose) VALUES (@p0, @p1, 1, 1, 0)", intCompany, intSource)
