@@ -352,7 +352,7 @@ Public Class Translator
             Case "date" : p.NpgsqlDbType = NpgsqlDbType.Date
             Case "guid" : p.NpgsqlDbType = NpgsqlDbType.Uuid
             Case "varbinary" : p.NpgsqlDbType = NpgsqlDbType.Bytea
-            Case Else : p.NpgsqlDbType = NpgsqlDbType.Text
+            Case Else : p.NpgsqlDbType = NpgsqlDbType.Varchar
         End Select
         result.Params.Add(p)
         Return "$" & result.Params.Count

@@ -92,3 +92,24 @@ CREATE OR REPLACE FUNCTION tsql_replace(text, text, text) RETURNS text IMMUTABLE
 CREATE OR REPLACE FUNCTION isnumeric(text) RETURNS integer IMMUTABLE LANGUAGE sql AS $$ SELECT CASE WHEN $1 COLLATE "C" ~ '^\s*[-+]?(\d+\.?\d*|\.\d+)([eE][-+]?\d+)?\s*$' THEN 1 ELSE 0 END $$;
 CREATE OR REPLACE FUNCTION patindex(text, text) RETURNS integer IMMUTABLE LANGUAGE sql AS $$
   SELECT coalesce((SELECT min(i) FROM generate_series(1, greatest(length($2), 1)) i WHERE substr($2 COLLATE "C", i) ILIKE trim(leading '%' from $1) COLLATE "C"), 0) $$;
+-- Character data compares as with SQL Server: trailing blanks don't count in =, <>, <, >, IN, joins, keys, GROUP BY and
+-- DISTINCT (PostgreSQL's blank-padded comparisons, given to varchar with index and hash support); LIKE keeps them.
+DO $$ BEGIN IF to_regprocedure('tsql_vccmp(varchar, varchar)') IS NULL THEN
+  CREATE FUNCTION tsql_vceq(varchar, varchar) RETURNS boolean LANGUAGE internal IMMUTABLE STRICT AS 'bpchareq';
+  CREATE FUNCTION tsql_vcne(varchar, varchar) RETURNS boolean LANGUAGE internal IMMUTABLE STRICT AS 'bpcharne';
+  CREATE FUNCTION tsql_vclt(varchar, varchar) RETURNS boolean LANGUAGE internal IMMUTABLE STRICT AS 'bpcharlt';
+  CREATE FUNCTION tsql_vcle(varchar, varchar) RETURNS boolean LANGUAGE internal IMMUTABLE STRICT AS 'bpcharle';
+  CREATE FUNCTION tsql_vcgt(varchar, varchar) RETURNS boolean LANGUAGE internal IMMUTABLE STRICT AS 'bpchargt';
+  CREATE FUNCTION tsql_vcge(varchar, varchar) RETURNS boolean LANGUAGE internal IMMUTABLE STRICT AS 'bpcharge';
+  CREATE FUNCTION tsql_vccmp(varchar, varchar) RETURNS integer LANGUAGE internal IMMUTABLE STRICT AS 'bpcharcmp';
+  CREATE FUNCTION tsql_vchash(varchar) RETURNS integer LANGUAGE internal IMMUTABLE STRICT AS 'hashbpchar';
+  CREATE OPERATOR = (leftarg = varchar, rightarg = varchar, function = tsql_vceq, commutator = =, negator = <>, restrict = eqsel, join = eqjoinsel, hashes, merges);
+  CREATE OPERATOR <> (leftarg = varchar, rightarg = varchar, function = tsql_vcne, commutator = <>, negator = =, restrict = neqsel, join = neqjoinsel);
+  CREATE OPERATOR < (leftarg = varchar, rightarg = varchar, function = tsql_vclt, commutator = >, negator = >=, restrict = scalarltsel, join = scalarltjoinsel);
+  CREATE OPERATOR <= (leftarg = varchar, rightarg = varchar, function = tsql_vcle, commutator = >=, negator = >, restrict = scalarlesel, join = scalarlejoinsel);
+  CREATE OPERATOR > (leftarg = varchar, rightarg = varchar, function = tsql_vcgt, commutator = <, negator = <=, restrict = scalargtsel, join = scalargtjoinsel);
+  CREATE OPERATOR >= (leftarg = varchar, rightarg = varchar, function = tsql_vcge, commutator = <=, negator = <, restrict = scalargesel, join = scalargejoinsel);
+  CREATE OPERATOR CLASS tsql_varchar_ops DEFAULT FOR TYPE varchar USING btree AS
+    OPERATOR 1 <, OPERATOR 2 <=, OPERATOR 3 =, OPERATOR 4 >=, OPERATOR 5 >, FUNCTION 1 tsql_vccmp(varchar, varchar);
+  CREATE OPERATOR CLASS tsql_varchar_ops DEFAULT FOR TYPE varchar USING hash AS OPERATOR 1 =, FUNCTION 1 tsql_vchash(varchar);
+END IF; END $$;
