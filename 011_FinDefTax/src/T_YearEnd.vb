@@ -85,7 +85,7 @@ Public Class T_YearEnd
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWelcomeCancel.Click, btnFinish.Click
-        Me.Close()
+        clsData.gf_CloseForm(Me, clsData.Modified.Clean)
     End Sub
 
 End Class

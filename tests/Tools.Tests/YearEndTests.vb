@@ -17,6 +17,12 @@ Public Class YearEndTests
 
     <Fact>
     Public Sub YearEndOpensTheNextYearAndCarriesTheBalance()
+        ' The main window's tabs as the menu leaves them (Home, and the wizard's own, which Finish takes away so that
+        ' Tools -> Year End opens the wizard again).
+        Dim oForms As Object = GetType(FinDefTax.mdiMain).Assembly.GetType("FinDefTax.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim frmMain As FinDefTax.mdiMain = CType(oForms.GetType.GetProperty("mdiMain").GetValue(oForms), FinDefTax.mdiMain)
+        frmMain.AddPanel("Home", "Home")
+        frmMain.AddPanel("T_YearEnd", "T_YearEnd")
         Using scrYearEnd As New ScreenSteps(New FinDefTax.T_YearEnd)
             Assert.Equal("2027", scrYearEnd.Field(Of Control)("txtFiscalYear").Text)
             scrYearEnd.Click("btnWelcomeNext")
@@ -31,6 +37,8 @@ Public Class YearEndTests
 
             Assert.Equal({"Do you want to run the year end?", "The process has been completed."}, scrYearEnd.Messages.ToArray)
             Assert.True(scrYearEnd.Field(Of GroupBox)("grpbFinish").Visible)
+            scrYearEnd.Click("btnFinish")
+            Assert.Empty(frmMain.Controls.Find("T_YearEnd", True))
         End Using
 
         ' The company backed up first, into an Export folder under the chosen one, as of the year closed.
