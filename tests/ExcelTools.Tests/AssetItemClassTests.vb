@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -62,13 +61,9 @@ Public Class AssetItemClassTests
         Try
             Using scr As New Screen(New FinDefTax.T_AR_Automation_ARItem)
                 scr.Type("txtDefaultLoc", sPath)
-                Dim btnProcess As Control = scr.Control("tlbBsForm").Controls.Find("btnProcess", True)(0)
-                scr.Run(Sub()
-                            btnProcess.GetType.GetMethod("PerformClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(btnProcess, Nothing)
-                            Application.DoEvents()
-                        End Sub)
+                Dim sMessages As String = ScreenTests.Process(scr)
                 Dim lstErrors As List(Of String()) = ExcelDatabase.Sheet(sPath, "ErrorList")
-                Assert.True(lstErrors Is Nothing, String.Join(" | ", scr.Messages) & If(lstErrors Is Nothing, "", " | " & String.Join(" | ", lstErrors.Select(Function(r) String.Join(" ", r)))))
+                Assert.True(lstErrors Is Nothing, sMessages & If(lstErrors Is Nothing, "", " | " & String.Join(" | ", lstErrors.Select(Function(r) String.Join(" ", r)))))
             End Using
         Finally
             BaseDatabase.ProgramGlobal("gCompanyID") = sFixtureCompany

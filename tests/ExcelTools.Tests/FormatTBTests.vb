@@ -67,12 +67,6 @@ Public Class FormatTBTests
         End Using
     End Sub
 
-    ''' <summary>The screen's toolbar Process button, pressed.</summary>
-    Private Shared Sub Process(ByVal scr As Screen)
-        Dim btnProcess As Control = scr.Control("tlbBsForm").Controls.Find("btnProcess", True)(0)
-        scr.Run(Sub() btnProcess.GetType.GetMethod("PerformClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(btnProcess, Nothing))
-    End Sub
-
     <Fact>
     Public Sub FormatTB_ClientsTrialBalance_ThenImportTrialBalance_PostsItThroughTheMapping()
         Dim db As BaseDatabase = dbExcel.Database
@@ -97,7 +91,7 @@ Public Class FormatTBTests
             Next
             scr.Run(Sub() CType(scr.Control("BtnImport"), Button).PerformClick())
             CType(scr.Control("dgExcel"), DataGridView).Rows(0).Cells(4).Value = True
-            Process(scr)
+            ScreenTests.Process(scr)
         End Using
         Dim sFormatted As String = Path.Combine(sExport, "TB_Client.xls")
 
@@ -105,7 +99,7 @@ Public Class FormatTBTests
             Using scr As New Screen(New FinDefTax.T_AR_Automation_TBImport)
                 scr.Pick("cboPeriod", "3", "FiscalMonth")
                 scr.Type("txtDefaultLoc", sFormatted)
-                Process(scr)
+                ScreenTests.Process(scr)
                 Dim dtTB As DataTable = db.Query("SELECT TBCode, Debit, Credit FROM Trx_AR_TBImport WHERE CompanyID = " & sCo & " AND FiscalMonth = '3' ORDER BY TBCode")
                 Assert.True({"3100 0.00 820.25", "5200 820.25 0.00"}.SequenceEqual(dtTB.Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0} {1:0.00} {2:0.00}", r.ItemArray))), String.Join(" | ", scr.Messages))
             End Using

@@ -21,7 +21,7 @@ Public Class ScreenTests
     End Sub
 
     ''' <summary>The screen's toolbar Process button, pressed; returns the messages it showed.</summary>
-    Private Shared Function Process(ByVal scr As Screen) As String
+    Friend Shared Function Process(ByVal scr As Screen) As String
         Dim btnProcess As Control = scr.Control("tlbBsForm").Controls.Find("btnProcess", True)(0)
         scr.Messages.Clear()
         scr.Run(Sub()

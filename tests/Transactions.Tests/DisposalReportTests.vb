@@ -21,8 +21,8 @@ Public Class DisposalReportTests
     ''' Enters the item, its cost and CA expenditure 30,000 (period sBought) and its disposal for 20,000 (period
     ''' sDisposed, the tax written-down value the screen retrieves checked); returns its business source (and its CA item).
     ''' </summary>
-    Friend Shared Function DisposedItem(ByVal db As AssetDatabase, ByVal sCode As String, ByRef intCA As Integer,
-                                        Optional ByVal sBought As String = "1", Optional ByVal sDisposed As String = "3", Optional ByVal decTWDV As Decimal = 29300D) As Integer
+    Private Function DisposedItem(ByVal sCode As String, ByRef intCA As Integer,
+                                  Optional ByVal sBought As String = "1", Optional ByVal sDisposed As String = "3", Optional ByVal decTWDV As Decimal = 29300D) As Integer
         db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", AssetDatabase.CompanyID, sCode, "Source " & sCode)
         Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
         Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 20, 1, intCA)
@@ -53,7 +53,7 @@ Public Class DisposalReportTests
     <Fact>
     Public Sub DisposalOfAHirePurchaseItemReachesTheReportsThroughItsCAItem()
         Dim intCA As Integer
-        Dim intSource As Integer = DisposedItem(db, "HPD1", intCA)
+        Dim intSource As Integer = DisposedItem("HPD1", intCA)
         Using scr As Screen = OpenUtilisation("3", intSource)
             Assert.Equal(9300D, scr.Amount("txtNetBalancing"))
         End Using
@@ -84,7 +84,7 @@ Public Class DisposalReportTests
     <Fact>
     Public Sub NoInitialAllowanceOnAnItemDisposedOfInTheYearWhenTheProfileDoesNotClaimIt()
         Dim intCA As Integer
-        Dim intSource As Integer = DisposedItem(db, "HPD2", intCA)
+        Dim intSource As Integer = DisposedItem("HPD2", intCA)
         ' As the schedule of capital allowances calls it, for the item's business source.
         Dim drSchedule As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleCapitalAllowances_V2 @p0, '3', @p1, NULL, @p2, '9999999999', '9999999999', '9999999999'",
                                               AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), CStr(intSource)).Rows.Cast(Of DataRow).Single
@@ -94,5 +94,41 @@ Public Class DisposalReportTests
         Using scr As Screen = OpenUtilisation("3", intSource)
             Assert.Equal(0D, scr.Amount("txtIA"))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' With the AR profile's "claim IA for item disposed" on, the IA of the disposal's own period is kept:
+    '''   IA 20% x 30,000 = 6,000; tax written-down value (Retrieve All) 30,000 - 6,000 = 24,000 (no AA in the period
+    '''   of disposal); balancing allowance 24,000 - 20,000 = 4,000; utilisation 4,000 + IA 6,000 = 10,000.
+    ''' </summary>
+    <Fact>
+    Public Sub DisposalKeepingTheInitialAllowanceRetrievesTheValueAfterIt()
+        db.Execute("UPDATE M_AR_Profile SET ClaimIADispose = 1 WHERE CompanyID = @p0", AssetDatabase.CompanyID)
+        Try
+            Dim intCA As Integer
+            Dim intSource As Integer = DisposedItem("HPD3", intCA, "7", "7", 24000D)
+            Using scr As Screen = OpenUtilisation("7", intSource)
+                Assert.Equal(4000D, scr.Amount("txtNetBalancing"))
+                Assert.Equal(6000D, scr.Amount("txtIA"))
+                Assert.Equal(10000D, scr.Amount("txtSubTotal"))
+            End Using
+        Finally
+            db.Execute("UPDATE M_AR_Profile SET ClaimIADispose = 0 WHERE CompanyID = @p0", AssetDatabase.CompanyID)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Compute Depreciation charges nothing on the cost disposed of (company profile's DepDisposal off): the item's
+    ''' cost carried forward in period 8 is 30,000 - 30,000 = 0, charge 0, where 30,000 x 20% / 12 = 500 was expected
+    ''' before; the error tracking of period 8 (as its screen calls it, "monthly") does not list the item.
+    ''' </summary>
+    <Fact>
+    Public Sub DepreciationErrorTrackingExpectsNothingOnTheCostDisposedOf()
+        Dim intCA As Integer
+        DisposedItem("HPD4", intCA, "8", "8", 30000D)
+        Dim lstMessages As List(Of String) = ComputeDepreciation("8")
+        Assert.True(lstMessages.Any(Function(s) s.Contains("has been computed")), String.Join(" | ", lstMessages))
+        Dim dtReport As DataTable = db.Query("EXEC Finproc_Rpt_AR_DepnETReport @p0, @p1, '8', 0", CStr(AssetDatabase.CompanyID), AssetDatabase.FiscalYear)
+        Assert.Empty(dtReport.Select("ItemCode = 'HPD4'"))
     End Sub
 End Class
