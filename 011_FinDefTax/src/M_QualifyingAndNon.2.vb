@@ -88,7 +88,7 @@ Partial Public Class M_QualifyingAndNon
                             chkAllSubCat.Checked = blnFilterShowAll
                             chkMainCategory.Checked = blnFilterMainCat
                             chkAllPeriod.Checked = blnFilterPeriod
-                            cboMCat.SelectedValue = sFilterMainCategoryID
+                            cboMCat.SelectedValue = If(sFilterMainCategoryID, "")
                             ' Replace doubles single quotes for the SQL literal, and appending ""
                             ' turns a Nothing value into an empty string.
                             Dim dsReader As DataSet = clsConnection.gf_ExecuteDataset("Select SubCategoryID, Description From M_SubCategory Where CompanyID ='" & Replace(gCompanyID & "", "'", "''") & "' AND CategoryID='" & Replace(cboMCat.SelectedValue & "", "'", "''") & "'  ORDER BY Description ")
@@ -100,7 +100,7 @@ Partial Public Class M_QualifyingAndNon
                             cboSCat.DisplayMember = dsReader.Tables(0).Columns(1).ToString
                             cboSCat.ValueMember = dsReader.Tables(0).Columns(0).ToString
 
-                            cboSCat.SelectedValue = sFilterSubCategoryID
+                            cboSCat.SelectedValue = If(sFilterSubCategoryID, "")
                             cboPeriod.SelectedValue = sFilterPeriodID
                             ' The summary is refreshed through the period filter handler after the
                             ' filters are restored.

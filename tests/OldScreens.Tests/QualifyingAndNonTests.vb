@@ -75,6 +75,28 @@ Partial Public Class OldScreensTests
     End Sub
 
     <Fact>
+    Public Sub QualifyingAndNon_SavedWithAnEmptySubCategoryFilter_ScreenStaysUp()
+        ' Buildings, first in the summary's list of main categories, has no sub category yet: the sub category filter is empty.
+        dbOld.Query("INSERT INTO M_MainCategory (CompanyID, Description) VALUES (1, 'Buildings')")
+        dbOld.Query("INSERT INTO M_QualifyingAndNon_Main (CompanyID, FiscalYear, FiscalMonth, SubCategoryID, DataType, CodeType, HistoricalAdjustment, Addition, Disposal) VALUES (1, '2026', '1', 1, 'QUALIFYING', 'CSR', 0, 700, 0)")
+        BaseDatabase.ProgramGlobal("gclsMasterDetails") = New FinDefTax.ClsMasterDetails
+        Using scr As New Screen(New FinDefTax.M_QualifyingAndNon)
+            AnsweringYes(scr, Sub()
+                                  CType(scr.Control("chkAllSubCat"), CheckBox).Checked = True
+                                  CType(scr.Control("chkAllPeriod"), CheckBox).Checked = True
+                                  Dim dgSummary As DataGridView = CType(scr.Control("dgNonDeductibleExpenses"), DataGridView)
+                                  dgSummary.CurrentCell = dgSummary.Rows(0).Cells("SubCategory")
+                                  scr.Press("dgNonDeductibleExpenses_DoubleClick")
+                                  scr.Type("txtQualiACAdditions", "900")
+                                  Click(scr, "tsQualifyingAndNon", "SaveToolStripButton")
+                              End Sub)
+            Assert.False(scr.Form.IsDisposed)
+            Assert.Equal("", CType(scr.Control("cboSCat"), ComboBox).Text)
+        End Using
+        Assert.Equal({"1 1 900"}, AdditionsKept())
+    End Sub
+
+    <Fact>
     Public Sub QualifyingAndNon_YearlyCompany_KeptInTheYearsPeriodAndListed()
         ' A yearly company keeps its year in one period, the year's last, as its other screens do.
         BaseDatabase.ProgramGlobal("gTransactionYearType") = "YEAR"

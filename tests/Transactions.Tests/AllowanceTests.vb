@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
@@ -116,5 +117,96 @@ Public Class AllowanceTests
             Assert.Equal(10000D, scr.Amount("txtCAExpdentireBalBf"))
             Assert.Equal(7767D, scr.Amount("txtCAResidualBalBf"))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The schedule of capital allowances, the utilisation screen and the CA entry screens agree on a transfer and a
+    ''' hire-purchase instalment. Worked example, business source SCH, period 12 of 12:
+    '''   LATHE1 (Plant and machinery: IA 20%, AA 14%) CA addition 96,000, 12,000 of it (residual 12,000) transferred to
+    '''     LATHE2: IA 20% x 96,000 = 19,200; AA 14% x (96,000 - 12,000) = 11,760;
+    '''   LATHE2 (same class) brings in 12,000: AA 14% x 12,000 = 1,680;
+    '''   LORRY1 (Motor vehicles: IA 20%, AA 20%) hire-purchase principal 15,000: IA 3,000, AA 3,000;
+    '''   IA 19,200 + 3,000 = 22,200; AA 11,760 + 1,680 + 3,000 = 16,440.
+    '''   LATHE2 then sold for 9,000 (cost 12,000): carried forward 0 and no AA, nothing negative.
+    ''' </summary>
+    <Fact>
+    Public Sub ScheduleCountsTransfersAndHirePurchaseAsTheCAEntryScreensDo()
+        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'SCH', 'Schedule', 0)", AssetDatabase.CompanyID)
+        Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'SCH'").Rows(0)(0))
+        Dim sCodes() As String = {"LATHE1", "LATHE2", "LORRY1"}
+        Dim intCA(2), intItem(2) As Integer
+        For i As Integer = 0 To 2
+            intItem(i) = db.AddItem(sCodes(i), "FINTYPE2", 20, If(i = 2, 2, 1), intCA(i))
+            db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem(i))
+            ' In the register and the CA entry of the year, as a transfer asks of both items; the lorry's cost not yet qualifying.
+            Using scr As Screen = OpenEntry("12", intItem(i))
+                scr.Type(If(i = 2, "txtACVNonQualifyingAddition", "txtACVQualifyingAddition"), {"96000", "0", "15000"}(i))
+                scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            End Using
+            If i < 2 Then
+                Using scr As Screen = OpenCAEntry("12", intItem(i), intCA(i))
+                    scr.Type("txtCAExpenditureAddition", {"96000", "0"}(i))
+                    scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+                End Using
+            End If
+        Next
+        Using scr As New Screen(New FinDefTax.Trx_AR_Transfer)
+            scr.Check("chkFromFilterOption")
+            scr.Check("chkToFilterOption")
+            scr.Pick("cboPeriod", "12", "FiscalMonth")
+            scr.Pick("cboFromAssetItem", CStr(intItem(0)), "Fin_AR_Item_Code")
+            scr.Pick("cboToAssetItem", CStr(intItem(1)), "Fin_AR_Item_Code")
+            scr.Pick("cboFromCAItem", CStr(intCA(0)), "Fin_AR_CAItem_Code")
+            scr.Pick("cboToCAItem", CStr(intCA(1)), "Fin_AR_CAItem_Code")
+            scr.Type("txtCVQualifying", "12000")
+            scr.Type("txtExpenditure", "12000")
+            scr.Type("txtResidual", "12000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        Using scr As New Screen(New FinDefTax.Trx_AR_HirePurchase)
+            scr.Check("chkFilterOption")
+            scr.Pick("cboPeriod", "12", "FiscalMonth")
+            scr.Pick("cboAssetItem", CStr(intItem(2)), "Fin_AR_Item_Code")
+            scr.Pick("cboCAItem", CStr(intCA(2)), "Fin_AR_CAItem_Code")
+            scr.Type("txtPrincipleQualifying", "15000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+
+        Dim decIA() As Decimal = {19200D, 0D, 3000D}
+        Dim decAA() As Decimal = {11760D, 1680D, 3000D}
+        Dim dtSchedule As DataTable = db.Query("EXEC Finproc_Rpt_AR_ScheduleCapitalAllowances_V2 @p0, '12', @p1, NULL, @p2, '9999999999', '9999999999', '9999999999'",
+                                               AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), CStr(intSource))
+        For i As Integer = 0 To 2
+            ' The saved CA entries opened from the summary, the lorry's (none saved) chosen.
+            Using scr As Screen = If(i < 2, New Screen(New FinDefTax.Trx_AR_CAEntry), OpenCAEntry("12", intItem(i), intCA(i)))
+                If i < 2 Then
+                    Dim dgvData As DataGridView = CType(scr.Control("dgvSummary"), DrateTix.FMerge_DataGridView_Ext).dgvData
+                    Dim objEntry As Object = db.Query("SELECT Fin_AR_CAEntry_Code FROM Trx_AR_CAEntry_Main WHERE Fin_AR_CAItem_Code = @p0", intCA(i)).Rows(0)(0)
+                    dgvData.CurrentCell = dgvData.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("Fin_AR_CAEntry_Code").Value.Equals(objEntry)).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                    scr.Press("dgvSummary_DoubleClick")
+                End If
+                Assert.Equal(decIA(i), scr.Amount("txtCAIA"))
+                Assert.Equal(decAA(i), scr.Amount("txtCAAA"))
+            End Using
+            Dim drItem As DataRow = dtSchedule.Select("CAItemCode = 'CA-" & sCodes(i) & "'").Single
+            Assert.Equal({decIA(i), decAA(i)}, {CDec(drItem("InitialAllowance")), CDec(drItem("AnnualAllowance"))})
+        Next
+        Using scr As Screen = OpenUtilisation("12", intSource)
+            Assert.Equal(22200D, scr.Amount("txtIA"))
+            Assert.Equal(16440D, scr.Amount("txtAA"))
+        End Using
+
+        Using scr As Screen = OpenDisposal("12", intItem(1), intCA(1))
+            scr.Type("txtCostQualifying", "12000")
+            scr.Type("txtDisposalProceedQualifying", "9000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        Dim drSold As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleCapitalAllowances_V2 @p0, '12', @p1, @p2",
+                                         AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), intCA(1)).Rows.Cast(Of DataRow).Single
+        Assert.Equal({0D, 0D, 0D}, {CDec(drSold("QECF")), CDec(drSold("AnnualAllowance")), CDec(drSold("RECF"))})
+        Assert.DoesNotContain(drSold.ItemArray.OfType(Of Decimal), Function(d) d < 0)
     End Sub
 End Class

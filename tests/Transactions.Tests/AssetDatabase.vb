@@ -3,8 +3,8 @@ Imports System.IO
 
 ''' <summary>
 ''' A copy of the base database DETv1.1 on the SQL Server stand-in with the patch's AR tables (010's
-''' gf_CreateNewTable) and the procedures of the asset-register screens (the patch's script resources,
-''' create script then full script, as 010 installs them); one company by period (12 periods of 2026,
+''' gf_CreateNewTable) and the procedures of the asset-register screens, the profit before tax screen and the
+''' business-loss computation (the patch's script resources, create script then full script, as 010 installs them); one company by period (12 periods of 2026,
 ''' the year before ending in 2025, both in M_Year), its AR profile, one asset type / main / sub category, two rates of
 ''' capital allowance and asset items with their CA items; the program's globals point at it.
 ''' </summary>
@@ -114,5 +114,5 @@ Public Class AssetDatabase
     End Function
 
     Private Shared ReadOnly Screens() As String = {"Entry_", "CAEntry_", "Transfer_", "Disposal_", "HPEntry_", "FLEntry_", "FLPayment_Entry_", "ComputationDepreciation_",
-        "EquityComponents_", "TransferCA", "UtilisationCA"}
+        "EquityComponents_", "TransferCA", "UtilisationCA", "PLBeforeTax", "BusinessLosses_Computation"}
 End Class

@@ -86,4 +86,44 @@ Public Class UtilisationTests
             Assert.Equal(10000D, scr.Amount("txtCurrentCAUtilised"))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The utilisation screen's net adjusted income (less IAA) is the computation of chargeable income's adjusted income
+    ''' of the source for the year to the period, less its industrial adjustment allowance utilised. Worked example,
+    ''' business source NAI: profit before tax 50,000 in period 5 and 300,000 in period 12; its item MILL cost 243,000 in
+    ''' period 12, depreciation 243,000 x 10% / 12 = 2,025: period 12, 50,000 + 300,000 + 2,025 = 352,025; with 2,025 of
+    ''' industrial adjustment allowance utilised in period 6, 350,000.
+    ''' </summary>
+    <Fact>
+    Public Sub NetAdjustedIncomeIsTheAdjustedIncomeOfTheYearToThePeriodLessIAA()
+        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'NAI', 'Net adjusted income', 0)", AssetDatabase.CompanyID)
+        Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'NAI'").Rows(0)(0))
+        Dim intItem As Integer = db.AddItem("MILL", "FINTYPE2", 10, 1, 0)
+        db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem)
+        Using scr As Screen = OpenEntry("12", intItem)
+            scr.Type("txtACVQualifyingAddition", "243000")
+            scr.ComputeWithRate("btnQualiPercent_Click")
+            Assert.Equal(2025D, scr.Amount("txtADQualifyingCharrgePeriod"))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        For Each sProfit() As String In {New String() {"5", "50000"}, New String() {"12", "300000"}}
+            Using scr As New Screen(New FinDefTax.Trx_AR_PLBeforeTax)
+                scr.Pick("cboPeriod", sProfit(0), "FiscalMonth")
+                scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
+                scr.Pick("cboLocation", "1", "Fin_AR_Location_Code")
+                scr.Pick("cboDepartment", "1", "Fin_AR_Department_Code")
+                scr.Type("txtPL", sProfit(1))
+                scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+                Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+            End Using
+        Next
+        Using scr As Screen = OpenUtilisation("12", intSource)
+            Assert.Equal(352025D, scr.Amount("txtNetAdjIncome"))
+        End Using
+        db.Execute("INSERT INTO Trx_AR_IndustrialAdjustmentAllowance (CompanyID, FiscalYear, FiscalMonth, Fin_AR_BizSource_Code, Utilised) VALUES (@p0, @p1, '6', @p2, 2025)",
+                   AssetDatabase.CompanyID, AssetDatabase.FiscalYear, intSource)
+        Using scr As Screen = OpenUtilisation("12", intSource)
+            Assert.Equal(350000D, scr.Amount("txtNetAdjIncome"))
+        End Using
+    End Sub
 End Class

@@ -1,7 +1,7 @@
 -- The net adjusted income of a business source in a period, against which the utilisation screen
--- sets the capital allowances: profit or loss before tax, add back the non-deductible expenses, less
--- the double deductions / non-taxable income and the non-business income taken out of it (as the
--- business-loss computation reckons adjusted income). It goes back as text, as the screen reads it.
+-- sets the capital allowances: the adjusted income of the source for the year to the period, as the
+-- computation of chargeable income reckons it, less the industrial adjustment allowance utilised by the
+-- source in that time. It goes back as text, as the screen reads it.
 ALTER PROCEDURE Finproc_Trx_AR_UtilisationCA_Computation
 (
     @sYear nvarchar(20),
@@ -13,11 +13,12 @@ ALTER PROCEDURE Finproc_Trx_AR_UtilisationCA_Computation
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7)
+    DECLARE @CompanyID int, @PeriodEnd datetime, @AdjustedIncome numeric(22, 7), @IAA numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SET @nNetAdjIncomeRtn = CAST(@PL + @NDE - @DD - @NBI AS nvarchar(25))
+    EXEC Finproc_Rpt_AR_ComputationIncome @sYear, @sPeriod, @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjustedIncome OUTPUT
+    SELECT @PeriodEnd = EndDate FROM M_Period WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    SELECT @IAA = ISNULL(SUM(ISNULL(A.Utilised, 0)), 0) FROM Trx_AR_IndustrialAdjustmentAllowance A
+    INNER JOIN M_Period P ON P.CompanyID = A.CompanyID AND P.FiscalYear = A.FiscalYear AND P.FiscalMonth = A.FiscalMonth
+    WHERE A.CompanyID = @CompanyID AND A.FiscalYear = @sYear AND A.Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND P.EndDate <= @PeriodEnd
+    SET @nNetAdjIncomeRtn = CAST(ISNULL(@AdjustedIncome, 0) - @IAA AS nvarchar(25))
 END
