@@ -233,9 +233,9 @@ Partial Public Class M_QualifyingAndNon
             Case 1 ' Data Entry
                 ' When Data Entry is selected other than by a grid double-click, the next period
                 ' for the chosen sub-category is loaded. Nothing happens when no sub-category is
-                ' selected.
+                ' selected, but the initialization ends, so a main category chosen next fills the list.
                 If SubClick <> 0 Then
-                    If cmbSubCat.SelectedValue Is Nothing Then Exit Sub
+                    If cmbSubCat.SelectedValue Is Nothing Then mblnInitialize = clsData.FormInitialize.InitializeEnd : Exit Sub
 
                     blnFilterShowAll = chkAllSubCat.Checked
                     blnFilterMainCat = chkMainCategory.Checked

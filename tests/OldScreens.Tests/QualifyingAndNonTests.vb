@@ -81,6 +81,11 @@ Partial Public Class OldScreensTests
         dbOld.Query("INSERT INTO M_QualifyingAndNon_Main (CompanyID, FiscalYear, FiscalMonth, SubCategoryID, DataType, CodeType, HistoricalAdjustment, Addition, Disposal) VALUES (1, '2026', '1', 1, 'QUALIFYING', 'CSR', 0, 700, 0)")
         BaseDatabase.ProgramGlobal("gclsMasterDetails") = New FinDefTax.ClsMasterDetails
         Using scr As New Screen(New FinDefTax.M_QualifyingAndNon)
+            ' The entry tab, opened on Buildings: another main category chosen there lists its sub categories.
+            scr.Run(Sub() CType(scr.Control("tabQualifyingAndNon"), TabControl).SelectedIndex = 1)
+            scr.Run(Sub() CType(scr.Control("cmbMainCat"), ComboBox).SelectedValue = 1)
+            Assert.Equal("Machinery", CType(scr.Control("cmbSubCat"), ComboBox).Text)
+            scr.Run(Sub() CType(scr.Control("tabQualifyingAndNon"), TabControl).SelectedIndex = 0)
             AnsweringYes(scr, Sub()
                                   CType(scr.Control("chkAllSubCat"), CheckBox).Checked = True
                                   CType(scr.Control("chkAllPeriod"), CheckBox).Checked = True
