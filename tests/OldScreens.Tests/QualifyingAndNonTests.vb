@@ -75,7 +75,7 @@ Partial Public Class OldScreensTests
     End Sub
 
     <Fact>
-    Public Sub QualifyingAndNon_SavedWithAnEmptySubCategoryFilter_ScreenStaysUp()
+    Public Sub QualifyingAndNon_FirstMainCategoryWithoutSubCategory_OthersListedAndAnEditSaved()
         ' Buildings, first in the summary's list of main categories, has no sub category yet: the sub category filter is empty.
         dbOld.Query("INSERT INTO M_MainCategory (CompanyID, Description) VALUES (1, 'Buildings')")
         dbOld.Query("INSERT INTO M_QualifyingAndNon_Main (CompanyID, FiscalYear, FiscalMonth, SubCategoryID, DataType, CodeType, HistoricalAdjustment, Addition, Disposal) VALUES (1, '2026', '1', 1, 'QUALIFYING', 'CSR', 0, 700, 0)")
