@@ -85,6 +85,26 @@ Public Module AssetSteps
                                        "WHERE A.Fin_AR_Item_Code = @p0 AND A.FiscalMonth = @p1 AND B.CodeType = 'AP' AND B.DataType = @p2", intItem, sPeriod, sDataType)
         Return If(dt.Rows.Count = 0, -1D, CDec(dt.Rows(0)(0)))
     End Function
+
+    ''' <summary>Opens the transfer of a period from one asset item (and CA item) to another, both lists unfiltered.</summary>
+    Public Function OpenItemTransfer(ByVal sPeriod As String, ByVal intFrom As Integer, ByVal intTo As Integer, ByVal intFromCA As Integer, ByVal intToCA As Integer) As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_Transfer)
+        scr.Check("chkFromFilterOption")
+        scr.Check("chkToFilterOption")
+        scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+        scr.Pick("cboFromAssetItem", CStr(intFrom), "Fin_AR_Item_Code")
+        scr.Pick("cboToAssetItem", CStr(intTo), "Fin_AR_Item_Code")
+        scr.Pick("cboFromCAItem", CStr(intFromCA), "Fin_AR_CAItem_Code")
+        scr.Pick("cboToCAItem", CStr(intToCA), "Fin_AR_CAItem_Code")
+        Return scr
+    End Function
+
+    ''' <summary>Opens the hire-purchase instalment of a CA item in a period.</summary>
+    Public Function OpenHirePurchase(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
+        Dim scr As Screen = OpenItem(New FinDefTax.Trx_AR_HirePurchase, sPeriod, intItem)
+        scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
+        Return scr
+    End Function
 End Module
 
 ''' <summary>

@@ -44,14 +44,7 @@ Public Class TransferTests
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
         End Using
 
-        Using scr As New Screen(New FinDefTax.Trx_AR_Transfer)
-            scr.Check("chkFromFilterOption")
-            scr.Check("chkToFilterOption")
-            scr.Pick("cboPeriod", "2", "FiscalMonth")
-            scr.Pick("cboFromAssetItem", CStr(intVan1), "Fin_AR_Item_Code")
-            scr.Pick("cboToAssetItem", CStr(intVan2), "Fin_AR_Item_Code")
-            scr.Pick("cboFromCAItem", CStr(intCA1), "Fin_AR_CAItem_Code")
-            scr.Pick("cboToCAItem", CStr(intCA2), "Fin_AR_CAItem_Code")
+        Using scr As Screen = OpenItemTransfer("2", intVan1, intVan2, intCA1, intCA2)
             scr.Type("txtCVQualifying", "80000")
             scr.Type("txtExpenditure", "80000")
             scr.Type("txtResidual", "62667")
