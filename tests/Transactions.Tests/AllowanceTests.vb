@@ -92,7 +92,7 @@ Public Class AllowanceTests
             scr.Type("txtACVNonQualifyingAddition", "50000")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
         End Using
-        Using scr As Screen = OpenHirePurchase("2", intItem, intCA)
+        Using scr As Screen = OpenCAItem(New FinDefTax.Trx_AR_HirePurchase, "2", intItem, intCA)
             scr.Type("txtPrincipleQualifying", "10000")
             scr.Type("txtInterestSuspenseQuali", "1500")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
@@ -153,7 +153,7 @@ Public Class AllowanceTests
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
             Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
         End Using
-        Using scr As Screen = OpenHirePurchase("12", intItem(2), intCA(2))
+        Using scr As Screen = OpenCAItem(New FinDefTax.Trx_AR_HirePurchase, "12", intItem(2), intCA(2))
             scr.Type("txtPrincipleQualifying", "15000")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
             Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))

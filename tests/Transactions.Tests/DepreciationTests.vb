@@ -40,17 +40,21 @@ Public Module AssetSteps
         Return OpenItem(New FinDefTax.Trx_AR_Entry, sPeriod, intItem)
     End Function
 
-    ''' <summary>Opens the capital-allowance entry of a CA item in a period.</summary>
-    Public Function OpenCAEntry(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
-        Dim scr As Screen = OpenItem(New FinDefTax.Trx_AR_CAEntry, sPeriod, intItem)
+    ''' <summary>Opens a screen of a CA item (of its asset item) in a period: the hire-purchase instalment, say.</summary>
+    Public Function OpenCAItem(ByVal frmScreen As Form, ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
+        Dim scr As Screen = OpenItem(frmScreen, sPeriod, intItem)
         scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
         Return scr
     End Function
 
+    ''' <summary>Opens the capital-allowance entry of a CA item in a period.</summary>
+    Public Function OpenCAEntry(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
+        Return OpenCAItem(New FinDefTax.Trx_AR_CAEntry, sPeriod, intItem, intCA)
+    End Function
+
     ''' <summary>Opens the disposal of a CA item in a period, its tax written-down value fetched.</summary>
     Public Function OpenDisposal(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
-        Dim scr As Screen = OpenItem(New FinDefTax.Trx_AR_Disposal, sPeriod, intItem)
-        scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
+        Dim scr As Screen = OpenCAItem(New FinDefTax.Trx_AR_Disposal, sPeriod, intItem, intCA)
         scr.Press("btnQualiTWDVUpdate_Click")
         WaitForProgress()
         Return scr
@@ -96,13 +100,6 @@ Public Module AssetSteps
         scr.Pick("cboToAssetItem", CStr(intTo), "Fin_AR_Item_Code")
         scr.Pick("cboFromCAItem", CStr(intFromCA), "Fin_AR_CAItem_Code")
         scr.Pick("cboToCAItem", CStr(intToCA), "Fin_AR_CAItem_Code")
-        Return scr
-    End Function
-
-    ''' <summary>Opens the hire-purchase instalment of a CA item in a period.</summary>
-    Public Function OpenHirePurchase(ByVal sPeriod As String, ByVal intItem As Integer, ByVal intCA As Integer) As Screen
-        Dim scr As Screen = OpenItem(New FinDefTax.Trx_AR_HirePurchase, sPeriod, intItem)
-        scr.Pick("cboCAItem", CStr(intCA), "Fin_AR_CAItem_Code")
         Return scr
     End Function
 End Module
