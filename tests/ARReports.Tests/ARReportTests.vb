@@ -129,16 +129,16 @@ Public Class ARReportTests
         Dim dtComputation As DataTable = RunReport("Rpt_AR_ChargeableIncome")
         ' 200,000 + depreciation 15,000 + non-deductible 5,000 - non-business income 3,000
         Assert.Equal(217000D, Line(dtComputation, "Adjusted income / (loss)", "Total"))
-        ' + balancing charge 10,000 - capital allowances utilised 20,000
-        Assert.Equal(207000D, Line(dtComputation, "Statutory income", "Total"))
+        ' - capital allowances utilised 20,000 (a balancing charge counts only in what the utilisation screen utilises)
+        Assert.Equal(197000D, Line(dtComputation, "Statutory income", "Total"))
         ' + non-business income as its screen takes it: 3,000 earned less the 3,500 receivable at the end, -500; tax
         ' at 20% (all within the first band)
-        Assert.Equal(206500D, Line(dtComputation, "Chargeable income", "Total"))
-        Assert.Equal(41300D, Line(dtComputation, "Tax charge for the year", "Total"))
+        Assert.Equal(196500D, Line(dtComputation, "Chargeable income", "Total"))
+        Assert.Equal(39300D, Line(dtComputation, "Tax charge for the year", "Total"))
 
         ' The liability: 2025's charge brought forward (its depreciation 10,000 added back, no allowance utilised, at
         ' 20%: 2,000), the year's charge less the 30,000 paid.
-        Assert.Equal(13300D, Line(RunReport("Rpt_AR_CurrentTaxationLiabilities"), "Balance at end of the period: liabilities / (assets)"))
+        Assert.Equal(11300D, Line(RunReport("Rpt_AR_CurrentTaxationLiabilities"), "Balance at end of the period: liabilities / (assets)"))
     End Sub
 
     <Fact>
@@ -154,11 +154,11 @@ Public Class ARReportTests
         Assert.Equal(-30000D, CDec(drResidual("ClosingDifference")))
         Assert.Equal(-3600D, dtMovement.Rows.Cast(Of DataRow).Sum(Function(dr) CDec(dr("Movement"))))
 
-        ' Tax expense: current tax 41,300 less the deferred tax released, 3,600; tax at 24% on the profit 48,000.
+        ' Tax expense: current tax 39,300 less the deferred tax released, 3,600; tax at 24% on the profit 48,000.
         Dim dtReconciliation As DataTable = RunReport("Rpt_AR_Schedule0")
         Assert.Equal(48000D, Line(dtReconciliation, "Tax at the statutory rate"))
         Assert.Equal(1200D, Line(dtReconciliation, "Tax effect of expenses not deductible"))
-        Assert.Equal(37700D, Line(dtReconciliation, "Tax expense"))
+        Assert.Equal(35700D, Line(dtReconciliation, "Tax expense"))
     End Sub
 
     <Fact>

@@ -3,9 +3,9 @@ Imports Xunit
 ''' <summary>
 ''' The figures the screens compute from what was entered on the others: allowances and losses used
 ''' only as far as there is income for them, the current tax provision with the under/over provision
-''' and payments entered, and the exempt share of pioneer income. Business source 2, one period each; business source 1 and the
-''' system source Combine (3) in periods 1 to 3; the current tax of period 9 on a business source of its own (4);
-''' business source 2 in a year of its own, 2027.
+''' and payments entered, and the exempt share of pioneer income. The screens reckon income for the year to
+''' the period, so each test keeps to its own: business source 2 in periods 4 to 6; business source 1 and the
+''' system source Combine (3) in period 1; business sources of their own; business source 2 in a year of its own, 2027.
 ''' </summary>
 Public Class TaxRuleTests
     Implements IClassFixture(Of TaxDatabaseFixture)
@@ -26,6 +26,12 @@ Public Class TaxRuleTests
         End Using
     End Sub
 
+    ''' <summary>A business source of a test's own, so that its year to date holds only what the test enters; returns its code.</summary>
+    Private Function AddSource(ByVal sCode As String, ByVal sDescription As String) As String
+        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (1, @p0, @p1, 0)", sCode, sDescription)
+        Return CStr(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
+    End Function
+
     <Fact>
     Public Sub IndustrialAdjustmentAllowance_UtilisedIsLimitedByTheStatutoryIncomeAndByTheAllowanceAvailable()
         ' Period 4: an allowance of 5,000 and none used. Period 5: income 1,000, so 1,000 is used.
@@ -44,9 +50,10 @@ Public Class TaxRuleTests
             Assert.Equal(4000D, scr.Amount("txtBalanceCF"))
             SaveNew(scr)
 
-            ' Period 6: income 9,000, but only the 4,000 left of the allowance can be used.
+            ' Period 6: income 10,000 for the year to date, 1,000 of it used in period 5; of the 9,000 left only the
+            ' 4,000 left of the allowance can be used.
             Choose(scr, "6", "2")
-            Assert.Equal(9000D, scr.Amount("txtNetAdjIncome"))
+            Assert.Equal(10000D, scr.Amount("txtNetAdjIncome"))
             Assert.Equal(4000D, scr.Amount("txtUtilised"))
             Assert.Equal(0D, scr.Amount("txtBalanceCF"))
         End Using
@@ -55,50 +62,51 @@ Public Class TaxRuleTests
     <Fact>
     Public Sub BusinessLoss_SetOffIsLimitedByTheAggregateIncome()
         ' Losses of 10,000 brought in at period 7, income of 4,000 in period 8.
+        Dim sSource As String = AddSource("LSS", "Losses")
         Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
-            Choose(scr, "7", "2")
+            Choose(scr, "7", sSource)
             Fill(scr, "txtHistAdj", "10000", "txtForfeited", "0")
             SaveNew(scr)
         End Using
-        EnterProfit("8", "4000")
+        EnterProfit("8", "4000", sSource)
         Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
-            Choose(scr, "8", "2")
+            Choose(scr, "8", sSource)
             Assert.Equal(10000D, scr.Amount("txtBF"))
             Assert.Equal(10000D, scr.Amount("txtAggregateLoss"))
             Assert.Equal(-4000D, scr.Amount("txtChargeableIncome"))
             Assert.Equal(6000D, scr.Amount("txtBalCF"))
         End Using
         ' With more income than losses, all the losses are used and nothing is carried forward.
-        EnterProfit("7", "25000")
+        EnterProfit("7", "25000", sSource)
         Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
-            Choose(scr, "7", "2")
+            Choose(scr, "7", sSource)
             Assert.Equal(-10000D, scr.Amount("txtChargeableIncome"))
             Assert.Equal(0D, scr.Amount("txtBalCF"))
-            ' Used up in period 7, nothing comes forward to period 8.
-            Choose(scr, "8", "2")
-            Assert.Equal(0D, scr.Amount("txtBF"))
-            Assert.Equal(0D, scr.Amount("txtChargeableIncome"))
+            ' Period 8 sets off for the year to date, as the computation of chargeable income does: the same 10,000.
+            Choose(scr, "8", sSource)
+            Assert.Equal(-10000D, scr.Amount("txtChargeableIncome"))
+            Assert.Equal(0D, scr.Amount("txtBalCF"))
         End Using
     End Sub
 
     <Fact>
     Public Sub CurrentTax_ProvisionUnderOverProvisionAndPaymentsMakeTheBalance()
-        ' Period 9 of a business source of its own (4; the provision is the year to date's tax charge less the
+        ' Period 9 of a business source of its own (the provision is the year to date's tax charge less the
         ' earlier periods'): profit 600,000 taxed 20% on the first 500,000 and 25% above; 3,000 under provided; 50,000 paid.
-        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (1, 'SER', 'Services', 0)")
-        EnterProfit("9", "600000", "4")
+        Dim sSource As String = AddSource("SER", "Services")
+        EnterProfit("9", "600000", sSource)
         Using scr As New Screen(New FinDefTax.Trx_AR_UnderOverProvCurrentTax)
-            Choose(scr, "9", "4")
+            Choose(scr, "9", sSource)
             Fill(scr, "txtAmount", "3000", "txtRemarks", "prior year assessment")
             SaveNew(scr)
         End Using
         Using scr As New Screen(New FinDefTax.Trx_AR_PaymentCurrentTax)
-            Choose(scr, "9", "4")
+            Choose(scr, "9", sSource)
             Fill(scr, "txtAmount", "50000", "txtRemarks", "instalments")
             SaveNew(scr)
         End Using
         Using scr As New Screen(New FinDefTax.Trx_AR_CurrentTax_LiabilitiesAsset_Open)
-            Choose(scr, "9", "4")
+            Choose(scr, "9", sSource)
             Fill(scr, "txtHistAdj", "1000")
             Assert.Equal(125000D, scr.Amount("txtCurrentYrProvision"))
             Assert.Equal(3000D, scr.Amount("txtUnderProvision"))
@@ -108,7 +116,7 @@ Public Class TaxRuleTests
             Assert.Equal(decBF + 1000D + 125000D + 3000D - 50000D, scr.Amount("txtBalCF"))
             SaveNew(scr)
             ' Period 10 brings forward period 9's balance carried forward.
-            Choose(scr, "10", "4")
+            Choose(scr, "10", sSource)
             Assert.Equal(decBF + 1000D + 125000D + 3000D - 50000D, scr.Amount("txtBF"))
             Assert.Equal(0D, scr.Amount("txtCurrentYrProvision"))
         End Using
@@ -116,33 +124,39 @@ Public Class TaxRuleTests
 
     <Fact>
     Public Sub ExemptedPioneerIncome_IsTheExemptShareOfTheAdjustedIncomeAndALossGoesToThePioneerLosses()
-        db.Execute("UPDATE M_AR_BizSource SET PioneerStatus = 1 WHERE Fin_AR_BizSource_Code = 2")
-        EnterProfit("11", "-40000")
-        EnterProfit("12", "250000")
+        Dim sSource As String = AddSource("PIO", "Pioneer")
+        db.Execute("UPDATE M_AR_BizSource SET PioneerStatus = 1 WHERE Code = 'PIO'")
+        EnterProfit("11", "-40000", sSource)
+        EnterProfit("12", "250000", sSource)
         Using scr As New Screen(New FinDefTax.Trx_AR_ExemPioneerIn)
             ' A loss leaves nothing to exempt.
-            Choose(scr, "11", "2")
+            Choose(scr, "11", sSource)
             Assert.Equal(0D, scr.Amount("txtAdjustedIncome"))
             Assert.Equal(0D, scr.Amount("txtStatutoryPioneerIncome"))
 
-            Choose(scr, "12", "2")
+            ' Period 12: the year to date, -40,000 + 250,000 = 210,000; 70% of it exempt; 20,000 of pioneer losses used.
+            Choose(scr, "12", sSource)
             Fill(scr, "txtPercentageExempted", "70")
-            Assert.Equal(250000D, scr.Amount("txtAdjustedIncome"))
-            Assert.Equal(175000D, scr.Amount("txtStatutoryPioneerIncome"))
+            Assert.Equal(210000D, scr.Amount("txtAdjustedIncome"))
+            Assert.Equal(147000D, scr.Amount("txtStatutoryPioneerIncome"))
             scr.TypeKeys("txtUtilisationPioneerTotal", "-20000")
-            Assert.Equal(155000D, scr.Amount("txtExemptedPioneerIncome"))
+            Assert.Equal(127000D, scr.Amount("txtExemptedPioneerIncome"))
             SaveNew(scr)
             Assert.Empty(scr.Messages)
         End Using
-        ' Period 11's loss is its pioneer loss, brought forward to period 12, where 20,000 of it is used.
+        ' Period 11's loss is its pioneer loss; 30,000 of pioneer losses brought in there come forward to period 12,
+        ' where the year's income has taken up the loss, and 20,000 of them are used.
         Using scr As New Screen(New FinDefTax.Trx_AR_PioneerLoss)
-            Choose(scr, "11", "2")
+            Choose(scr, "11", sSource)
             Assert.Equal(40000D, scr.Amount("txtAdjustedLoss"))
-            Choose(scr, "12", "2")
+            scr.TypeKeys("txtHistoricalAdjustment", "30000")
+            SaveNew(scr)
+            Assert.Empty(scr.Messages)
+            Choose(scr, "12", sSource)
             Assert.Equal(0D, scr.Amount("txtAdjustedLoss"))
-            Assert.Equal(40000D, scr.Amount("txtBalanceBF"))
+            Assert.Equal(30000D, scr.Amount("txtBalanceBF"))
             Assert.Equal(-20000D, scr.Amount("txtOffsetPioneer"))
-            Assert.Equal(20000D, scr.Amount("txtBalanceCF"))
+            Assert.Equal(10000D, scr.Amount("txtBalanceCF"))
         End Using
     End Sub
 
@@ -174,6 +188,12 @@ Public Class TaxRuleTests
         Assert.Equal(460000D, fnLine("Statutory income", "Total"))
         ' The 280,000 left after the forfeiture, all set off (the aggregate income, 460,000 + 40,000, is larger).
         Assert.Equal(-280000D, fnLine("Less: Business losses utilised", "Amount"))
+        ' The Business Losses screen on Combine takes every source's income, and sets off the same 280,000.
+        Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
+            Choose(scr, "1", "3")
+            Assert.Equal(-280000D, scr.Amount("txtChargeableIncome"))
+            Assert.Equal(0D, scr.Amount("txtBalCF"))
+        End Using
         ' 40,000 less the 5,000 receivable at the end, as the screen's taxable figure.
         Assert.Equal(35000D, fnLine("Add: Non-business income", "Amount"))
         ' 460,000 - 280,000 + 35,000 = 215,000, taxed at 20%: 43,000.
@@ -193,20 +213,6 @@ Public Class TaxRuleTests
             Assert.Equal(43000D, scr.Amount("txtCurrentYrProvision"))
             Assert.Equal(-20000D, scr.Amount("txtPaymentRecovery"))
             Assert.Equal(23000D, scr.Amount("txtBalCF"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub BusinessLosses_OnTheSystemSourceTakeEverySource()
-        ' Business source 1: a loss of 30,000 in period 2, a profit of 100,000 in period 3.
-        EnterProfit("2", "-30000", "1")
-        EnterProfit("3", "100000", "1")
-        ' Period 2's loss is brought forward to period 3 and set off in full against its income.
-        Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
-            Choose(scr, "3", "3")
-            Assert.Equal(30000D, scr.Amount("txtBF"))
-            Assert.Equal(-30000D, scr.Amount("txtChargeableIncome"))
-            Assert.Equal(0D, scr.Amount("txtBalCF"))
         End Using
     End Sub
 

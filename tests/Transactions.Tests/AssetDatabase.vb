@@ -3,8 +3,8 @@ Imports System.IO
 
 ''' <summary>
 ''' A copy of the base database DETv1.1 on the SQL Server stand-in with the patch's AR tables (010's
-''' gf_CreateNewTable) and the procedures of the asset-register screens, the profit before tax screen and the
-''' business-loss computation (the patch's script resources, create script then full script, as 010 installs them); one company by period (12 periods of 2026,
+''' gf_CreateNewTable) and the procedures of the asset-register screens, the profit before tax and industrial adjustment allowance
+''' screens and the business-loss computation (the patch's script resources, create script then full script, as 010 installs them); one company by period (12 periods of 2026,
 ''' the year before ending in 2025, both in M_Year), its AR profile, one asset type / main / sub category, two rates of
 ''' capital allowance and asset items with their CA items; the program's globals point at it.
 ''' </summary>
@@ -99,6 +99,12 @@ Public Class AssetDatabase
         Return intItem
     End Function
 
+    ''' <summary>Adds a business source of a test's own; returns its key.</summary>
+    Public Function AddSource(ByVal sCode As String, ByVal sDescription As String) As Integer
+        Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", CompanyID, sCode, sDescription)
+        Return CInt(Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
+    End Function
+
     ''' <summary>The procedures of the asset-register screens, as named in the patch's resources.</summary>
     Public Shared Function ProcedureNames() As List(Of String)
         Dim lstNames As New List(Of String)
@@ -114,5 +120,5 @@ Public Class AssetDatabase
     End Function
 
     Private Shared ReadOnly Screens() As String = {"Entry_", "CAEntry_", "Transfer_", "Disposal_", "HPEntry_", "FLEntry_", "FLPayment_Entry_", "ComputationDepreciation_",
-        "EquityComponents_", "TransferCA", "UtilisationCA", "PLBeforeTax", "BusinessLosses_Computation"}
+        "EquityComponents_", "TransferCA", "UtilisationCA", "PLBeforeTax", "BusinessLosses_Computation", "IndustrialAdjustmentAllowance_"}
 End Class

@@ -68,6 +68,19 @@ Public Module AssetSteps
         Return scr
     End Function
 
+    ''' <summary>Enters the profit (or loss) before tax of a business source in a period on its screen.</summary>
+    Public Sub EnterProfit(ByVal sPeriod As String, ByVal intSource As Integer, ByVal sAmount As String)
+        Using scr As New Screen(New FinDefTax.Trx_AR_PLBeforeTax)
+            scr.Pick("cboPeriod", sPeriod, "FiscalMonth")
+            scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
+            scr.Pick("cboLocation", "1", "Fin_AR_Location_Code")
+            scr.Pick("cboDepartment", "1", "Fin_AR_Department_Code")
+            scr.Type("txtPL", sAmount)
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+    End Sub
+
     ''' <summary>Runs Compute Depreciation for a period over every item the screen lists (all types, all categories).</summary>
     Public Function ComputeDepreciation(ByVal sPeriod As String) As List(Of String)
         Using scr As New Screen(New FinDefTax.Trx_AR_ComputeDepn)

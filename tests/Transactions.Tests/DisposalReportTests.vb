@@ -23,8 +23,7 @@ Public Class DisposalReportTests
     ''' </summary>
     Private Function DisposedItem(ByVal sCode As String, ByRef intCA As Integer,
                                   Optional ByVal sBought As String = "1", Optional ByVal sDisposed As String = "3", Optional ByVal decTWDV As Decimal = 29300D) As Integer
-        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", AssetDatabase.CompanyID, sCode, "Source " & sCode)
-        Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
+        Dim intSource As Integer = db.AddSource(sCode, "Source " & sCode)
         Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 20, 1, intCA)
         db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem)
         Using scr As Screen = OpenEntry(sBought, intItem)
@@ -74,6 +73,28 @@ Public Class DisposalReportTests
         ' The deferred-tax movement of the item's business source: its net carrying amount at the period's end.
         Dim drCarrying As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleP1 @p0, '3', @p1, @p2, 1", AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), intSource).Select("Seq = 1").Single
         Assert.Equal(0D, CDec(drCarrying("ClosingDifference")))
+    End Sub
+
+    ''' <summary>
+    ''' The computation of chargeable income counts the balancing allowance once: in the capital allowances utilised, where
+    ''' the utilisation screen pools it. Profit 200,000 in period 3; the utilisation screen utilises the 9,300; statutory
+    ''' and chargeable income 200,000 - 9,300 = 190,700 (not 181,400 with the allowance deducted again).
+    ''' </summary>
+    <Fact>
+    Public Sub ComputationCountsTheBalancingAllowanceOnceInTheAllowancesUtilised()
+        Dim intCA As Integer
+        Dim intSource As Integer = DisposedItem("BAL1", intCA)
+        EnterProfit("3", intSource, "200000")
+        Using scr As Screen = OpenUtilisation("3", intSource)
+            scr.Press("btnRefresh_Click")
+            Assert.Equal(9300D, scr.Amount("txtCurrentCAUtilised"))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        Dim dtComputation As DataTable = db.Query("EXEC Finproc_Rpt_AR_ComputationIncome @p0, '3', @p1, @p2, 1", AssetDatabase.FiscalYear, CStr(AssetDatabase.CompanyID), intSource)
+        Dim fnTotal = Function(sDescription As String) CDec(dtComputation.Select("Description = '" & sDescription & "'").Single()("Total"))
+        Assert.Equal(190700D, fnTotal("Statutory income"))
+        Assert.Equal(190700D, fnTotal("Chargeable income"))
     End Sub
 
     ''' <summary>

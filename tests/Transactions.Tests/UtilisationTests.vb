@@ -1,3 +1,4 @@
+Imports System.Data.SqlClient
 Imports Xunit
 
 ''' <summary>
@@ -29,8 +30,7 @@ Public Class UtilisationTests
 
     <Fact>
     Public Sub TransferredAllowancesAndIncomeSetTheAllowancesUtilised()
-        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'SVC', 'Services', 0)", AssetDatabase.CompanyID)
-        Dim intSvc As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'SVC'").Rows(0)(0))
+        Dim intSvc As Integer = db.AddSource("SVC", "Services")
         Dim intTrd As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'TRD'").Rows(0)(0))
         Dim intCA As Integer
         Dim intItem As Integer = db.AddItem("SRV1", "FINTYPE2", 10, 1, intCA)
@@ -88,16 +88,17 @@ Public Class UtilisationTests
     End Sub
 
     ''' <summary>
-    ''' The utilisation screen's net adjusted income (less IAA) is the computation of chargeable income's adjusted income
-    ''' of the source for the year to the period, less its industrial adjustment allowance utilised. Worked example,
-    ''' business source NAI: profit before tax 50,000 in period 5 and 300,000 in period 12; its item MILL cost 243,000 in
-    ''' period 12, depreciation 243,000 x 10% / 12 = 2,025: period 12, 50,000 + 300,000 + 2,025 = 352,025; with 2,025 of
-    ''' industrial adjustment allowance utilised in period 6, 350,000.
+    ''' The utilisation screen and the screens of the tax incentives and losses take the adjusted income of the computation
+    ''' of chargeable income, for the source and the year to the period. Worked example, business source NAI: profit
+    ''' before tax 40,000 in period 5 and a loss of 100,000 in period 12; its item MILL cost 243,000 in period 12,
+    ''' depreciation 243,000 x 10% / 12 = 2,025. Period 5: 40,000. Period 12: 40,000 - 100,000 + 2,025 = -57,975 (not the
+    ''' period's own -100,000) on the utilisation and Industrial Adjustment Allowance screens; with 2,025 of industrial
+    ''' adjustment allowance utilised in period 6, the utilisation screen's net adjusted income less IAA is -60,000. The
+    ''' Business Losses screen brings the year's loss, 57,975, forward to 2027 (not period 12's 100,000).
     ''' </summary>
     <Fact>
-    Public Sub NetAdjustedIncomeIsTheAdjustedIncomeOfTheYearToThePeriodLessIAA()
-        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'NAI', 'Net adjusted income', 0)", AssetDatabase.CompanyID)
-        Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'NAI'").Rows(0)(0))
+    Public Sub UtilisationIncentiveAndLossScreensTakeTheComputationsAdjustedIncomeOfTheYearToThePeriod()
+        Dim intSource As Integer = db.AddSource("NAI", "Net adjusted income")
         Dim intItem As Integer = db.AddItem("MILL", "FINTYPE2", 10, 1, 0)
         db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem)
         Using scr As Screen = OpenEntry("12", intItem)
@@ -106,24 +107,29 @@ Public Class UtilisationTests
             Assert.Equal(2025D, scr.Amount("txtADQualifyingCharrgePeriod"))
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
         End Using
-        For Each sProfit() As String In {New String() {"5", "50000"}, New String() {"12", "300000"}}
-            Using scr As New Screen(New FinDefTax.Trx_AR_PLBeforeTax)
-                scr.Pick("cboPeriod", sProfit(0), "FiscalMonth")
-                scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
-                scr.Pick("cboLocation", "1", "Fin_AR_Location_Code")
-                scr.Pick("cboDepartment", "1", "Fin_AR_Department_Code")
-                scr.Type("txtPL", sProfit(1))
-                scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
-                Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
-            End Using
-        Next
+        EnterProfit("5", intSource, "40000")
+        EnterProfit("12", intSource, "-100000")
         Using scr As Screen = OpenUtilisation("12", intSource)
-            Assert.Equal(352025D, scr.Amount("txtNetAdjIncome"))
+            Assert.Equal(-57975D, scr.Amount("txtNetAdjIncome"))
+        End Using
+        Using scr As New Screen(New FinDefTax.Trx_AR_IndustrialAdjustmentAllowance)
+            scr.Pick("cboPeriod", "5", "FiscalMonth")
+            scr.Pick("cboBizSource", CStr(intSource), "Fin_AR_BizSource_Code")
+            Assert.Equal(40000D, scr.Amount("txtNetAdjIncome"))
+            scr.Pick("cboPeriod", "12", "FiscalMonth")
+            Assert.Equal(-57975D, scr.Amount("txtNetAdjIncome"))
         End Using
         db.Execute("INSERT INTO Trx_AR_IndustrialAdjustmentAllowance (CompanyID, FiscalYear, FiscalMonth, Fin_AR_BizSource_Code, Utilised) VALUES (@p0, @p1, '6', @p2, 2025)",
                    AssetDatabase.CompanyID, AssetDatabase.FiscalYear, intSource)
         Using scr As Screen = OpenUtilisation("12", intSource)
-            Assert.Equal(350000D, scr.Amount("txtNetAdjIncome"))
+            Assert.Equal(-60000D, scr.Amount("txtNetAdjIncome"))
         End Using
+        ' The Business Losses screen's procedure, as it is called for the first period of 2027.
+        Dim prmBalanceBF As New SqlParameter("@nBalanceBF", SqlDbType.Decimal) With {.Direction = ParameterDirection.Output}
+        FinDefTax.clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, "Finproc_Trx_AR_BusinessLosses_Computation",
+            New SqlParameter("@sYear", "2027"), New SqlParameter("@sCompanyID", CStr(AssetDatabase.CompanyID)), New SqlParameter("@sPeriod", "1"),
+            New SqlParameter("@Fin_AR_BizSource_Code", intSource), New SqlParameter("@nAggregate", SqlDbType.Decimal) With {.Direction = ParameterDirection.Output},
+            New SqlParameter("@nChargeable", SqlDbType.Decimal) With {.Direction = ParameterDirection.Output}, prmBalanceBF)
+        Assert.Equal(57975D, CDec(prmBalanceBF.Value))
     End Sub
 End Class

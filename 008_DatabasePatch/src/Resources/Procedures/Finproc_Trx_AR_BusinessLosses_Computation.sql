@@ -12,53 +12,43 @@ ALTER PROCEDURE Finproc_Trx_AR_BusinessLosses_Computation
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
+    DECLARE @CompanyID int, @AdjIncome numeric(22, 7), @NBI numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
     -- The screen stands on the system source (Combine), under which no entry is made: it and 0 take every source.
     IF EXISTS (SELECT 1 FROM M_AR_BizSource WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND IsSystem = 1)
         SET @Fin_AR_BizSource_Code = 0
     DECLARE @HistAdj numeric(22, 7), @Forfeited numeric(22, 7), @CA numeric(22, 7), @AggregateIncome numeric(22, 7)
-    -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
-    -- deductions / non-taxable income and the non-business income taken out of it.
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SET @AdjIncome = @PL + @NDE - @DD - @NBI
-    -- Losses brought forward: period by period from the company's first, each period's losses
-    -- entered less forfeited, with its adjusted loss, less what its aggregate income used.
-    DECLARE @Y nvarchar(20), @M nvarchar(20), @NextY nvarchar(20), @NextM nvarchar(20), @Used numeric(22, 7)
+    -- Adjusted income for the year to the period, as the computation of chargeable income reckons it
+    -- (a loss of an earlier period of the year is netted in it), and the non-business income taken out of it.
+    EXEC Finproc_Rpt_AR_ComputationAdjustedIncome @sYear, @sPeriod, @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjIncome OUTPUT
+    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) <= CAST(@sPeriod AS int)
+    -- Losses brought forward: year by year from the company's first, each year's losses entered less
+    -- forfeited, with its adjusted loss, less what its aggregate income used; then the losses entered
+    -- less forfeited in the earlier periods of this year.
+    DECLARE @Y nvarchar(20), @NextY nvarchar(20), @Used numeric(22, 7)
     SET @nBalanceBF = 0.0
     SET @Y = NULL
     WHILE 1 = 1
     BEGIN
         SET @NextY = NULL
-        SELECT TOP 1 @NextY = FiscalYear, @NextM = FiscalMonth FROM M_Period
-         WHERE CompanyID = @CompanyID
-           AND (@Y IS NULL OR CAST(FiscalYear AS int) > CAST(@Y AS int) OR (FiscalYear = @Y AND CAST(FiscalMonth AS int) > CAST(@M AS int)))
-           AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
-         ORDER BY CAST(FiscalYear AS int), CAST(FiscalMonth AS int)
+        SELECT TOP 1 @NextY = FiscalYear FROM M_Period
+         WHERE CompanyID = @CompanyID AND (@Y IS NULL OR CAST(FiscalYear AS int) > CAST(@Y AS int)) AND CAST(FiscalYear AS int) < CAST(@sYear AS int)
+         ORDER BY CAST(FiscalYear AS int)
         IF @NextY IS NULL
             BREAK
         SET @Y = @NextY
-        SET @M = @NextM
-        SELECT @Used = ISNULL(SUM(CASE WHEN Code = 'BUSSINESSFORFEITED' THEN -Amount ELSE Amount END), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @Used = ISNULL(SUM(CASE WHEN Code = 'BUSSINESSFORFEITED' THEN -Amount ELSE Amount END), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y
         SET @nBalanceBF = @nBalanceBF + @Used
-        SELECT @Used = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SET @Used = @Used + @AggregateIncome
-        SELECT @AggregateIncome = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SET @Used = @Used - @AggregateIncome
-        SELECT @AggregateIncome = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
-        SET @Used = @Used - @AggregateIncome
-        -- @Used holds the period's adjusted income here: a loss joins the balance; an income, after
+        EXEC Finproc_Rpt_AR_ComputationAdjustedIncome @Y, '', @sCompanyID, @Fin_AR_BizSource_Code, 0, @Used OUTPUT
+        SELECT @AggregateIncome = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y
+        -- @Used holds the year's adjusted income here: a loss joins the balance; an income, after
         -- the allowances and with the non-business income, is what the balance is set off against.
         IF @Used < 0
         BEGIN
             SET @nBalanceBF = @nBalanceBF - @Used
             SET @Used = 0.0
         END
-        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y AND CAST(FiscalMonth AS int) = CAST(@M AS int)
+        SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @Y
         SET @Used = @Used - @CA
         IF @Used < 0
             SET @Used = 0.0
@@ -70,14 +60,16 @@ BEGIN
             SET @nBalanceBF = @nBalanceBF - @Used
         END
     END
+    SELECT @Used = ISNULL(SUM(CASE WHEN Code = 'BUSSINESSFORFEITED' THEN -Amount ELSE Amount END), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)
+    SET @nBalanceBF = @nBalanceBF + @Used
     SELECT @HistAdj = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSINESSLOSSESS'
     SELECT @Forfeited = ISNULL(SUM(Amount), 0) FROM Trx_AR_BusinessLoss WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Code = 'BUSSINESSFORFEITED'
-    -- Losses available: brought forward, adjusted and forfeited this period, and this period's adjusted loss.
+    -- Losses available: brought forward, adjusted and forfeited this period, and the adjusted loss of the year to the period.
     SET @nAggregate = @nBalanceBF + @HistAdj - @Forfeited
     IF @AdjIncome < 0
         SET @nAggregate = @nAggregate - @AdjIncome
-    -- Aggregate income: statutory business income (after capital and industrial building allowances) and non-business income.
-    SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+    -- Aggregate income of the year to the period: statutory business income (after capital and industrial building allowances) and non-business income.
+    SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0) FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND (@Fin_AR_BizSource_Code = 0 OR Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) <= CAST(@sPeriod AS int)
     SET @AggregateIncome = @AdjIncome - @CA
     IF @AggregateIncome < 0
         SET @AggregateIncome = 0.0

@@ -1,4 +1,4 @@
--- Adjusted income of the pioneer business of a period, on which the exempt share is computed (an adjusted loss belongs to the pioneer losses and leaves nothing to exempt).
+-- Adjusted income of the pioneer business for the year to a period, on which the exempt share is computed (an adjusted loss belongs to the pioneer losses and leaves nothing to exempt).
 ALTER PROCEDURE Finproc_Trx_AR_ExemptedPioneerIncome_Computation
 (
     @sCompanyID nvarchar(20),
@@ -10,15 +10,10 @@ ALTER PROCEDURE Finproc_Trx_AR_ExemptedPioneerIncome_Computation
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
+    DECLARE @CompanyID int, @AdjIncome numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
-    -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
-    -- deductions / non-taxable income and the non-business income taken out of it.
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
-    SET @AdjIncome = @PL + @NDE - @DD - @NBI
+    -- Adjusted income of the source for the year to the period, as the computation of chargeable income reckons it.
+    EXEC Finproc_Rpt_AR_ComputationAdjustedIncome @sYear, @sPeriod, @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjIncome OUTPUT
     IF @AdjIncome < 0
         SET @nAdjustedIncome = 0.0
     ELSE

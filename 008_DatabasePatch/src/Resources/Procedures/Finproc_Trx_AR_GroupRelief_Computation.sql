@@ -9,14 +9,9 @@ ALTER PROCEDURE Finproc_Trx_AR_GroupRelief_Computation
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
+    DECLARE @CompanyID int, @AdjIncome numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
-    -- Adjusted income: profit or loss before tax, add back non-deductible expenses, less double
-    -- deductions / non-taxable income and the non-business income taken out of it.
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear
-    SET @AdjIncome = @PL + @NDE - @DD - @NBI
+    -- Adjusted income or loss of the source for the whole year, as the computation of chargeable income reckons it.
+    EXEC Finproc_Rpt_AR_ComputationAdjustedIncome @sYear, '', @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjIncome OUTPUT
     SET @nAdjIncomeLosses = CAST(@AdjIncome AS nvarchar(25))
 END

@@ -23,23 +23,14 @@ ALTER PROCEDURE Finproc_Trx_AR_IndustrialAdjustmentAllowance_Computation
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
+    DECLARE @CompanyID int, @AdjIncome numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
-    -- Adjusted income of the period: profit or loss before tax, add back non-deductible expenses,
-    -- less double deductions / non-taxable income and the non-business income taken out of it.
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SET @AdjIncome = @PL + @NDE - @DD - @NBI
+    -- Adjusted income of the source for the year to the period, as the computation of chargeable income reckons it.
+    EXEC Finproc_Rpt_AR_ComputationAdjustedIncome @sYear, @sPeriod, @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjIncome OUTPUT
     SET @nNetAdjIncome = @AdjIncome
-    -- Capital allowance and industrial building allowance utilised in the period.
+    -- Capital allowance and industrial building allowance utilised in the year to the period.
     SELECT @nCapitalAllowance = ISNULL(SUM(CapitalAllowanceUtilised), 0), @nIBAUtilised = ISNULL(SUM(IBAUtilised), 0)
-      FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+      FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) <= CAST(@sPeriod AS int)
     DECLARE @Stored int, @Available float
     SET @Stored = 0
     -- Brought forward from earlier years: what stayed after each year's forfeits and utilisation;
@@ -60,15 +51,16 @@ BEGIN
     IF @Available < 0
         SET @Available = 0.0
     -- Until the period is entered, the allowance proposed for utilisation is what is available,
-    -- limited by the statutory income left after capital allowances (never below nothing).
+    -- limited by the statutory income left after capital allowances and after what the earlier
+    -- periods of the year utilised (never below nothing).
     IF @Stored = 0
     BEGIN
-        SET @Utilised = @nNetAdjIncome - @nCapitalAllowance - @nIBAUtilised
+        SET @Utilised = @nNetAdjIncome - @nCapitalAllowance - @nIBAUtilised - @cbfUtilised
         IF @Utilised < 0
             SET @Utilised = 0.0
         IF @Utilised > @Available
             SET @Utilised = @Available
     END
     SET @nIAAUtilised = @Utilised
-    SET @nStatutoryIncome = @nNetAdjIncome - @nCapitalAllowance - @nIBAUtilised - @nIAAUtilised
+    SET @nStatutoryIncome = @nNetAdjIncome - @nCapitalAllowance - @nIBAUtilised - @cbfUtilised - @nIAAUtilised
 END

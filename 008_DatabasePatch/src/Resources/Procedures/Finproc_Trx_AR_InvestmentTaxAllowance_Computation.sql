@@ -19,22 +19,13 @@ ALTER PROCEDURE Finproc_Trx_AR_InvestmentTaxAllowance_Computation
 AS
 BEGIN
     SET NOCOUNT ON
-    DECLARE @CompanyID int, @PL numeric(22, 7), @NDE numeric(22, 7), @DD numeric(22, 7), @NBI numeric(22, 7), @AdjIncome numeric(22, 7)
+    DECLARE @CompanyID int, @AdjIncome numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
     DECLARE @CA float
-    -- Adjusted income of the period: profit or loss before tax, add back non-deductible expenses,
-    -- less double deductions / non-taxable income and the non-business income taken out of it.
-    SELECT @PL = ISNULL(SUM(Amount), 0) FROM Trx_AR_PLBeforeTax
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SELECT @NDE = ISNULL(SUM(Amount), 0) FROM Trx_AR_NonDeductableExpensesPD
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SELECT @DD = ISNULL(SUM(Amount), 0) FROM Trx_AR_DoubleDeductNonTaxPD
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SELECT @NBI = ISNULL(SUM(IncomeCurrentYear), 0) FROM Trx_AR_NonBusinessIncome
-     WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int) AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code
-    SET @AdjIncome = @PL + @NDE - @DD - @NBI
+    -- Adjusted income of the source for the year to the period, as the computation of chargeable income reckons it.
+    EXEC Finproc_Rpt_AR_ComputationAdjustedIncome @sYear, @sPeriod, @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjIncome OUTPUT
     SELECT @CA = ISNULL(SUM(CapitalAllowanceUtilised), 0) + ISNULL(SUM(IBAUtilised), 0)
-      FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
+      FROM Trx_AR_UtilisationCA WHERE CompanyID = @CompanyID AND Fin_AR_BizSource_Code = @Fin_AR_BizSource_Code AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) <= CAST(@sPeriod AS int)
     DECLARE @Stored int, @Available float
     SET @Stored = 0
     -- Brought forward from earlier years: what stayed after each year's forfeits and utilisation;
@@ -58,10 +49,13 @@ BEGIN
     SET @nComputedAmount = @AdjIncome - @CA
     IF @nComputedAmount < 0
         SET @nComputedAmount = 0.0
-    -- Until the period is entered, the utilisation proposed is what is available, limited by that income.
+    -- Until the period is entered, the utilisation proposed is what is available, limited by that income
+    -- less what the earlier periods of the year utilised.
     IF @Stored = 0
     BEGIN
-        SET @Utilised = @nComputedAmount
+        SET @Utilised = @nComputedAmount - @cbfUtilised
+        IF @Utilised < 0
+            SET @Utilised = 0.0
         IF @Utilised > @Available
             SET @Utilised = @Available
     END
