@@ -47,6 +47,12 @@ Public Class BaseDatabase
         End Using
     End Sub
 
+    ''' <summary>Adds a business source of a company (for a test's own figures); returns its key.</summary>
+    Public Function AddSource(ByVal intCompanyID As Integer, ByVal sCode As String, ByVal sDescription As String) As Integer
+        Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", intCompanyID, sCode, sDescription)
+        Return CInt(Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE CompanyID = @p0 AND Code = @p1", intCompanyID, sCode).Rows(0)(0))
+    End Function
+
     Private Shared Function Command(ByVal sSQL As String, ByVal cnn As SqlConnection, ByVal oValues() As Object) As SqlCommand
         Dim cmd As New SqlCommand(sSQL, cnn)
         For i As Integer = 0 To oValues.Length - 1

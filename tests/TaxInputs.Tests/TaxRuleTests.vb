@@ -26,12 +26,6 @@ Public Class TaxRuleTests
         End Using
     End Sub
 
-    ''' <summary>A business source of a test's own, so that its year to date holds only what the test enters; returns its code.</summary>
-    Private Function AddSource(ByVal sCode As String, ByVal sDescription As String) As String
-        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (1, @p0, @p1, 0)", sCode, sDescription)
-        Return CStr(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
-    End Function
-
     <Fact>
     Public Sub IndustrialAdjustmentAllowance_UtilisedIsLimitedByTheStatutoryIncomeAndByTheAllowanceAvailable()
         ' Period 4: an allowance of 5,000 and none used. Period 5: income 1,000, so 1,000 is used.
@@ -62,7 +56,7 @@ Public Class TaxRuleTests
     <Fact>
     Public Sub BusinessLoss_SetOffIsLimitedByTheAggregateIncome()
         ' Losses of 10,000 brought in at period 7, income of 4,000 in period 8.
-        Dim sSource As String = AddSource("LSS", "Losses")
+        Dim sSource As String = CStr(db.AddSource(TaxDatabase.CompanyID, "LSS", "Losses"))
         Using scr As New Screen(New FinDefTax.Trx_AR_BusinessLoss)
             Choose(scr, "7", sSource)
             Fill(scr, "txtHistAdj", "10000", "txtForfeited", "0")
@@ -93,7 +87,7 @@ Public Class TaxRuleTests
     Public Sub CurrentTax_ProvisionUnderOverProvisionAndPaymentsMakeTheBalance()
         ' Period 9 of a business source of its own (the provision is the year to date's tax charge less the
         ' earlier periods'): profit 600,000 taxed 20% on the first 500,000 and 25% above; 3,000 under provided; 50,000 paid.
-        Dim sSource As String = AddSource("SER", "Services")
+        Dim sSource As String = CStr(db.AddSource(TaxDatabase.CompanyID, "SER", "Services"))
         EnterProfit("9", "600000", sSource)
         Using scr As New Screen(New FinDefTax.Trx_AR_UnderOverProvCurrentTax)
             Choose(scr, "9", sSource)
@@ -124,7 +118,7 @@ Public Class TaxRuleTests
 
     <Fact>
     Public Sub ExemptedPioneerIncome_IsTheExemptShareOfTheAdjustedIncomeAndALossGoesToThePioneerLosses()
-        Dim sSource As String = AddSource("PIO", "Pioneer")
+        Dim sSource As String = CStr(db.AddSource(TaxDatabase.CompanyID, "PIO", "Pioneer"))
         db.Execute("UPDATE M_AR_BizSource SET PioneerStatus = 1 WHERE Code = 'PIO'")
         EnterProfit("11", "-40000", sSource)
         EnterProfit("12", "250000", sSource)

@@ -127,8 +127,7 @@ Public Class AllowanceTests
     ''' </summary>
     <Fact>
     Public Sub ScheduleCountsTransfersAndHirePurchaseAsTheCAEntryScreensDo()
-        db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'SCH', 'Schedule', 0)", AssetDatabase.CompanyID)
-        Dim intSource As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'SCH'").Rows(0)(0))
+        Dim intSource As Integer = db.AddSource(AssetDatabase.CompanyID, "SCH", "Schedule")
         Dim sCodes() As String = {"LATHE1", "LATHE2", "LORRY1"}
         Dim intCA(2), intItem(2) As Integer
         For i As Integer = 0 To 2

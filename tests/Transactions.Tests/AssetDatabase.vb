@@ -99,12 +99,6 @@ Public Class AssetDatabase
         Return intItem
     End Function
 
-    ''' <summary>Adds a business source of a test's own; returns its key.</summary>
-    Public Function AddSource(ByVal sCode As String, ByVal sDescription As String) As Integer
-        Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, @p1, @p2, 0)", CompanyID, sCode, sDescription)
-        Return CInt(Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = @p0", sCode).Rows(0)(0))
-    End Function
-
     ''' <summary>The procedures of the asset-register screens, as named in the patch's resources.</summary>
     Public Shared Function ProcedureNames() As List(Of String)
         Dim lstNames As New List(Of String)

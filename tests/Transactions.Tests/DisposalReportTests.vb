@@ -23,7 +23,7 @@ Public Class DisposalReportTests
     ''' </summary>
     Private Function DisposedItem(ByVal sCode As String, ByRef intCA As Integer,
                                   Optional ByVal sBought As String = "1", Optional ByVal sDisposed As String = "3", Optional ByVal decTWDV As Decimal = 29300D) As Integer
-        Dim intSource As Integer = db.AddSource(sCode, "Source " & sCode)
+        Dim intSource As Integer = db.AddSource(AssetDatabase.CompanyID, sCode, "Source " & sCode)
         Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 20, 1, intCA)
         db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem)
         Using scr As Screen = OpenEntry(sBought, intItem)

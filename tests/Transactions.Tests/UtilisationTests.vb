@@ -30,7 +30,7 @@ Public Class UtilisationTests
 
     <Fact>
     Public Sub TransferredAllowancesAndIncomeSetTheAllowancesUtilised()
-        Dim intSvc As Integer = db.AddSource("SVC", "Services")
+        Dim intSvc As Integer = db.AddSource(AssetDatabase.CompanyID, "SVC", "Services")
         Dim intTrd As Integer = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'TRD'").Rows(0)(0))
         Dim intCA As Integer
         Dim intItem As Integer = db.AddItem("SRV1", "FINTYPE2", 10, 1, intCA)
@@ -98,7 +98,7 @@ Public Class UtilisationTests
     ''' </summary>
     <Fact>
     Public Sub UtilisationIncentiveAndLossScreensTakeTheComputationsAdjustedIncomeOfTheYearToThePeriod()
-        Dim intSource As Integer = db.AddSource("NAI", "Net adjusted income")
+        Dim intSource As Integer = db.AddSource(AssetDatabase.CompanyID, "NAI", "Net adjusted income")
         Dim intItem As Integer = db.AddItem("MILL", "FINTYPE2", 10, 1, 0)
         db.Execute("UPDATE M_AR_AssetItem SET Fin_AR_BizSource_Code = @p0 WHERE Fin_AR_Item_Code = @p1", intSource, intItem)
         Using scr As Screen = OpenEntry("12", intItem)

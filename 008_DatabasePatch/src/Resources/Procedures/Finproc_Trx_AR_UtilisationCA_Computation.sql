@@ -15,7 +15,7 @@ BEGIN
     SET NOCOUNT ON
     DECLARE @CompanyID int, @PeriodEnd datetime, @AdjustedIncome numeric(22, 7), @IAA numeric(22, 7)
     SET @CompanyID = CAST(@sCompanyID AS int)
-    EXEC Finproc_Rpt_AR_ComputationIncome @sYear, @sPeriod, @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjustedIncome OUTPUT
+    EXEC Finproc_Rpt_AR_ComputationAdjustedIncome @sYear, @sPeriod, @sCompanyID, @Fin_AR_BizSource_Code, 0, @AdjustedIncome OUTPUT
     SELECT @PeriodEnd = EndDate FROM M_Period WHERE CompanyID = @CompanyID AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int)
     SELECT @IAA = ISNULL(SUM(ISNULL(A.Utilised, 0)), 0) FROM Trx_AR_IndustrialAdjustmentAllowance A
     INNER JOIN M_Period P ON P.CompanyID = A.CompanyID AND P.FiscalYear = A.FiscalYear AND P.FiscalMonth = A.FiscalMonth
