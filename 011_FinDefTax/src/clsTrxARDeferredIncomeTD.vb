@@ -54,7 +54,7 @@ Public Class clsTrxARDeferredIncomeTD
                      "      INNER JOIN M_AR_BizSource C WITH (NOLOCK) ON A.Fin_AR_BizSource_Code = C.Fin_AR_BizSource_Code" & _
                      "      INNER JOIN M_AR_Location D WITH (NOLOCK) ON A.Fin_AR_Location_Code = D.Fin_AR_Location_Code" & _
                      "      INNER JOIN M_AR_Department E WITH (NOLOCK) ON A.Fin_AR_Department_Code = E.Fin_AR_Department_Code" & _
-                     " WHERE A.CompanyID = '" & lf_SqlValue(gCompanyID) & "' AND FiscalYear = '" & lf_SqlValue(gCurrentYear) & "' ORDER BY CAST(FiscalMonth AS int), B.Code"
+                     " WHERE A.CompanyID = '" & lf_SqlValue(gCompanyID) & "' AND FiscalYear = '" & lf_SqlValue(gCurrentYear) & "' AND CAST(FiscalMonth AS int) <> 99 ORDER BY CAST(FiscalMonth AS int), B.Code"
 
             dsSummary = gf_ExecuteDataset(strSQL)
 

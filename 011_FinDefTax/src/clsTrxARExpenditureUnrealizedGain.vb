@@ -42,7 +42,7 @@ Public Class clsTrxARExpenditureUnrealizedGain
                    "     INNER JOIN M_AR_Location D WITH (NOLOCK) ON A.Fin_AR_Location_Code = D.Fin_AR_Location_Code " & _
                    "     INNER JOIN M_AR_Department E WITH (NOLOCK) ON A.Fin_AR_Department_Code = E.Fin_AR_Department_Code " & _
                    "WHERE A.CompanyID = '" & lf_SqlText(CStr(gCompanyID)) & "' AND FiscalYear = '" & lf_SqlText(CStr(gCurrentYear)) & "' " & _
-                   "ORDER BY CAST(FiscalMonth AS int), B.Code " & vbTab & " "
+                   "AND CAST(FiscalMonth AS int) <> 99 ORDER BY CAST(FiscalMonth AS int), B.Code " & vbTab & " "
 
             dtData = clsConnection.gf_ExecuteDataset(sSQL)
 

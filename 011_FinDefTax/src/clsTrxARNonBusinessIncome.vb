@@ -78,7 +78,7 @@ Public Class clsTrxARNonBusinessIncome
                      "     INNER JOIN M_AR_Location D WITH (NOLOCK) ON A.Fin_AR_Location_Code = D.Fin_AR_Location_Code " & _
                      "     INNER JOIN M_AR_Department E WITH (NOLOCK) ON A.Fin_AR_Department_Code = E.Fin_AR_Department_Code " & _
                      "WHERE A.CompanyID = '" & gf_SqlText(gCompanyID) & "' AND FiscalYear = '" & gf_SqlText(gCurrentYear) & "' " & _
-                     "ORDER BY CAST(FiscalMonth AS int), B.Code"
+                     "AND CAST(FiscalMonth AS int) <> 99 ORDER BY CAST(FiscalMonth AS int), B.Code"
             ds = gf_ExecuteDataset(strSQL)
 
             ' The grid columns are generated from the query's column names and aliases. DataSource

@@ -59,7 +59,7 @@ Public Class clsTrxARNonDeductExpensesTD
                             & "      INNER JOIN M_AR_Department E WITH (NOLOCK)" _
                             & " ON A.Fin_AR_Department_Code = E.Fin_AR_Department_Code" _
                             & " WHERE A.CompanyID = '" & lf_QuoteValue(gCompanyID) & "' AND FiscalYear = '" & lf_QuoteValue(gCurrentYear) _
-                            & "' ORDER BY CAST(FiscalMonth AS int), B.Code"
+                            & "' AND CAST(FiscalMonth AS int) <> 99 ORDER BY CAST(FiscalMonth AS int), B.Code"
             dsData = clsConnection.gf_ExecuteDataset(strSQLStatement)
             With dgvSummary.dgvData
                 .DataSource = dsData.Tables(0)
