@@ -154,8 +154,8 @@ Public Class clsTrxARUtilisationCA
                                     txtAA.Text = FormatNumber(IsDBNumberNull(.Rows(lCnt)("Total")), False)
                                 ElseIf .Rows(lCnt)("DataType") = "CAFORFEITHED" Then
                                     ' For the forfeited, utilised and IBA rows, LinktoCASchedule
-                                    ' fills the brought-forward box and CAManual fills the
-                                    ' current-year box; the other types use Total.
+                                    ' (the year's earlier periods) fills the brought-forward box and
+                                    ' CAManual (the period's own) the current box; the other types use Total.
                                     txtBFCAForfeited.Text = FormatNumber(IsDBNumberNull(.Rows(lCnt)("LinktoCASchedule")), False)
                                     txtCurrentCAForfeited.Text = FormatNumber(IsDBNumberNull(.Rows(lCnt)("CAManual")), False)
                                 ElseIf .Rows(lCnt)("DataType") = "CAUtilised" Then
@@ -423,9 +423,7 @@ Public Class clsTrxARUtilisationCA
             sParam3.Value = cboPeriod.Text("FiscalMonth")
             sParam4.Value = cboBizSource.Text("Fin_AR_BizSource_Code")
             sParam5.Value = IsDBNumberNull(txtHistBalanceBFAdj.Text)
-            ' Net balancing allowance is stored as 0 whatever txtNetBalancing shows; that box is
-            ' not read here.
-            sParam6.Value = 0
+            sParam6.Value = IsDBNumberNull(txtNetBalancing.Text)
             sParam7.Value = IsDBNumberNull(txtIA.Text)
             sParam8.Value = IsDBNumberNull(txtAA.Text)
             sParam9.Value = IsDBNumberNull(txtCurrentCAForfeited.Text)

@@ -1,8 +1,7 @@
 -- The capital allowances brought forward into a period for the asset register's capital allowance
 -- summary: what the utilisation of capital allowances of every earlier period left unabsorbed, every
--- business source together (historical adjustment, net balancing allowance, initial and annual
--- allowance, less the allowances forfeited and utilised, industrial building allowance included). The
--- year-end rows (period 99) are no movement of their own and are left out.
+-- business source together, as Finproc_Rpt_AR_UnutilisedCapitalAllowances counts it (each year's
+-- allowances once). The year-end rows (period 99) are no movement of their own and are left out.
 ALTER PROCEDURE Movement_AR_CapitalAllowanceBF_Summary
 (
     @sCompanyID nvarchar(20),
@@ -13,10 +12,9 @@ ALTER PROCEDURE Movement_AR_CapitalAllowanceBF_Summary
 AS
 BEGIN
     SET NOCOUNT ON
-    SELECT @TotalBF = ISNULL(SUM(ISNULL(HistoricalAdjustment, 0) + ISNULL(NetBalancingAllowance, 0) + ISNULL(InitialAllowance, 0)
-                                 + ISNULL(AnnualAllowance, 0) - ISNULL(CapitalAllowanceForfeithed, 0)
-                                 - ISNULL(CapitalAllowanceUtilised, 0) - ISNULL(IBAUtilised, 0)), 0)
-    FROM Trx_AR_UtilisationCA
-    WHERE CompanyID = CAST(@sCompanyID AS int) AND CAST(FiscalMonth AS int) <> 99
-      AND (CAST(FiscalYear AS int) < CAST(@sYear AS int) OR (FiscalYear = @sYear AND CAST(FiscalMonth AS int) < CAST(@sPeriod AS int)))
+    DECLARE @dtTo datetime, @nBF numeric(22, 7)
+    SELECT @dtTo = MAX(EndDate) FROM M_Period WHERE CompanyID = CAST(@sCompanyID AS int)
+        AND EndDate < (SELECT StartDate FROM M_Period WHERE CompanyID = CAST(@sCompanyID AS int) AND FiscalYear = @sYear AND CAST(FiscalMonth AS int) = CAST(@sPeriod AS int))
+    EXEC Finproc_Rpt_AR_UnutilisedCapitalAllowances @sCompanyID, 0, @dtTo, @nBF OUTPUT
+    SET @TotalBF = @nBF
 END
