@@ -99,6 +99,25 @@ Public Class AssetDatabase
         Return intItem
     End Function
 
+    ''' <summary>A year of a company: its twelve periods, as the new-company wizard and Year End write them.</summary>
+    Public Sub AddYear(ByVal intCompany As Integer, ByVal intYear As Integer)
+        Execute("INSERT INTO M_Year (CompanyID, FiscalYear, StartDate, EndDate) VALUES (@p0, @p1, @p2, @p3)", intCompany, CStr(intYear), New Date(intYear, 1, 1), New Date(intYear, 12, 31))
+        For intMonth As Integer = 1 To 12
+            Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (@p0, @p1, @p2, '1', @p3, @p4)",
+                    intCompany, CStr(intYear), CStr(intMonth), New Date(intYear, intMonth, 1), New Date(intYear, intMonth, 1).AddMonths(1).AddDays(-1))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Year End of a company's year as clsYearEnd runs it: the next year's periods, then Finproc_YearEnd_Summary (installed by
+    ''' the test class) with its tax rates; the program's current year moves on.
+    ''' </summary>
+    Public Sub YearEnd(ByVal intCompany As Integer, ByVal intYear As Integer)
+        AddYear(intCompany, intYear + 1)
+        Execute("EXEC Finproc_YearEnd_Summary @p0, @p1, @p2, 0, 500000, 20, 500000, 25, 24, 0, 0, 0", CStr(intCompany), CStr(intYear), CStr(intYear + 1))
+        ProgramGlobal("gCurrentYear") = CStr(intYear + 1)
+    End Sub
+
     ''' <summary>The procedures of the asset-register screens, as named in the patch's resources.</summary>
     Public Shared Function ProcedureNames() As List(Of String)
         Dim lstNames As New List(Of String)

@@ -27,22 +27,6 @@ Public Class CurrentTaxYearEndTests
         db.Execute(rm.GetString("Finproc_YearEnd_Summary"))
     End Sub
 
-    ''' <summary>A year of the company: its twelve periods, as the new-company wizard and Year End write them.</summary>
-    Private Sub AddYear(ByVal intYear As Integer)
-        db.Execute("INSERT INTO M_Year (CompanyID, FiscalYear, StartDate, EndDate) VALUES (@p0, @p1, @p2, @p3)", intCompany, CStr(intYear), New Date(intYear, 1, 1), New Date(intYear, 12, 31))
-        For intMonth As Integer = 1 To 12
-            db.Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (@p0, @p1, @p2, '1', @p3, @p4)",
-                       intCompany, CStr(intYear), CStr(intMonth), New Date(intYear, intMonth, 1), New Date(intYear, intMonth, 1).AddMonths(1).AddDays(-1))
-        Next
-    End Sub
-
-    ''' <summary>Year End of the current year as clsYearEnd runs it: the next year's periods, then Finproc_YearEnd_Summary with its tax rates.</summary>
-    Private Sub YearEnd(ByVal intYear As Integer)
-        AddYear(intYear + 1)
-        db.Execute("EXEC Finproc_YearEnd_Summary @p0, @p1, @p2, 0, 500000, 20, 500000, 25, 24, 0, 0, 0", CStr(intCompany), CStr(intYear), CStr(intYear + 1))
-        BaseDatabase.ProgramGlobal("gCurrentYear") = CStr(intYear + 1)
-    End Sub
-
     ''' <summary>The screen's balance brought forward and carried forward in period 12, and the report's beginning and end of the year.</summary>
     Private Function Balances() As Decimal()
         Dim decScreen() As Decimal
@@ -79,7 +63,7 @@ Public Class CurrentTaxYearEndTests
         db.Execute("INSERT INTO M_AR_BizSource (CompanyID, Code, Description, IsSystem) VALUES (@p0, 'system', 'Combine', 1), (@p0, 'YTX', 'Yearly trading', 0)", intCompany)
         intSource = CInt(db.Query("SELECT Fin_AR_BizSource_Code FROM M_AR_BizSource WHERE Code = 'YTX'").Rows(0)(0))
         db.Execute("INSERT INTO M_AR_Profile (CompanyID, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, ClaimIADispose) VALUES (@p0, @p1, 1, 1, 0)", intCompany, intSource)
-        AddYear(2026)
+        db.AddYear(intCompany, 2026)
         db.Execute("INSERT INTO M_TaxRate (CompanyID, FiscalYear, FromChargeableIncome, ToChargeableIncome, FromTaxRate, AboveChargeableIncome, AboveTaxRate, AverageTaxRate, RA, ITA, IAA) VALUES (@p0, '2026', 0, 500000, 20, 500000, 25, 24, 0, 0, 0)", intCompany)
         For Each oYear() As Object In {New Object() {"2026", 716480}, New Object() {"2027", 100000}}
             db.Execute("INSERT INTO Trx_AR_PLBeforeTax (CompanyID, FiscalYear, FiscalMonth, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, Amount) VALUES (@p0, @p1, '12', @p2, 1, 1, @p3)",
@@ -92,9 +76,9 @@ Public Class CurrentTaxYearEndTests
             Save(New FinDefTax.Trx_AR_UnderOverProvCurrentTax, "txtAmount", "5000", "txtRemarks", "2025 assessment")
             Save(New FinDefTax.Trx_AR_PaymentCurrentTax, "txtAmount", "100000", "txtRemarks", "instalments")
             Assert.Equal({0D, 99120D, 40000D, 99120D}, Balances())
-            YearEnd(2026)
+            db.YearEnd(intCompany, 2026)
             Assert.Equal({99120D, 119120D, 99120D, 119120D}, Balances())
-            YearEnd(2027)
+            db.YearEnd(intCompany, 2027)
             Assert.Equal({119120D, 119120D, 119120D, 119120D}, Balances())
         Finally
             BaseDatabase.ProgramGlobal("gCompanyID") = CStr(AssetDatabase.CompanyID)

@@ -14,10 +14,20 @@ Imports Xunit
 ''' </summary>
 <Collection("Asset register")>
 Public Class UtilisationTests
+    Implements IDisposable
     Private ReadOnly db As AssetDatabase
 
     Public Sub New(ByVal fixture As AssetDatabaseFixture)
         db = fixture.Database
+        Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
+        db.Execute(rm.GetString("Finproc_YearEnd_Summary"))
+    End Sub
+
+    ''' <summary>The program's globals back on the shared company after a test of a company of its own.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BaseDatabase.ProgramGlobal("gCompanyID") = CStr(AssetDatabase.CompanyID)
+        BaseDatabase.ProgramGlobal("gCurrentYear") = AssetDatabase.FiscalYear
+        BaseDatabase.ProgramGlobal("gTransactionYearType") = "PERIOD"
     End Sub
 
     Private Shared Function OpenTransfer(ByVal sPeriod As String, ByVal intFrom As Integer, ByVal intTo As Integer) As Screen
@@ -131,5 +141,131 @@ Public Class UtilisationTests
             New SqlParameter("@Fin_AR_BizSource_Code", intSource), New SqlParameter("@nAggregate", SqlDbType.Decimal) With {.Direction = ParameterDirection.Output},
             New SqlParameter("@nChargeable", SqlDbType.Decimal) With {.Direction = ParameterDirection.Output}, prmBalanceBF)
         Assert.Equal(57975D, CDec(prmBalanceBF.Value))
+    End Sub
+
+    ''' <summary>
+    ''' A company of its own (by year or by period) for the carried-forward cases: 2026 and its periods, tax 24%, business
+    ''' source CAB with the AR profile (IA kept on disposal); the program's globals point at it. Returns the source.
+    ''' </summary>
+    Private Function NewCompany(ByVal sType As String, ByRef intCompany As Integer) As Integer
+        db.Execute("INSERT INTO M_CompanyProfile (CompanyName, CurrentYear, ParameterID, CAValue1, CAValue2, DepValue1, DepValue2, DepAsset, DepDisposal) VALUES ('Carried Forward Sdn Bhd', '2026', @p0, 1, 1, 1, 1, 1, 0)", sType)
+        intCompany = CInt(db.Query("SELECT MAX(CompanyID) FROM M_CompanyProfile").Rows(0)(0))
+        Dim intSource As Integer = db.AddSource(intCompany, "CAB", "Carried forward")
+        db.Execute("INSERT INTO M_AR_Profile (CompanyID, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, ClaimIADispose) VALUES (@p0, @p1, 1, 1, 1)", intCompany, intSource)
+        db.Execute("INSERT INTO M_TaxRate (CompanyID, FiscalYear, FromChargeableIncome, ToChargeableIncome, FromTaxRate, AboveChargeableIncome, AboveTaxRate, AverageTaxRate, RA, ITA, IAA) VALUES (@p0, '2026', 0, 500000, 24, 500000, 24, 24, 0, 0, 0)", intCompany)
+        db.AddYear(intCompany, 2026)
+        BaseDatabase.ProgramGlobal("gCompanyID") = CStr(intCompany)
+        BaseDatabase.ProgramGlobal("gTransactionYearType") = sType
+        Return intSource
+    End Function
+
+    ''' <summary>An item of the company and its source, CA class "Plant and machinery" (20% / 14%), bought for sCost in sPeriod.</summary>
+    Private Function BoughtItem(ByVal sCode As String, ByVal intCompany As Integer, ByVal intSource As Integer, ByVal sPeriod As String, ByVal sCost As String, ByRef intCA As Integer) As Integer
+        Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 10, 1, intCA)
+        db.Execute("UPDATE M_AR_AssetItem SET CompanyID = @p0, Fin_AR_BizSource_Code = @p1 WHERE Fin_AR_Item_Code = @p2", intCompany, intSource, intItem)
+        db.Execute("UPDATE M_AR_CAItem SET CompanyID = @p0 WHERE Fin_AR_CAItem_Code = @p1", intCompany, intCA)
+        Using scr As Screen = OpenEntry(sPeriod, intItem)
+            scr.Type("txtACVQualifyingAddition", sCost)
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenCAEntry(sPeriod, intItem, intCA)
+            scr.Type("txtCAExpenditureAddition", sCost)
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Return intItem
+    End Function
+
+    ''' <summary>The Deferred Taxation Movement (every business source, as the report calls it): one row's opening and closing difference.</summary>
+    Private Function Movement(ByVal sPeriod As String, ByVal intCompany As Integer, ByVal intSeq As Integer) As Decimal()
+        Dim dr As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleP1 @p0, @p1, @p2, 0, 1, 0, 0", BaseDatabase.ProgramGlobal("gCurrentYear"), sPeriod, CStr(intCompany)).Select("Seq = " & intSeq).Single
+        Return {CDec(dr("OpeningDifference")), CDec(dr("ClosingDifference"))}
+    End Function
+
+    ''' <summary>The utilisation screen's CA B/F, CA utilised B/F, current and C/F.</summary>
+    Private Shared Function Carried(ByVal scr As Screen) As Decimal()
+        Return {scr.Amount("txtCABF"), scr.Amount("txtBFCAUtilised"), scr.Amount("txtCurrentCAUtilised"), scr.Amount("txtBalCF")}
+    End Function
+
+    ''' <summary>
+    ''' After Year End of 2026, 2027's utilisation screen in sPeriod (AA, CA B/F, CA utilised B/F, current, C/F) and the
+    ''' opening of row 6 of its Deferred Taxation Movement.
+    ''' </summary>
+    Private Function AfterYearEnd(ByVal intCompany As Integer, ByVal intSource As Integer, ByVal sPeriod As String) As Decimal()
+        db.YearEnd(intCompany, 2026)
+        Using scr As Screen = OpenUtilisation(sPeriod, intSource)
+            Return {scr.Amount("txtAA")}.Concat(Carried(scr)).Concat({Movement(sPeriod, intCompany, 6)(0)}).ToArray
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A yearly company carries the unutilised allowances of 2026 into 2027 once, its balancing allowance with them.
+    ''' 2026 (period 12): a lorry 30,000 (IA 20% = 6,000, kept on disposal) sold for 20,000: balancing allowance
+    ''' 30,000 - 6,000 - 20,000 = 4,000; a machine 100,000: IA 20,000, AA 14% = 14,000. Subtotal 4,000 + 26,000 + 14,000 =
+    ''' 44,000; 30,000 utilised: C/F 14,000; Deferred Taxation Movement row 6 closes at -14,000 (it was -10,000 with the
+    ''' balancing allowance saved as 0); row 1, net carrying amount, closes at 130,000 - 30,000 = 100,000.
+    ''' After Year End, 2027: CA B/F 14,000, utilised B/F 0 (2026's 30,000 is in the B/F), AA 14,000: C/F 28,000; row 6 opens
+    ''' at -14,000 and row 1 at 100,000 (not 130,000 with the lorry disposed of in 2026 back).
+    ''' </summary>
+    <Fact>
+    Public Sub YearlyCompanyCarriesTheYearsAllowancesAndBalancingAllowanceForwardOnce()
+        Dim intCompany As Integer
+        Dim intSource As Integer = NewCompany("YEAR", intCompany)
+        Dim intCA As Integer
+        Dim intLorry As Integer = BoughtItem("LRY", intCompany, intSource, "12", "30000", intCA)
+        Using scr As Screen = OpenDisposal("12", intLorry, intCA)
+            Assert.Equal(24000D, scr.Amount("txtTWDV"))
+            scr.Type("txtCostQualifying", "30000")
+            scr.Type("txtDisposalProceedQualifying", "20000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        BoughtItem("MCH", intCompany, intSource, "12", "100000", intCA)
+        Using scr As Screen = OpenUtilisation("12", intSource)
+            Assert.Equal({4000D, 26000D, 14000D, 44000D}, {scr.Amount("txtNetBalancing"), scr.Amount("txtIA"), scr.Amount("txtAA"), scr.Amount("txtSubTotal")})
+            scr.Type("txtCurrentCAUtilised", "30000")
+            Assert.Equal({0D, 0D, 30000D, 14000D}, Carried(scr))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNClose_Click")
+        End Using
+        Assert.Equal({0D, -14000D}, Movement("12", intCompany, 6))
+        Assert.Equal({0D, 100000D}, Movement("12", intCompany, 1))
+
+        Assert.Equal({14000D, 14000D, 0D, 0D, 28000D, -14000D}, AfterYearEnd(intCompany, intSource, "12"))
+        Assert.Equal(100000D, Movement("12", intCompany, 1)(0))
+    End Sub
+
+    ''' <summary>
+    ''' A company by period counts the year's IA and AA once and each period's utilisation once, as the period's own.
+    ''' A machine 120,000 in period 3: IA 20% = 24,000, AA 14% = 16,800, subtotal 40,800. Period 3 utilises 10,000:
+    ''' C/F 30,800. Period 6: utilised B/F 10,000 (period 3's), current 0; 5,000 typed: C/F 40,800 - 15,000 = 25,800;
+    ''' reopened it shows 5,000, and Save And Close keeps 5,000. Row 6 of period 12 closes at -25,800 (not -66,600 with
+    ''' IA and AA counted on both rows). After Year End, 2027 period 1: CA B/F 25,800, utilised B/F 0, AA 16,800:
+    ''' C/F 42,600.
+    ''' </summary>
+    <Fact>
+    Public Sub CompanyByPeriodCountsTheYearsAllowancesOnceAndEachPeriodsUtilisationAsItsOwn()
+        Dim intCompany As Integer
+        Dim intSource As Integer = NewCompany("PERIOD", intCompany)
+        Dim intCA As Integer
+        BoughtItem("MCM", intCompany, intSource, "3", "120000", intCA)
+        Using scr As Screen = OpenUtilisation("3", intSource)
+            Assert.Equal(40800D, scr.Amount("txtSubTotal"))
+            scr.Type("txtCurrentCAUtilised", "10000")
+            Assert.Equal(30800D, scr.Amount("txtBalCF"))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenUtilisation("6", intSource)
+            Assert.Equal({0D, 10000D, 0D, 30800D}, Carried(scr))
+            scr.Type("txtCurrentCAUtilised", "5000")
+            Assert.Equal(25800D, scr.Amount("txtBalCF"))
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        For intSave As Integer = 1 To 2
+            Using scr As Screen = OpenUtilisation("6", intSource)
+                Assert.Equal({0D, 10000D, 5000D, 25800D}, Carried(scr))
+                scr.Press("tlbBsForm_ToolBarbtnSaveNClose_Click")
+            End Using
+        Next
+        Assert.Equal({0D, -25800D}, Movement("12", intCompany, 6))
+
+        Assert.Equal({16800D, 25800D, 0D, 0D, 42600D, -25800D}, AfterYearEnd(intCompany, intSource, "1"))
     End Sub
 End Class
