@@ -54,11 +54,7 @@ Public Class YearEndBalanceTests
         db.Execute("INSERT INTO M_AR_CAItem (CompanyID, Code, Description, Fin_AR_Item_Code, DateOfPurchase, Fin_Class_Code, AnnualAllowanceRateFactor) " &
                    "SELECT @p0, 'CA-VAN', 'Allowance van', @p1, @p2, MAX(Fin_Class_Code), 0 FROM M_AR_RateOfCapitalAllowance", intCompany, intItem, New Date(2026, 1, 1))
         intCA = CInt(db.Query("SELECT MAX(Fin_AR_CAItem_Code) FROM M_AR_CAItem").Rows(0)(0))
-        db.Execute("INSERT INTO M_Year (CompanyID, FiscalYear, StartDate, EndDate) VALUES (@p0, '2026', @p1, @p2)", intCompany, New Date(2026, 1, 1), New Date(2026, 12, 31))
-        For intMonth As Integer = 1 To 12
-            db.Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (@p0, '2026', @p1, '1', @p2, @p3)",
-                       intCompany, CStr(intMonth), New Date(2026, intMonth, 1), New Date(2026, intMonth, 1).AddMonths(1).AddDays(-1))
-        Next
+        db.AddYear(intCompany, 2026)
         BaseDatabase.ProgramGlobal("gCompanyID") = CStr(intCompany)
         BaseDatabase.ProgramGlobal("gCurrentYear") = "2026"
         BaseDatabase.ProgramGlobal("gTransactionYearType") = sYearType

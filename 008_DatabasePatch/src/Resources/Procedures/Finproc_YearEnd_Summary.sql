@@ -17,8 +17,8 @@ AS
 DECLARE @iCompanyID int
 SET @iCompanyID = CAST(@CompanyID AS int)
 -- Year end of @FiscalYear (clsYearEnd.ProcessYearEnd, after the new year''s periods are written):
--- the new year''s tax rates, the capital allowance rates carried to it, and the company''s current
--- year moved on. The current tax balance is not written into the new year: the current tax screen and
+-- the closed year''s closing rows (period 99), the new year''s tax rates, the capital allowance rates
+-- carried to it, and the company''s current year moved on. The current tax balance is not written into the new year: the current tax screen and
 -- report bring the closed year''s closing balance forward themselves.
 -- The closed year''s closing rows (period 99) of the asset tables, which the screens and procedures of the
 -- next year read as the balance brought forward: per item (per from / to item for transfers), DataType and
