@@ -52,6 +52,7 @@ Public Class TaxDatabase
         FinDefTax.clsData.UserGroupId = 2
         ProgramGlobal("gclsError") = New FinDefTax.clsError
 
+        Execute("INSERT INTO M_Year (CompanyID, FiscalYear, StartDate, EndDate) VALUES (@p0, @p1, @p2, @p3)", CompanyID, FiscalYear, New Date(2026, 1, 1), New Date(2026, 12, 31))
         For intMonth As Integer = 1 To 12
             Execute("INSERT INTO M_Period (CompanyID, FiscalYear, FiscalMonth, Quater, StartDate, EndDate) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
                     CompanyID, FiscalYear, CStr(intMonth), CStr((intMonth + 2) \ 3), New Date(2026, intMonth, 1), New Date(2026, intMonth, 1).AddMonths(1).AddDays(-1))

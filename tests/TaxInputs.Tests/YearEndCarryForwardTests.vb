@@ -8,6 +8,7 @@ Imports Xunit
 '''     2027 balance b/f: 3,200 and 1,000 (each key's last row, not 4,000 + 3,200), by month in period 1 and by year.
 '''   non-business income, source 1: period 12 income 40,000, closing 5,000 (receivable). 2027 balance b/f 5,000;
 '''     period 1 income 10,000, closing 0: the computation adds 5,000 + 10,000 - 0 = 15,000.
+'''   2027 deferred income, source 1, period 1 closing 2,500: movement -700; Deferred Taxation Movement -4,200 to -3,500.
 '''   2026 period 12 closing of source 1 changed to 2,000, Year End of 2026 run again: 2,000 and 1,000, once.
 ''' </summary>
 Public Class YearEndCarryForwardTests
@@ -67,6 +68,15 @@ Public Class YearEndCarryForwardTests
                 New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
                 New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
             Assert.Equal(15000D, CDec(dtComputation.Select("Description = 'Add: Non-business income'").Single()("Amount")))
+            ' 2027's deferred income of source 1 closes at 2,500: the computation's movement is 2,500 - 3,200 = -700, and the
+            ' Deferred Taxation Movement opens at -(3,200 + 1,000) and closes at -(2,500 + 1,000), source 2 carried as it was.
+            EnterDeferredIncome("1", "1", "2500")
+            dtComputation = FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
+                New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
+                New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
+            Assert.Equal(-700D, CDec(dtComputation.Select("Description = 'Add / (less): Movement in deferred income'").Single()("Amount")))
+            Dim drDeferred As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleP1 '2027', '1', '1', 0, 1").Select("Seq = 4").Single
+            Assert.Equal({-4200D, -3500D}, {CDec(drDeferred("OpeningDifference")), CDec(drDeferred("ClosingDifference"))})
             ' A yearly company's screen stands on the year's last period and reads the same row.
             TaxDatabase.ProgramGlobal("gTransactionYearType") = "YEAR"
             Assert.Equal(3200D, DeferredIncomeBF("12", "1"))
