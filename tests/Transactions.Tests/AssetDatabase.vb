@@ -43,6 +43,8 @@ Public Class AssetDatabase
         Next
         ' The previous financial year the entry screen reads balances from: a script the patch runs whole.
         Execute(rm.GetString("Movement_prevFiscalYear"))
+        ' Year End's procedure (clsYearEnd.ProcessYearEnd), which writes the closed year's period-99 rows.
+        Execute(rm.GetString("Finproc_YearEnd_Summary"))
 
         ' The program's globals: this company and year, periods by month, the administrators' group.
         FinDefTax.clsConnection.strConnection = ConnectionString
@@ -108,9 +110,16 @@ Public Class AssetDatabase
         Next
     End Sub
 
+    ''' <summary>The program's globals back on the shared company after a test of a company of its own.</summary>
+    Public Shared Sub BackOnTheSharedCompany()
+        ProgramGlobal("gCompanyID") = CStr(CompanyID)
+        ProgramGlobal("gCurrentYear") = FiscalYear
+        ProgramGlobal("gTransactionYearType") = "PERIOD"
+    End Sub
+
     ''' <summary>
-    ''' Year End of a company's year as clsYearEnd runs it: the next year's periods, then Finproc_YearEnd_Summary (installed by
-    ''' the test class) with its tax rates; the program's current year moves on.
+    ''' Year End of a company's year as clsYearEnd runs it: the next year's periods, then Finproc_YearEnd_Summary with its tax
+    ''' rates; the program's current year moves on.
     ''' </summary>
     Public Sub YearEnd(ByVal intCompany As Integer, ByVal intYear As Integer)
         AddYear(intCompany, intYear + 1)

@@ -17,14 +17,13 @@ Public Class CurrentTaxYearEndTests
 
     Public Sub New(ByVal fixture As AssetDatabaseFixture)
         db = fixture.Database
-        ' The procedures of the current tax screens and of Year End, as the patch installs them.
+        ' The procedures of the current tax screens, as the patch installs them.
         Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
         For Each sName As String In {"Finproc_Trx_AR_BusinessLosses_Computation", "Finproc_Trx_AR_CurrentTax_LiabilitiesAsset_Open_Computation", "Finproc_Trx_AR_CurrentTax_LiabilitiesAsset_OpenInsert",
                                      "Finproc_Trx_AR_UnderOverProvCurrentTaxInsert", "Finproc_Trx_AR_PaymentCurrentTaxInsert"}
             If db.Query("SELECT name FROM sysobjects WHERE id = OBJECT_ID('" & sName & "')").Rows.Count = 0 Then db.Execute(rm.GetString(sName & "_Create"))
             db.Execute(rm.GetString(sName))
         Next
-        db.Execute(rm.GetString("Finproc_YearEnd_Summary"))
     End Sub
 
     ''' <summary>The screen's balance brought forward and carried forward in period 12, and the report's beginning and end of the year.</summary>
@@ -81,9 +80,7 @@ Public Class CurrentTaxYearEndTests
             db.YearEnd(intCompany, 2027)
             Assert.Equal({119120D, 119120D, 119120D, 119120D}, Balances())
         Finally
-            BaseDatabase.ProgramGlobal("gCompanyID") = CStr(AssetDatabase.CompanyID)
-            BaseDatabase.ProgramGlobal("gCurrentYear") = AssetDatabase.FiscalYear
-            BaseDatabase.ProgramGlobal("gTransactionYearType") = "PERIOD"
+            AssetDatabase.BackOnTheSharedCompany()
         End Try
     End Sub
 End Class

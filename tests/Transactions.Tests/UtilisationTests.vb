@@ -19,15 +19,11 @@ Public Class UtilisationTests
 
     Public Sub New(ByVal fixture As AssetDatabaseFixture)
         db = fixture.Database
-        Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
-        db.Execute(rm.GetString("Finproc_YearEnd_Summary"))
     End Sub
 
     ''' <summary>The program's globals back on the shared company after a test of a company of its own.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        BaseDatabase.ProgramGlobal("gCompanyID") = CStr(AssetDatabase.CompanyID)
-        BaseDatabase.ProgramGlobal("gCurrentYear") = AssetDatabase.FiscalYear
-        BaseDatabase.ProgramGlobal("gTransactionYearType") = "PERIOD"
+        AssetDatabase.BackOnTheSharedCompany()
     End Sub
 
     Private Shared Function OpenTransfer(ByVal sPeriod As String, ByVal intFrom As Integer, ByVal intTo As Integer) As Screen

@@ -21,16 +21,12 @@ Public Class YearEndBalanceTests
 
     Public Sub New(ByVal fixture As AssetDatabaseFixture)
         db = fixture.Database
-        Dim rm As New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly)
-        db.Execute(rm.GetString("Finproc_YearEnd_Summary"))
-        db.Execute(rm.GetString("Finproc_Rpt_ScheduleCapitalAllowances"))
+        db.Execute(New Resources.ResourceManager("DatabasePatch.Resources", GetType(DatabasePatch.clsConnection).Assembly).GetString("Finproc_Rpt_ScheduleCapitalAllowances"))
     End Sub
 
     ''' <summary>The program's globals back on the shared company.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        BaseDatabase.ProgramGlobal("gCompanyID") = CStr(AssetDatabase.CompanyID)
-        BaseDatabase.ProgramGlobal("gCurrentYear") = AssetDatabase.FiscalYear
-        BaseDatabase.ProgramGlobal("gTransactionYearType") = "PERIOD"
+        AssetDatabase.BackOnTheSharedCompany()
     End Sub
 
     ''' <summary>The company, its own categories, CA class, van and CA item, and its year 2026; the program's globals on it.</summary>
