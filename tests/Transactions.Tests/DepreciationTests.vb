@@ -103,6 +103,42 @@ Public Module AssetSteps
         Return If(dt.Rows.Count = 0, -1D, CDec(dt.Rows(0)(0)))
     End Function
 
+    ''' <summary>
+    ''' A company of its own (by year or by period): 2026 and its periods, tax 24%, business source CAB with the AR profile
+    ''' (IA kept on disposal), its asset type and categories; the program's globals point at it. Returns the source.
+    ''' </summary>
+    Public Function NewCompany(ByVal db As AssetDatabase, ByVal sType As String, ByRef intCompany As Integer) As Integer
+        db.Execute("INSERT INTO M_CompanyProfile (CompanyName, CurrentYear, ParameterID, CAValue1, CAValue2, DepValue1, DepValue2, DepAsset, DepDisposal) VALUES ('Carried Forward Sdn Bhd', '2026', @p0, 1, 1, 1, 1, 1, 0)", sType)
+        intCompany = CInt(db.Query("SELECT MAX(CompanyID) FROM M_CompanyProfile").Rows(0)(0))
+        Dim intSource As Integer = db.AddSource(intCompany, "CAB", "Carried forward")
+        db.Execute("INSERT INTO M_AR_AssetsType (CompanyID, Code, Description) VALUES (@p0, 'PPE', 'Property, plant and equipment')", intCompany)
+        db.Execute("INSERT INTO M_AR_MainCategory (CompanyID, Code, Description, Fin_AR_AssetType_Code) SELECT @p0, 'PM', 'Plant and machinery', MAX(Fin_AR_AssetType_Code) FROM M_AR_AssetsType", intCompany)
+        db.Execute("INSERT INTO M_AR_SubCategory (CompanyID, Code, Description, Fin_AR_MainCategory_Code) SELECT @p0, 'MAC', 'Machinery', MAX(Fin_AR_MainCategory_Code) FROM M_AR_MainCategory", intCompany)
+        db.Execute("INSERT INTO M_AR_Profile (CompanyID, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, ClaimIADispose) VALUES (@p0, @p1, 1, 1, 1)", intCompany, intSource)
+        db.Execute("INSERT INTO M_TaxRate (CompanyID, FiscalYear, FromChargeableIncome, ToChargeableIncome, FromTaxRate, AboveChargeableIncome, AboveTaxRate, AverageTaxRate, RA, ITA, IAA) VALUES (@p0, '2026', 0, 500000, 24, 500000, 24, 24, 0, 0, 0)", intCompany)
+        db.AddYear(intCompany, 2026)
+        BaseDatabase.ProgramGlobal("gCompanyID") = CStr(intCompany)
+        BaseDatabase.ProgramGlobal("gTransactionYearType") = sType
+        Return intSource
+    End Function
+
+    ''' <summary>An item of the company, its source and sub category, CA class "Plant and machinery" (20% / 14%), bought for sCost in sPeriod.</summary>
+    Public Function BoughtItem(ByVal db As AssetDatabase, ByVal sCode As String, ByVal intCompany As Integer, ByVal intSource As Integer, ByVal sPeriod As String, ByVal sCost As String, ByRef intCA As Integer) As Integer
+        Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 10, 1, intCA)
+        db.Execute("UPDATE M_AR_AssetItem SET CompanyID = @p0, Fin_AR_BizSource_Code = @p1, Fin_AR_SubCategory_Code = (SELECT MAX(Fin_AR_SubCategory_Code) FROM M_AR_SubCategory WHERE CompanyID = @p0) " &
+                   "WHERE Fin_AR_Item_Code = @p2", intCompany, intSource, intItem)
+        db.Execute("UPDATE M_AR_CAItem SET CompanyID = @p0 WHERE Fin_AR_CAItem_Code = @p1", intCompany, intCA)
+        Using scr As Screen = OpenEntry(sPeriod, intItem)
+            scr.Type("txtACVQualifyingAddition", sCost)
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenCAEntry(sPeriod, intItem, intCA)
+            scr.Type("txtCAExpenditureAddition", sCost)
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Return intItem
+    End Function
+
     ''' <summary>Opens the transfer of a period from one asset item (and CA item) to another, both lists unfiltered.</summary>
     Public Function OpenItemTransfer(ByVal sPeriod As String, ByVal intFrom As Integer, ByVal intTo As Integer, ByVal intFromCA As Integer, ByVal intToCA As Integer) As Screen
         Dim scr As New Screen(New FinDefTax.Trx_AR_Transfer)

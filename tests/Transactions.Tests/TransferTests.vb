@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
@@ -13,10 +14,15 @@ Imports Xunit
 ''' </summary>
 <Collection("Asset register")>
 Public Class TransferTests
+    Implements IDisposable
     Private ReadOnly db As AssetDatabase
 
     Public Sub New(ByVal fixture As AssetDatabaseFixture)
         db = fixture.Database
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AssetDatabase.BackOnTheSharedCompany()
     End Sub
 
     <Fact>
@@ -50,7 +56,7 @@ Public Class TransferTests
             scr.Type("txtResidual", "62667")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
             Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
-            Assert.Equal(1, db.Query("SELECT Fin_AR_Trsf_Code FROM Trx_AR_Transfer_Main").Rows.Count)
+            Assert.Equal(1, db.Query("SELECT Fin_AR_Trsf_Code FROM Trx_AR_Transfer_Main WHERE CompanyID = @p0", AssetDatabase.CompanyID).Rows.Count)
         End Using
 
         Using scr As Screen = OpenEntry("2", intVan1)
@@ -69,5 +75,72 @@ Public Class TransferTests
             Assert.Equal(90000D, scr.Amount("txtCAExpdentireBalBf"))
             Assert.Equal(67667D, scr.Amount("txtCAResidualBalBf"))
         End Using
+    End Sub
+
+    ''' <summary>Types a transfer's qualifying cost (the expenditure follows it) and residual and presses Save And New: the
+    ''' error the screen marks on the expenditure or the residual, "" once saved.</summary>
+    Private Shared Function Save(ByVal scr As Screen, ByVal sCost As String, ByVal sResidual As String) As String
+        scr.Type("txtCVQualifying", sCost)
+        scr.Type("txtResidual", sResidual)
+        scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        Return scr.ErrorOn("txtExpenditure") & scr.ErrorOn("txtResidual")
+    End Function
+
+    ''' <summary>The transfer screen on the first transfer of its summary, opened as a double-click on it does.</summary>
+    Private Shared Function Reopened() As Screen
+        Dim scr As New Screen(New FinDefTax.Trx_AR_Transfer)
+        Dim dgvData As DataGridView = CType(scr.Control("dgvSummary"), DrateTix.FMerge_DataGridView_Ext).dgvData
+        dgvData.CurrentCell = dgvData.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        scr.Press("dgvSummary_DoubleClick")
+        Return scr
+    End Function
+
+    ''' <summary>
+    ''' After a Year End the transfer screen lets a CA item give up what it holds, net of every transfer out.
+    ''' Worked example (a company by period of its own, class "Plant and machinery", initial 20%, annual 14%):
+    '''   2026 period 12: CAMILL1 80,000, of which 10,000 (residual 10,000) moved to CAMILL2; IA 16,000, AA 14% x 70,000
+    '''     = 9,800.
+    '''   2027: CAMILL1 holds 80,000 - 10,000 = 70,000, residual 70,000 - 16,000 - 9,800 = 44,200. A new transfer of 70,001,
+    '''     or of 70,000 with residual 44,201, is refused; 70,000 / 44,200 is saved. Reopened, the record may be up to what the
+    '''     item holds before it, 70,000: 70,001 is refused, 5,000 saved, then 70,000 saved again.
+    ''' </summary>
+    <Fact>
+    Public Sub TransferAfterAYearEndIsCheckedAgainstWhatTheItemHolds()
+        Dim intCompany, intCA1, intCA2 As Integer
+        Dim intSource As Integer = NewCompany(db, "PERIOD", intCompany)
+        Dim intMill1 As Integer = BoughtItem(db, "CAMILL1", intCompany, intSource, "12", "80000", intCA1)
+        Dim intMill2 As Integer = BoughtItem(db, "CAMILL2", intCompany, intSource, "12", "0", intCA2)
+        Using scr As Screen = OpenItemTransfer("12", intMill1, intMill2, intCA1, intCA2)
+            scr.Type("txtCVQualifying", "10000")
+            scr.Type("txtResidual", "10000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        db.YearEnd(intCompany, 2026)
+        ' A transfer goes only to an item with entries in the year.
+        Using scr As Screen = OpenEntry("1", intMill2)
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        Using scr As Screen = OpenCAEntry("1", intMill2, intCA2)
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+
+        Dim sRefused As String = FinDefTax.clsError.resourcesError.GetString("InvalidTransfer")
+        Using scr As Screen = OpenItemTransfer("1", intMill1, intMill2, intCA1, intCA2)
+            Assert.Equal(sRefused, Save(scr, "70001", "44200"))
+            Assert.Equal(sRefused, Save(scr, "70000", "44201"))
+            Assert.Equal("", Save(scr, "70000", "44200"))
+        End Using
+        Using scr As Screen = Reopened()
+            Assert.Equal(70000D, scr.Amount("txtCVQualifying"))
+            Assert.Equal(sRefused, Save(scr, "70001", "44200"))
+            Assert.Equal("", Save(scr, "5000", "44200"))
+        End Using
+        Using scr As Screen = Reopened()
+            Assert.Equal(5000D, scr.Amount("txtCVQualifying"))
+            Assert.Equal("", Save(scr, "70000", "44200"))
+        End Using
+        Assert.Equal(70000D, CDec(db.Query("SELECT SUM(B.CVAmt) FROM Trx_AR_Transfer_Main A INNER JOIN Trx_AR_Transfer_Detail B ON A.Fin_AR_Trsf_Code = B.Fin_AR_Trsf_Code " &
+                                           "WHERE A.CompanyID = @p0 AND A.FiscalYear = '2027' AND B.DataType = 'QUALIFYING'", intCompany).Rows(0)(0)))
     End Sub
 End Class

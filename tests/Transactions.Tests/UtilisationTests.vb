@@ -139,38 +139,6 @@ Public Class UtilisationTests
         Assert.Equal(57975D, CDec(prmBalanceBF.Value))
     End Sub
 
-    ''' <summary>
-    ''' A company of its own (by year or by period) for the carried-forward cases: 2026 and its periods, tax 24%, business
-    ''' source CAB with the AR profile (IA kept on disposal); the program's globals point at it. Returns the source.
-    ''' </summary>
-    Private Function NewCompany(ByVal sType As String, ByRef intCompany As Integer) As Integer
-        db.Execute("INSERT INTO M_CompanyProfile (CompanyName, CurrentYear, ParameterID, CAValue1, CAValue2, DepValue1, DepValue2, DepAsset, DepDisposal) VALUES ('Carried Forward Sdn Bhd', '2026', @p0, 1, 1, 1, 1, 1, 0)", sType)
-        intCompany = CInt(db.Query("SELECT MAX(CompanyID) FROM M_CompanyProfile").Rows(0)(0))
-        Dim intSource As Integer = db.AddSource(intCompany, "CAB", "Carried forward")
-        db.Execute("INSERT INTO M_AR_Profile (CompanyID, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, ClaimIADispose) VALUES (@p0, @p1, 1, 1, 1)", intCompany, intSource)
-        db.Execute("INSERT INTO M_TaxRate (CompanyID, FiscalYear, FromChargeableIncome, ToChargeableIncome, FromTaxRate, AboveChargeableIncome, AboveTaxRate, AverageTaxRate, RA, ITA, IAA) VALUES (@p0, '2026', 0, 500000, 24, 500000, 24, 24, 0, 0, 0)", intCompany)
-        db.AddYear(intCompany, 2026)
-        BaseDatabase.ProgramGlobal("gCompanyID") = CStr(intCompany)
-        BaseDatabase.ProgramGlobal("gTransactionYearType") = sType
-        Return intSource
-    End Function
-
-    ''' <summary>An item of the company and its source, CA class "Plant and machinery" (20% / 14%), bought for sCost in sPeriod.</summary>
-    Private Function BoughtItem(ByVal sCode As String, ByVal intCompany As Integer, ByVal intSource As Integer, ByVal sPeriod As String, ByVal sCost As String, ByRef intCA As Integer) As Integer
-        Dim intItem As Integer = db.AddItem(sCode, "FINTYPE2", 10, 1, intCA)
-        db.Execute("UPDATE M_AR_AssetItem SET CompanyID = @p0, Fin_AR_BizSource_Code = @p1 WHERE Fin_AR_Item_Code = @p2", intCompany, intSource, intItem)
-        db.Execute("UPDATE M_AR_CAItem SET CompanyID = @p0 WHERE Fin_AR_CAItem_Code = @p1", intCompany, intCA)
-        Using scr As Screen = OpenEntry(sPeriod, intItem)
-            scr.Type("txtACVQualifyingAddition", sCost)
-            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
-        End Using
-        Using scr As Screen = OpenCAEntry(sPeriod, intItem, intCA)
-            scr.Type("txtCAExpenditureAddition", sCost)
-            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
-        End Using
-        Return intItem
-    End Function
-
     ''' <summary>The Deferred Taxation Movement (every business source, as the report calls it): one row's opening and closing difference.</summary>
     Private Function Movement(ByVal sPeriod As String, ByVal intCompany As Integer, ByVal intSeq As Integer) As Decimal()
         Dim dr As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleP1 @p0, @p1, @p2, 0, 1, 0, 0", BaseDatabase.ProgramGlobal("gCurrentYear"), sPeriod, CStr(intCompany)).Select("Seq = " & intSeq).Single
@@ -205,16 +173,16 @@ Public Class UtilisationTests
     <Fact>
     Public Sub YearlyCompanyCarriesTheYearsAllowancesAndBalancingAllowanceForwardOnce()
         Dim intCompany As Integer
-        Dim intSource As Integer = NewCompany("YEAR", intCompany)
+        Dim intSource As Integer = NewCompany(db, "YEAR", intCompany)
         Dim intCA As Integer
-        Dim intLorry As Integer = BoughtItem("LRY", intCompany, intSource, "12", "30000", intCA)
+        Dim intLorry As Integer = BoughtItem(db, "LRY", intCompany, intSource, "12", "30000", intCA)
         Using scr As Screen = OpenDisposal("12", intLorry, intCA)
             Assert.Equal(24000D, scr.Amount("txtTWDV"))
             scr.Type("txtCostQualifying", "30000")
             scr.Type("txtDisposalProceedQualifying", "20000")
             scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
         End Using
-        BoughtItem("MCH", intCompany, intSource, "12", "100000", intCA)
+        BoughtItem(db, "MCH", intCompany, intSource, "12", "100000", intCA)
         Using scr As Screen = OpenUtilisation("12", intSource)
             Assert.Equal({4000D, 26000D, 14000D, 44000D}, {scr.Amount("txtNetBalancing"), scr.Amount("txtIA"), scr.Amount("txtAA"), scr.Amount("txtSubTotal")})
             scr.Type("txtCurrentCAUtilised", "30000")
@@ -239,9 +207,9 @@ Public Class UtilisationTests
     <Fact>
     Public Sub CompanyByPeriodCountsTheYearsAllowancesOnceAndEachPeriodsUtilisationAsItsOwn()
         Dim intCompany As Integer
-        Dim intSource As Integer = NewCompany("PERIOD", intCompany)
+        Dim intSource As Integer = NewCompany(db, "PERIOD", intCompany)
         Dim intCA As Integer
-        BoughtItem("MCM", intCompany, intSource, "3", "120000", intCA)
+        BoughtItem(db, "MCM", intCompany, intSource, "3", "120000", intCA)
         Using scr As Screen = OpenUtilisation("3", intSource)
             Assert.Equal(40800D, scr.Amount("txtSubTotal"))
             scr.Type("txtCurrentCAUtilised", "10000")
