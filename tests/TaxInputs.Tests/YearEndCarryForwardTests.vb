@@ -10,6 +10,8 @@ Imports Xunit
 '''     period 1 income 10,000, closing 0: the computation adds 5,000 + 10,000 - 0 = 15,000.
 '''   2027 deferred income, source 1, period 1 closing 2,500: movement -700; Deferred Taxation Movement -4,200 to -3,500.
 '''   2026 period 12 closing of source 1 changed to 2,000, Year End of 2026 run again: 2,000 and 1,000, once.
+'''   Year End of 2027: source 2, left alone in 2027, opens 2028 with its 2026 closing, 1,000; source 1 with 2,500; the
+'''     Deferred Taxation Movement of 2028 opens at -(2,500 + 1,000).
 ''' </summary>
 Public Class YearEndCarryForwardTests
     Implements IClassFixture(Of TaxDatabaseFixture)
@@ -37,6 +39,16 @@ Public Class YearEndCarryForwardTests
         End Using
     End Function
 
+    ''' <summary>Year End as the wizard's Process runs it, working in the new year.</summary>
+    Private Sub YearEnd(ByVal sNewYear As String)
+        Using scr As New Screen(New FinDefTax.T_YearEnd)
+            Assert.Equal(sNewYear, scr.Control("txtFiscalYear").Text)
+            scr.Run(Sub() Call New FinDefTax.clsYearEnd().ProcessYearEnd(CType(scr.Form, FinDefTax.T_YearEnd)))
+            Assert.Equal({"The process has been completed."}, scr.Messages.ToArray)
+        End Using
+        Assert.Equal(sNewYear, TaxDatabase.ProgramGlobal("gCurrentYear"))
+    End Sub
+
     <Fact>
     Public Sub YearEnd_TheClosingBalancesOpenTheNextYearAndARunAgainReplacesThem()
         Try
@@ -49,13 +61,7 @@ Public Class YearEndCarryForwardTests
                 SaveNew(scr)
             End Using
 
-            ' Year End as the wizard's Process runs it, working in the new year.
-            Using scr As New Screen(New FinDefTax.T_YearEnd)
-                Assert.Equal("2027", scr.Control("txtFiscalYear").Text)
-                scr.Run(Sub() Call New FinDefTax.clsYearEnd().ProcessYearEnd(CType(scr.Form, FinDefTax.T_YearEnd)))
-                Assert.Equal({"The process has been completed."}, scr.Messages.ToArray)
-            End Using
-            Assert.Equal("2027", TaxDatabase.ProgramGlobal("gCurrentYear"))
+            YearEnd("2027")
 
             Assert.Equal({3200D, 1000D}, {DeferredIncomeBF("1", "1"), DeferredIncomeBF("1", "2")})
             Using scr As New Screen(New FinDefTax.Trx_AR_NonBusinessIncome)
@@ -93,6 +99,11 @@ Public Class YearEndCarryForwardTests
             TaxDatabase.ProgramGlobal("gCurrentYear") = "2027"
             Assert.Equal({2000D, 1000D}, {DeferredIncomeBF("1", "1"), DeferredIncomeBF("1", "2")})
             Assert.Equal(2, db.Query("SELECT * FROM Trx_AR_DeferredIncomeTD WHERE FiscalYear = '2026' AND FiscalMonth = '99'").Rows.Count)
+
+            YearEnd("2028")
+            Assert.Equal({2500D, 1000D}, {DeferredIncomeBF("1", "1"), DeferredIncomeBF("1", "2")})
+            drDeferred = db.Query("EXEC Finproc_Rpt_AR_ScheduleP1 '2028', '1', '1', 0, 1").Select("Seq = 4").Single
+            Assert.Equal(-3500D, CDec(drDeferred("OpeningDifference")))
         Finally
             TaxDatabase.ProgramGlobal("gCurrentYear") = TaxDatabase.FiscalYear
             TaxDatabase.ProgramGlobal("gTransactionYearType") = "MONTH"

@@ -12,6 +12,7 @@ Imports Xunit
 '''   2028 (second Year End): cost b/f 50,000, depreciation b/f 20,000; QE b/f 50,000, RE b/f 30,000 - 10,000 = 20,000.
 '''     Sold in period 12 for 15,000: TWDV 20,000 (no AA in the year of disposal), balancing allowance 5,000 (the screen's
 '''     proceeds less TWDV, -5,000).
+'''   2029 (third Year End): QE b/f 0, RE b/f 20,000 - 20,000 = 0 (not less 11/12 of an AA the year never gave).
 ''' </summary>
 <Collection("Asset register")>
 Public Class YearEndBalanceTests
@@ -129,6 +130,10 @@ Public Class YearEndBalanceTests
         scr.Type("txtDisposalProceedQualifying", "15000")
         Assert.Equal(-5000D, scr.Amount("txtBABC"))
         Save(scr)
+        YearEnd()
+        Using scrCA As Screen = OpenCAEntry("12", intItem, intCA)
+            Assert.Equal({0D, 0D}, {scrCA.Amount("txtCAExpdentireBalBf"), scrCA.Amount("txtCAResidualBalBf")})
+        End Using
     End Sub
 
     ''' <summary>

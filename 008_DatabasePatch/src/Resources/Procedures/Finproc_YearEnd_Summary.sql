@@ -24,18 +24,16 @@ SET @iCompanyID = CAST(@CompanyID AS int)
 -- next year read as the balance brought forward: per item (per from / to item for transfers), DataType and
 -- CodeType, the closed year''s movements together with the previous year''s period-99 rows, so the sums run
 -- on from year to year. The capital-allowance entry''s residual row is also less the initial and annual
--- allowances claimed in the closed year (kept in YearEndAmt), as Finproc_Trx_AR_CAEntry_BFRetrieve claims
--- them period by period. A second run for the year replaces its rows.
+-- allowances the closed year gave the CA item (kept in YearEndAmt), as the Schedule of Capital Allowance
+-- reckons them (none in the year of its disposal). A second run for the year replaces its rows.
 DECLARE @sPrevYear nvarchar(20)
-DECLARE @sAfterLast nvarchar(20)
 DECLARE @nCA int
-DECLARE @fRes float
-DECLARE @fQly float
-DECLARE @fAA float
-DECLARE @fIA float
+DECLARE @nIA numeric(22, 7)
+DECLARE @nAA numeric(22, 7)
+DECLARE @nREBF numeric(22, 7)
+DECLARE @nRECF numeric(22, 7)
 DECLARE @al TABLE (CAItem int, Amt numeric(22, 7))
 SELECT @sPrevYear = MAX(FiscalYear) FROM M_Period WHERE CompanyID = @iCompanyID AND FiscalYear < @FiscalYear
-SELECT @sAfterLast = CAST(MAX(CAST(FiscalMonth AS int)) + 1 AS nvarchar(20)) FROM M_Period WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear
 
 DELETE FROM Trx_AR_Entry_Detail WHERE Fin_AR_Entry_Code IN (SELECT Fin_AR_Entry_Code FROM Trx_AR_Entry_Main WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99)
 DELETE FROM Trx_AR_Entry_Main WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99
@@ -52,14 +50,15 @@ DELETE FROM Trx_AR_FLPayment_Entry_Main WHERE CompanyID = @iCompanyID AND Fiscal
 DELETE FROM Trx_AR_CAEntry_Detail WHERE Fin_AR_CAEntry_Code IN (SELECT Fin_AR_CAEntry_Code FROM Trx_AR_CAEntry_Main WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99)
 DELETE FROM Trx_AR_CAEntry_Main WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99
 
--- The allowances claimed in the closed year, per CA item: those of all its periods, as the entry screen
--- brings them into the period after the last.
+-- The allowances of the closed year, per CA item, as its Schedule of Capital Allowance to the year end
+-- gives them (period 99 is no period of the year: the schedule runs to the last period''s end).
 SELECT @nCA = MIN(Fin_AR_CAItem_Code) FROM M_AR_CAItem WHERE CompanyID = @iCompanyID
 WHILE @nCA IS NOT NULL
 BEGIN
-    EXEC Finproc_Trx_AR_CAEntry_BFRetrieve @CompanyID, @FiscalYear, @sAfterLast, @nCA, ''PERIOD'', @fRes OUTPUT, @fQly OUTPUT, @fAA OUTPUT, @fIA OUTPUT
-    IF ISNULL(@fAA, 0) + ISNULL(@fIA, 0) <> 0
-        INSERT INTO @al (CAItem, Amt) VALUES (@nCA, ISNULL(@fAA, 0) + ISNULL(@fIA, 0))
+    EXEC Finproc_Rpt_AR_ScheduleCapitalAllowances_V2 @FiscalYear, ''99'', @CompanyID, @nCA, ''9999999999'', ''9999999999'', ''9999999999'', ''9999999999'',
+        0, @nIA OUTPUT, @nAA OUTPUT, @nREBF OUTPUT, @nRECF OUTPUT
+    IF ISNULL(@nAA, 0) + ISNULL(@nIA, 0) <> 0
+        INSERT INTO @al (CAItem, Amt) VALUES (@nCA, ISNULL(@nAA, 0) + ISNULL(@nIA, 0))
     SELECT @nCA = MIN(Fin_AR_CAItem_Code) FROM M_AR_CAItem WHERE CompanyID = @iCompanyID AND Fin_AR_CAItem_Code > @nCA
 END
 
@@ -169,12 +168,18 @@ WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @FiscalYear
 
 -- The timing differences and the non-business income: per account, business source, location and department,
 -- the closing balance of the year''s last row becomes the year''s period-99 row, which the screens and the
--- computation bring forward into the next year (its period 1 in a monthly company). A second run replaces them.
+-- computation bring forward into the next year (its period 1 in a monthly company); one with no row in the
+-- year carries the year before''s period-99 balance on. A second run replaces them.
 DELETE FROM Trx_AR_DeferredIncomeTD WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99
 INSERT INTO Trx_AR_DeferredIncomeTD (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, ClosingBalance)
 SELECT A.CompanyID, A.FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_Code, A.Fin_AR_Location_Code, A.Fin_AR_Department_Code, 0, A.ClosingBalance
 FROM Trx_AR_DeferredIncomeTD A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @FiscalYear
   AND CAST(A.FiscalMonth AS int) = (SELECT MAX(CAST(B.FiscalMonth AS int)) FROM Trx_AR_DeferredIncomeTD B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = A.FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
+      AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
+INSERT INTO Trx_AR_DeferredIncomeTD (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, ClosingBalance)
+SELECT A.CompanyID, @FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_Code, A.Fin_AR_Location_Code, A.Fin_AR_Department_Code, 0, A.ClosingBalance
+FROM Trx_AR_DeferredIncomeTD A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @sPrevYear AND CAST(A.FiscalMonth AS int) = 99
+  AND NOT EXISTS (SELECT 1 FROM Trx_AR_DeferredIncomeTD B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = @FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
       AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
 DELETE FROM Trx_AR_NonDeductableExpensesTD WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99
 INSERT INTO Trx_AR_NonDeductableExpensesTD (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, ClosingBalance)
@@ -182,17 +187,32 @@ SELECT A.CompanyID, A.FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_C
 FROM Trx_AR_NonDeductableExpensesTD A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @FiscalYear
   AND CAST(A.FiscalMonth AS int) = (SELECT MAX(CAST(B.FiscalMonth AS int)) FROM Trx_AR_NonDeductableExpensesTD B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = A.FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
       AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
+INSERT INTO Trx_AR_NonDeductableExpensesTD (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, ClosingBalance)
+SELECT A.CompanyID, @FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_Code, A.Fin_AR_Location_Code, A.Fin_AR_Department_Code, 0, A.ClosingBalance
+FROM Trx_AR_NonDeductableExpensesTD A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @sPrevYear AND CAST(A.FiscalMonth AS int) = 99
+  AND NOT EXISTS (SELECT 1 FROM Trx_AR_NonDeductableExpensesTD B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = @FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
+      AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
 DELETE FROM Trx_AR_ExpenditureUnrealizedGain WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99
 INSERT INTO Trx_AR_ExpenditureUnrealizedGain (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, ClosingBalance)
 SELECT A.CompanyID, A.FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_Code, A.Fin_AR_Location_Code, A.Fin_AR_Department_Code, 0, A.ClosingBalance
 FROM Trx_AR_ExpenditureUnrealizedGain A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @FiscalYear
   AND CAST(A.FiscalMonth AS int) = (SELECT MAX(CAST(B.FiscalMonth AS int)) FROM Trx_AR_ExpenditureUnrealizedGain B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = A.FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
       AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
+INSERT INTO Trx_AR_ExpenditureUnrealizedGain (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, ClosingBalance)
+SELECT A.CompanyID, @FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_Code, A.Fin_AR_Location_Code, A.Fin_AR_Department_Code, 0, A.ClosingBalance
+FROM Trx_AR_ExpenditureUnrealizedGain A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @sPrevYear AND CAST(A.FiscalMonth AS int) = 99
+  AND NOT EXISTS (SELECT 1 FROM Trx_AR_ExpenditureUnrealizedGain B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = @FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
+      AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
 DELETE FROM Trx_AR_NonBusinessIncome WHERE CompanyID = @iCompanyID AND FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) = 99
 INSERT INTO Trx_AR_NonBusinessIncome (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, IncomeCurrentYear, ClosingBalance)
 SELECT A.CompanyID, A.FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_Code, A.Fin_AR_Location_Code, A.Fin_AR_Department_Code, 0, 0, A.ClosingBalance
 FROM Trx_AR_NonBusinessIncome A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @FiscalYear
   AND CAST(A.FiscalMonth AS int) = (SELECT MAX(CAST(B.FiscalMonth AS int)) FROM Trx_AR_NonBusinessIncome B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = A.FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
+      AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
+INSERT INTO Trx_AR_NonBusinessIncome (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, HistoricalAdjustment, IncomeCurrentYear, ClosingBalance)
+SELECT A.CompanyID, @FiscalYear, ''99'', A.Fin_AR_AccCode, A.Fin_AR_BizSource_Code, A.Fin_AR_Location_Code, A.Fin_AR_Department_Code, 0, 0, A.ClosingBalance
+FROM Trx_AR_NonBusinessIncome A WHERE A.CompanyID = @iCompanyID AND A.FiscalYear = @sPrevYear AND CAST(A.FiscalMonth AS int) = 99
+  AND NOT EXISTS (SELECT 1 FROM Trx_AR_NonBusinessIncome B WHERE B.CompanyID = A.CompanyID AND B.FiscalYear = @FiscalYear AND B.Fin_AR_AccCode = A.Fin_AR_AccCode AND B.Fin_AR_BizSource_Code = A.Fin_AR_BizSource_Code
       AND B.Fin_AR_Location_Code = A.Fin_AR_Location_Code AND B.Fin_AR_Department_Code = A.Fin_AR_Department_Code)
 
 UPDATE M_CompanyProfile SET CurrentYear = @NewFiscalYear WHERE CompanyID = @iCompanyID')
