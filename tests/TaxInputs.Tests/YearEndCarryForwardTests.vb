@@ -49,6 +49,13 @@ Public Class YearEndCarryForwardTests
         Assert.Equal(sNewYear, TaxDatabase.ProgramGlobal("gCurrentYear"))
     End Sub
 
+    ''' <summary>The computation of chargeable income of 2027 period 1, every business source, as its report calls it.</summary>
+    Private Shared Function Computation() As DataTable
+        Return FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
+            New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
+            New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
+    End Function
+
     <Fact>
     Public Sub YearEnd_TheClosingBalancesOpenTheNextYearAndARunAgainReplacesThem()
         Try
@@ -70,16 +77,12 @@ Public Class YearEndCarryForwardTests
                 Fill(scr, "txtCurrent", "10000", "txtClosingBalance", "0")
                 SaveNew(scr)
             End Using
-            Dim dtComputation As DataTable = FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
-                New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
-                New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
+            Dim dtComputation As DataTable = Computation()
             Assert.Equal(15000D, CDec(dtComputation.Select("Description = 'Add: Non-business income'").Single()("Amount")))
             ' 2027's deferred income of source 1 closes at 2,500: the computation's movement is 2,500 - 3,200 = -700, and the
             ' Deferred Taxation Movement opens at -(3,200 + 1,000) and closes at -(2,500 + 1,000), source 2 carried as it was.
             EnterDeferredIncome("1", "1", "2500")
-            dtComputation = FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
-                New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
-                New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
+            dtComputation = Computation()
             Assert.Equal(-700D, CDec(dtComputation.Select("Description = 'Add / (less): Movement in deferred income'").Single()("Amount")))
             Dim drDeferred As DataRow = db.Query("EXEC Finproc_Rpt_AR_ScheduleP1 '2027', '1', '1', 0, 1").Select("Seq = 4").Single
             Assert.Equal({-4200D, -3500D}, {CDec(drDeferred("OpeningDifference")), CDec(drDeferred("ClosingDifference"))})

@@ -111,10 +111,8 @@ Public Class TransferTests
         Dim intMill1 As Integer = BoughtItem(db, "CAMILL1", intCompany, intSource, "12", "80000", intCA1)
         Dim intMill2 As Integer = BoughtItem(db, "CAMILL2", intCompany, intSource, "12", "0", intCA2)
         Using scr As Screen = OpenItemTransfer("12", intMill1, intMill2, intCA1, intCA2)
-            scr.Type("txtCVQualifying", "10000")
-            scr.Type("txtResidual", "10000")
-            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
-            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+            Assert.Equal("", Save(scr, "10000", "10000"))
+            Assert.Empty(scr.Messages)
         End Using
         db.YearEnd(intCompany, 2026)
         ' A transfer goes only to an item with entries in the year.

@@ -30,8 +30,6 @@ DECLARE @sPrevYear nvarchar(20)
 DECLARE @nCA int
 DECLARE @nIA numeric(22, 7)
 DECLARE @nAA numeric(22, 7)
-DECLARE @nREBF numeric(22, 7)
-DECLARE @nRECF numeric(22, 7)
 DECLARE @al TABLE (CAItem int, Amt numeric(22, 7))
 SELECT @sPrevYear = MAX(FiscalYear) FROM M_Period WHERE CompanyID = @iCompanyID AND FiscalYear < @FiscalYear
 
@@ -56,7 +54,7 @@ SELECT @nCA = MIN(Fin_AR_CAItem_Code) FROM M_AR_CAItem WHERE CompanyID = @iCompa
 WHILE @nCA IS NOT NULL
 BEGIN
     EXEC Finproc_Rpt_AR_ScheduleCapitalAllowances_V2 @FiscalYear, ''99'', @CompanyID, @nCA, ''9999999999'', ''9999999999'', ''9999999999'', ''9999999999'',
-        0, @nIA OUTPUT, @nAA OUTPUT, @nREBF OUTPUT, @nRECF OUTPUT
+        0, @nIA OUTPUT, @nAA OUTPUT
     IF ISNULL(@nAA, 0) + ISNULL(@nIA, 0) <> 0
         INSERT INTO @al (CAItem, Amt) VALUES (@nCA, ISNULL(@nAA, 0) + ISNULL(@nIA, 0))
     SELECT @nCA = MIN(Fin_AR_CAItem_Code) FROM M_AR_CAItem WHERE CompanyID = @iCompanyID AND Fin_AR_CAItem_Code > @nCA
