@@ -19,7 +19,7 @@ Public Class FMerge_NumberBoxExt
         ' whatever height is set here.
         ExtFMerge_NumberBox.Location = New System.Drawing.Point(Me.ExtFMerge_Panel.DisplayRectangle.X + 10, Me.ExtFMerge_Panel.DisplayRectangle.Y + 4)
         Me.ExtFMerge_NumberBox.Width = Me.ExtFMerge_Panel.Width - 20
-        Me.ExtFMerge_NumberBox.Height = Me.ExtFMerge_Panel.Height - 20
+        Me.ExtFMerge_NumberBox.Height = Me.ExtFMerge_Panel.Height - 8
 
         ' This reads the panel's border style, so when called from the Borderstyle setter it still
         ' sees the old value.
@@ -94,6 +94,8 @@ Public Class FMerge_NumberBoxExt
             If Value = Windows.Forms.BorderStyle.Fixed3D Then
                 NonGradientResize()
             Else
+                Me.ExtFMerge_NumberBox.Dock = DockStyle.None
+                Me.ExtFMerge_NumberBox.BorderStyle = Windows.Forms.BorderStyle.None
                 FMerge_NumberBoxExt_Resize(Nothing, Nothing)
                 ExtFMerge_Panel.BackColor = System.Drawing.Color.White
                 Me.Refresh()
