@@ -11,9 +11,9 @@ Public Class clsNetworkUpgrade
 
     Public Function gf_AttachDatabase(ByVal ConnectionString As String, ByVal DatabaseName As String, ByVal FileList() As String) As Boolean
 
+        Dim conn As SqlConnection = New SqlConnection(ConnectionString)
         Try
 
-            Dim conn As SqlConnection = New SqlConnection(ConnectionString)
             conn.Open()
 
 
@@ -40,6 +40,8 @@ Public Class clsNetworkUpgrade
             Return True
         Catch ex As SqlException
             Throw New ApplicationException("Attach database failed: " & ex.Message)
+        Finally
+            conn.Close()
         End Try
 
     End Function
@@ -301,6 +303,7 @@ Public Class clsNetworkUpgrade
             dsThemeSource.WriteXml(sFileName, XmlWriteMode.WriteSchema)
 
         Catch ex As Exception
+            fs.Close()
             CreateNewServer = False
         End Try
 
