@@ -15,6 +15,7 @@ Module globalModule
             gclsError = New clsError
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
