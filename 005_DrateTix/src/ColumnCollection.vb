@@ -57,6 +57,7 @@ Public Class ColumnCollection
     Public Sub Insert(ByVal index As Integer, ByVal value As Column)
 
         MyBase.List.Insert(index, value)
+        AddHandler value.Changed, AddressOf Me.OnChanged
 
         ' リストが変更されているため、OnChanged()メソッドを呼び出す
         Me.OnChanged(Me, New EventArgs)
@@ -66,6 +67,7 @@ Public Class ColumnCollection
 
         ' Changed is raised only after this call returns.
         MyBase.List.Remove(value)
+        RemoveHandler value.Changed, AddressOf Me.OnChanged
 
         ' リストが変更されているため、OnChanged()メソッドを呼び出す
         Me.OnChanged(Me, New EventArgs)
