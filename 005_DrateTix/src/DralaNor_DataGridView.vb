@@ -28,6 +28,10 @@ Public Class FMerge_DataGridView
 
         InitializeComponent()
 
+        DGVRowAlternatingColour = DGVAlternatingColour
+        DGVRowAlternatingRowColour = DGVAlternatingRowColour
+        DGVRowSelectionColor = DGVSelectionRowColor
+
     End Sub
 
 #Region "Properties"
@@ -142,9 +146,10 @@ Public Class FMerge_DataGridView
                 ' if e.rowindex = -1 then paint the header
                 If e.RowIndex = -1 Then
                     'background image momenteel als resource !!! 
-                    Dim image As Image = My.Resources.Header
-                    ' Index 1 selects the first image slice.
-                    TekenAchtergrond(e.Graphics, image, e.CellBounds, 1)
+                    Using image As Image = My.Resources.Header
+                        ' Index 1 selects the first image slice.
+                        TekenAchtergrond(e.Graphics, image, e.CellBounds, 1)
+                    End Using
                    
                     ' this is needed so that the string formatting below works, don't ask me why :-)
                     Dim objStringFormat As New StringFormat
@@ -177,6 +182,7 @@ Public Class FMerge_DataGridView
 
                     ' create the string format to be used when drawing the string in the
                     ' grid header 
+                    objStringFormat.Dispose()
                     objStringFormat = New StringFormat
                     objStringFormat.HotkeyPrefix = Drawing.Text.HotkeyPrefix.Show
 
@@ -192,6 +198,7 @@ Public Class FMerge_DataGridView
 
                     ' dispose of the brush
                     objBrush.Dispose()
+                    objStringFormat.Dispose()
 
                     ' draw the borders for the grid column header
 
@@ -210,7 +217,6 @@ Public Class FMerge_DataGridView
             End With
 
         Catch ex As Exception
-            e.Graphics.Dispose()
             ' On failure the cell is still marked handled, so the default painting does not run
             ' for it either.
             e.Handled = True
@@ -439,7 +445,6 @@ Public Class FMerge_DataGridView
                                                     ' matches decides the position.
                                                     If oTable.Rows(i).Item(iColumn).Equals(dr(0)(iColumn)) Then
                                                         cm.Position = i
-                                                        oTable.Select(i)
                                                         Exit For
                                                     End If
                                                 Next
@@ -460,6 +465,7 @@ Public Class FMerge_DataGridView
                             Dim Timer As New System.Threading.TimerCallback(AddressOf OnTimedEvent)
                             ' The first callback fires 10000 ms after the key, then every 10000 ms
                             ' after that. Each key replaces oTimer with a new timer.
+                            If oTimer IsNot Nothing Then oTimer.Dispose()
                             oTimer = New System.Threading.Timer(Timer, Nothing, 10000, 10000)
                     End Select
                 End With
@@ -473,17 +479,22 @@ Public Class FMerge_DataGridView
     End Sub
 
     ''' <summary>
-    ''' This runs on a thread-pool thread, not the UI thread. Any exception is swallowed.
+    ''' This runs on a thread-pool thread, not the UI thread, so the reset is posted to the UI
+    ''' thread. An exception while posting is swallowed.
     ''' </summary>
     Private Sub OnTimedEvent(ByVal state As Object)
         Try
-            bFilter = False
-            lblFilter.Visible = False
-            lblFilter.Text = ""
+            If Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(AddressOf ResetFilterLabel))
         Catch ex As Exception
 
         End Try
 
+    End Sub
+
+    Private Sub ResetFilterLabel()
+        bFilter = False
+        lblFilter.Visible = False
+        lblFilter.Text = ""
     End Sub
 
 #End Region
@@ -498,7 +509,7 @@ Public Class FMerge_DataGridView
         Select Case e.Button
             Case Windows.Forms.MouseButtons.Right
                 GridOption.Opacity = 100
-                GridOption.Show(Me, Me.Location.X, Me.Location.Y)
+                GridOption.Show(Me, e.X, e.Y)
         End Select
 
     End Sub
@@ -552,7 +563,7 @@ Public Class FMerge_DataGridView
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
