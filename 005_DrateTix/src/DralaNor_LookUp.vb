@@ -115,6 +115,7 @@ Public Class FMerge_LookUp
       ' bLoadForm False makes SqlClientQuerry bind the full table instead of paging.
       bLoadForm = False
       Call SqlClientQuerry()
+      bLoadForm = True
       If btextValidating Then
         Try
           With frmLookUpDGV
@@ -151,7 +152,7 @@ Public Class FMerge_LookUp
         Else
           If frmLookUpDGV.drHidden.Length > 0 Then
             If Not frmLookUpDGV.drHidden(0).IsNull(strColumnName) Then
-              If Me.Text > "" Then
+              If Me.txtLookUp.Text.Trim > "" Then
                 Text = frmLookUpDGV.drHidden(0)(strColumnName)
               End If
             Else
@@ -746,7 +747,7 @@ Public Class FMerge_LookUp
           Try
             ' CDate reads the text in the current culture. Unreadable text shows DateFormat and
             ' sets blnStop.
-            .drWithText = .dsetQuerry.Tables(0).Select("" & strReturnValue & " >= #" & CDate(Me.txtLookUp.Text.Trim) & "#", "RowNo")
+            .drWithText = .dsetQuerry.Tables(0).Select("" & strReturnValue & " >= #" & CDate(Me.txtLookUp.Text.Trim).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#", "RowNo")
           Catch ex As Exception
             gclsError.gf_ErrorHandler("DateFormat", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             txtLookUp.Focus()
@@ -909,8 +910,8 @@ Public Class FMerge_LookUp
       If Not strMaxLength Is Nothing Then
         ' An empty MaxLength becomes "0". A value CInt cannot read throws.
         If strMaxLength = "" Then strMaxLength = 0
-        ' Keys are refused while the text is already longer than MaxLength.
-        If Me.txtLookUp.Text.Length > CInt(strMaxLength) Then
+        ' Keys are refused once the text has reached MaxLength, unless they type over a selection.
+        If Me.txtLookUp.Text.Length >= CInt(strMaxLength) AndAlso Me.txtLookUp.SelectionLength = 0 Then
           e.Handled = True
           Exit Sub
         End If
@@ -1025,16 +1026,17 @@ Public Class FMerge_LookUp
               'More than watermark
             Else
               Try
-                intwidth += .Columns(c + 1).Width
+                intwidth += .Columns(CInt(arrCount(c + 1))).Width
                 'Lesser than watermark
                 If intwidth > intFrmWidth Then
                   'Compensate the back to 
-                  intwidth -= .Columns(c + 1).Width
+                  intwidth -= .Columns(CInt(arrCount(c + 1))).Width
                   FindWidth = intFrmWidth - intwidth
                   'Fill width into previous column
-                  .Columns(c).Width += FindWidth
+                  .Columns(CInt(arrCount(c))).Width += FindWidth
+                  intwidth += FindWidth
                 Else
-                  intwidth -= .Columns(c + 1).Width
+                  intwidth -= .Columns(CInt(arrCount(c + 1))).Width
                 End If
               Catch ex As Exception
               End Try
@@ -1061,6 +1063,7 @@ Public Class FMerge_LookUp
         .MaximizeBox = False
         .BringToFront()
         .ShowDialog()
+        .Dispose()
       End With
     Catch err As Exception
       ' Any failure to load, create or show the form lands here and sets blnStop for the caller.
@@ -1163,10 +1166,13 @@ Public Class FMerge_LookUp
                 End If
               Else
                 ' When several rows share the value, the row picked in the list (drHidden2) is
-                ' kept; otherwise the row with the currently held RowNo is used.
+                ' kept; otherwise the row with the currently held RowNo is used, or the matching
+                ' rows when none is held.
                 If drw.Length > 1 Then
                   If .drHidden2 IsNot Nothing Then
                     .drHidden = .drHidden2
+                  ElseIf .drHidden Is Nothing OrElse .drHidden.Length = 0 Then
+                    .drHidden = drw
                   Else
                     .drHidden = .dsetQuerry.Tables(0).Select("RowNo='" & .drHidden(0).Item("RowNo") & "'")
                   End If
