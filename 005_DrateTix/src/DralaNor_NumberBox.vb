@@ -100,7 +100,7 @@ Public Class FMerge_NumberBox
                 ' The limit is counted on the value after CDbl, not on the displayed text:
                 ' "1,234.50" becomes "1234.5", which is 6 characters. "" and a lone "-" are
                 ' skipped because CDbl would throw on them.
-                If .Text <> "" And .Text <> "-" Then
+                If .Text <> "" And .Text <> "-" And .Text <> "-." And e.KeyChar <> ChrW(8) Then
                     Dim c As String = CDbl(.Text)
                     If c.Length >= globalModule.MaxLenNumberBox Then '/// จำนวนตัวเลข
                         e.Handled = True
@@ -112,7 +112,7 @@ Public Class FMerge_NumberBox
                     If intData = DataType.Decimal Then
                         If e.KeyChar = "." Then
                             ' Rejects a second dot.
-                            If .Text.IndexOf(".") > 0 Then 'ทศนิยมตัวเดียว
+                            If .Text.IndexOf(".") > -1 Then 'ทศนิยมตัวเดียว
                                 e.Handled = True
                                 Exit Sub
                             End If
@@ -163,7 +163,7 @@ Public Class FMerge_NumberBox
                         End If
                         ' Nothing may be typed in front of a leading minus.
                         If .Text.IndexOf("-") = 0 Then
-                            If .SelectionStart <= .Text.IndexOf("-") Then
+                            If .SelectionStart <= .Text.IndexOf("-") And .SelectionLength = 0 Then
                                 e.Handled = True
                             End If
                         End If
