@@ -188,9 +188,10 @@ Public Class FMerge_NumberBox_ext
                 If e.KeyChar = ChrW(8) Then
                     .Text = .Text.Remove(.SelectionStart, .SelectionLength)
                 End If
-                ' The limit is counted on CDbl(text), not on the displayed text. "" and a lone "-"
-                ' are skipped since CDbl would throw on them.
-                If .Text <> "" And .Text <> "-" Then
+                ' The limit is counted on CDbl(text), not on the displayed text. "", a lone "-" and
+                ' "-." are skipped since CDbl would throw on them. Backspace and typing over a
+                ' selection do not lengthen the value, so they are not limited.
+                If .Text <> "" And .Text <> "-" And .Text <> "-." And e.KeyChar <> ChrW(8) And .SelectionLength = 0 Then
                     Dim c As String = CDbl(.Text)
                     If c.Length >= Me.intMaxLength Then '/// จำนวนตัวเลข
                         e.Handled = True
