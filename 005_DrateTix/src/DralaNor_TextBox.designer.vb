@@ -4,6 +4,7 @@ Partial Class FMerge_TextBox
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
     End Sub
 
     'UserControl overrides dispose to clean up the component list.
