@@ -72,7 +72,7 @@ Public Class FMerge_DatagridViewFilter
                         lbl.Text = dsData.Columns(i).HeaderText
                         lbl.Width = Me.TableLayoutPanel.Width - 100
 
-                        If dtTable.Columns(i).DataType.Equals(GetType(String)) Or dtTable.Columns(i).DataType.Equals(GetType(Decimal)) Then
+                        If Not dtTable.Columns(i).DataType.Equals(GetType(Date)) Then
                             txtField.Name = dtTable.Columns(i).ToString
                             txtField.Tag = dtTable.Columns(i).ColumnName
                             txtField.Width = Me.TableLayoutPanel.Width - 100
@@ -84,7 +84,7 @@ Public Class FMerge_DatagridViewFilter
                             ctrlFilter = txtField
                         End If
 
-                        If dtTable.Columns(i).DataType.Equals(GetType(Decimal)) Then
+                        If Not dtTable.Columns(i).DataType.Equals(GetType(String)) Then
                             ' Must match the spaced " LIKE " item exactly, or the Remove does
                             ' nothing.
                             cmdOperators.Items.Remove(" LIKE ")
@@ -100,6 +100,10 @@ Public Class FMerge_DatagridViewFilter
                             cmdOperators.TabIndex = intTabIndex + 1
 
                             pf_FilterDropControl(cmdOperators)
+                            cmdOperators.Items.Remove(" LIKE ")
+                            cmdOperators.Text = "="
+                            dateP.ShowCheckBox = True
+                            dateP.Checked = False
                             ctrlFilter = dateP
                         End If
 
@@ -129,6 +133,18 @@ Public Class FMerge_DatagridViewFilter
         End With
     End Sub
 
+    Private Function pf_EscapeLike(ByVal strValue As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValue
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
+
     Private Sub ToolbarOption_ToolBarbtnClose_Click() Handles ToolbarOption.ToolBarbtnClose_Click
         ctrlCheckbox.Checked = False
         Me.Dispose()
@@ -157,12 +173,13 @@ Public Class FMerge_DatagridViewFilter
 
                 Try
                     If txtField.Text > "" Then
+                        Convert.ChangeType(txtField.Text, dtTable.Columns(CStr(txtField.Tag)).DataType, dtTable.Locale)
                         'We select the operators we need in our filter.
                         If Trim(cmbField.Text) = "LIKE" Then
                             ' Quotes are doubled for the RowFilter syntax. For example, LIKE with
                             ' A'B gives "Name LIKE '%A''B%'", and = with 100 gives "Amount =
                             ' '100'". Each new clause is joined with " AND ".
-                            strDataFilter = strDataFilter + IIf(strDataFilter = "", "", " AND ") + txtField.Name + " " + cmbField.Text + " '%" + txtField.Text.Replace("'", "''") + "%'"
+                            strDataFilter = strDataFilter + IIf(strDataFilter = "", "", " AND ") + txtField.Name + " " + cmbField.Text + " '%" + pf_EscapeLike(txtField.Text).Replace("'", "''") + "%'"
                         Else
                             strDataFilter = strDataFilter + IIf(strDataFilter = "", "", " AND ") + txtField.Name + " " + cmbField.Text + " '" + txtField.Text.Replace("'", "''") + "'"
                         End If
@@ -171,6 +188,13 @@ Public Class FMerge_DatagridViewFilter
 
                 End Try
                 ctrlCheckbox.Checked = True
+            ElseIf strControlType = "DateTimePicker" Then
+                Dim dateP As DateTimePicker = Me.TableLayoutPanel.Controls.Item(i)
+                Dim cmbField As ComboBox = Me.TableLayoutPanel.Controls.Item(i - 1)
+
+                If dateP.Checked Then
+                    strDataFilter = strDataFilter + IIf(strDataFilter = "", "", " AND ") + dateP.Name + " " + Trim(cmbField.Text) + " #" + dateP.Value.Date.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) + "#"
+                End If
             End If
         Next
 
@@ -178,6 +202,7 @@ Public Class FMerge_DatagridViewFilter
         If strDataFilter <> "" Then
             dtTable.DefaultView.RowFilter = strDataFilter
         End If
+        ctrlCheckbox.Checked = dtTable.DefaultView.RowFilter <> ""
 
         ' When nothing matches, the filter is cleared and the "NoDataFilter" message shows, so the
         ' grid is never left empty.
