@@ -92,7 +92,7 @@ Public Class FMerge_ListViewEx
     ''' index order.
     ''' </summary>
     Protected Overrides Sub DrawItems(ByVal g As System.Drawing.Graphics, ByVal r As System.Drawing.Rectangle)
-        Dim iBrush As New SolidBrush(Me.SelectedColor)
+        Using iBrush As New SolidBrush(Me.SelectedColor)
         Dim irBounds, icrBounds As Rectangle
         Dim i As ListViewExItem
         Dim si As ListViewExSubItem
@@ -143,6 +143,7 @@ Public Class FMerge_ListViewEx
             End If
 
         Next
+        End Using
 
     End Sub
 
@@ -235,6 +236,10 @@ Public Class ListViewExItemCollection
         ' CollectionBase throws ArgumentException when value is absent, and Changed is then not
         ' raised.
         List.Remove(value)
+        If Not mListViewEx Is Nothing AndAlso Me Is mListViewEx.Items AndAlso mListViewEx.SelectedItems.Contains(value) Then
+            value.Selected = False
+            mListViewEx.SelectedItems.Remove(value)
+        End If
         OnChanged(Me, New EventArgs())
     End Sub
 
@@ -387,6 +392,7 @@ Public Class ListViewExSubItemCollection
 
     Public Sub Remove(ByVal value As ListViewExSubItem)
         List.Remove(value)
+        RemoveHandler value.Changed, AddressOf OnChanged
         OnChanged(Me, New EventArgs())
     End Sub
 
