@@ -138,10 +138,9 @@ Public Class FMerge_LookUpDGV
             With dtb
                 For drC = 0 To drW - 1
                     .Columns.Add()
-                    ' Column types come from the runtime type of the first row's values. Names are
-                    ' taken by position from dsetQuerry.Tables(0), so the row layout must match
-                    ' that table's column order.
-                    .Columns(drC).DataType = dr(0).ItemArray(drC).GetType
+                    ' Column types and names are taken by position from dsetQuerry.Tables(0), so
+                    ' the row layout must match that table's column order.
+                    .Columns(drC).DataType = dsetQuerry.Tables(0).Columns(drC).DataType
                     .Columns(drC).ColumnName = dsetQuerry.Tables(0).Columns(drC).ColumnName
                 Next
                 For drW = 0 To dr.Length - 1
@@ -403,7 +402,6 @@ Public Class FMerge_LookUpDGV
                 Else
                     MyBase.WndProc(m)
                 End If
-                refreshDg()
                 Exit Sub
             End If
 
@@ -420,7 +418,7 @@ Public Class FMerge_LookUpDGV
             With dgvLookUp
                 ' strColumnName must name a grid column. Its value in the current row becomes
                 ' strColumnsData.
-                strColumnsData = .CurrentRow.Cells(strColumnName).Value
+                strColumnsData = If(IsDBNull(.CurrentRow.Cells(strColumnName).Value), "", .CurrentRow.Cells(strColumnName).Value)
 
                 'To get the selected information only
                 drHidden = .DataSource.Select("RowNo = " & .CurrentRow.Cells("RowNo").Value)
@@ -468,6 +466,9 @@ Public Class FMerge_LookUpDGV
                     Dim myBrush As New SolidBrush(Color.FromArgb(21, 66, 139))
                     e.Graphics.DrawString(CStr(e.Value), .Font, myBrush, r, fStringFormat)
                     myBrush.Dispose()
+                    fStringFormat.Dispose()
+                    fmt.Dispose()
+                    If p_Header IsNot Nothing Then p_Header.Dispose()
 
                     Dim newRect As New Rectangle(e.CellBounds.X - 1, e.CellBounds.Y, e.CellBounds.Width, e.CellBounds.Height - 1)
                     e.Graphics.DrawRectangle(Pens.LightSlateGray, newRect)
@@ -586,7 +587,7 @@ Public Class FMerge_LookUpDGV
                                             ' paging. If no column matches, the last filter tried
                                             ' stays applied.
                                             dtw.DefaultView.RowFilter = "[" & dtw.Columns(fildex).ColumnName & "] Like '%" & lblFilter.Text & "%'"
-                                        ElseIf dtw.Columns(fildex).MaxLength > 0 AndAlso (Char.IsNumber(Chr(e.KeyData)) Or _
+                                        ElseIf System.Type.GetTypeCode(dtw.Columns(fildex).DataType) >= TypeCode.SByte AndAlso System.Type.GetTypeCode(dtw.Columns(fildex).DataType) <= TypeCode.Decimal AndAlso (Char.IsNumber(Chr(e.KeyData)) Or _
                                                                                                 e.KeyData = Keys.NumPad0 Or e.KeyData = Keys.NumPad1 Or _
                                                                                                 e.KeyData = Keys.NumPad2 Or e.KeyData = Keys.NumPad3 Or _
                                                                                                 e.KeyData = Keys.NumPad4 Or e.KeyData = Keys.NumPad5 Or _
@@ -800,7 +801,7 @@ Public Class FMerge_LookUpDGV
                     intTotalWidth += .Columns(CInt(intVisibleColIndex(intColCounter))).Width
                     If intTotalWidth > Me.Width Then
                         If intColCounter <> 0 Then
-                            intTotalWidth -= .Columns(CInt(intVisibleColIndex(intColCounter - 1))).Width
+                            intTotalWidth -= .Columns(CInt(intVisibleColIndex(intColCounter))).Width
                             intLeft = Me.Width - intTotalWidth
 
                             Dim dc As DataGridViewColumn = .Columns(CInt(intVisibleColIndex(intColCounter - 1)))
@@ -826,16 +827,16 @@ Public Class FMerge_LookUpDGV
                         End If
                     Else
                         Try
-                            intTotalWidth += (.Columns(intColCounter + 1).Width)
+                            intTotalWidth += (.Columns(CInt(intVisibleColIndex(intColCounter + 1))).Width)
                             If intTotalWidth > Me.Width Then
-                                intTotalWidth -= (.Columns(intColCounter + 1).Width)
+                                intTotalWidth -= (.Columns(CInt(intVisibleColIndex(intColCounter + 1))).Width)
                                 intLeft = Me.Width - intTotalWidth
 
-                                Dim dc As DataGridViewColumn = .Columns(intColCounter)
+                                Dim dc As DataGridViewColumn = .Columns(CInt(intVisibleColIndex(intColCounter)))
                                 dc.Width += intLeft
                                 Continue For
                             End If
-                            intTotalWidth -= .Columns(intColCounter + 1).Width
+                            intTotalWidth -= .Columns(CInt(intVisibleColIndex(intColCounter + 1))).Width
                         Catch ex As Exception
 
                         End Try
