@@ -391,7 +391,7 @@ Partial Class FMerge_Toolbar
         '
         Me.Copy.MergeAction = System.Windows.Forms.MergeAction.Replace
         Me.Copy.Name = "Copy"
-        Me.Copy.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.X), System.Windows.Forms.Keys)
+        Me.Copy.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.C), System.Windows.Forms.Keys)
         Me.Copy.Size = New System.Drawing.Size(45, 17)
         Me.Copy.Text = "Copy"
         Me.Copy.Visible = False
