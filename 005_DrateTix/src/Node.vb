@@ -254,7 +254,7 @@ Public Class Node
             End If
         End If
 
-        If BoxShown Then
+        If BoxShown AndAlso (mParentNode Is Nothing OrElse mParentNode.State = NodeState.Expanded) Then
             If (e.X >= BoxBounds.X) AndAlso (e.X <= BoxBounds.X + BoxBounds.Width) AndAlso (e.Y >= BoxBounds.Y) AndAlso (e.Y <= BoxBounds.Y + BoxBounds.Height) Then
                 If mState = NodeState.Expanded Then
                     Collapse()
