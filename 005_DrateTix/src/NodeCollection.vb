@@ -117,10 +117,21 @@ Public Class NodeCollection
         'Unselect the removed node. Then remove it from collection and fire the changed event
         If mView IsNot Nothing Then value.Selected = False
         List.Remove(value)
+        RemoveHandler value.Changed, AddressOf OnChanged
+        RemoveHandler value.MouseDown, AddressOf OnMouseDown
         OnChanged(Me, New EventArgs)
     End Sub
 
     Public Shadows Sub Clear()
+        Dim i As Integer
+        Dim n As Node
+        For i = 0 To Me.Count - 1
+            n = Me.Item(i)
+            If n IsNot Nothing Then
+                RemoveHandler n.Changed, AddressOf OnChanged
+                RemoveHandler n.MouseDown, AddressOf OnMouseDown
+            End If
+        Next i
         MyBase.Clear()
         OnChanged(Me, New EventArgs)
     End Sub
