@@ -63,6 +63,8 @@ Public Class clsLoadTheme
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+        Finally
+            fStream.Close()
         End Try
     End Sub
 
