@@ -1949,7 +1949,7 @@ Partial Class W_NewCompany
         Me.txtServerPassword.MaxLength = 32767
         Me.txtServerPassword.Multiline = False
         Me.txtServerPassword.Name = "txtServerPassword"
-        Me.txtServerPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(0)
+        Me.txtServerPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.txtServerPassword.Size = New System.Drawing.Size(402, 29)
         Me.txtServerPassword.TabIndex = 4
         '
