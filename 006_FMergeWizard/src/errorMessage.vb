@@ -10,8 +10,10 @@ Public Class clsError
         ' ToString includes the exception type, message and stack trace, not just the message.
         Dim strMessage As String = inExeption.ToString
 
-        MessageBox.Show(strMessage, Application.ProductName & " " & Application.ProductVersion, _
-            MessageBoxButtons.OK, MessageBoxIcon.Error)
+        If bDisplayMessage Then
+            MessageBox.Show(strMessage, Application.ProductName & " " & Application.ProductVersion, _
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
     End Sub
 
     Public Function gf_ErrorHandler( _
