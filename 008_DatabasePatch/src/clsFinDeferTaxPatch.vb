@@ -82,10 +82,7 @@ Public Class clsFinDeferTaxPatch
                 Return
             End If
 
-            If UpdateDatabase(inForm) = True And UpdateApplication(inForm) = True And _
-               UpdateEvaluationCopy(inForm) = True And UpdateVersion(inForm) = True Then
-                gclsError.gf_ErrorHandler("PatchSuccess", MessageBoxButtons.OK, MessageBoxIcon.Information) 'Patch Success
-            End If
+            gclsError.gf_ErrorHandler("PatchSuccess", MessageBoxButtons.OK, MessageBoxIcon.Information) 'Patch Success
 
             ' This line is reached only when no step returned False and nothing threw. A failed
             ' run leaves the button enabled so the patch can be tried again.
@@ -1797,7 +1794,7 @@ Public Class clsFinDeferTaxPatch
             table = Nothing
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
