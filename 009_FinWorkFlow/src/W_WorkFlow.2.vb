@@ -105,10 +105,10 @@ Partial Public Class W_WorkFlow
                         .Dock = DockStyle.Fill
                         .BackColor = Color.Transparent
                     End With
+                    ' The record is saved in this step. The Progress, Disposal and Finish steps only
+                    ' move between pages.
+                    pclsWorkFlow.gf_SaveRecord(Me)
                 End If
-                ' The record is saved in this step. The Progress, Disposal and Finish steps only
-                ' move between pages.
-                pclsWorkFlow.gf_SaveRecord(Me)
 
 
             ' The Progress and Disposal pages move on without validation or rights checks.
