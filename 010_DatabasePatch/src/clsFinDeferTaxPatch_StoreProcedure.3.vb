@@ -68,7 +68,6 @@ Partial Public Class clsFinDeferTaxPatch_StoreProcedure
 
             lstrSQL = My.Resources.Movement_NonBussinessIncome
             If Not clsConnection.gf_ExecuteSQL(lstrSQL) Then
-                inForm.progressFinDeferTax.Increment(1)
                 gf_Movement_StoreProcedure = False
                 Exit Function
             End If
