@@ -12,7 +12,7 @@ Public Class Animated
             ' Any value other than ShowForm hides the form.
             Select Case value
                 Case AnimeForm.ShowForm
-                    Me.Opacity = 80
+                    Me.Opacity = 0.8
                     Me.Show()
                     Me.BringToFront()
                 Case Else
