@@ -256,6 +256,8 @@ Public Class clsGroupRelief
 
             If clsExtended.gf_AuditTrialInsert(inForm.Name, inForm.cmbType.Text, "", "", "", "", "", paramDescription.Value, "", "", paramFiscalYear.Value, "", sAudReason, sAction, False) = False Then
                 gf_SaveRecord = False
+            Else
+                gf_SaveRecord = True
             End If
 
         Catch ex As Exception
@@ -298,6 +300,7 @@ Public Class clsGroupRelief
             gf_DeleteRecord = False
         Else
             Call clsConnection.gf_ExecuteStoredProcedure(4, sQuerySP, paramCompanyID, paramFiscalYear, paramGroupReliefCode)
+            gf_DeleteRecord = True
 
         End If
 
