@@ -49,6 +49,8 @@ Public Class Rpt_JStatutoryIncET
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch ex As Exception
             mdiMain.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
