@@ -414,10 +414,11 @@ Partial Public Class M_AR_AccCode
         iClickTime = 1
         If gf_CloseForm(CType(Me, Form), mblnDirty) = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        Else
+            mblnDirty = clsData.Modified.Clean
         End If
-        ' The flag is cleared whatever the answer, so a later close or leave sees the form as
-        ' clean.
-        mblnDirty = clsData.Modified.Clean
+        ' The flag is cleared for any answer other than Yes, so a later close or leave sees the
+        ' form as clean. After Yes it is cleared only when the save succeeds.
         iClickTime = 0
     End Sub
 
@@ -476,7 +477,7 @@ Partial Public Class M_AR_AccCode
                 iCurRow -= 1
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -491,7 +492,7 @@ Partial Public Class M_AR_AccCode
                 iCurRow += 1
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub RetrieveFormData()
