@@ -31,12 +31,14 @@ Public Class M_AR_AssetRegister
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim dlgResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> DialogResult.Cancel Then
+            ' Cleared when the edits are discarded, so a FormClosing raised afterwards sees no pending changes
+            ' and does not prompt again.
+            mblnDirty = clsData.Modified.Clean
         End If
-        ' Cleared whatever the answer, so a FormClosing raised afterwards sees no pending changes
-        ' and does not prompt again.
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -268,14 +270,15 @@ Public Class M_AR_AssetRegister
                             txtDepreciationRate, rbtnDenominator, txtDenominator, txtNumerator, _
                             cboTypeofFinance, txtThreshold, chkUseThreshold, chkRetrictCF, sFinCode, _
                             cboNetBookValueRestriction, numNetBookValueRestriction) Then
-                .gf_SaveRecord(sFinCode, cboSubCat, txtAssetCode, txtDescription, _
+                If .gf_SaveRecord(sFinCode, cboSubCat, txtAssetCode, txtDescription, _
                                         cboBizSource, cboLocation, cboDepartment, txtDepreciationRate, _
                              txtDenominator, txtNumerator, cboTypeofFinance, txtThreshold, _
                              chkUseThreshold, chkRetrictCF, chkNetBookValueRetriction, _
-                             cboNetBookValueRestriction, numNetBookValueRestriction, chkIsDisposalItem, Me.Name)
+                             cboNetBookValueRestriction, numNetBookValueRestriction, chkIsDisposalItem, Me.Name) Then
 
-                mblnDirty = clsData.Modified.Clean
-                Me.Close()
+                    mblnDirty = clsData.Modified.Clean
+                    Me.Close()
+                End If
             End If
         End With
     End Sub
@@ -464,7 +467,7 @@ Public Class M_AR_AssetRegister
         If dgvSummary.dgvData.RowCount <= 0 Then
             Exit Sub
         End If
-        lFilter = dgvSummary.lblFilter.Text
+        If dgvSummary.lblFilter.Text <> ".........." Then lFilter = dgvSummary.lblFilter.Text
         ' Up and Down step from this grid index. After the grid is refiltered or re-sorted, the
         ' index may point at a different item.
         iCurRow = dgvSummary.dgvData.CurrentRow.Index
@@ -560,8 +563,8 @@ Public Class M_AR_AssetRegister
                 ps_ClearForm()
                 pclsMARAssetRegister.gf_IntializeForm(dgvSummary, cboAssetType, cboBizSource, cboLocation, cboDepartment, _
                                                       cboTypeofFinance, cboNetBookValueRestriction)
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
