@@ -94,10 +94,11 @@ Public Class M_AR_AssetType
         With pclsMARAssetType
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name)
-                    ' Cleared before Close so FormClosing sees a clean form.
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name) Then
+                        ' Cleared before Close so FormClosing sees a clean form.
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
@@ -107,12 +108,13 @@ Public Class M_AR_AssetType
         With pclsMARAssetType
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name)
-                    .gf_ClearFormVer2(Me)
-                    .gf_IntializeForm(dgvSummary)
-                    sFinCode = ""
-                    txtMainCategoryCode.Focus()
-                    mblnDirty = clsData.Modified.Clean
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name) Then
+                        .gf_ClearFormVer2(Me)
+                        .gf_IntializeForm(dgvSummary)
+                        sFinCode = ""
+                        txtMainCategoryCode.Focus()
+                        mblnDirty = clsData.Modified.Clean
+                    End If
                 End If
             End If
         End With
@@ -123,10 +125,12 @@ Public Class M_AR_AssetType
         ' Held at 1 while the prompt is open so the Leave handler of tabpDetails does not prompt a
         ' second time.
         iClickTime = 1
-        If gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim dlgResult As DialogResult = gf_CloseForm(Me, mblnDirty)
+        If dlgResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult = DialogResult.No Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -136,13 +140,14 @@ Public Class M_AR_AssetType
             If gf_NavigateRecord(mblnDirty) = DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                        .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name)
-                        ' The grid is reloaded after the save, and the step is then taken from the
-                        ' old iCurRow in the new grid.
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        NavigateDown()
+                        If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name) Then
+                            ' The grid is reloaded after the save, and the step is then taken from the
+                            ' old iCurRow in the new grid.
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            NavigateDown()
+                        End If
                     End If
                 End If
             Else
@@ -279,7 +284,7 @@ Public Class M_AR_AssetType
         Else
             pclsMARAssetType.gf_ClearFormVer2(Me)
             pclsMARAssetType.gf_IntializeForm(dgvSummary)
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
     End Sub
 End Class
