@@ -103,9 +103,10 @@ Public Class M_AR_BizSource
         With pclsMARBizSource
             If .gf_ValidateUserSecurities(True) = True Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) = True Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name)
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name) = True Then
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
@@ -115,12 +116,13 @@ Public Class M_AR_BizSource
         With pclsMARBizSource
             If .gf_ValidateUserSecurities(True) = True Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) = True Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name)
-                    .gf_ClearFormVer2(Me)
-                    .gf_IntializeForm(dgvSummary)
-                    sFinCode = ""
-                    txtMainCategoryCode.Focus()
-                    mblnDirty = clsData.Modified.Clean
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name) = True Then
+                        .gf_ClearFormVer2(Me)
+                        .gf_IntializeForm(dgvSummary)
+                        sFinCode = ""
+                        txtMainCategoryCode.Focus()
+                        mblnDirty = clsData.Modified.Clean
+                    End If
                 End If
             End If
         End With
@@ -128,12 +130,14 @@ Public Class M_AR_BizSource
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = MsgBoxResult.Yes Then
-            ' Yes saves through Save & Close, which calls Me.Close once the form is marked Clean.
-            tlbBsForm_ToolBarbtnSaveNClose_Click()
-        End If
-        ' The form is marked Clean so no second prompt appears for these changes.
-        mblnDirty = clsData.Modified.Clean
+        Select Case clsData.gf_CloseForm(Me, mblnDirty)
+            Case MsgBoxResult.Yes
+                ' Yes saves through Save & Close, which calls Me.Close once the form is marked Clean.
+                tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case MsgBoxResult.No
+                ' The form is marked Clean so no second prompt appears for these changes.
+                mblnDirty = clsData.Modified.Clean
+        End Select
         iClickTime = 0  '>>>Flag click
     End Sub
 
@@ -191,6 +195,7 @@ Public Class M_AR_BizSource
                 iCurRow -= 1
             End If
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
 
         End Try
     End Sub
@@ -205,6 +210,7 @@ Public Class M_AR_BizSource
                 iCurRow += 1
             End If
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
 
         End Try
     End Sub
@@ -258,6 +264,20 @@ Public Class M_AR_BizSource
         End With
     End Sub
 
+    Private Function EscapeLikeValue(ByVal sValue As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In sValue
+            If c = "["c OrElse c = "]"c OrElse c = "*"c OrElse c = "%"c Then
+                sb.Append("[").Append(c).Append("]")
+            ElseIf c = "'"c Then
+                sb.Append("''")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
+
 #End Region
 
 #Region "Tab"
@@ -280,7 +300,7 @@ Public Class M_AR_BizSource
                 If dtTable.Columns(i).DataType.Equals(GetType(String)) Then
                     ' Single quotes are doubled for the filter expression: O'Brien becomes
                     ' O''Brien.
-                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
+                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & EscapeLikeValue(lFilter) & "%'"
                 End If
                 ' The loop stops at the first column with a positive MaxLength whose filter leaves
                 ' rows. If no column qualifies, the last filter applied stays in place.
@@ -310,8 +330,8 @@ Public Class M_AR_BizSource
                 pclsMARBizSource.gf_ClearFormVer2(Me)
                 '       >>Dong bo du lieu
                 pclsMARBizSource.gf_IntializeForm(dgvSummary)
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
