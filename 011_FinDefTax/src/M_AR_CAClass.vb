@@ -103,9 +103,10 @@ Public Class M_AR_CAClass
         With pclsMARCAClass
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtCode, txtDescription, txtIARate, txtAARate, sFinCode) = True Then
-                    .gf_SaveRecord(txtCode, txtDescription, txtIARate, txtAARate, sFinCode, Me.Name)
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(txtCode, txtDescription, txtIARate, txtAARate, sFinCode, Me.Name) Then
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
