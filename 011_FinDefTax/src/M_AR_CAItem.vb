@@ -338,10 +338,11 @@ Public Class M_AR_CAItem
         With pclsMARCAItem
             If .gf_ValidateUserSecurities(True) = True Then
                 If .gf_Validate(FinDefTax.mdiMain.ErrorProvider, chkFilterOption, cboAssetType, cboMainCat, cboSubCat, cboAssetItem, txtCAItemCode, txtDescription, cboCAClass, sFinCode) = True Then
-                    .gf_SaveRecord(sFinCode, txtCAItemCode, txtDescription, cboAssetItem, cboCAClass, dpDate, chkAARateFactor, chkIsDisposalItem, Me.Name)
-                    ' mblnDirty is set to Clean before Me.Close, so FormClosing sees a clean form.
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sFinCode, txtCAItemCode, txtDescription, cboAssetItem, cboCAClass, dpDate, chkAARateFactor, chkIsDisposalItem, Me.Name) = True Then
+                        ' mblnDirty is set to Clean before Me.Close, so FormClosing sees a clean form.
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
