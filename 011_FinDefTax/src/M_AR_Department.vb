@@ -107,10 +107,11 @@ Public Class M_AR_Department
         With pclsMARDepartment
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name)
-                    ' Clean before Close, so FormClosing gets a clean state from gf_CloseForm2.
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name) = True Then
+                        ' Clean before Close, so FormClosing gets a clean state from gf_CloseForm2.
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
@@ -120,13 +121,14 @@ Public Class M_AR_Department
         With pclsMARDepartment
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name)
-                    .gf_ClearFormVer2(Me)
-                    .gf_IntializeForm(dgvSummary)
-                    sFinCode = ""
-                    txtMainCategoryCode.Focus()
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name) = True Then
+                        .gf_ClearFormVer2(Me)
+                        .gf_IntializeForm(dgvSummary)
+                        sFinCode = ""
+                        txtMainCategoryCode.Focus()
 
-                    mblnDirty = clsData.Modified.Clean
+                        mblnDirty = clsData.Modified.Clean
+                    End If
                 End If
             End If
         End With
@@ -139,9 +141,10 @@ Public Class M_AR_Department
         Select Case clsData.gf_CloseForm(Me, mblnDirty)
             Case DialogResult.Yes
                 tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case DialogResult.No
+                mblnDirty = clsData.Modified.Clean
         End Select
 
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -152,11 +155,12 @@ Public Class M_AR_Department
             If clsData.gf_NavigateRecord(mblnDirty) = DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                        .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name)
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        NavigateDown()
+                        If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name) = True Then
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            NavigateDown()
+                        End If
                     End If
                 End If
             Else
@@ -170,12 +174,13 @@ Public Class M_AR_Department
             If clsData.gf_NavigateRecord(mblnDirty) = DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                        .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name)
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        'Save first, then navigate
-                        NavigateUp()
+                        If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Name) = True Then
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            'Save first, then navigate
+                            NavigateUp()
+                        End If
                     End If
                 End If
             Else
@@ -185,6 +190,7 @@ Public Class M_AR_Department
     End Sub
 
     Private Sub NavigateUp()
+        Dim sPrevCode As String = sFinCode
         Try
             ' The first row has no previous row. Errors are swallowed, and iCurRow moves only
             ' after a retrieve succeeds.
@@ -198,12 +204,14 @@ Public Class M_AR_Department
                 iCurRow -= 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevCode
 
         End Try
 
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevCode As String = sFinCode
         Try
             ' Stops at the last row. With 5 rows, index 4 is the last, so Down does nothing there.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -214,6 +222,7 @@ Public Class M_AR_Department
                 iCurRow += 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevCode
 
         End Try
 
@@ -324,9 +333,9 @@ Public Class M_AR_Department
                 'Without saving + leave to tabpSummary
                 pclsMARDepartment.gf_ClearFormVer2(Me)
                 pclsMARDepartment.gf_IntializeForm(dgvSummary)
-            End If
 
-            mblnDirty = clsData.Modified.Clean
+                mblnDirty = clsData.Modified.Clean
+            End If
         End If
     End Sub
 
