@@ -100,10 +100,11 @@ Public Class M_AR_Location
         With pclsMARLocation
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, CType((Me), System.Windows.Forms.Form).Name)
-                    ' Marked clean before Me.Close so FormClosing sees no pending changes.
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, CType((Me), System.Windows.Forms.Form).Name) Then
+                        ' Marked clean before Me.Close so FormClosing sees no pending changes.
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
@@ -113,12 +114,13 @@ Public Class M_AR_Location
         With pclsMARLocation
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                    .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, CType((Me), System.Windows.Forms.Form).Name)
-                    .gf_ClearFormVer2(CType((Me), System.Windows.Forms.Form))
-                    .gf_IntializeForm(dgvSummary)
-                    sFinCode = ""
-                    txtMainCategoryCode.Focus()
-                    mblnDirty = clsData.Modified.Clean
+                    If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, CType((Me), System.Windows.Forms.Form).Name) Then
+                        .gf_ClearFormVer2(CType((Me), System.Windows.Forms.Form))
+                        .gf_IntializeForm(dgvSummary)
+                        sFinCode = ""
+                        txtMainCategoryCode.Focus()
+                        mblnDirty = clsData.Modified.Clean
+                    End If
                 End If
             End If
         End With
@@ -126,12 +128,14 @@ Public Class M_AR_Location
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
 
-        If clsData.gf_CloseForm(CType((Me), System.Windows.Forms.Form), mblnDirty) = Windows.Forms.DialogResult.Yes Then
-            tlbBsForm_ToolBarbtnSaveNClose_Click()
-        End If
+        Select Case clsData.gf_CloseForm(CType((Me), System.Windows.Forms.Form), mblnDirty)
+            Case Windows.Forms.DialogResult.Yes
+                tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case Windows.Forms.DialogResult.No
+                mblnDirty = clsData.Modified.Clean
+        End Select
 
-        ' Reset whatever was answered, and the tab-leave prompt is re-enabled.
-        mblnDirty = clsData.Modified.Clean
+        ' Pending changes are discarded only on No, and the tab-leave prompt is re-enabled.
         iClickTime = 0
     End Sub
     Private Sub tlbBsForm_ToolBarbtnDown_Click() Handles tlbBsForm.ToolBarbtnDown_Click
@@ -142,9 +146,13 @@ Public Class M_AR_Location
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
                         .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, CType((Me), System.Windows.Forms.Form).Name)
                         .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(CType((Me), System.Windows.Forms.Form))
-                        sFinCode = ""
-                        NavigateDown()
+                        If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
+                            .gf_ClearFormVer2(CType((Me), System.Windows.Forms.Form))
+                            sFinCode = ""
+                            NavigateDown()
+                        Else
+                            mblnDirty = clsData.Modified.Clean
+                        End If
                     End If
                 End If
             Else
@@ -173,6 +181,7 @@ Public Class M_AR_Location
 #End Region
 #Region "Navigate Buttons"
     Private Sub NavigateUp()
+        Dim sPrevCode As String = sFinCode
         Try
             ' iCurRow changes only after the adjacent record is loaded, so it keeps pointing at
             ' the row on screen.
@@ -185,10 +194,12 @@ Public Class M_AR_Location
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-
+            sFinCode = sPrevCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
+        Dim sPrevCode As String = sFinCode
         Try
             ' The last row has no next row, so the move stops there.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -198,7 +209,8 @@ Public Class M_AR_Location
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-
+            sFinCode = sPrevCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 #End Region
@@ -234,6 +246,20 @@ Public Class M_AR_Location
     Private Sub RetrieveFormData()
         pclsMARLocation.gf_RetrieveRecord(sFinCode, txtMainCategoryCode, txtDescription)
     End Sub
+    Private Function EscapeLikeValue(ByVal sValue As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In sValue
+            Select Case c
+                Case "["c, "]"c, "*"c, "%"c
+                    sb.Append("[").Append(c).Append("]")
+                Case "'"c
+                    sb.Append("''")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString()
+    End Function
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         With pclsMARLocation
             ' Index 0 is the summary tab: the details are discarded, the grid is reloaded and the
@@ -257,7 +283,7 @@ Public Class M_AR_Location
                     If dtTable.Columns(i).DataType.Equals(GetType(System.String)) Then
                         ' Single quotes are doubled for the DataView expression, so a filter of
                         ' O'Brien becomes Like '%O''Brien%'.
-                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like " & "'%" & lFilter.Replace("'", "''") & "%'"
+                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like " & "'%" & EscapeLikeValue(lFilter) & "%'"
                     End If
                     If dtTable.Columns(i).MaxLength > 0 Then
                         If dtTable.DefaultView.Count > 0 Then
