@@ -103,11 +103,12 @@ Public Class M_AR_MainCategory
         With pclsMARMainCategory
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, cboType, sFinMainCategoryCode) Then
-                    .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name)
-                    ' Marked clean before Close so FormClosing does not ask again about the same
-                    ' edits.
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name) Then
+                        ' Marked clean before Close so FormClosing does not ask again about the same
+                        ' edits.
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
@@ -117,12 +118,13 @@ Public Class M_AR_MainCategory
         With pclsMARMainCategory
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, cboType, sFinMainCategoryCode) Then
-                    .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name)
-                    .gf_ClearFormVer2(Me)
-                    .gf_IntializeForm(dgvSummary, cboType)
-                    sFinMainCategoryCode = ""
-                    txtMainCategoryCode.Focus()
-                    mblnDirty = clsData.Modified.Clean
+                    If .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name) Then
+                        .gf_ClearFormVer2(Me)
+                        .gf_IntializeForm(dgvSummary, cboType)
+                        sFinMainCategoryCode = ""
+                        txtMainCategoryCode.Focus()
+                        mblnDirty = clsData.Modified.Clean
+                    End If
                 End If
             End If
         End With
@@ -137,8 +139,10 @@ Public Class M_AR_MainCategory
         If iAnswer = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
         End If
-        ' Clean whatever the answer, so a later closing prompt does not ask about the same edits.
-        mblnDirty = clsData.Modified.Clean
+        ' Clean when the edits are dropped, so a later closing prompt does not ask about the same edits.
+        If iAnswer = DialogResult.No Then
+            mblnDirty = clsData.Modified.Clean
+        End If
         iClickTime = 0
     End Sub
     Private Sub tlbBsForm_ToolBarbtnDown_Click() Handles tlbBsForm.ToolBarbtnDown_Click
@@ -146,11 +150,12 @@ Public Class M_AR_MainCategory
             If clsData.gf_NavigateRecord(mblnDirty) = DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, cboType, sFinMainCategoryCode) Then
-                        .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name)
-                        .gf_IntializeForm(dgvSummary, cboType)
-                        .gf_ClearFormVer2(Me)
-                        sFinMainCategoryCode = ""
-                        Me.NavigateDown()
+                        If .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name) Then
+                            .gf_IntializeForm(dgvSummary, cboType)
+                            .gf_ClearFormVer2(Me)
+                            sFinMainCategoryCode = ""
+                            Me.NavigateDown()
+                        End If
                     End If
                 End If
             Else
@@ -165,11 +170,12 @@ Public Class M_AR_MainCategory
             If clsData.gf_NavigateRecord(mblnDirty) = DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, cboType, sFinMainCategoryCode) Then
-                        .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name)
-                        .gf_IntializeForm(dgvSummary, cboType)
-                        .gf_ClearFormVer2(Me)
-                        sFinMainCategoryCode = ""
-                        Me.NavigateUp()
+                        If .gf_SaveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType, Me.Name) Then
+                            .gf_IntializeForm(dgvSummary, cboType)
+                            .gf_ClearFormVer2(Me)
+                            sFinMainCategoryCode = ""
+                            Me.NavigateUp()
+                        End If
                     End If
                 End If
             Else
@@ -179,6 +185,7 @@ Public Class M_AR_MainCategory
 
     End Sub
     Private Sub NavigateUp()
+        Dim sPrevCode As String = sFinMainCategoryCode
         Try
             ' Stops at the first grid row; iCurRow moves only after the record loads, and any
             ' exception leaves the position unchanged.
@@ -191,10 +198,13 @@ Public Class M_AR_MainCategory
                 iCurRow = iCurRow - 1
             End If
         Catch Exp As Exception
+            sFinMainCategoryCode = sPrevCode
+            gclsError.gf_ErrorHandler(Exp, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevCode As String = sFinMainCategoryCode
 
         Try
             ' Stops at the last row; with 5 rows, index 4 is the last one that can be reached.
@@ -205,13 +215,16 @@ Public Class M_AR_MainCategory
                 iCurRow = iCurRow + 1
             End If
         Catch Exp As Exception
+            sFinMainCategoryCode = sPrevCode
+            gclsError.gf_ErrorHandler(Exp, True)
         End Try
     End Sub
     Private Sub DataTextChanged(ByVal sender As System.Object, _
                          ByVal e As System.EventArgs) _
                          Handles txtMainCategoryCode.TextChanged, _
+                                  txtDescription.TextChanged, _
                                   cboType.TextChanged
-        ' Only the code and type mark the record dirty. Editing clears earlier validation marks.
+        ' The code, description and type mark the record dirty. Editing clears earlier validation marks.
         mblnDirty = clsData.Modified.Dirty
         mdiMain.ErrorProvider.Clear()
     End Sub
@@ -243,6 +256,20 @@ Public Class M_AR_MainCategory
             .gf_RetrieveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType)
         End With
     End Sub
+    Private Function EscapeLikeValue(ByVal sValue As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In sValue
+            Select Case c
+                Case "["c, "]"c, "*"c, "%"c
+                    sb.Append("[").Append(c).Append("]")
+                Case "'"c
+                    sb.Append("''")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString()
+    End Function
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         Dim iCounter As Integer
@@ -264,7 +291,7 @@ Public Class M_AR_MainCategory
             For iCounter = 1 To dtTable.Columns.Count - 2
                 If dtTable.Columns(iCounter).DataType.Equals(GetType(System.String)) Then
                     ' Quotes are doubled for the RowFilter literal, so O'Neil becomes 'O''Neil'.
-                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(iCounter).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
+                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(iCounter).ColumnName & " Like '%" & EscapeLikeValue(lFilter) & "%'"
                 End If
                 If dtTable.Columns(iCounter).MaxLength > 0 Then
                     If dtTable.DefaultView.Count > 0 Then
