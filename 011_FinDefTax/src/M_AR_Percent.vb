@@ -79,7 +79,8 @@ Public Class M_AR_Percent
             End If
         End If
         ' The text is converted to a number for this test. The range is 0 to 100 inclusive.
-        If txtPercent.Text < 0 Or txtPercent.Text > 100 Then
+        Dim dblPercentCheck As Double
+        If Not Double.TryParse(txtPercent.Text, dblPercentCheck) OrElse dblPercentCheck < 0 Or dblPercentCheck > 100 Then
             mdiMain.ErrorProvider.SetError(txtPercent, clsError.resourcesError.GetString("PercentErr"))
             Exit Sub
         End If
@@ -96,10 +97,9 @@ Public Class M_AR_Percent
         nNumerator = clsExtended.IsDBNumberNull(txtNumerator.Text)
         nDepValue1 = txtDepValue1.Text
         nDepValue2 = txtDepValue2.Text
-        ' The mode returned to the caller is taken from the percentage value, not from the radio
-        ' buttons. A percentage of 25 gives True; the fraction mode leaves the percentage at 0,
-        ' which gives False.
-        If nPercent > 0 Then
+        ' The mode returned to the caller is taken from the radio buttons, not from the percentage
+        ' value. The percentage mode gives True, even at 0; the fraction mode gives False.
+        If rbtnPercentage.Checked = True Then
             blnUsePercentage = True
         Else
             blnUsePercentage = False
