@@ -92,8 +92,8 @@ Public Class M_AR_Profile
             Call Me.tlbBsForm_ToolBarbtnSaveNClose_Click()
         Else
             Me.Close()
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
     End Sub
 
     ''' <summary>
