@@ -198,13 +198,14 @@ Public Class M_AR_SubCategory
             If .gf_Validate(mdiMain.ErrorProvider, Me.txtSubCategoryCode, _
                                                        Me.txtDescription, _
                                                        Me.cboMainCategory, sFinSubCategoryCode) = True Then
-                .gf_SaveRecord(sFinSubCategoryCode, _
+                If .gf_SaveRecord(sFinSubCategoryCode, _
                                Me.txtSubCategoryCode, _
                                Me.txtDescription, _
-                               Me.cboMainCategory, Me.Name)
-                ' Marked clean before Close so the FormClosing handler finds no unsaved changes.
-                mblnDirty = clsData.Modified.Clean
-                Me.Close()
+                               Me.cboMainCategory, Me.Name) = True Then
+                    ' Marked clean before Close so the FormClosing handler finds no unsaved changes.
+                    mblnDirty = clsData.Modified.Clean
+                    Me.Close()
+                End If
             End If
         End With
     End Sub
@@ -237,12 +238,14 @@ Public Class M_AR_SubCategory
         ' Held at 1 during the prompt and the save so leaving the details tab does not prompt
         ' again.
         iClickTime = 1
-        ' Yes runs the Save and Close path. The form is marked clean afterwards whatever the
-        ' answer.
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        ' Yes runs the Save and Close path. The form is marked clean afterwards only when the
+        ' answer is No.
+        Dim drResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If drResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf drResult = DialogResult.No Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -307,6 +310,7 @@ Public Class M_AR_SubCategory
     ' Purpose   : Find the previous row to the current selected row
     '-------------------------------------------------------------------------------------------------------------------
     Private Sub NavigateUp()
+        Dim sPrevCode As String = sFinSubCategoryCode
         Try
             ' No move past the first row.
             If iCurRow > 0 Then
@@ -318,6 +322,8 @@ Public Class M_AR_SubCategory
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinSubCategoryCode = sPrevCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -326,6 +332,7 @@ Public Class M_AR_SubCategory
     ' Purpose   : Find the next row to the current selected row
     '------------------------------------------------------------------------------------------------------------------- 
     Private Sub NavigateDown()
+        Dim sPrevCode As String = sFinSubCategoryCode
         Try
             ' No move past the last row.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -336,6 +343,8 @@ Public Class M_AR_SubCategory
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinSubCategoryCode = sPrevCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
