@@ -94,6 +94,7 @@ Public Class M_CompanySelection
 
         sWizard = New FMergeWizard.W_NewCompany(clsConnection, gGroupId, gLoginName)
         sWizard.ShowDialog()
+        sWizard.Dispose()
         ' ShowDialog blocks until the wizard closes, so the grid is reloaded to pick up any new
         ' company.
         pclsCompanySelection.gf_IntializeForm(Me, sLoginId)
@@ -107,6 +108,7 @@ Public Class M_CompanySelection
         ' CreateNewCo is shared, so it is set on the type before the dialog opens.
         T_Import.CreateNewCo = True
         sImport.ShowDialog()
+        sImport.Dispose()
 
         pclsCompanySelection.gf_IntializeForm(Me, sLoginId)
 
