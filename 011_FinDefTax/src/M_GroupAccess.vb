@@ -126,7 +126,9 @@ Public Class M_GroupAccess
                 Exit Sub
             End If
 
-            Call .gf_SaveRecord(Me.cboGroup, Me.Name)
+            If .gf_SaveRecord(Me.cboGroup, Me.Name) = False Then
+                Exit Sub
+            End If
 
             ' After saving, the form returns to a blank state. The summary and group list are
             ' reloaded, no menu's screens are shown, and the select-all boxes are cleared without
@@ -168,7 +170,9 @@ Public Class M_GroupAccess
                 Exit Sub
             End If
 
-            Call .gf_SaveRecord(Me.cboGroup, Me.Name)
+            If .gf_SaveRecord(Me.cboGroup, Me.Name) = False Then
+                Exit Sub
+            End If
             iDeleteDirty = 0
             ' Cleared before Me.Close, so FormClosing passes a clean state to gf_CloseForm2.
             mblnDirty = clsData.Modified.Clean
@@ -184,9 +188,11 @@ Public Class M_GroupAccess
         Select Case iAnswer
             Case vbYes
                 Call tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case vbCancel
+            Case Else
+                ' Cleared when the edits are dropped, so a FormClosing that follows sees a clean form.
+                mblnDirty = clsData.Modified.Clean
         End Select
-        ' Cleared whatever the answer, so a FormClosing that follows sees a clean form.
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
 
     End Sub
@@ -259,10 +265,10 @@ Public Class M_GroupAccess
         With Me.dgSubMenu
             If (.Columns.Count > 0) Then
                 If .Rows.Count > 0 Then
-                    ' The column test uses the selected cell, not e. An edit in any of the four
+                    ' The column test uses the changed cell given by e. An edit in any of the four
                     ' rights columns marks the form dirty, including edits made by code during
                     ' bulk changes.
-                    If .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Save").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Process").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Delete").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_View").Index Then
+                    If e.ColumnIndex = .Columns.Item("GA_Save").Index Or e.ColumnIndex = .Columns.Item("GA_Process").Index Or e.ColumnIndex = .Columns.Item("GA_Delete").Index Or e.ColumnIndex = .Columns.Item("GA_View").Index Then
                         iDeleteDirty = 1
                         mblnDirty = clsData.Modified.Dirty
                     End If
@@ -455,7 +461,7 @@ Public Class M_GroupAccess
                             ' Parameters	        : sender, e
                             ' *********************************************************************************
 
-                            If .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Save").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Delete").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_View").Index Then
+                            If .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Save").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Process").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_Delete").Index Or .SelectedCells(0).ColumnIndex = .Columns.Item("GA_View").Index Then
 
                                 Dim sDependencySubMenu As String
                                 Dim iRowCount As Integer
@@ -485,7 +491,7 @@ Public Class M_GroupAccess
                                         End If
 
                                         If .Rows(e.RowIndex).Cells.Item("GA_Delete").Value = False Then
-                                            dr = pclsGroupAccess.dtblGroupAccess.Select("UserPrivilege_DetailCode IN ('SingleErrorTrack', 'RatesCA') AND GA_Process = 1")
+                                            dr = pclsGroupAccess.dtblGroupAccess.Select("UserPrivilege_DetailCode IN ('SingleErrorTrack') AND GA_Process = 1")
                                             iRowCount = dr.Length
 
                                             If iRowCount > 0 Then
@@ -499,7 +505,7 @@ Public Class M_GroupAccess
                                         End If
 
                                         If .Rows(e.RowIndex).Cells.Item("GA_View").Value = False Then
-                                            dr = pclsGroupAccess.dtblGroupAccess.Select("UserPrivilege_DetailCode IN ('SingleErrorTrack', 'RatesCA') AND GA_View = 1")
+                                            dr = pclsGroupAccess.dtblGroupAccess.Select("UserPrivilege_DetailCode IN ('SingleErrorTrack') AND GA_View = 1")
                                             iRowCount = dr.Length
 
                                             If iRowCount > 0 Then
@@ -1145,6 +1151,7 @@ Public Class M_GroupAccess
                 End With
             End If
         End With
+        RemoveHandler TV.AfterSelect, AddressOf TV_AfterSelect
         AddHandler TV.AfterSelect, AddressOf TV_AfterSelect
 
     End Sub
