@@ -69,7 +69,8 @@ Public Class M_Percent
         End If
 
         ' In fraction mode txtPercent is 0, so this check always passes there.
-        If (txtPercent.Text < 0) Or (txtPercent.Text > 100) Then
+        Dim dPercent As Double
+        If Not Double.TryParse(txtPercent.Text, dPercent) OrElse (dPercent < 0) Or (dPercent > 100) Then
             mdiMain.ErrorProvider.SetError(Me.txtPercent, clsError.resourcesError.GetString("PercentErr"))
             Exit Sub
         End If
@@ -89,9 +90,9 @@ Public Class M_Percent
         nDepValue1 = CDbl(txtDepValue1.Text)
         nDepValue2 = CDbl(txtDepValue2.Text)
 
-        ' The mode comes from the stored percent, not the radio button, so a percent of 0 also
-        ' reports fraction mode.
-        If nPercent > 0 Then
+        ' The mode comes from the selected radio button, so a percent of 0 still
+        ' reports percentage mode.
+        If rbtnPercentage.Checked = True Then
             blnUsePercentage = True
         Else
             blnUsePercentage = False
