@@ -156,11 +156,12 @@ Partial Public Class M_QualifyingAndNon
 
             Case "CloseToolStripButton"
                 If gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
-                    ' Close runs Save first and then resets mblnDirty to Clean before calling
-                    ' itself again, so the second pass reaches gf_CloseForm with Clean.
+                    ' Close runs Save first and calls itself again only when the save left
+                    ' mblnDirty Clean, so the second pass reaches gf_CloseForm with Clean.
                     ToolBar_Click(SaveToolStripButton, e)
-                    mblnDirty = Modified.Clean
-                    ToolBar_Click(CloseToolStripButton, e)
+                    If mblnDirty = Modified.Clean Then
+                        ToolBar_Click(CloseToolStripButton, e)
+                    End If
                 Else
                 End If
         End Select
