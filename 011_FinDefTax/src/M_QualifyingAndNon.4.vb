@@ -161,6 +161,7 @@ Partial Public Class M_QualifyingAndNon
             Call txtQualiDepBalCF_Validated(Nothing, Nothing)
             Call txtNonQualiDepBalCF_Validated(Nothing, Nothing)
         End If
+        pfrmPercent.Dispose()
     End Sub
 
     ''' <summary>
