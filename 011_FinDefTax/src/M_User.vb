@@ -67,17 +67,18 @@ Public Class M_User
         With pclsUser
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(MDIMain.ErrorProvider, txtUserId, txtUserName, txtPassword, txtRepassword, CmbUserGroup, sUserId, False) Then
-                    .gf_SaveRecord(sUserId, txtUserId, txtUserName, txtPassword, txtRepassword, CmbUserGroup, PreviousGroupId, Me.Name)
-                    .gf_ClearFormVer2(Me)
-                    ClearForm()
-                    .gf_IntializeForm(dgvSummary, txtUserId, CmbUserGroup)
-                    txtUserId.Focus()
-                    mblnDirty = clsData.Modified.Clean
-                    Select Case clsData.UserGroupId
-                        Case 1, 2
-                        Case Else
-                            tabInfomation.SelectTab("tabpSummary")
-                    End Select
+                    If .gf_SaveRecord(sUserId, txtUserId, txtUserName, txtPassword, txtRepassword, CmbUserGroup, PreviousGroupId, Me.Name) Then
+                        .gf_ClearFormVer2(Me)
+                        ClearForm()
+                        .gf_IntializeForm(dgvSummary, txtUserId, CmbUserGroup)
+                        txtUserId.Focus()
+                        mblnDirty = clsData.Modified.Clean
+                        Select Case clsData.UserGroupId
+                            Case 1, 2
+                            Case Else
+                                tabInfomation.SelectTab("tabpSummary")
+                        End Select
+                    End If
                 End If
             End If
         End With
@@ -87,9 +88,10 @@ Public Class M_User
         With pclsUser
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(MDIMain.ErrorProvider, txtUserId, txtUserName, txtPassword, txtRepassword, CmbUserGroup, sUserId, False) Then
-                    .gf_SaveRecord(sUserId, txtUserId, txtUserName, txtPassword, txtRepassword, CmbUserGroup, PreviousGroupId, Me.Name)
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sUserId, txtUserId, txtUserName, txtPassword, txtRepassword, CmbUserGroup, PreviousGroupId, Me.Name) Then
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
@@ -118,12 +120,13 @@ Public Class M_User
         DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
         If DialogResult = DialogResult.Yes Then
             Call tlbBsForm_ToolBarbtnSaveNClose_Click()
+        Else
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
-    Private Sub DataTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserId.TextChanged, txtUserName.TextChanged, txtPassword.TextChanged, txtRepassword.TextChanged
+    Private Sub DataTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserId.TextChanged, txtUserName.TextChanged, txtPassword.TextChanged, txtRepassword.TextChanged, CmbUserGroup.SelectionChangeCommitted
         MDIMain.ErrorProvider.Clear()
         mblnDirty = clsData.Modified.Dirty
     End Sub
