@@ -86,17 +86,18 @@ Public Class M_UserGroup
         With pclsUserGroup
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, sGroupID, txtGroupName, txtDescription) Then
-                    .gf_SaveRecord(sGroupID, dgCompany, txtGroupName, txtDescription, Me.Name)
-                    'Clear Form and reload data, so user able to continue add data
-                    .gf_ClearFormVer2(Me)
-                    ClearForm()
-                    .gf_IntializeForm(dgvSummary, dgCompany)
-                    ' Cleared so the next save starts without the previously edited group's ID.
-                    sGroupID = ""
-                    txtGroupName.Focus()
-                    ' ClearForm also fires TextChanged, so the flag is reset to Clean after
-                    ' clearing.
-                    mblnDirty = clsData.Modified.Clean
+                    If .gf_SaveRecord(sGroupID, dgCompany, txtGroupName, txtDescription, Me.Name) Then
+                        'Clear Form and reload data, so user able to continue add data
+                        .gf_ClearFormVer2(Me)
+                        ClearForm()
+                        .gf_IntializeForm(dgvSummary, dgCompany)
+                        ' Cleared so the next save starts without the previously edited group's ID.
+                        sGroupID = ""
+                        txtGroupName.Focus()
+                        ' ClearForm also fires TextChanged, so the flag is reset to Clean after
+                        ' clearing.
+                        mblnDirty = clsData.Modified.Clean
+                    End If
                 End If
             End If
         End With
@@ -107,9 +108,10 @@ Public Class M_UserGroup
         With pclsUserGroup
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, sGroupID, txtGroupName, txtDescription) Then
-                    .gf_SaveRecord(sGroupID, dgCompany, txtGroupName, txtDescription, Me.Name)
-                    mblnDirty = clsData.Modified.Clean
-                    Me.Close()
+                    If .gf_SaveRecord(sGroupID, dgCompany, txtGroupName, txtDescription, Me.Name) Then
+                        mblnDirty = clsData.Modified.Clean
+                        Me.Close()
+                    End If
                 End If
             End If
         End With
@@ -120,6 +122,7 @@ Public Class M_UserGroup
         With pclsUserGroup
             If .gf_ValidateUserSecurities(False) Then
                 .gf_DeleteRecord(sGroupID, Me.Name)
+                sGroupID = ""
                 .gf_ClearFormVer2(Me)
                 ClearForm()
                 .gf_IntializeForm(dgvSummary, dgCompany)
@@ -133,11 +136,13 @@ Public Class M_UserGroup
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim dlgResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult = DialogResult.No Then
+            ' Reset when the user chooses not to save.
+            mblnDirty = clsData.Modified.Clean
         End If
-        ' Reset after the prompt whatever the answer.
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -215,6 +220,11 @@ Public Class M_UserGroup
         If tabInfomation.Focused Then
             If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
+                If mblnDirty <> clsData.Modified.Clean Then
+                    ' Not saved, so stay on the details tab with the edits.
+                    tabInfomation.SelectTab("tabpDetails")
+                    Exit Sub
+                End If
             Else
                 With pclsUserGroup
                     .gf_ClearFormVer2(Me)
@@ -253,7 +263,7 @@ Public Class M_UserGroup
                 For b_col As Integer = 1 To dtTable.Columns.Count - 2
                     If dtTable.Columns(b_col).DataType.Equals(GetType(System.String)) Then
                         ' The remembered filter is matched as a substring of each string column.
-                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(b_col).ColumnName & " Like '%" & lFilter & "%'"
+                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(b_col).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
                     End If
                     If dtTable.Columns(b_col).MaxLength > 0 Then
                         ' Stop at the first column whose filter leaves rows, and rebind the grid
