@@ -60,7 +60,13 @@ Partial Public Class M_UserUtility : Inherits bsFormSingle
         Handles Me.FormClosing
 
         'Dirty state will be a type of message for user
-        clsData.gf_CloseForm2(Me, clsData.Modified.Clean)
+        Select Case clsData.gf_CloseForm2(Me, mblnDirty)
+            Case DialogResult.Yes
+                e.Cancel = True
+                Call tlbBsForm_ToolBarbtnProcess_Click()
+            Case DialogResult.Cancel
+                e.Cancel = True
+        End Select
 
     End Sub
 #End Region
@@ -166,6 +172,12 @@ Partial Public Class M_UserUtility : Inherits bsFormSingle
             End With
         End If
     End Sub
+
+    Private Sub dgUserUtility_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgUserUtility.CurrentCellDirtyStateChanged
+        If dgUserUtility.IsCurrentCellDirty Then
+            mblnDirty = clsData.Modified.Dirty
+        End If
+    End Sub
 #End Region
 
 #Region "Toolbar Events"
@@ -191,6 +203,7 @@ Partial Public Class M_UserUtility : Inherits bsFormSingle
                 If pclsUserUtility.gf_SaveRecord(dgUserUtility, Me.Name) Then
                     ' Restart is reached only when both validation and save succeed, so the saved
                     ' choices take effect on the next start.
+                    mblnDirty = clsData.Modified.Clean
                     Application.Restart()
                 Else
                     gclsError.gf_ErrorHandler("UserFailed", MessageBoxButtons.OK, MessageBoxIcon.Information, True)
