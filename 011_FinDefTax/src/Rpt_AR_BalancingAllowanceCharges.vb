@@ -108,6 +108,9 @@ Public Class Rpt_AR_BalancingAllowanceCharges
             Application.DoEvents()
         Catch lobjException As Exception
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(lobjException, True)
         End Try
     End Sub
 #End Region
