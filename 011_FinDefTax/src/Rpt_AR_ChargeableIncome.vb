@@ -73,6 +73,9 @@ Public Class Rpt_AR_ChargeableIncome
 
         Catch ex As Exception
             Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
