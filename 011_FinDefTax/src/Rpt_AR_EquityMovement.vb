@@ -55,6 +55,9 @@ Public Class Rpt_AR_EquityMovement
             Application.DoEvents()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
             Exit Sub
         End Try
     End Sub
