@@ -64,6 +64,9 @@ Public Class Rpt_AR_EquityMovementDetailsSummary
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
      End Sub
 #End Region
