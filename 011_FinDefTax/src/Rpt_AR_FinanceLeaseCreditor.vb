@@ -114,6 +114,9 @@ Public Class Rpt_AR_FinanceLeaseCreditor
 
         Catch ex As Exception
             Cursor = Cursors.Default
+            globalModule.AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
