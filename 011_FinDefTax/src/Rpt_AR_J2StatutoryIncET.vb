@@ -57,6 +57,9 @@ Public Class Rpt_AR_J2StatutoryIncET
             Application.DoEvents()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            globalModule.AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 End Class
