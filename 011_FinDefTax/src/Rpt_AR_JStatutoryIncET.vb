@@ -71,8 +71,11 @@ Public Class Rpt_AR_JStatutoryIncET
             AnimatedSplashFrom.LoadingCircle1.Active = False
             Application.DoEvents()
         Catch ex As Exception
-            ' Any exception ends here, with only the cursor restored.
+            ' Any exception ends here; the cursor and animation are restored and the error is shown.
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
