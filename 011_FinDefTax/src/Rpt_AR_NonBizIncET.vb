@@ -72,6 +72,9 @@ Public Class Rpt_AR_NonBizIncET
             Application.DoEvents()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
