@@ -147,6 +147,9 @@ Public Class Rpt_AR_QualifyingAndNon
             Application.DoEvents()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            globalModule.AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
