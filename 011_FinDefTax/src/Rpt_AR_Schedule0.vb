@@ -57,6 +57,9 @@ Public Class Rpt_AR_Schedule0
             Application.DoEvents()
         Catch ex As Exception
             Me.Cursor = Windows.Forms.Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
