@@ -58,6 +58,9 @@ Public Class Rpt_AR_TaxationSummary
             Application.DoEvents()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 End Class
