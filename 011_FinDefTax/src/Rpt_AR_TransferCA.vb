@@ -70,6 +70,9 @@ Public Class Rpt_AR_TransferCA
 
         Catch ex
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 End Class
