@@ -46,6 +46,9 @@ Public Class Rpt_CapitalAllowance
 
         Catch ex As Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
