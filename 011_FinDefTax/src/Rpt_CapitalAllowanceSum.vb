@@ -66,8 +66,11 @@ Public Class Rpt_CapitalAllowanceSum
             globalModule.AnimatedSplashFrom.LoadingCircle1.Active = False
 
         Catch ex As Exception
-            ' Any error from the report only restores the cursor and is not shown to the user.
+            ' Any error from the report restores the cursor, stops the animation and is shown to the user.
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            globalModule.AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
