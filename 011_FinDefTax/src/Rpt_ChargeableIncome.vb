@@ -58,6 +58,9 @@ Public Class Rpt_ChargeableIncome
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch lobjException As Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(lobjException, True)
         End Try
     End Sub
 
