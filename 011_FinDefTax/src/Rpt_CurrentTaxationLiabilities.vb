@@ -43,6 +43,9 @@ Public Class Rpt_CurrentTaxationLiabilities
         Catch ex As Exception
             ''End of Animated Image
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
 
         End Try
     End Sub
