@@ -85,6 +85,9 @@ Public Class Rpt_DeferredIncome
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch exp As Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(exp, True)
         End Try
     End Sub
 #End Region
