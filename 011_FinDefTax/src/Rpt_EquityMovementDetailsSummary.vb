@@ -58,6 +58,9 @@ Public Class Rpt_EquityMovementDetailsSummary
         Catch ex As Exception
 
             mdiMain.Cursor = Cursors.Default
+            System.Windows.Forms.Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
