@@ -55,6 +55,9 @@ Public Class Rpt_ExpendituresUnrealisedGain
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch ex As Exception
             MDIMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 End Class
