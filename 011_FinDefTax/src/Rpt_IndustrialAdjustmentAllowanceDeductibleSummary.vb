@@ -57,6 +57,9 @@ Public Class Rpt_IndustrialAdjustmentAllowanceDeductibleSummary
         Catch ex As Exception
             'We are setting the cursor to default
             mdiMain.Cursor = System.Windows.Forms.Cursors.Default
+            System.Windows.Forms.Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
