@@ -99,12 +99,15 @@ Public Class Rpt_IndustrialAdjustmentAllowanceSummary
                     clsData.gf_CloseForm(Me, clsData.Modified.Clean)
             End Select
             ' These reset steps run only when no exception is thrown; the handler below restores
-            ' just the cursor.
+            ' the cursor and the indicator and reports the error.
             mdiMain.Cursor = Cursors.Default
             Application.DoEvents()
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch ex As Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
