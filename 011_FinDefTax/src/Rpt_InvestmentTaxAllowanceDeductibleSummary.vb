@@ -60,8 +60,9 @@ Public Class Rpt_InvestmentTaxAllowanceDeductibleSummary
 
 
         Catch ex As Exception
-            ' Exceptions stop here; only the cursor is restored.
+            ' Exceptions stop here; the cursor is restored and the error is shown.
             mdiMain.Cursor = Cursors.Default
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
