@@ -49,6 +49,9 @@ Public Class Rpt_NonBizIncET
         Catch ex As Exception
             'Reset to default
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
