@@ -47,6 +47,9 @@ Public Class Rpt_NonDeductibleExpensesTD
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch BarExpt As System.Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(BarExpt, True)
         End Try
     End Sub
 End Class
