@@ -67,6 +67,9 @@ Public Class Rpt_ReinvestmentAllowanceDeductibleSummary
 
         Catch ex As Exception
             My.Forms.mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
