@@ -50,6 +50,9 @@ Public Class Rpt_ReinvestmentAllowanceSummary
             AnimatedSplashFrom.LoadingCircle1.Active = False 'After completation of operation progressbar window will invisible
         Catch exp As Exception
             mdiMain.Cursor = Cursors.Default
+            System.Windows.Forms.Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(exp, True)
         End Try
     End Sub
 End Class
