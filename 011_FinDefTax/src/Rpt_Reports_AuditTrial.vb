@@ -91,6 +91,9 @@ Public Class Rpt_Reports_AuditTrial
             ' Restores the cursor so a failed report does not leave the wait cursor on the main
             ' window.
             mdiMain.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
