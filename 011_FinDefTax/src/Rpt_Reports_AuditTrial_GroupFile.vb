@@ -99,6 +99,9 @@ Public Class Rpt_Reports_AuditTrial_GroupFile
 
         Catch ex As Exception
             mdiMain.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
