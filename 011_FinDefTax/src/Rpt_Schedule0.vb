@@ -39,6 +39,9 @@ Public Class Rpt_Schedule0
         Catch ex As Exception
             ' Restores the cursor on failure too, so an error never leaves the wait cursor set.
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
