@@ -50,6 +50,9 @@ Public Class Rpt_Section108
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch ex As Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 End Class
