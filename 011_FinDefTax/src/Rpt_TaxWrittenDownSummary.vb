@@ -41,6 +41,9 @@ Public Class Rpt_TaxWrittenDownSummary
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch ex As Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 End Class
