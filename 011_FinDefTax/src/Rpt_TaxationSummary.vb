@@ -49,6 +49,9 @@ Public Class Rpt_TaxationSummary
             AnimatedSplashFrom.LoadingCircle1.Active = False
         Catch ex As Exception
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 #End Region
