@@ -152,7 +152,7 @@ Public Class T_AR_Automation_AREntry
             Me.Refresh()
 
         Catch ex As Exception
-            System.Threading.Thread.ResetAbort()
+            If TypeOf ex Is System.Threading.ThreadAbortException Then System.Threading.Thread.ResetAbort()
             System.Threading.Thread.Sleep(1000)
             AnimatedSplashFrom.LoadingCircle1.Active = False
             Me.Enabled = True
