@@ -101,7 +101,9 @@ Public Class T_AR_Automation_ARItem
             Me.BringToFront()
             Me.Refresh()
         Catch ex As Exception
-            Threading.Thread.ResetAbort()
+            If TypeOf ex Is Threading.ThreadAbortException Then
+                Threading.Thread.ResetAbort()
+            End If
             Threading.Thread.Sleep(1000)
             globalModule.AnimatedSplashFrom.LoadingCircle1.Active = False
             Me.Enabled = True
