@@ -83,7 +83,7 @@ Public Class T_AR_Automation_Mapping
             Me.BringToFront()
             Me.Refresh()
         Catch ex As Exception
-            Thread.ResetAbort()
+            If TypeOf ex Is ThreadAbortException Then Thread.ResetAbort()
             Thread.Sleep(1000)
             AnimatedSplashFrom.LoadingCircle1.Active = False
             Me.Enabled = True
