@@ -110,7 +110,9 @@ Public Class T_AR_Automation_TBImport
             Me.BringToFront()
             Me.Refresh()
         Catch ex As Exception
-            System.Threading.Thread.ResetAbort()
+            If (System.Threading.Thread.CurrentThread.ThreadState And System.Threading.ThreadState.AbortRequested) <> 0 Then
+                System.Threading.Thread.ResetAbort()
+            End If
             System.Threading.Thread.Sleep(1000)
             AnimatedSplashFrom.LoadingCircle1.Active = False
             Me.Enabled = True
@@ -132,9 +134,8 @@ Public Class T_AR_Automation_TBImport
 
         If rbtnExport.Checked = True Then
 
-            form.ShowDialog(Me)
             ' Only a chosen folder updates the location, and "\Export" is always appended to it.
-            If form.SelectedPath > "" Then
+            If form.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK AndAlso form.SelectedPath > "" Then
                 txtDefaultLoc.Text = form.SelectedPath & "\Export"
             End If
         Else
