@@ -102,6 +102,7 @@ Public Class T_AR_FormatTB
                 End If
             End With
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         Finally
             Cursor = Cursors.Default
             Application.DoEvents()
@@ -121,6 +122,7 @@ Public Class T_AR_FormatTB
                 End If
             End With
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         Finally
         End Try
     End Sub
@@ -143,6 +145,7 @@ Public Class T_AR_FormatTB
                 End If
             End With
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         Finally
         End Try
     End Sub
@@ -199,8 +202,8 @@ Public Class T_AR_FormatTB
                 dgResult.Rows.Clear()
                 ErrorProvider.Clear()
                 blnImportSuccess = False
-                ' This message and blnImportSuccess are set only here, before the file loop, so
-                ' values from one workbook carry over to the next rows.
+                ' This message and blnImportSuccess are also reset for each row in the file
+                ' loop, so values from one workbook do not carry over to the next rows.
                 strImportStatusMsg = ""
                 intImportStatus = 0
 
@@ -265,6 +268,8 @@ Public Class T_AR_FormatTB
                                     blnFindingTBError = False
                                     blnNotLastColumn = False
                                     blnLastRow = False
+                                    blnImportSuccess = False
+                                    strImportStatusMsg = ""
 
                                     ' strExt runs from the last dot, and strTemp keeps the name
                                     ' before the first occurrence of that extension. For example,
@@ -365,8 +370,8 @@ Public Class T_AR_FormatTB
                                                         End If
                                                         .gf_ChangeExcelFormat(objCashFlow, strDr, strCr, 0)
                                                     Else
-                                                        ' This flag is raised only while no earlier workbook
-                                                        ' has set a status message. blnLastRow alone is
+                                                        ' This flag is raised only while no status message
+                                                        ' is set for this workbook. blnLastRow alone is
                                                         ' enough to mark the row as failed.
                                                         If strImportStatusMsg = "" Then
                                                             blnNotLastColumn = True
@@ -392,9 +397,9 @@ Public Class T_AR_FormatTB
                                             blnImportSuccess = True
                                         Next
                                     Catch ex As Exception
-                                        ' blnImportSuccess is not reset per row, so after the
-                                        ' first success every later exception reports
-                                        ' TBConvertFail.
+                                        ' blnImportSuccess is reset per row, so only an
+                                        ' exception after a sheet of this workbook finished
+                                        ' reports TBConvertFail.
                                         If blnImportSuccess Then
                                             dgExcel.Rows(i).Cells("Status").Value = resourcesError.GetString("TBConvertFail")
                                         Else
@@ -501,7 +506,9 @@ Public Class T_AR_FormatTB
             Catch ex As Exception
                 ' The Finally below repeats this cleanup, so it also runs when no exception
                 ' occurs.
-                Thread.ResetAbort()
+                If (Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) <> 0 Then
+                    Thread.ResetAbort()
+                End If
                 Thread.Sleep(1000)
                 AnimatedSplashFrom.LoadingCircle1.Active = False
                 Me.Enabled = True
@@ -595,7 +602,7 @@ Public Class T_AR_FormatTB
                     Dim aryFi As IO.FileInfo() = di.GetFiles("*.xls")
                     Dim fi As IO.FileInfo
                     For Each fi In aryFi
-                        If fi.Extension = ".xls" Then
+                        If String.Equals(fi.Extension, ".xls", StringComparison.OrdinalIgnoreCase) Then
                             With dgExcel
                                 .Rows.Add()
                                 .Rows(dgExcel.RowCount - 1).Cells(0).Value = fi.Name
@@ -621,11 +628,14 @@ Public Class T_AR_FormatTB
                 End If
             End If
         Catch ex As Exception
-            ' Any failure while listing files ends up here. If several Excel processes are
-            ' running, only the last one returned by GetProcessesByName is ended.
+            ' Any failure while listing files ends up here. Only the last Excel process without
+            ' a main window returned by GetProcessesByName is ended.
+            gclsError.gf_ErrorHandler(ex, True)
             Dim iExcelProcessID As Integer = 0
             For Each pobjProcess As Process In System.Diagnostics.Process.GetProcessesByName("Excel")
-                iExcelProcessID = pobjProcess.Id
+                If pobjProcess.MainWindowHandle = IntPtr.Zero Then
+                    iExcelProcessID = pobjProcess.Id
+                End If
             Next
             If iExcelProcessID > 0 Then
                 Dim MyProcess As Process = Process.GetProcessById(iExcelProcessID)
@@ -776,7 +786,7 @@ Public Class T_AR_FormatTB
                 sBatchName = cboBatch.Text
             End With
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
