@@ -272,6 +272,7 @@ Public Class Trx_AR_BusinessLoss
         End If
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_BusinessLoss_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
 
         blnFormLoad = True
         RetrieveFormData()
@@ -456,8 +457,9 @@ Public Class Trx_AR_BusinessLoss
         iClickTime = 1
         If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
             Call tlbBsForm_ToolBarbtnSaveNClose_Click()
+        Else
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
 
     End Sub
