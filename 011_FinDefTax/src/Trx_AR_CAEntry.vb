@@ -459,6 +459,7 @@ Public Class Trx_AR_CAEntry
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_CAEntry_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         Call RetrieveFormData()
         blnFormLoad = False
@@ -503,13 +504,17 @@ Public Class Trx_AR_CAEntry
                 End With
 
                 blnFormLoad = False
+                mblnDirty = Modified.Clean
             End If
-            mblnDirty = Modified.Clean
         End If
 
     End Sub
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARCAEntry
                 .gf_ClearFormVer2(Me)
@@ -643,8 +648,9 @@ Public Class Trx_AR_CAEntry
         intRtn = gf_CloseForm(Me, mblnDirty)
         If intRtn = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        Else
+            mblnDirty = Modified.Clean
         End If
-        mblnDirty = Modified.Clean
         iClickTime = 0
     End Sub
     Private Sub tlbBsForm_ToolBarbtnDown_Click() Handles tlbBsForm.ToolBarbtnDown_Click
@@ -733,7 +739,7 @@ Public Class Trx_AR_CAEntry
     End Sub
     Private Sub NavigateUp()
         Try
-            ' Rows are read in the grid's display order. Any error is swallowed, and iCurRow
+            ' Rows are read in the grid's display order. Any error is reported, and iCurRow
             ' changes only after RetrieveFormData returns, so a failed load leaves the position
             ' unchanged.
             If iCurRow > 0 Then
@@ -743,6 +749,8 @@ Public Class Trx_AR_CAEntry
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
@@ -755,6 +763,8 @@ Public Class Trx_AR_CAEntry
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub RetrieveFormData()
