@@ -310,6 +310,10 @@ Public Class Trx_AR_ComputeDepn
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            ProgressBar.Value = 0
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler("ComputeDepreciationFailed", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, True)
         End Try
     End Sub
 
