@@ -162,6 +162,7 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
     ''' </summary>
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         Call cboBizSource.ReturnID("system", "Code")
         Call gs_ClearFormDetail()
     End Sub
@@ -217,6 +218,7 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         End If
 
         sFinCode = CStr(dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_CurrentTax_LiabilitiesAsset_Open_Code").Value)
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
@@ -253,15 +255,18 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
                     End With
                     gs_ClearForm()
                     blnFormLoad = False
+                    mblnDirty = Modified.Clean
                 End If
-
-                mblnDirty = Modified.Clean
             End If
         End If
     End Sub
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARCurrentTaxLiabilitiesAssetOpen
                 .gf_ClearFormVer2(Me)
