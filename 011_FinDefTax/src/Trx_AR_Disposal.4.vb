@@ -96,13 +96,16 @@ Partial Public Class Trx_AR_Disposal
         ' This stays 1 while the close prompt and any save-and-close it triggers are running.
         iClickTime = 1
 
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim dlgCloseResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgCloseResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
         End If
 
-        ' This is reset whatever the user answered, so the close path does not prompt about the
+        ' This is reset when the user chose to discard, so the close path does not prompt about the
         ' same changes again.
-        mblnDirty = clsData.Modified.Clean
+        If dlgCloseResult = DialogResult.No Then
+            mblnDirty = clsData.Modified.Clean
+        End If
         iClickTime = 0
 
     End Sub
@@ -133,6 +136,7 @@ Partial Public Class Trx_AR_Disposal
                             .gf_ClearFormVer2(Me)
                             Call gs_ClearForm()
                             Call .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboAssetType)
+                            mblnDirty = clsData.Modified.Clean
                             ' The grid has just been reinitialised, but iCurRow keeps its value,
                             ' so the move is relative to the same index in the refreshed rows.
                             NavigateDown()
@@ -182,6 +186,7 @@ Partial Public Class Trx_AR_Disposal
                             .gf_ClearFormVer2(Me)
                             Call gs_ClearForm()
                             Call .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboAssetType)
+                            mblnDirty = clsData.Modified.Clean
                             NavigateUp()
                             blnFormLoad = False
 
