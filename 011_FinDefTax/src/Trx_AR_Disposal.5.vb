@@ -147,7 +147,7 @@ Partial Public Class Trx_AR_Disposal
 
 				Catch ex As Exception
 					'Reset the abort and sleep
-					Thread.ResetAbort()
+					If TypeOf ex Is ThreadAbortException Then Thread.ResetAbort()
 					Thread.Sleep(1000)
 
 					'Set the loadingcircle active to false
@@ -229,7 +229,7 @@ Partial Public Class Trx_AR_Disposal
 
 				Catch ex As Exception
 					'Reset the abort and sleep
-					Thread.ResetAbort()
+					If TypeOf ex Is ThreadAbortException Then Thread.ResetAbort()
 					Thread.Sleep(1000)
 
 					'Set the loadingcircle active to false
@@ -311,7 +311,7 @@ Partial Public Class Trx_AR_Disposal
 
 				Catch ex As Exception
 					'Reset the abort and sleep
-					Thread.ResetAbort()
+					If TypeOf ex Is ThreadAbortException Then Thread.ResetAbort()
 					Thread.Sleep(1000)
 
 					'Set the loadingcircle active to false
@@ -393,7 +393,7 @@ Partial Public Class Trx_AR_Disposal
 
 				Catch ex As Exception
 					'Reset the abort and sleep
-					Thread.ResetAbort()
+					If TypeOf ex Is ThreadAbortException Then Thread.ResetAbort()
 					Thread.Sleep(1000)
 
 					'Set the loadingcircle active to false
@@ -488,7 +488,7 @@ Partial Public Class Trx_AR_Disposal
 
 				Catch ex As Exception
 					'Reset the abort and sleep
-					Thread.ResetAbort()
+					If TypeOf ex Is ThreadAbortException Then Thread.ResetAbort()
 					Thread.Sleep(1000)
 
 					'Set the loadingcircle active to false
@@ -607,7 +607,7 @@ Partial Public Class Trx_AR_Disposal
 
 				Catch ex As Exception
 					'Reset the abort and sleep
-					Thread.ResetAbort()
+					If TypeOf ex Is ThreadAbortException Then Thread.ResetAbort()
 					Thread.Sleep(1000)
 
 					'Set the loadingcircle active to false
