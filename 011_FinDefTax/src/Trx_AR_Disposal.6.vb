@@ -49,8 +49,10 @@ Partial Public Class Trx_AR_Disposal
                     Me.txtDisposalProceedQualifying.Text = clsExtended.FormatNumber(nDisposalProceedTotal, False)
                     Me.txtDisposalProceedNonQualifying.Text = clsExtended.FormatNumber(nDisposalProceedNonQualify, False)
                 End If
+                objFrmDisProceed.Dispose()
             End If
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
