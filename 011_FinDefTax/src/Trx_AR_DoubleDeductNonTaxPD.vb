@@ -375,11 +375,13 @@ Public Class Trx_AR_DoubleDeductNonTaxPD
         ' end.
         iClickTime = 1
 
-        If clsData.gf_CloseForm(Me, mblnDirty) = MsgBoxResult.Yes Then
+        Dim closeResult As MsgBoxResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If closeResult = MsgBoxResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf closeResult <> MsgBoxResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
 
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -456,6 +458,7 @@ Public Class Trx_AR_DoubleDeductNonTaxPD
     End Sub
 
     Private Sub NavigateUp()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' iCurRow indexes the summary grid's current rows, so a filter changes which record is
             ' next.
@@ -468,12 +471,14 @@ Public Class Trx_AR_DoubleDeductNonTaxPD
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-
+            sFinCode = sPrevFinCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' The last row has no next row, so nothing happens there.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -483,7 +488,8 @@ Public Class Trx_AR_DoubleDeductNonTaxPD
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-
+            sFinCode = sPrevFinCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
