@@ -182,19 +182,21 @@ Partial Public Class Trx_AR_Entry
 
     Private Sub NavigateUp()
 
+        Dim sPrevCode As String = sFinCode
         Try
             ' On the first row there is nothing above, so nothing changes.
             If iCurRow > 0 Then
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_Entry_Code").Value
                 RetrieveFormData()
                 mblnDirty = Modified.Clean
-                ' iCurRow moves only after retrieval returns, and exceptions are discarded, so a
-                ' failed move leaves the row index where it was.
+                ' iCurRow moves only after retrieval returns, and a failed move restores the
+                ' record code and leaves the row index where it was.
                 iCurRow = iCurRow - 1
             End If
 
         Catch ex As Exception
-
+            sFinCode = sPrevCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
 
@@ -203,6 +205,7 @@ Partial Public Class Trx_AR_Entry
 
     Private Sub NavigateDown()
 
+        Dim sPrevCode As String = sFinCode
         Try
             ' With 5 rows, iCurRow 4 gives 4 < 4, which is False, so the last row stays shown.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -213,7 +216,8 @@ Partial Public Class Trx_AR_Entry
             End If
 
         Catch ex As Exception
-
+            sFinCode = sPrevCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
