@@ -346,6 +346,7 @@ Partial Public Class Trx_AR_Entry
             End If
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
