@@ -41,7 +41,7 @@ Partial Public Class Trx_AR_EquityComponent
                     If dtTable.Columns(i).DataType.Equals(GetType(System.String)) Then
                         ' Single quotes are doubled so the text stays a valid DataView literal,
                         ' e.g. A'B becomes 'A''B'.
-                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
+                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & EscapeLikeValue(lFilter) & "%'"
                     End If
 
                     If dtTable.Columns(i).MaxLength > 0 Then
@@ -256,6 +256,7 @@ Partial Public Class Trx_AR_EquityComponent
 
 
     Private Sub NavigateUp()
+        Dim sPrevFinCode = sFinCode
         Try
             ' On the first row nothing happens.
             If iCurRow > 0 Then
@@ -267,10 +268,14 @@ Partial Public Class Trx_AR_EquityComponent
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevFinCode = sFinCode
         Try
             ' On the last row, or an empty grid where Count - 1 = -1, nothing happens.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -281,6 +286,9 @@ Partial Public Class Trx_AR_EquityComponent
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -314,4 +322,18 @@ Partial Public Class Trx_AR_EquityComponent
             ps_ComputeTotal()
         End If
     End Sub
+
+    Private Function EscapeLikeValue(ByVal value As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In value
+            If c = "["c OrElse c = "]"c OrElse c = "*"c OrElse c = "%"c Then
+                sb.Append("[").Append(c).Append("]")
+            ElseIf c = "'"c Then
+                sb.Append("''")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 End Class
