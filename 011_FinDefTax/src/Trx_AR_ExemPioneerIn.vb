@@ -231,6 +231,7 @@ Public Class Trx_AR_ExemPioneerIn
         'To check whether the total rows = 0.
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_ExemptedPioneerIncome_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
 
         'To prepare the data and fill in the existing data on the detail form.
         RetrieveFormData()
@@ -436,11 +437,13 @@ Public Class Trx_AR_ExemPioneerIn
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
 
-        If clsData.gf_CloseForm(Me, mblnDirty) = vbYes Then
+        Dim lAnswer As MsgBoxResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If lAnswer = vbYes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf lAnswer <> vbCancel Then
+            ' This is cleared when the changes are discarded, so a later close does not prompt a second time.
+            mblnDirty = clsData.Modified.Clean
         End If
-        ' This is cleared whatever the answer, so a later close does not prompt a second time.
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
     Private Sub tlbBsForm_ToolBarbtnDown_Click() Handles tlbBsForm.ToolBarbtnDown_Click
@@ -649,6 +652,9 @@ Public Class Trx_AR_ExemPioneerIn
                 ' The computed amount must be rewritten here, because the statutory TextChanged
                 ' handler ignores changes while the box is unticked.
                 ps_ComputeTotal()
+                If Not blnFormLoad Then
+                    mblnDirty = clsData.Modified.Dirty
+                End If
             End If
         End With
     End Sub
