@@ -159,9 +159,8 @@ Partial Public Class Trx_AR_FLEntry
                 End With
 
                 blnFormLoad = False
+                mblnDirty = Modified.Clean
             End If
-
-            mblnDirty = Modified.Clean
         End If
 
     End Sub
@@ -298,10 +297,12 @@ Partial Public Class Trx_AR_FLEntry
         ' Set before the close prompt and reset after it, so that tabpDetails_Leave skips its own
         ' prompt in between.
         iClickTime = 1
-        If gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgResult As Windows.Forms.DialogResult = gf_CloseForm(Me, mblnDirty)
+        If dlgResult = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
+            mblnDirty = Modified.Clean
         End If
-        mblnDirty = Modified.Clean
         iClickTime = 0
     End Sub
 
