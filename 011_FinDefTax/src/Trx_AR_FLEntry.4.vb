@@ -7,6 +7,7 @@ Partial Public Class Trx_AR_FLEntry
 #Region "Standard Procedures"
 
     Private Sub NavigateDown()
+        Dim sPrevCode As String = sFinCode
         Try
             ' On the last grid row this does nothing, so navigating down never runs past the end.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -17,11 +18,20 @@ Partial Public Class Trx_AR_FLEntry
                 ' counting as an edit.
                 mblnDirty = clsData.Modified.Clean
                 ' The row index moves only after RetrieveFormData returns without throwing. A
-                ' failed load is swallowed below and leaves the position where it was.
+                ' failed load is reported below, the previous record is reloaded and the position
+                ' stays where it was.
                 iCurRow += 1
             End If
         Catch ex As Exception
-
+            sFinCode = sPrevCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
+            Try
+                Call RetrieveFormData()
+                mblnDirty = clsData.Modified.Clean
+            Catch
+                blnDoubleClick = False
+            End Try
         End Try
     End Sub
 
