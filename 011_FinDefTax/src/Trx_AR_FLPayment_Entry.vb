@@ -371,6 +371,7 @@ Public Class Trx_AR_FLPayment_Entry
         ' An empty grid has no row to load.
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_FLPaymentEntry_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
@@ -528,13 +529,15 @@ Public Class Trx_AR_FLPayment_Entry
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        ' Only Yes runs the validate, save and close path. Any other answer leaves the form open
-        ' with its changes marked clean.
-        If gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
-            tlbBsForm_ToolBarbtnSaveNClose_Click()
-        End If
+        ' Only Yes runs the validate, save and close path. Cancel, or a failed save, leaves the form
+        ' open with its changes still pending.
+        Select Case gf_CloseForm(Me, mblnDirty)
+            Case Windows.Forms.DialogResult.Yes
+                tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case Windows.Forms.DialogResult.No
+                mblnDirty = Modified.Clean
+        End Select
 
-        mblnDirty = Modified.Clean
         iClickTime = 0
     End Sub
 
