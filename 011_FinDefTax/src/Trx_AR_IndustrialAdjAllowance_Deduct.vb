@@ -210,6 +210,7 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
             Exit Sub
         End If
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_IndustrialAdjAllowance_Deduct_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
 
         RetrieveFormData()
@@ -252,12 +253,22 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
                     gs_ClearForm()
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                 End With
+                mblnDirty = Modified.Clean
             End If
-            mblnDirty = Modified.Clean
         End If
     End Sub
     Private Sub TabInfomation_Click(ByVal sender As System.Object, _
                                         ByVal e As System.EventArgs) Handles tabInfomation.Click
+
+        If tabInfomation.SelectedIndex = 0 And mblnDirty = Modified.Dirty Then
+            tabInfomation.SelectTab("tabpDetails")
+            If gTransactionYearType = "YEAR" Then
+                cboBizSource.Focus()
+            Else
+                cboPeriod.Focus()
+            End If
+            Exit Sub
+        End If
 
         If tabInfomation.SelectedIndex = 0 Then
             blnFormLoad = True
@@ -378,12 +389,14 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
     End Sub
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgResult As Windows.Forms.DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult = Windows.Forms.DialogResult.No Then
+            mblnDirty = Modified.Clean
         End If
-        ' Cleared whatever the answer, then iClickTime is reset so the details tab prompts again
+        ' Cleared only on No, then iClickTime is reset so the details tab prompts again
         ' on leave.
-        mblnDirty = Modified.Clean
         iClickTime = 0
     End Sub
     Private Sub tlbBsForm_ToolBarbtnDown_Click() Handles tlbBsForm.ToolBarbtnDown_Click
@@ -461,6 +474,7 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
     End Sub
 
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' iCurRow moves only after the record loads. A failed lookup or retrieval is caught
             ' and leaves the current row and form as they were.
@@ -471,9 +485,13 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Stops at the last grid row, so iCurRow + 1 never goes past Rows.Count - 1.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -483,6 +501,9 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub RetrieveFormData()
