@@ -306,8 +306,8 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
                     gs_ClearForm()
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                 End With
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
@@ -453,10 +453,12 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
         ' the routine tlbBsForm_ToolBarbtnSaveNClose_Click() if necessary.
 
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim dlgResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
