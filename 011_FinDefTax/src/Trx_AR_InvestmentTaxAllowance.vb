@@ -186,6 +186,7 @@ Public Class Trx_AR_InvestmentTaxAllowance
     End Sub
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
 
         gs_ClearFormDetail()
@@ -244,6 +245,7 @@ Public Class Trx_AR_InvestmentTaxAllowance
         Else
             ' Reached only when the grid has rows; the code cell identifies the record to load.
             sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_InvestmentTaxAllowance_Code").Value
+            iCurRow = dgvSummary.dgvData.CurrentRow.Index
             blnFormLoad = True
             Call RetrieveFormData()
             blnFormLoad = False
@@ -281,8 +283,8 @@ Public Class Trx_AR_InvestmentTaxAllowance
 
                         .gf_IntializeForm(Me.dgvSummary, Me.txtYear, Me.cboPeriod, Me.lblPeriod, Me.cboBizSource)
                     End With
+                    mblnDirty = clsData.Modified.Clean
                 End If
-                mblnDirty = clsData.Modified.Clean
             End If
         End If
     End Sub
@@ -417,11 +419,13 @@ Public Class Trx_AR_InvestmentTaxAllowance
         ' Suppresses the tab-leave prompt during this close; it is reset below.
         iClickTime = 1
 
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim dlgResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
 
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
     'Navigate Down
