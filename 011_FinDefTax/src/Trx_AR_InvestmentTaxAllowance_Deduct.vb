@@ -172,6 +172,7 @@ Public Class Trx_AR_InvestmentTaxAllowance_Deduct
     Private Sub gs_ClearForm()
 
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
 
         gs_ClearFormDetail()
@@ -283,15 +284,18 @@ Public Class Trx_AR_InvestmentTaxAllowance_Deduct
                     ' Saving from here also clears the form and reinitialises it for a new entry.
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
 
+                Case DialogResult.Cancel
+                    ' Keeps the entered data and its pending state.
+
                 Case Else
                     With pclsTrxARInvestmentTaxAllowanceDeduct
                         .gf_ClearFormVer2(Me)
                         gs_ClearForm()
                         .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                     End With
+                    ' The data was discarded, so nothing is pending.
+                    mblnDirty = Modified.Clean
             End Select
-            ' Either the data was saved or discarded, so nothing is pending.
-            mblnDirty = Modified.Clean
         End If
 
     End Sub
@@ -302,6 +306,11 @@ Public Class Trx_AR_InvestmentTaxAllowance_Deduct
 
         ' Retain the filter
         If tabInfomation.SelectedIndex = 0 Then
+            ' Unsaved edits kept at the prompt return the user to the details page.
+            If mblnDirty = Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
 
             With pclsTrxARInvestmentTaxAllowanceDeduct
@@ -438,8 +447,10 @@ Public Class Trx_AR_InvestmentTaxAllowance_Deduct
         Select Case lCloseForm
             Case DialogResult.Yes
                 tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case DialogResult.Cancel
+            Case Else
+                mblnDirty = Modified.Clean
         End Select
-        mblnDirty = Modified.Clean
         iClickTime = 0
 
     End Sub
@@ -531,6 +542,14 @@ Public Class Trx_AR_InvestmentTaxAllowance_Deduct
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            blnDoubleClick = False
+            With pclsTrxARInvestmentTaxAllowanceDeduct
+                .gf_ClearFormVer2(Me)
+                gs_ClearForm()
+                .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
+            End With
+            mblnDirty = Modified.Clean
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
@@ -547,6 +566,14 @@ Public Class Trx_AR_InvestmentTaxAllowance_Deduct
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            blnDoubleClick = False
+            With pclsTrxARInvestmentTaxAllowanceDeduct
+                .gf_ClearFormVer2(Me)
+                gs_ClearForm()
+                .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
+            End With
+            mblnDirty = Modified.Clean
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub RetrieveFormData()
