@@ -631,10 +631,12 @@ Public Class Trx_AR_NonDeductExpensesPD
     ''' </summary>
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = MsgBoxResult.Yes Then
+        Dim dlgResult As MsgBoxResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = MsgBoxResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> MsgBoxResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
