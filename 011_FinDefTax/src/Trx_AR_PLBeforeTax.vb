@@ -231,6 +231,7 @@ Public Class Trx_AR_PLBeforeTax
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
         'Retrieve data
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_PLBeforeTax_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         Call RetrieveFormData()
 
         Call tabInfomation.SelectTab("tabpDetails")
@@ -429,11 +430,12 @@ Public Class Trx_AR_PLBeforeTax
         iClickTime = 1
 
         ' After a save the form closes through FormClosing, which sees the form as clean.
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim DResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If DResult = DialogResult.Yes Then
             Call tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf DResult = DialogResult.No Then
+            mblnDirty = clsData.Modified.Clean
         End If
-
-        mblnDirty = clsData.Modified.Clean
 
         ' Reset so that the tab-leave prompt works again if the form stays open.
         iClickTime = 0
@@ -541,12 +543,12 @@ Public Class Trx_AR_PLBeforeTax
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_PLBeforeTax_Code").Value
                 Call RetrieveFormData()
                 mblnDirty = clsData.Modified.Clean
-                ' Moved only after the retrieve returns, so a swallowed exception leaves iCurRow
+                ' Moved only after the retrieve returns, so an exception leaves iCurRow
                 ' on the old row.
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
@@ -556,12 +558,12 @@ Public Class Trx_AR_PLBeforeTax
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow + 1).Cells("Fin_AR_PLBeforeTax_Code").Value
                 Call RetrieveFormData()
                 mblnDirty = clsData.Modified.Clean
-                ' Moved only after the retrieve returns, so a swallowed exception leaves iCurRow
+                ' Moved only after the retrieve returns, so an exception leaves iCurRow
                 ' on the old row.
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
