@@ -183,6 +183,7 @@ Public Class Trx_AR_PioneerLoss
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
 
         Call gs_ClearFormDetail()
@@ -242,6 +243,7 @@ Public Class Trx_AR_PioneerLoss
         End If
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_PioneerLoss_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         Call RetrieveFormData()
 
         tabInfomation.SelectTab("tabpDetails")
@@ -417,10 +419,12 @@ Public Class Trx_AR_PioneerLoss
         ' prompt a second time.
         iClickTime = 1
 
-        If clsData.gf_CloseForm(Me, mblnDirty) = MsgBoxResult.Yes Then
+        Dim closeResult As MsgBoxResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If closeResult = MsgBoxResult.Yes Then
             Call tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf closeResult = MsgBoxResult.No Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -497,6 +501,8 @@ Public Class Trx_AR_PioneerLoss
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -513,6 +519,8 @@ Public Class Trx_AR_PioneerLoss
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
