@@ -311,6 +311,7 @@ Public Class Trx_AR_ReinvestmentAllowance
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells(
         "Fin_AR_ReinvestmentAllowance_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
 
         blnFormLoad = True
 
@@ -359,10 +360,9 @@ Public Class Trx_AR_ReinvestmentAllowance
                 pclsTrxARReinvestmentAllowance.gf_IntializeForm(dgvSummary,
                 txtYear, cboPeriod, lblPeriod, cboBizSource)
 
+                '**Indicate form has not been modified
+                mblnDirty = clsData.Modified.Clean
             End If
-
-            '**Indicate form has not been modified
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
@@ -534,13 +534,17 @@ Public Class Trx_AR_ReinvestmentAllowance
     Private Sub tlbBsForm_ToolBarbtnClose_Click() _
       Handles tlbBsForm.ToolBarbtnClose_Click
         '**Call the same close form function
+        Dim iResponse As DialogResult
         iClickTime = 1
-        ' The modified flag is cleared and iClickTime reset whatever the user answered.
-        If clsData.gf_CloseForm(Me, mblnDirty) = MsgBoxResult.Yes Then
+        ' The modified flag is cleared only when the user declines to save. iClickTime is reset
+        ' whatever the user answered.
+        iResponse = clsData.gf_CloseForm(Me, mblnDirty)
+        If iResponse = MsgBoxResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf iResponse <> MsgBoxResult.Cancel Then
+            '**Indicate form has not been modified
+            mblnDirty = clsData.Modified.Clean
         End If
-        '**Indicate form has not been modified
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
