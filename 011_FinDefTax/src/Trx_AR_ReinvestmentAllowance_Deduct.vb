@@ -128,7 +128,7 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
                 .gf_RetrieveRecord(sFinCode, strFiscalMonth, cboBizSource)
                 ' A non-empty code after retrieval means an existing record is loaded, so delete
                 ' becomes available.
-                If sFinCode <> "" Then iDeleteDirty = 1
+                If sFinCode <> "" Then iDeleteDirty = 1 Else iDeleteDirty = 0
                 .gs_RetrieveRecordIncludeBalBF(cboBizSource, strFiscalMonth, txtStatutory, txtBalanceBF, txtHistoricalAdjustment, txtCurrent, txtCurrentAmtForfeited, txtUtilised, txtBFCurrent, txtBFAmtForfeited, txtBFUtilised, txtRemarks)
             End With
             ps_ComputeTotal()
@@ -150,6 +150,7 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
     ''' </summary>
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
         gs_ClearFormDetail()
     End Sub
@@ -256,8 +257,8 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
                     gs_ClearForm()
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                 End With
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
@@ -265,6 +266,10 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
         Dim i As Integer
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
 
             With pclsTrxARReinvestmentAllowanceDeduct
@@ -383,10 +388,12 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         ' This suppresses the tab-leave prompt while the close prompt is being handled.
         iClickTime = 1
-        If (clsData.gf_CloseForm(Me, mblnDirty)) = DialogResult.Yes Then
-            tlbBsForm_ToolBarbtnSaveNClose_Click()
-        End If
-        mblnDirty = clsData.Modified.Clean
+        Select Case clsData.gf_CloseForm(Me, mblnDirty)
+            Case DialogResult.Yes
+                tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case DialogResult.No
+                mblnDirty = clsData.Modified.Clean
+        End Select
         iClickTime = 0
     End Sub
 
