@@ -383,6 +383,9 @@ Partial Public Class Trx_AR_Transfer
         'Call procedure clear the error provider
         mdiMain.ErrorProvider.Clear()
         Dim sPeriod As String
+        ' A refresh marks the form dirty unless it loads a saved transfer, which marks it clean
+        ' again below.
+        mblnDirty = Modified.Dirty
         If sFromTypeOFFinance = "FINTYPE3" And sToTypeOFFinance = "FINTYPE3" And cboPeriod.Text.Trim <> "" Then
             'Clear all control
             Call gs_ClearFormDetail()
@@ -400,6 +403,7 @@ Partial Public Class Trx_AR_Transfer
                         ' iDeleteDirty is set only when a saved transfer was loaded. Nothing in
                         ' this method sets it back to 0.
                         iDeleteDirty = 1
+                        mblnDirty = Modified.Clean
                     End If
                 End If
             End With
@@ -417,6 +421,7 @@ Partial Public Class Trx_AR_Transfer
                         If .gf_RetrieveRecord(sFinCode, cboPeriod, cboFromAssetType, cboFromMainCat, cboFromSubCat, cboFromAssetItem, cboFromCAItem, chkFromFilterOption, cboToAssetType, _
                                         cboToMainCat, cboToSubCat, cboToAssetItem, cboToCAItem, chkToFilterOption, txtRemarks, txtCVQualifying, txtCVNonQualifying, txtADQualifying, txtADNonQualifying, txtExpenditure, txtResidual) = True Then
                             iDeleteDirty = 1
+                            mblnDirty = Modified.Clean
                         End If
                     End If
                 End With
@@ -428,9 +433,6 @@ Partial Public Class Trx_AR_Transfer
             'Clear all control
             Call gs_ClearFormDetail()
         End If
-        ' Every refresh marks the form dirty, even one that only loaded a saved transfer, so
-        ' FormClosing always treats the form as changed afterwards.
-        mblnDirty = Modified.Dirty
     End Sub
 #End Region
 End Class
