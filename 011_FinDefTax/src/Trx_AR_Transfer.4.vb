@@ -77,12 +77,14 @@ Partial Public Class Trx_AR_Transfer
         ' iClickTime is 1 only while the close prompt and any save it triggers are running, and
         ' goes back to 0 on the way out.
         iClickTime = 1
-        If gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgCloseResult As Windows.Forms.DialogResult = gf_CloseForm(Me, mblnDirty)
+        If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgCloseResult = Windows.Forms.DialogResult.No Then
+            ' This is reset only when the user chose to drop the edits, so a cancelled close or a
+            ' failed save keeps them flagged as unsaved.
+            mblnDirty = clsData.Modified.Clean
         End If
-        ' This is reset whatever the user answered, so nothing is left flagged as unsaved once the
-        ' close has been handled.
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
@@ -172,6 +174,7 @@ Partial Public Class Trx_AR_Transfer
     End Sub
 
     Private Sub NavigateUp()
+        Dim sOldCode As String = sFinCode
         Try
             ' At row 0 there is nothing above, so the current record stays on screen.
             If iCurRow > 0 Then
@@ -183,9 +186,20 @@ Partial Public Class Trx_AR_Transfer
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            ' Go back to the record that was shown before the move.
+            sFinCode = sOldCode
+            If sOldCode <> "" Then
+                Try
+                    RetrieveFormData()
+                    mblnDirty = clsData.Modified.Clean
+                Catch
+                End Try
+            End If
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
+        Dim sOldCode As String = sFinCode
         Try
             ' The index stops at the last grid row, so on an empty grid or at the bottom this does
             ' nothing.
@@ -195,11 +209,21 @@ Partial Public Class Trx_AR_Transfer
                 ' the form dirty, so the flag is cleared only after loading.
                 RetrieveFormData()
                 mblnDirty = clsData.Modified.Clean
-                ' iCurRow moves only after retrieval returns, so if an exception is swallowed
-                ' below, the index still points at the row shown before.
+                ' iCurRow moves only after retrieval returns, so if retrieval fails, the index
+                ' still points at the row shown before.
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            ' Go back to the record that was shown before the move.
+            sFinCode = sOldCode
+            If sOldCode <> "" Then
+                Try
+                    RetrieveFormData()
+                    mblnDirty = clsData.Modified.Clean
+                Catch
+                End Try
+            End If
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
