@@ -282,7 +282,7 @@ Public Class Trx_AR_TransferCA
             ' first column with MaxLength above 0 that leaves rows visible.
             For i = 1 To dtTable.Columns.Count - 2
                 If dtTable.Columns(i).DataType.Equals(GetType(String)) Then
-                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & lFilter & "%'"
+                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
                 End If
 
                 If dtTable.Columns(i).MaxLength > 0 Then
@@ -384,8 +384,12 @@ Public Class Trx_AR_TransferCA
         iClickTime = 1              'Flagging to indicate if the last row is click. 
         ' iClickTime stays 1 across the prompt and the save-and-close path, so the details tab
         ' Leave handler does not prompt a second time.
-        If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then tlbBsForm_ToolBarbtnSaveNClose_Click()
-        mblnDirty = clsData.Modified.Clean
+        Dim dlgResult As Windows.Forms.DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = Windows.Forms.DialogResult.Yes Then
+            tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
+        End If
         iClickTime = 0
     End Sub
 
@@ -485,7 +489,7 @@ Public Class Trx_AR_TransferCA
             End If
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
 
@@ -505,7 +509,7 @@ Public Class Trx_AR_TransferCA
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
@@ -514,14 +518,17 @@ Public Class Trx_AR_TransferCA
         ' Keeps gs_RefreshForm from running its own retrieval and from toggling blnFormLoad while
         ' gf_RetrieveRecord fills the three lookups and fires their TextChanged.
         blnDoubleClick = True
-        With pclsTrxARTransferCA
-            If .gf_RetrieveRecord(sFinCode, cboPeriod, cboFromBizSource, cboToBizSource) Then
-                .gs_RetrieveRecordIncludeBalBF(cboFromBizSource, cboToBizSource, cboPeriod.Text, txtAmount, txtRemarks)
-                ' Delete is enabled only when the record was actually found.
-                iDeleteDirty = 1
-            End If
-        End With
-        blnDoubleClick = False
+        Try
+            With pclsTrxARTransferCA
+                If .gf_RetrieveRecord(sFinCode, cboPeriod, cboFromBizSource, cboToBizSource) Then
+                    .gs_RetrieveRecordIncludeBalBF(cboFromBizSource, cboToBizSource, cboPeriod.Text, txtAmount, txtRemarks)
+                    ' Delete is enabled only when the record was actually found.
+                    iDeleteDirty = 1
+                End If
+            End With
+        Finally
+            blnDoubleClick = False
+        End Try
 
     End Sub
 
