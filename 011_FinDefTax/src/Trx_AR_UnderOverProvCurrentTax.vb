@@ -10,8 +10,8 @@ Public Class Trx_AR_UnderOverProvCurrentTax
     Dim sFinCode As String = ""
 
     ''' <summary>
-    ''' This is the summary grid row used by Up and Down. It starts at 0 and only the navigation
-    ''' routines change it.
+    ''' This is the summary grid row used by Up and Down. It starts at 0 and is changed by the
+    ''' navigation routines and by opening a row from the summary grid.
     ''' </summary>
     Dim iCurRow As Integer
     Dim iClickTime As Integer
@@ -141,7 +141,7 @@ Public Class Trx_AR_UnderOverProvCurrentTax
                 ' The first lookup finds the stored code for this period and business source.
                 ' Delete is enabled only when sFinCode is non-empty afterwards.
                 .gf_RetrieveRecord(sFinCode, sCode, cboBizSource)
-                If sFinCode <> "" Then iDeleteDirty = 1
+                If sFinCode <> "" Then iDeleteDirty = 1 Else iDeleteDirty = 0
                 .gf_RetrieveRecord(sFinCode, cboPeriod, cboBizSource, txtRemarks, txtAmount, False)
 
             End With
@@ -200,6 +200,7 @@ Public Class Trx_AR_UnderOverProvCurrentTax
         ' The grid must contain this column name, because it supplies the code of the record to
         ' open.
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_UnderOverProvCurrentTax_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
 
         blnFormLoad = True
         RetrieveFormData()
@@ -349,6 +350,7 @@ Public Class Trx_AR_UnderOverProvCurrentTax
                         gs_ClearForm()
                         blnFormLoad = False
                         mblnDirty = Modified.Clean
+                        iDeleteDirty = 0
                         tabInfomation.SelectTab("tabpSummary")
 
                         If gTransactionYearType = "YEAR" Then
@@ -370,7 +372,7 @@ Public Class Trx_AR_UnderOverProvCurrentTax
         If iChoice = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
         End If
-        mblnDirty = Modified.Clean
+        If iChoice = Windows.Forms.DialogResult.No Then mblnDirty = Modified.Clean
         iClickTime = 0
     End Sub
 
