@@ -62,6 +62,8 @@ Public Class Rpt_InvestmentTaxAllowanceDeductibleSummary
         Catch ex As Exception
             ' Exceptions stop here; the cursor is restored and the error is shown.
             mdiMain.Cursor = Cursors.Default
+            Application.DoEvents()
+            AnimatedSplashFrom.LoadingCircle1.Active = False
             gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
