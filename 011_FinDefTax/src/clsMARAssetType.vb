@@ -207,6 +207,7 @@ Public Class clsMARAssetType
                 Exit Function
             End If
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sFunName, pCompanyID, pCode, pDescription, pFin_AR_M_ReturnCode)
+            gf_SaveRecord = True
         Catch ex As System.Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
