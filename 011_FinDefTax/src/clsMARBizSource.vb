@@ -298,6 +298,7 @@ Public Class clsMARBizSource
             clsConnection.gf_ExecuteStoredProcedure(Data.CommandType.StoredProcedure, sSPName, _
                                             prmCompanyID, prmCode, prmDesc, prmIsSystem, prmStatus, _
                                             prmReturnCode)
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
