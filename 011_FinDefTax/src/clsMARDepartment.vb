@@ -341,6 +341,7 @@ Public Class clsMARDepartment
             ' Save record to M_AR_Department.
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, parCompanyId, parBranchCode, _
                                       parBranchDesc, parReturn)
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex)
