@@ -305,6 +305,7 @@ Public Class clsMARLocation : Inherits clsData
             End If
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoredProcedure, prmCompanyID, prmCode, prmDescription, prmReturnCode)
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
