@@ -248,6 +248,7 @@ Public Class clsMARMainCategory
             End If
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoreProcedureName, prmCompanyID, prmExistingCode, prmDescription, prmType, prmFinCode)
+            Return True
         Catch ex As System.Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
