@@ -263,6 +263,7 @@ Public Class clsUserGroup
             'Save Group Name
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, scFinUserCode, scGroupName, scDescription _
                                                     , IIf(sGroupID = "0", scAccCodeRtn, Nothing))
+            gf_SaveRecord = True
 
 
         Catch ex As Exception
