@@ -393,6 +393,7 @@ Public Class clsUser
                                                         prmUserName, _
                                                         prmUserPassword, _
                                                         IIf(CDbl(MUserId) = 0, prmLoginIdRtn, Nothing))
+            gf_SaveRecord = True
 
 
             If MUserId = "2" Then
