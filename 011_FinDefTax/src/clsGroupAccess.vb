@@ -492,6 +492,7 @@ Public Class clsGroupAccess
             End With
 
             gf_CommitTrans()
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
