@@ -269,7 +269,7 @@ Partial Public Class M_AR_AccCode
             Exit Sub
         End If
 
-        lFilter = dgvSummary.lblFilter.Text
+        If dgvSummary.lblFilter.Text <> ".........." Then lFilter = dgvSummary.lblFilter.Text
         ' iCurRow is the grid row index that NavigateUp and NavigateDown step from. ClearForm does
         ' not reset it.
         iCurRow = dgvSummary.dgvData.CurrentRow.Index
@@ -412,13 +412,14 @@ Partial Public Class M_AR_AccCode
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If gf_CloseForm(CType(Me, Form), mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgResult As DialogResult = gf_CloseForm(CType(Me, Form), mblnDirty)
+        If dlgResult = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
-        Else
+        ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
             mblnDirty = clsData.Modified.Clean
         End If
-        ' The flag is cleared for any answer other than Yes, so a later close or leave sees the
-        ' form as clean. After Yes it is cleared only when the save succeeds.
+        ' The flag is cleared for any answer other than Yes or Cancel, so a later close or leave
+        ' sees the form as clean. After Yes it is cleared only when the save succeeds.
         iClickTime = 0
     End Sub
 
