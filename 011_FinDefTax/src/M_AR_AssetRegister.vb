@@ -382,12 +382,12 @@ Public Class M_AR_AssetRegister
                 sFinCode = CStr(dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_Item_Code").Value)
                 RetrieveFormData()
                 mblnDirty = clsData.Modified.Clean
-                ' iCurRow moves only after the record has loaded. An exception is swallowed and
+                ' iCurRow moves only after the record has loaded. An exception is shown and
                 ' leaves the index where it was.
                 iCurRow -= 1
             End If
         Catch ex As Exception
-            'Do nothing
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -402,7 +402,7 @@ Public Class M_AR_AssetRegister
                 iCurRow += 1
             End If
         Catch ex As Exception
-            'Do nothing
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
