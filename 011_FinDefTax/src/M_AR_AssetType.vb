@@ -161,11 +161,12 @@ Public Class M_AR_AssetType
             If gf_NavigateRecord(mblnDirty) = DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) Then
-                        .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name)
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        NavigateUp()
+                        If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, Me.Name) Then
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            NavigateUp()
+                        End If
                     End If
                 End If
             Else
@@ -185,7 +186,7 @@ Public Class M_AR_AssetType
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-            ' Not current row - do not save and dont retrieve old data
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
@@ -198,7 +199,7 @@ Public Class M_AR_AssetType
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-            ' Not current row - do not save and dont retrieve old data
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -214,7 +215,7 @@ Public Class M_AR_AssetType
         If dgvSummary.dgvData.RowCount <= 0 Then
             Exit Sub
         End If
-        lFilter = dgvSummary.lblFilter.Text
+        If dgvSummary.lblFilter.Text <> ".........." Then lFilter = dgvSummary.lblFilter.Text
         iCurRow = dgvSummary.dgvData.CurrentRow.Index
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_AssetType_Code").Value
         RetrieveFormData()
