@@ -147,13 +147,14 @@ Public Class M_AR_BizSource
             If clsData.gf_NavigateRecord(mblnDirty) = MsgBoxResult.Yes Then
                 If .gf_ValidateUserSecurities(True) = True Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) = True Then
-                        .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name)
-                        ' The grid is reloaded before moving, so iCurRow indexes the refreshed
-                        ' rows.
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        NavigateDown()
+                        If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name) = True Then
+                            ' The grid is reloaded before moving, so iCurRow indexes the refreshed
+                            ' rows.
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            NavigateDown()
+                        End If
                     End If
                 End If
             Else
@@ -167,11 +168,12 @@ Public Class M_AR_BizSource
             If clsData.gf_NavigateRecord(mblnDirty) = MsgBoxResult.Yes Then
                 If .gf_ValidateUserSecurities(True) = True Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtMainCategoryCode, txtDescription, sFinCode) = True Then
-                        .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name)
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        NavigateUp()
+                        If .gf_SaveRecord(sFinCode, txtMainCategoryCode, txtDescription, chkPioneerStatus, Me.Name) = True Then
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            NavigateUp()
+                        End If
                     End If
                 End If
             Else
@@ -235,7 +237,7 @@ Public Class M_AR_BizSource
     Private Sub dgvSummary_DoubleClick() Handles dgvSummary.DGV_Ext_CellDoubleClick
         'Add
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
-        lFilter = dgvSummary.lblFilter.Text
+        If dgvSummary.lblFilter.Text <> ".........." Then lFilter = dgvSummary.lblFilter.Text
         iCurRow = dgvSummary.dgvData.CurrentRow.Index
         'end add
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_BizSource_Code").Value
