@@ -134,10 +134,12 @@ Public Class M_AR_CAClass
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1     ' Enhance for Search button
         ' SaveNClose closes the form, so FormClosing runs with the record already marked clean.
-        If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0     ' Enhance for Search button
     End Sub
 
@@ -146,13 +148,14 @@ Public Class M_AR_CAClass
             If clsData.gf_NavigateRecord(mblnDirty) = Windows.Forms.DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtCode, txtDescription, txtIARate, txtAARate, sFinCode) = True Then
-                        .gf_SaveRecord(txtCode, txtDescription, txtIARate, txtAARate, sFinCode, Me.Name)
-                        ' The grid is reloaded before the move, so iCurRow indexes the refreshed
-                        ' rows.
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        NavigateDown()
+                        If .gf_SaveRecord(txtCode, txtDescription, txtIARate, txtAARate, sFinCode, Me.Name) Then
+                            ' The grid is reloaded before the move, so iCurRow indexes the refreshed
+                            ' rows.
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            NavigateDown()
+                        End If
                     End If
                 End If
             Else
@@ -166,11 +169,12 @@ Public Class M_AR_CAClass
             If clsData.gf_NavigateRecord(mblnDirty) = Windows.Forms.DialogResult.Yes Then
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, txtCode, txtDescription, txtIARate, txtAARate, sFinCode) = True Then
-                        .gf_SaveRecord(txtCode, txtDescription, txtIARate, txtAARate, sFinCode, Me.Name)
-                        .gf_IntializeForm(dgvSummary)
-                        .gf_ClearFormVer2(Me)
-                        sFinCode = ""
-                        NavigateUp()
+                        If .gf_SaveRecord(txtCode, txtDescription, txtIARate, txtAARate, sFinCode, Me.Name) Then
+                            .gf_IntializeForm(dgvSummary)
+                            .gf_ClearFormVer2(Me)
+                            sFinCode = ""
+                            NavigateUp()
+                        End If
                     End If
                 End If
             Else
@@ -193,6 +197,7 @@ Public Class M_AR_CAClass
             End If
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -207,6 +212,7 @@ Public Class M_AR_CAClass
             End If
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -222,7 +228,7 @@ Public Class M_AR_CAClass
             Exit Sub
         End If
         'Enhance for Search button
-        lFilter = dgvSummary.lblFilter.Text
+        If dgvSummary.lblFilter.Text <> ".........." Then lFilter = dgvSummary.lblFilter.Text
         iCurRow = dgvSummary.dgvData.CurrentRow.Index
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_Class_Code").Value
         RetrieveFormData()
@@ -309,7 +315,7 @@ Public Class M_AR_CAClass
                 .gf_ClearFormVer2(Me)
                 .gf_IntializeForm(dgvSummary)
             End With
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
     End Sub
 End Class
