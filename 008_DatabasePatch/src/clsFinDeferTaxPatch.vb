@@ -2724,7 +2724,7 @@ Public Class clsFinDeferTaxPatch
 
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
