@@ -179,8 +179,7 @@ Public Class T_AR_Automation_AREntry
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
 
         If rbtnExport.Checked Then
-            form.ShowDialog(Me)
-            If form.SelectedPath > "" Then
+            If form.ShowDialog(Me) = Windows.Forms.DialogResult.OK AndAlso form.SelectedPath > "" Then
                 ' Export goes to an Export subfolder of the chosen folder, so C:\Data becomes
                 ' C:\Data\Export.
                 Me.txtDefaultLoc.Text = form.SelectedPath & "\Export"
