@@ -126,8 +126,7 @@ Public Class T_AR_Automation_ARItem
         'thu muc la thu muc Exprot cua ung dung
         '------------------------------------------------------
         If rbtnExport.Checked = True Then
-            form.ShowDialog(Me)
-            If form.SelectedPath > "" Then
+            If form.ShowDialog(Me) = Windows.Forms.DialogResult.OK AndAlso form.SelectedPath > "" Then
                 ' Exports go to an Export subfolder of the chosen folder, not the folder itself.
                 txtDefaultLoc.Text = form.SelectedPath & "\Export"
             End If
