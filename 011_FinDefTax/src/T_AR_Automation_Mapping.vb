@@ -102,10 +102,8 @@ Public Class T_AR_Automation_Mapping
 
     Private Sub btnBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         If rbtnExport.Checked Then
-            form.ShowDialog(Me)
-            ' The dialog result is not checked, and the dialog instance lives as long as the form.
-            ' After a cancel, the last chosen path is applied again.
-            If form.SelectedPath > "" Then
+            ' The dialog instance lives as long as the form.
+            If form.ShowDialog(Me) = Windows.Forms.DialogResult.OK AndAlso form.SelectedPath > "" Then
                 ' The chosen folder gets "\Export" appended; for example, C:\Data becomes
                 ' C:\Data\Export.
                 txtDefaultLoc.Text = form.SelectedPath & "\Export"
