@@ -538,10 +538,7 @@ Public Class T_AR_FormatTB
                 FolderBrowserDialog.SelectedPath = txtImportLocation.Text
             End If
         End If
-        FolderBrowserDialog.ShowDialog(Me)
-        ' Cancelling leaves SelectedPath at its earlier value, so the box is set again to the same
-        ' or previous folder rather than cleared.
-        If FolderBrowserDialog.SelectedPath > "" Then
+        If FolderBrowserDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK AndAlso FolderBrowserDialog.SelectedPath > "" Then
             txtImportLocation.Text = FolderBrowserDialog.SelectedPath
             If chkSameAsImport.Checked = True Then
                 txtExportLocation.Text = FolderBrowserDialog.SelectedPath
@@ -557,8 +554,7 @@ Public Class T_AR_FormatTB
                 FolderBrowserDialog1.SelectedPath = txtExportLocation.Text
             End If
         End If
-        FolderBrowserDialog1.ShowDialog(Me)
-        If FolderBrowserDialog1.SelectedPath > "" Then
+        If FolderBrowserDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK AndAlso FolderBrowserDialog1.SelectedPath > "" Then
             txtExportLocation.Text = FolderBrowserDialog1.SelectedPath
         End If
     End Sub
@@ -651,11 +647,9 @@ Public Class T_AR_FormatTB
         Dim iColumnIndex As Integer
         If e.RowIndex = -1 Then Exit Sub
         iColumnIndex = e.ColumnIndex
-        ' Column 1 holds the per-row export folder. A cancelled dialog writes back its previous
-        ' SelectedPath if one exists.
+        ' Column 1 holds the per-row export folder.
         If iColumnIndex = 1 Then
-            FolderBrowserDialog1.ShowDialog(Me)
-            If FolderBrowserDialog1.SelectedPath > "" Then
+            If FolderBrowserDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK AndAlso FolderBrowserDialog1.SelectedPath > "" Then
                 dgExcel.CurrentCell.Value = FolderBrowserDialog1.SelectedPath
             End If
         End If
