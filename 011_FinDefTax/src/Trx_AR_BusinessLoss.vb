@@ -541,6 +541,7 @@ Public Class Trx_AR_BusinessLoss
     End Sub
 
     Private Sub NavigateUp()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' iCurRow moves only after RetrieveFormData returns. If retrieval throws, iCurRow is
             ' left as it was.
@@ -551,12 +552,15 @@ Public Class Trx_AR_BusinessLoss
                 iCurRow = iCurRow - 1
             End If
         Catch ex As System.Exception
-
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' The upper bound is the last row index, Rows.Count - 1.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -566,7 +570,9 @@ Public Class Trx_AR_BusinessLoss
                 iCurRow = iCurRow + 1
             End If
         Catch ex As System.Exception
-
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
