@@ -454,6 +454,7 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
     End Sub
 
     Private Sub NavigateUp()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' iCurRow changes only after the retrieve returns, so an exception leaves the position
             ' unchanged. At the first row nothing happens.
@@ -467,12 +468,16 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
             End If
 
         Catch ex As Exception
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
 
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' Rows.Count - 1 keeps iCurRow + 1 inside the grid.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -484,6 +489,9 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
             End If
 
         Catch ex As Exception
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
