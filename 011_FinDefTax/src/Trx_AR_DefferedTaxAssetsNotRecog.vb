@@ -432,10 +432,11 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
 
     Private Sub NavigateUp()
 
+        Dim sPrevFinCode As String = sFinCode
         Try
 
             ' iCurRow is decremented only after the row's record has been retrieved; any exception
-            ' is swallowed and leaves the position unchanged.
+            ' is reported and leaves the position unchanged.
             If iCurRow > 0 Then
                 sFinCode = CType(dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_DeferTax_AssetNotRecog_Code").Value, String)
                 RetrieveFormData()
@@ -444,12 +445,15 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
             End If
 
         Catch ex As Exception
-
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
 
+        Dim sPrevFinCode As String = sFinCode
         Try
 
             ' Stops at the last grid row; the position advances only after a successful retrieval.
@@ -461,7 +465,9 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
             End If
 
         Catch ex As Exception
-
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
