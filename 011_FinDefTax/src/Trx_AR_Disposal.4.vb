@@ -218,10 +218,11 @@ Partial Public Class Trx_AR_Disposal
 #Region "Navigate Record"
 
     ''' <summary>
-    ''' At row 0 this does nothing. Exceptions are swallowed, and iCurRow changes only after
+    ''' At row 0 this does nothing. Exceptions are reported, and iCurRow changes only after
     ''' RetrieveFormData returns.
     ''' </summary>
     Private Sub NavigateUp()
+        Dim sPrevFinCode As String = sFinCode
         Try
             If iCurRow > 0 Then
                 sFinCode = CType(dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_Disposal_Code").Value, String)
@@ -230,10 +231,14 @@ Partial Public Class Trx_AR_Disposal
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' Count - 1 is the last index. With an empty grid it is -1, so nothing moves.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -243,6 +248,9 @@ Partial Public Class Trx_AR_Disposal
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
