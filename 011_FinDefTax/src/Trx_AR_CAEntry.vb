@@ -738,6 +738,7 @@ Public Class Trx_AR_CAEntry
 
     End Sub
     Private Sub NavigateUp()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' Rows are read in the grid's display order. Any error is reported, and iCurRow
             ' changes only after RetrieveFormData returns, so a failed load leaves the position
@@ -749,11 +750,13 @@ Public Class Trx_AR_CAEntry
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevFinCode
             blnDoubleClick = False
             gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
+        Dim sPrevFinCode As String = sFinCode
         Try
             ' The last row has no next record, so the position stays put.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -763,6 +766,7 @@ Public Class Trx_AR_CAEntry
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sPrevFinCode
             blnDoubleClick = False
             gclsError.gf_ErrorHandler(ex, True)
         End Try
