@@ -195,6 +195,7 @@ Partial Public Class Trx_AR_Entry
             End If
 
         Catch ex As Exception
+            blnDoubleClick = False
             sFinCode = sPrevCode
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -216,6 +217,7 @@ Partial Public Class Trx_AR_Entry
             End If
 
         Catch ex As Exception
+            blnDoubleClick = False
             sFinCode = sPrevCode
             gclsError.gf_ErrorHandler(ex, True)
         End Try
