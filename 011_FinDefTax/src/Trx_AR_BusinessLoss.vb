@@ -318,9 +318,8 @@ Public Class Trx_AR_BusinessLoss
                     pclsTrxARBusinessLoss.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                     gs_ClearForm()
                     blnFormLoad = False
+                    mblnDirty = clsData.Modified.Clean
             End Select
-
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
@@ -330,6 +329,10 @@ Public Class Trx_AR_BusinessLoss
     ''' </summary>
     Private Sub TabInfomation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If Me.tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             pclsTrxARBusinessLoss.gf_ClearFormVer2(Me)
             pclsTrxARBusinessLoss.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
@@ -455,9 +458,10 @@ Public Class Trx_AR_BusinessLoss
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
 
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgCloseResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
             Call tlbBsForm_ToolBarbtnSaveNClose_Click()
-        Else
+        ElseIf dlgCloseResult <> Windows.Forms.DialogResult.Cancel Then
             mblnDirty = clsData.Modified.Clean
         End If
         iClickTime = 0
