@@ -648,7 +648,7 @@ Public Class Trx_AR_CAEntry
         intRtn = gf_CloseForm(Me, mblnDirty)
         If intRtn = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
-        Else
+        ElseIf intRtn <> Windows.Forms.DialogResult.Cancel Then
             mblnDirty = Modified.Clean
         End If
         iClickTime = 0
