@@ -374,10 +374,14 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         ' iClickTime = 1 keeps tabpDetails_Leave from prompting while this prompt is open.
-        ' mblnDirty is set Clean whatever the answer.
+        ' mblnDirty is set Clean unless the answer is Yes or Cancel.
         iClickTime = 1
-        If gf_CloseForm(Me, mblnDirty) = vbYes Then tlbBsForm_ToolBarbtnSaveNClose_Click()
-        mblnDirty = Modified.Clean
+        Dim dlgCloseResult As DialogResult = gf_CloseForm(Me, mblnDirty)
+        If dlgCloseResult = vbYes Then
+            tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgCloseResult <> DialogResult.Cancel Then
+            mblnDirty = Modified.Clean
+        End If
         iClickTime = 0
     End Sub
 
