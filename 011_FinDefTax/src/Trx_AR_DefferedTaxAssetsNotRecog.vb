@@ -257,8 +257,8 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
                     Call .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                 End With
                 gs_ClearForm()
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
@@ -266,6 +266,10 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
         Dim iCol As Integer
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARDefferedTaxAssetsNotRecog
                 Call .gf_ClearFormVer2(Me)
@@ -366,10 +370,12 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgCloseResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgCloseResult <> Windows.Forms.DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
