@@ -383,9 +383,8 @@ Partial Public Class Trx_AR_Disposal
                 gs_ClearForm()
                 pclsTrxARDisposal.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboAssetType)
                 blnFormLoad = False
+                mblnDirty = Modified.Clean
             End If
-
-            mblnDirty = Modified.Clean
 
         End If
 
@@ -394,6 +393,10 @@ Partial Public Class Trx_AR_Disposal
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
 
             blnFormLoad = True
             pclsTrxARDisposal.gf_ClearFormVer2(Me)
