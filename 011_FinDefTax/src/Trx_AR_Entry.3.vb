@@ -299,7 +299,7 @@ Partial Public Class Trx_AR_Entry
         ' switching tabs.
         If tabInfomation.Focused Then
             ' Yes saves and starts a new entry. Any other answer drops the edits and resets the
-            ' form. Either way the form ends up unchanged.
+            ' form.
             If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
             Else
@@ -311,14 +311,18 @@ Partial Public Class Trx_AR_Entry
                                        cboAssetType, cboBizSource, cboLocation, cboDepartment)
                 End With
                 blnFormLoad = False
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
 
             With pclsTrxAREntry
