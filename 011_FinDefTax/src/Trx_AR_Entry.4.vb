@@ -74,13 +74,13 @@ Partial Public Class Trx_AR_Entry
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         ' iClickTime is 1 only while the close prompt is being handled.
         iClickTime = 1
-        If gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgCloseResult As DialogResult = gf_CloseForm(Me, mblnDirty)
+        If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
             ' A Yes answer saves and closes through the Save and Close handler.
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgCloseResult <> Windows.Forms.DialogResult.Cancel Then
+            mblnDirty = Modified.Clean
         End If
-        ' The flag is cleared whatever the answer, so the form is not reported dirty again
-        ' afterwards.
-        mblnDirty = Modified.Clean
         iClickTime = 0
     End Sub
 
