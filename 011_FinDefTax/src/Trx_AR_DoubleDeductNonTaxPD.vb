@@ -241,16 +241,19 @@ Public Class Trx_AR_DoubleDeductNonTaxPD
                 gs_ClearForm()
                 pclsTrxARDoubleDeductNonTaxPD.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod,
                                             cboItem, cboBizSource, cboLocation, cboDepartment)
+                mblnDirty = clsData.Modified.Clean
             End If
-
-            mblnDirty = clsData.Modified.Clean
         End If
 
     End Sub
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
-        ' Index 0 is the summary tab. Returning to it discards the detail form without a prompt.
+        ' Index 0 is the summary tab. Returning to it clears the details unless edits are unsaved.
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             pclsTrxARDoubleDeductNonTaxPD.gf_ClearFormVer2(Me)
             gs_ClearForm()
             pclsTrxARDoubleDeductNonTaxPD.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
