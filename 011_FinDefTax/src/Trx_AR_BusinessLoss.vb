@@ -197,6 +197,7 @@ Public Class Trx_AR_BusinessLoss
     Private Sub gs_ClearForm()
 
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.ReturnID("system", "Code")
 
         gs_ClearFormDetail()
