@@ -371,6 +371,7 @@ Public Class Trx_AR_CAEntry
     End Sub
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboAssetType.Text = ""
         cboAssetType.Enabled = True
         cboMainCat.Text = ""
