@@ -170,6 +170,7 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.ReturnID("system", "Code")
 
         Call gs_ClearFormDetail()
