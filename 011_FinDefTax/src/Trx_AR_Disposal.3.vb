@@ -220,6 +220,7 @@ Partial Public Class Trx_AR_Disposal
     Private Sub gs_ClearForm()
 
         sFinCode = ""
+        iDeleteDirty = 0
         cboAssetType.Text = ""
         cboAssetType.Enabled = True
         cboMainCat.Text = ""
