@@ -160,6 +160,7 @@ Partial Public Class Trx_AR_Entry
         ' Clearing sFinCode makes the next save act on a new entry rather than the last one
         ' loaded.
         sFinCode = ""
+        iDeleteDirty = 0
         cboAssetType.Text = ""
         cboAssetType.Enabled = True
         cboMainCat.Text = ""
