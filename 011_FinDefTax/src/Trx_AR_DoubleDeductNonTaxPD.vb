@@ -157,6 +157,7 @@ Public Class Trx_AR_DoubleDeductNonTaxPD
     ''' </summary>
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
 
         cboItem.Text = ""
         cboBizSource.Text = ""
