@@ -223,6 +223,7 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_DeferTax_AssetNotRecog_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
