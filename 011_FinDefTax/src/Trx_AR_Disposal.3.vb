@@ -337,6 +337,7 @@ Partial Public Class Trx_AR_Disposal
         End If
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_Disposal_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
 
         RetrieveFormData()
