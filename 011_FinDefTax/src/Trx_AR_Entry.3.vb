@@ -272,6 +272,7 @@ Partial Public Class Trx_AR_Entry
         ' This guards against an empty grid, where CurrentRow has nothing to read.
         If dgvSummary.dgvData.RowCount <= 0 Then Return
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_Entry_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
