@@ -342,6 +342,7 @@ Partial Public Class Trx_AR_Entry
                     txtADNonQualifyingCharrgePeriod.Text = FormatNumber(txtADNonQualifyingCharrgePeriod.Text)
 
                 End If
+                objPercent.Dispose()
 
             End If
 
