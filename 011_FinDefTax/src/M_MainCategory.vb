@@ -91,8 +91,9 @@ Public Class M_MainCategory
             Case "CloseToolStripButton"
                 If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
                     ToolBar_Click(SaveToolStripButton, e)
-                    mblnDirty = clsData.Modified.Clean
-                    ToolBar_Click(CloseToolStripButton, e)
+                    If mblnDirty = clsData.Modified.Clean Then
+                        ToolBar_Click(CloseToolStripButton, e)
+                    End If
                 End If
         End Select
     End Sub
