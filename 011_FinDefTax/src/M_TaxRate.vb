@@ -102,11 +102,12 @@ Public Class M_TaxRate
 
             Case "CloseToolStripButton"
                 If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
-                    ' mblnDirty is set Clean before the recursive close, so the second pass sees
-                    ' no pending changes.
+                    ' The close runs again only when the save left mblnDirty Clean, so the second pass
+                    ' sees no pending changes.
                     ToolBar_Click(SaveToolStripButton, e)
-                    mblnDirty = clsData.Modified.Clean
-                    ToolBar_Click(CloseToolStripButton, e)
+                    If mblnDirty = clsData.Modified.Clean Then
+                        ToolBar_Click(CloseToolStripButton, e)
+                    End If
                 End If
         End Select
     End Sub
