@@ -368,10 +368,14 @@ Public Class M_AR_CAItem
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        ' Only Yes leads to Save and Close. Any other answer leaves the form open but marks it
-        ' Clean, so the edits are no longer tracked as unsaved.
-        If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then tlbBsForm_ToolBarbtnSaveNClose_Click()
-        mblnDirty = clsData.Modified.Clean
+        ' Only Yes leads to Save and Close. Only No marks the form Clean; after Cancel or a failed
+        ' save the edits are still tracked as unsaved.
+        Select Case clsData.gf_CloseForm(Me, mblnDirty)
+            Case Windows.Forms.DialogResult.Yes
+                tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case Windows.Forms.DialogResult.No
+                mblnDirty = clsData.Modified.Clean
+        End Select
         iClickTime = 0
     End Sub
 
@@ -419,6 +423,7 @@ Public Class M_AR_CAItem
 
 #Region "Up Down Navigation"
     Private Sub NavigateUp()
+        Dim sPrevCode As String = sFinCode
         Try
             ' iCurRow changes only after RetrieveFormData returns. If loading throws, the index
             ' stays on the row that was shown before.
@@ -430,11 +435,12 @@ Public Class M_AR_CAItem
                 iCurRow -= 1
             End If
         Catch ex As Exception
-
+            sFinCode = sPrevCode
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sPrevCode As String = sFinCode
         Try
             ' The upper bound is Rows.Count - 1, so the form never steps past the last summary
             ' row.
@@ -445,7 +451,7 @@ Public Class M_AR_CAItem
                 iCurRow += 1
             End If
         Catch ex As Exception
-
+            sFinCode = sPrevCode
         End Try
     End Sub
 #End Region
