@@ -529,8 +529,8 @@ Public Class M_AR_CAItem
                 pclsMARCAItem.gf_ClearFormVer2(Me)
                 pclsMARCAItem.gf_IntializeForm(dgvSummary, cboAssetType, cboCAClass)
                 gs_ClearForm()
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 #End Region
