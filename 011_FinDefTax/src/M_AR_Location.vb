@@ -314,9 +314,9 @@ Public Class M_AR_Location
         Else
             pclsMARLocation.gf_ClearFormVer2(CType((Me), System.Windows.Forms.Form))
             pclsMARLocation.gf_IntializeForm(dgvSummary)
-        End If
 
-        mblnDirty = clsData.Modified.Clean
+            mblnDirty = clsData.Modified.Clean
+        End If
     End Sub
 #End Region
 End Class
