@@ -324,8 +324,8 @@ Public Class M_AR_MainCategory
         Else
             pclsMARMainCategory.gf_ClearFormVer2(Me)
             pclsMARMainCategory.gf_IntializeForm(dgvSummary, cboType)
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
     End Sub
 
 End Class
