@@ -1106,8 +1106,9 @@ Public Class M_GroupAccess
         If Me.tabInfomation.Focused Then
             If clsData.gf_CloseForm(mblnDirty) = vbYes Then
                 Call tlbBsForm_ToolBarbtnSaveNNew_Click()
+            Else
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
             iDeleteDirty = 0
         End If
     End Sub
