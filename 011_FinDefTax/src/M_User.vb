@@ -209,8 +209,8 @@ Public Class M_User
                     ClearForm()
                     .gf_IntializeForm(dgvSummary, txtUserId, CmbUserGroup)
                 End With
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
