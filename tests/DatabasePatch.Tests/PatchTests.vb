@@ -32,8 +32,6 @@ Public Class PatchTests
 
             prg.PressPatch(prg.Folder)
 
-            ' PatchApplication runs every step a second time before it reports success, so success
-            ' also shows that the patch runs again on the database it has just patched.
             Assert.True(prg.Messages.Last = "Patch query success", String.Join(" | ", prg.Messages))
             Assert.DoesNotContain("Patch query failed", prg.Messages)
             Assert.False(prg.Control("btnPatch").Enabled)
@@ -50,7 +48,7 @@ Public Class PatchTests
                     End If
                 End If
             Next
-            ' The one seed row of Sys_SystemPatch comes with the table, and the second run adds none.
+            ' The one seed row of Sys_SystemPatch comes with the table.
             Assert.Equal(1, prg.Query("SELECT UserSecurities FROM Sys_SystemPatch").Rows.Count)
 
             ' The trial row moves forward 14 days once, and the licence carries the new version.
