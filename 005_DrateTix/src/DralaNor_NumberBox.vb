@@ -100,7 +100,7 @@ Public Class FMerge_NumberBox
                 ' The limit is counted on the value after CDbl, not on the displayed text:
                 ' "1,234.50" becomes "1234.5", which is 6 characters. "" and a lone "-" are
                 ' skipped because CDbl would throw on them.
-                If .Text <> "" And .Text <> "-" And .Text <> "-." And e.KeyChar <> ChrW(8) Then
+                If .Text <> "" And .Text <> "-" And .Text <> "-." And e.KeyChar <> ChrW(8) And .SelectionLength = 0 Then
                     Dim c As String = CDbl(.Text)
                     If c.Length >= globalModule.MaxLenNumberBox Then '/// จำนวนตัวเลข
                         e.Handled = True
