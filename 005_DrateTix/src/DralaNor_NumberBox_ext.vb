@@ -203,7 +203,7 @@ Public Class FMerge_NumberBox_ext
                     If intData = DataType.Decimal Then
                         If e.KeyChar = "." Then
                             ' Rejects a second dot.
-                            If .Text.IndexOf(".") > 0 Then 'ทศนิยมตัวเดียว
+                            If .Text.IndexOf(".") > -1 Then 'ทศนิยมตัวเดียว
                                 e.Handled = True
                                 Exit Sub
                             End If
@@ -253,7 +253,7 @@ Public Class FMerge_NumberBox_ext
                         End If
                         ' Nothing may be typed in front of a leading minus.
                         If .Text.IndexOf("-") = 0 Then
-                            If .SelectionStart <= .Text.IndexOf("-") Then
+                            If .SelectionStart <= .Text.IndexOf("-") And .SelectionLength = 0 Then
                                 e.Handled = True
                             End If
                         End If
@@ -282,7 +282,7 @@ Public Class FMerge_NumberBox_ext
                         End If
                         ' Every key typed in front of a leading minus is refused, digits included.
                         If .Text.IndexOf("-") = 0 Then ': ลบค่าถ้าไม่ใส่ตัวเลข
-                            If .SelectionStart <= .Text.IndexOf("-") Then
+                            If .SelectionStart <= .Text.IndexOf("-") And .SelectionLength = 0 Then
                                 e.Handled = True
                             End If
                         End If
