@@ -919,7 +919,7 @@ Public Class FMerge_LookUp
       If intData = 2 Then
         ' For Decimal, a second point is refused. A point typed into an empty box becomes "0."
         ' with the caret after it.
-        If e.KeyChar = "." AndAlso Me.txtLookUp.Text.IndexOf(".") > 0 Then
+        If e.KeyChar = "." AndAlso Me.txtLookUp.Text.IndexOf(".") > -1 Then
           e.Handled = True
           Exit Sub
         ElseIf Char.IsDigit(e.KeyChar) OrElse e.KeyChar = "." Then
