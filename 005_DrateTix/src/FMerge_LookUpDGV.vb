@@ -166,7 +166,7 @@ Public Class FMerge_LookUpDGV
         With dtblFilter
             For x = 0 To drW - 1
                 .Columns.Add()
-                .Columns(x).DataType = drWithText(0).ItemArray(x).GetType
+                .Columns(x).DataType = dsetQuerry.Tables(0).Columns(x).DataType
                 .Columns(x).ColumnName = dsetQuerry.Tables(0).Columns(x).ColumnName
             Next
             For x = 0 To drWithText.Length - 1
@@ -203,7 +203,7 @@ Public Class FMerge_LookUpDGV
         With dtb
             For x = 0 To drW - 1
                 .Columns.Add()
-                .Columns(x).DataType = dr(0).ItemArray(x).GetType
+                .Columns(x).DataType = dsetQuerry.Tables(0).Columns(x).DataType
                 .Columns(x).ColumnName = dsetQuerry.Tables(0).Columns(x).ColumnName
             Next
             For drW = 0 To dr.Length - 1
@@ -230,7 +230,7 @@ Public Class FMerge_LookUpDGV
             With dtb
                 For x = 0 To drW - 1
                     .Columns.Add()
-                    .Columns(x).DataType = drWithText(0).ItemArray(x).GetType
+                    .Columns(x).DataType = dsetQuerry.Tables(0).Columns(x).DataType
                     .Columns(x).ColumnName = dsetQuerry.Tables(0).Columns(x).ColumnName
                 Next
                 For x = 0 To drWithText.Length - 1
