@@ -834,6 +834,7 @@ Public Class FMerge_LookUpDGV
 
                                 Dim dc As DataGridViewColumn = .Columns(CInt(intVisibleColIndex(intColCounter)))
                                 dc.Width += intLeft
+                                intTotalWidth += intLeft
                                 Continue For
                             End If
                             intTotalWidth -= .Columns(CInt(intVisibleColIndex(intColCounter + 1))).Width
