@@ -193,6 +193,9 @@ Public Class FMerge_DataGridViewEntry
                     Dim drawBrush As New SolidBrush(Color.FromArgb(21, 66, 139))
                     e.Graphics.DrawString(CStr(e.Value), .Font, drawBrush, vrec, fmt)
                     drawBrush.Dispose()
+                    szeFmt.Dispose()
+                    fmt.Dispose()
+                    If obj IsNot Nothing Then obj.Dispose()
                     ' DrawRectangle covers x to x + Width and y to y + Height. This outline spans
                     ' X-1 to X+Width-1 and Y to Y+Height-1, so its right and bottom edges stay
                     ' inside the cell.
@@ -576,7 +579,7 @@ Public Class FMerge_DataGridViewEntry
                         ToolCopy.Enabled = False
                         ToolCopyAll.Enabled = False
                     End If
-                    GridOption.Show(Me, Me.Location.X, Me.Location.Y)
+                    GridOption.Show(Me, e.X, e.Y)
             End Select
         End If
     End Sub
