@@ -11,6 +11,11 @@ Partial Class FMerge_DataGridViewEntry
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+
+        DGVRowAlternatingColour = DGVAlternatingColour
+        DGVRowAlternatingRowColour = DGVAlternatingRowColour
+        DGVRowSelectionColor = DGVSelectionRowColor
+
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _
