@@ -158,6 +158,7 @@ Public Class FMerge_DataGridView_Ext
                 myRect = HAlignWithin(sizeHeader, myRect, ContentAlignment.MiddleCenter)
                 myRect = VAlignWithin(sizeHeader, myRect, ContentAlignment.MiddleCenter)
 
+                gridF.Dispose()
                 gridF = New StringFormat()
                 gridF.HotkeyPrefix = Drawing.Text.HotkeyPrefix.Show
 
@@ -168,6 +169,8 @@ Public Class FMerge_DataGridView_Ext
                 e.Graphics.DrawString(e.Value, .Font, foreBrush, myRect, gridF)
 
                 foreBrush.Dispose()
+                gridF.Dispose()
+                If Header IsNot Nothing Then Header.Dispose()
 
                 ' DrawRectangle covers Width + 1 by Height + 1 pixels. Shifting left by one and
                 ' taking one off the height keeps the right and bottom edges inside the cell.
@@ -510,6 +513,7 @@ Public Class FMerge_DataGridView_Ext
                         Dim cb As New Threading.TimerCallback(AddressOf OnTimedEvent)
                         ' A new timer is created on every filter key and fires every 10 seconds.
                         ' Its callback runs on a thread-pool thread, not the UI thread.
+                        If oTimer IsNot Nothing Then oTimer.Dispose()
                         oTimer = New System.Threading.Timer(cb, Nothing, 10000, 10000)
                 End Select
             End If
@@ -522,15 +526,18 @@ Public Class FMerge_DataGridView_Ext
 
     Private Sub OnTimedEvent(ByVal state As Object)
         Try
-            ' This acts only when the search text is already empty. A typed search stays visible.
-            If lblFilter.Text = "" Then
-                bFilter = False
-                lblFilter.Visible = False
-                lblFilter.Text = ""
-            End If
-
+            If Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(AddressOf ResetFilterLabel))
         Catch ex As Exception
         End Try
+    End Sub
+
+    Private Sub ResetFilterLabel()
+        ' This acts only when the search text is already empty. A typed search stays visible.
+        If lblFilter.Text = "" Then
+            bFilter = False
+            lblFilter.Visible = False
+            lblFilter.Text = ""
+        End If
     End Sub
 
     Private Sub FMerge_DataGridView_Ext_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
