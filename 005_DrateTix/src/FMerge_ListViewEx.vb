@@ -387,6 +387,7 @@ Public Class ListViewExSubItemCollection
 
     Public Sub Insert(ByVal index As Integer, ByVal value As ListViewExSubItem)
         List.Insert(index, value)
+        AddHandler value.Changed, AddressOf OnChanged
         OnChanged(Me, New EventArgs())
     End Sub
 
