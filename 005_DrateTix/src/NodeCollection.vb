@@ -69,8 +69,7 @@ Public Class NodeCollection
 
 
     ''' <summary>
-    ''' Only nodes added here have their Changed and MouseDown forwarded by this collection. Insert
-    ''' attaches neither.
+    ''' Only nodes added here have their Changed and MouseDown forwarded by this collection.
     ''' </summary>
     Public Overloads Function Add(ByVal value As Node) As Integer
         'Add a node to the collection, attach needed events, and fire the changed event
@@ -106,6 +105,8 @@ Public Class NodeCollection
     Public Shadows Sub Insert(ByVal index As Integer, ByVal value As Node)
         'Insert a node in the collection and fire the changed event
         List.Insert(index, value)
+        AddHandler value.Changed, AddressOf OnChanged
+        AddHandler value.MouseDown, AddressOf OnMouseDown
         OnChanged(Me, New EventArgs)
     End Sub
 
