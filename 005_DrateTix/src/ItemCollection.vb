@@ -74,14 +74,14 @@ Public Class ItemCollection
     ''' </summary>
     Public Shadows Sub Insert(ByVal index As Integer, ByVal value As Item)
         List.Insert(index, value)
+        AddHandler value.MouseDown, AddressOf OnMouseDown
         OnChanged(Me, New EventArgs)
     End Sub
 
-    ''' <summary>
-    ''' The item's Selected flag and the view's SelectedItems are left as they are.
-    ''' </summary>
     Public Shadows Sub Remove(ByVal value As Item)
+        If mView IsNot Nothing Then value.Selected = False
         List.Remove(value)
+        RemoveHandler value.MouseDown, AddressOf OnMouseDown
         OnChanged(Me, New EventArgs)
     End Sub
 
@@ -90,6 +90,10 @@ Public Class ItemCollection
     End Function
 
     Public Shadows Sub Clear()
+        Dim i As Integer
+        For i = 0 To Me.Count - 1
+            If Me.Item(i) IsNot Nothing Then RemoveHandler Me.Item(i).MouseDown, AddressOf OnMouseDown
+        Next i
         MyBase.Clear()
         OnChanged(Me, New EventArgs)
     End Sub
