@@ -87,6 +87,8 @@ Public Class clsConnection
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
+        Finally
+            fs.Close()
         End Try
 
     End Sub
