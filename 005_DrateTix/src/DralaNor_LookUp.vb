@@ -716,9 +716,11 @@ Public Class FMerge_LookUp
         If .dsetQuerry.Tables(0).Columns(strReturnValue).DataType.Equals(GetType(String)) Then
           strOutput = Me.txtLookUp.Text.Trim
           If strOutput.Contains("'") Then strOutput = strOutput.Replace("'", "''")
+          If strOutput.Contains("[") Then strOutput = strOutput.Replace("[", "[[]")
+          If strOutput.Contains("*") Then strOutput = strOutput.Replace("*", "[*]")
           If strOutput.Contains("%") Then strOutput = strOutput.Replace("%", "[%]")
-          ' Quotes are doubled and % is bracketed so the typed text matches literally inside LIKE
-          ' '%...%'. Example: 50% becomes '%50[%]%'.
+          ' Quotes are doubled and [, * and % are bracketed so the typed text matches literally
+          ' inside LIKE '%...%'. Example: 50% becomes '%50[%]%'.
           .drWithText = .dsetQuerry.Tables(0).Select("" & strReturnValue & " Like '%" & strOutput & "%'", "RowNo")
           If .drWithText.Length = 0 Then
             Dim c As Integer
