@@ -118,4 +118,45 @@ Public Class LookUpTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TextWithIncludeIDReadsTheReturnValueOfTheHeldRow()
+        RunWithin(AddressOf TextWithIncludeID)
+    End Sub
+
+    Private Sub TextWithIncludeID()
+        Using lk As New DrateTix.FMerge_LookUp()
+            lk.ConnectionString = strConnection
+            lk.SetQuerry = "SELECT Code, Description, Rate FROM M_Item"
+            lk.ReturnValue = "Code"
+            lk.IncludeID = True
+
+            lk.Text = "A002"
+
+            Assert.Equal("A002", lk.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ListPageLoadsWhenItsFirstRowHoldsANull()
+        Using frm As New DrateTix.FMerge_LookUpDGV()
+            Dim tbl As New DataTable()
+            tbl.Columns.Add("Code", GetType(String))
+            tbl.Columns.Add("Description", GetType(String))
+            tbl.Columns.Add("RowNo", GetType(Integer))
+            tbl.Rows.Add("A001", DBNull.Value, 1)
+            tbl.Rows.Add("A002", "Motor vehicle", 2)
+            frm.dsetQuerry = New DataSet()
+            frm.dsetQuerry.Tables.Add(tbl)
+            frm.intRowPerPage = 10
+            frm.intCurrentPage = 1
+            frm.intPageNumber = 1
+
+            frm.refreshDg()
+
+            Dim page = Assert.IsType(Of DataTable)(frm.dgvLookUp.DataSource)
+            Assert.Equal(2, page.Rows.Count)
+            Assert.Equal("Motor vehicle", page.Rows(1)("Description"))
+        End Using
+    End Sub
+
 End Class
