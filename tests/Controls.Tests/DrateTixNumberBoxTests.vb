@@ -82,4 +82,17 @@ Public Class DrateTixNumberBoxTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DigitAfterMinusAndDotIsTypedNotResetToZero()
+        Using box As New EditedNumberBox()
+            box.DataType = DrateTix.FMerge_NumberBox.intDataType.Decimal
+            box.DecimalPoint = 2
+            box.AllowNegative = DrateTix.FMerge_NumberBox.intNegative.Yes
+            box.Text = "-."
+            box.SelectionStart = 2
+            Assert.False(box.Press("5"c))
+            Assert.Equal("-.", box.Text)
+        End Using
+    End Sub
+
 End Class
