@@ -902,6 +902,7 @@ Public Class clsNewCompanyWizard
             dsCombo.WriteXml(StrXMLPath, XmlWriteMode.WriteSchema)
 
         Catch ex As Exception
+            FsDefaultValue.Close()
             gclsError.gf_ErrorHandler(ex, True)
         End Try
 
@@ -951,6 +952,7 @@ Public Class clsNewCompanyWizard
             End If
 
         Catch ex As Exception
+            FsDefaultValue.Close()
             gclsError.gf_ErrorHandler(ex, True)
         End Try
 
