@@ -137,6 +137,7 @@ Public Class clsConnection
                 mySeverReg.ShowDialog()
             End If
         Catch ex As Exception
+            fs.Close()
             gclsError.gf_ErrorHandler(ex, True)
         End Try
 
@@ -179,6 +180,7 @@ Public Class clsConnection
             End If
             Return True
         Catch ex As Exception
+            fs.Close()
             SelCompLoadConnectionInfomation = False
             gclsError.gf_ErrorHandler(ex, True)
         End Try
