@@ -157,12 +157,13 @@ Partial Public Class Trx_AR_EquityComponent
         ' iClickTime is 1 only while the close prompt and any save run.
         iClickTime = 1
 
-        If gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then
+        Dim dlgResult As DialogResult = gf_CloseForm(Me, mblnDirty)
+        If dlgResult = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> DialogResult.Cancel Then
+            ' Cleared when the edits are dropped; Cancel or a failed save keeps them pending.
+            mblnDirty = clsData.Modified.Clean
         End If
-
-        ' Cleared whatever the answer, so the prompt is not shown again during this close.
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
