@@ -562,13 +562,14 @@ Public Class Trx_AR_HirePurchase
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         ' Suppresses the tab-leave prompt while the close prompt is open. The form is marked clean
-        ' afterwards whatever the answer.
+        ' afterwards only when the edits are dropped.
         iClickTime = 1
         Select Case gf_CloseForm(Me, mblnDirty)
             Case MsgBoxResult.Yes
                 tlbBsForm_ToolBarbtnSaveNClose_Click()
+            Case MsgBoxResult.No
+                mblnDirty = clsData.Modified.Clean
         End Select
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
