@@ -331,11 +331,14 @@ Public Class Trx_AR_PaymentCurrentTax
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        If gf_CloseForm(Me, mblnDirty) = MsgBoxResult.Yes Then
+        Dim dlgResult As MsgBoxResult = gf_CloseForm(Me, mblnDirty)
+        If dlgResult = MsgBoxResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> MsgBoxResult.Cancel Then
+            ' Marks the form Clean when the edits are dropped; Cancel or a failed save keeps them
+            ' pending.
+            mblnDirty = clsData.Modified.Clean
         End If
-        ' Marks the form Clean after this prompt, since FormClosing checks mblnDirty again.
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
