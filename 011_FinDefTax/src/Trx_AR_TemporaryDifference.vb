@@ -418,12 +418,14 @@ Public Class Trx_AR_TemporaryDifference
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
         iClickTime = 1
-        ' When the user answers Yes, SaveNClose saves and closes the form. In every other case the
-        ' form is marked clean and iClickTime is reset.
-        If clsData.gf_CloseForm(Me, mblnDirty) = System.Windows.Forms.DialogResult.Yes Then
+        ' When the user answers Yes, SaveNClose saves and closes the form. Unless the user
+        ' cancelled, the form is otherwise marked clean. iClickTime is always reset.
+        Dim dlgResult As System.Windows.Forms.DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = System.Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> System.Windows.Forms.DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
     End Sub
 
