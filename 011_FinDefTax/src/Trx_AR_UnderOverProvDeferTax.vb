@@ -412,8 +412,12 @@ Public Class Trx_AR_UnderOverProvDeferTax
         ' iClickTime is held at 1 so tab-leave prompts are suppressed during the close, then reset
         ' to 0 in case the form stays open.
         iClickTime = 1
-        If clsData.gf_CloseForm(Me, mblnDirty) = DialogResult.Yes Then tlbBsForm_ToolBarbtnSaveNClose_Click()
-        mblnDirty = clsData.Modified.Clean
+        Dim dlgResult As DialogResult = clsData.gf_CloseForm(Me, mblnDirty)
+        If dlgResult = DialogResult.Yes Then
+            tlbBsForm_ToolBarbtnSaveNClose_Click()
+        ElseIf dlgResult <> DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
+        End If
         iClickTime = 0
 
     End Sub
