@@ -529,15 +529,17 @@ Public Class Trx_AR_UtilisationCA
     End Sub
 
     Private Sub tlbBsForm_ToolBarbtnClose_Click() Handles tlbBsForm.ToolBarbtnClose_Click
-        ' Suppresses the tab Leave prompt while this close runs. Both flags are reset afterwards
-        ' whatever the answer.
+        ' Suppresses the tab Leave prompt while this close runs. iClickTime is reset afterwards
+        ' whatever the answer; the form is marked clean unless the user cancelled.
         iClickTime = 1
-        If gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        Dim dlgResult As Windows.Forms.DialogResult = gf_CloseForm(Me, mblnDirty)
+        If dlgResult = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNClose_Click()
 
+        ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
+            mblnDirty = clsData.Modified.Clean
         End If
 
-        mblnDirty = clsData.Modified.Clean
         iClickTime = 0
 
     End Sub
