@@ -305,9 +305,10 @@ Partial Public Class Trx_AR_EquityComponent
                     mdiMain.ErrorProvider, mdiMain.InfoProvider, txtIncomeComTaxRateDiff, txtChgTaxRate, txtStatutoryTaxRate)
                 End With
                 blnFormLoad = False
+                ' Clean once the record was discarded and the form reset; a failed save keeps it
+                ' pending.
+                mblnDirty = Modified.Clean
             End If
-            ' Clean on both branches: the record was either saved or discarded and the form reset.
-            mblnDirty = Modified.Clean
         End If
     End Sub
 End Class
