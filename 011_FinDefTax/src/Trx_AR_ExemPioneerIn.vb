@@ -282,9 +282,9 @@ Public Class Trx_AR_ExemPioneerIn
                     'Step 2 - Proper screen display (Intialize Form).
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                 End With
+                'Step 3 - Set to clean.
+                mblnDirty = clsData.Modified.Clean
             End If
-            'Step 3 - Set to clean.
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
