@@ -409,8 +409,8 @@ Public Class Trx_AR_FLPayment_Entry
                         .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboAssetType, cboTypeOfPayment)
                     End With
                     blnFormLoad = False
+                    mblnDirty = Modified.Clean
             End Select
-            mblnDirty = Modified.Clean
         End If
     End Sub
 
