@@ -449,8 +449,8 @@ Public Class Trx_AR_HirePurchase
                     gs_ClearForm()
                     pclsTrxARHirePurchase.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboAssetType)
                     blnFormLoad = False
+                    mblnDirty = clsData.Modified.Clean
             End Select
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
