@@ -504,8 +504,8 @@ Public Class Trx_AR_NonDeductExpensesPD
                         gs_ClearForm()
                         .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment, cboBizIncome)
                     End With
+                    mblnDirty = clsData.Modified.Clean
             End Select
-            mblnDirty = clsData.Modified.Clean
         End If
 
 
