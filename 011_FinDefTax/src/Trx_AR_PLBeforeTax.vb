@@ -270,8 +270,8 @@ Public Class Trx_AR_PLBeforeTax
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource, _
                                                 cboLocation, cboDepartment)
                 End With
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
