@@ -212,9 +212,9 @@ Public Class Trx_AR_PaymentCurrentTax
                     gs_ClearForm()
                 End With
                 blnFormLoad = False
+                ' The details are discarded above, so nothing is pending.
+                mblnDirty = clsData.Modified.Clean
             End If
-            ' The details are saved or discarded above, so nothing is pending.
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
