@@ -286,8 +286,8 @@ Public Class Trx_AR_PioneerLoss
                     Call gs_ClearForm()
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                 End With
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
