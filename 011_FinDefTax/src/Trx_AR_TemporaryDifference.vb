@@ -303,8 +303,8 @@ Public Class Trx_AR_TemporaryDifference
                     gs_ClearForm()
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
                 End With
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
