@@ -308,9 +308,8 @@ Partial Public Class Trx_AR_Transfer
                     .gf_IntializeForm(Me.dgvSummary, Me.txtYear, Me.cboPeriod, Me.lblPeriod, _
                                       Me.cboFromAssetType, Me.cboToAssetType)
                 End With
+                mblnDirty = clsData.Modified.Clean
             End If
-
-            mblnDirty = clsData.Modified.Clean
         End If
     End Sub
 
