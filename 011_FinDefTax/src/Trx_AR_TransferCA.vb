@@ -247,8 +247,8 @@ Public Class Trx_AR_TransferCA
                 gs_ClearForm()
                 pclsTrxARTransferCA.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboFromBizSource, cboToBizSource)
 
+                mblnDirty = clsData.Modified.Clean
             End If
-            mblnDirty = clsData.Modified.Clean
 
         End If
     End Sub
