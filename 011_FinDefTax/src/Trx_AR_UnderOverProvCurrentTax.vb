@@ -237,8 +237,8 @@ Public Class Trx_AR_UnderOverProvCurrentTax
                         gs_ClearForm()
                     End With
                     blnFormLoad = False
+                    mblnDirty = Modified.Clean
                 End If
-                mblnDirty = Modified.Clean
             End If
         End If
     End Sub
