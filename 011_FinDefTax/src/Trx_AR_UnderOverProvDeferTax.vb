@@ -257,10 +257,9 @@ Public Class Trx_AR_UnderOverProvDeferTax
 
                 blnFormLoad = False
 
+                ' Set to Clean once the entry was discarded.
+                mblnDirty = clsData.Modified.Clean
             End If
-
-            ' Set to Clean whether the entry was saved or discarded.
-            mblnDirty = clsData.Modified.Clean
 
         End If
 
