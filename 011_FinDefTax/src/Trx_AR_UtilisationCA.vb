@@ -343,9 +343,8 @@ Public Class Trx_AR_UtilisationCA
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
                 End With
                 blnFormLoad = False
+                mblnDirty = clsData.Modified.Clean
             End If
-
-            mblnDirty = clsData.Modified.Clean
 
         End If
 
