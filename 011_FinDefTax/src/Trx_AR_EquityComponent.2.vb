@@ -275,6 +275,7 @@ Partial Public Class Trx_AR_EquityComponent
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
         ' Record code is stored before RetrieveFormData, which loads the record it names.
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_EquityComponents_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
 
         Call RetrieveFormData()
