@@ -113,6 +113,7 @@ Partial Public Class Trx_AR_FLEntry
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
 
         sFinCode = CType(dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_FLEntry_Code").Value, String)
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
 
         blnFormLoad = True
         Call RetrieveFormData()
