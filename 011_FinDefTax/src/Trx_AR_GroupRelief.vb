@@ -180,6 +180,7 @@ Public Class Trx_AR_GroupRelief
         ' An empty grid has no CurrentRow to read the code from.
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_GroupReliefCode").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
