@@ -405,6 +405,7 @@ Public Class Trx_AR_HirePurchase
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_HPEntry_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
