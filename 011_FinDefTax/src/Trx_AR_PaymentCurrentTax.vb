@@ -174,6 +174,7 @@ Public Class Trx_AR_PaymentCurrentTax
         ' An empty grid has no CurrentRow to read the code from.
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_PaymentCurrentTax_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         blnFormLoad = True
         RetrieveFormData()
         blnFormLoad = False
