@@ -271,6 +271,7 @@ Public Class Trx_AR_TemporaryDifference
         End If
 
         sFinCode = CStr(dgvSummary.dgvData.CurrentRow.Cells.Item(sCodeColumn).Value)
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
         RetrieveFormData()
         tabInfomation.SelectTab("tabpDetails")
         If gTransactionYearType = "YEAR" Then
