@@ -265,6 +265,7 @@ Partial Public Class Trx_AR_Transfer
         ' A non-empty sFinCode marks an existing transfer. gs_ClearForm resets it to "" for a new
         ' one.
         sFinCode = CType(Me.dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_Trsf_Code").Value, String)
+        iCurRow = Me.dgvSummary.dgvData.CurrentRow.Index
 
         Me.RetrieveFormData()
         Me.tabInfomation.SelectTab("tabpDetails")
