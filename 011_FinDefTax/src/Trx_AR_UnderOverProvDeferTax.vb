@@ -208,6 +208,7 @@ Public Class Trx_AR_UnderOverProvDeferTax
         If dgvSummary.dgvData.RowCount <= 0 Then Exit Sub
 
         sFinCode = dgvSummary.dgvData.CurrentRow.Cells("Fin_AR_UnderOverProvDeferTax_Code").Value
+        iCurRow = dgvSummary.dgvData.CurrentRow.Index
 
         blnFormLoad = True
         RetrieveFormData()
