@@ -190,7 +190,7 @@ Partial Public Class Trx_AR_EquityComponent
                 ' the lookup by period and item is skipped.
                 If blnDoubleClick = False Then Call .gf_RetrieveRecord(sFinCode, sPeriod, cboAssetItem)
                 ' A non-empty sFinCode means a stored record was found for this period and item.
-                If sFinCode <> "" Then iDeleteDirty = 1
+                If sFinCode <> "" Then iDeleteDirty = 1 Else iDeleteDirty = 0
                 Call .gs_RetrieveRecordIncludeBalBF(cboAssetItem, sPeriod, txtPrevTaxRate, txtCurrentTaxRate, txtBFCurrent, txtCurrent, _
                 txtHACarryingAmount, txtCFCarryAmount, txtBFCarryingAmount, txtHATaxRate, txtCFTaxRate, txtHALiabilities)
             End With
@@ -234,6 +234,7 @@ Partial Public Class Trx_AR_EquityComponent
 
     Private Sub gs_ClearForm()
         sFinCode = "" : cboAssetType.Text = "" : cboAssetType.Enabled = True : cboMainCat.Text = "" : cboMainCat.Enabled = False : cboSubCat.Text = "" : cboSubCat.Enabled = False
+        iDeleteDirty = 0
         ' Filter on is the default state, so a new entry starts from the asset item lookup alone.
         cboAssetItem.Text = "" : cboAssetItem.Enabled = False : chkFilterOption.Checked = True
         Call gs_ClearFormDetail()
