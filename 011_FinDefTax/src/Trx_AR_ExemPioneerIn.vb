@@ -152,6 +152,7 @@ Public Class Trx_AR_ExemPioneerIn
                     .gf_RetrieveRecord(sFinCode, sPeriod, cboBizSource)
                     ' The record's own fields are loaded, and delete is enabled, only when
                     ' sFinCode is non-empty after the lookup by period text.
+                    iDeleteDirty = 0
                     If sFinCode <> "" Then
                         If .gf_RetrieveRecord(sFinCode, cboPeriod, cboBizSource) Then
                             iDeleteDirty = 1
@@ -182,6 +183,7 @@ Public Class Trx_AR_ExemPioneerIn
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
 
         gs_ClearFormDetail()
