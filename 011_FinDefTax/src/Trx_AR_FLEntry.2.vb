@@ -280,8 +280,9 @@ Partial Public Class Trx_AR_FLEntry
                 sMonth = Me.cboPeriod.Text
                 With pclsTrxARFLEntry
                     ' sFinCode is tested right after this call. An empty code skips loading the
-                    ' entry fields and leaves iDeleteDirty unchanged.
+                    ' entry fields and leaves iDeleteDirty at 0.
                     .gf_RetrieveRecord(sFinCode, sMonth, cboAssetItem)
+                    iDeleteDirty = 0
                     If sFinCode <> "" Then
                         If .gf_RetrieveRecord(sFinCode, cboPeriod, cboAssetType, cboMainCat, cboSubCat, cboAssetItem, chkFilterOption, _
                                            txtInterestQualifyingHisAdj, txtInterestNonQualifyingHisAdj, txtInterestQualifyingAddition, txtInterestNonQualifyingAddition, _
