@@ -9,6 +9,7 @@ Partial Public Class Trx_AR_FLEntry
     ''' </summary>
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboAssetType.Text = ""
         cboAssetType.Enabled = True
         cboMainCat.Text = ""
