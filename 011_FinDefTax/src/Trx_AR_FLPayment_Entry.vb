@@ -252,6 +252,7 @@ Public Class Trx_AR_FLPayment_Entry
                     ' and the zeroed boxes stay as a new entry.
                     .gf_RetrieveRecord(sFinCode, sPeriod, cboAssetItem, cboTypeOfPayment)
 
+                    iDeleteDirty = 0
                     If sFinCode <> "" Then
                         ' Loads the stored amounts and lookups. Setting iDeleteDirty to 1 is what
                         ' lets Delete act on this record.
@@ -324,6 +325,7 @@ Public Class Trx_AR_FLPayment_Entry
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboAssetType.Text = "" : cboAssetType.Enabled = True
         cboMainCat.Text = "" : cboMainCat.Enabled = False
         cboSubCat.Text = "" : cboSubCat.Enabled = False
