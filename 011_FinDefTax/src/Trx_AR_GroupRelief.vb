@@ -130,7 +130,7 @@ Public Class Trx_AR_GroupRelief
                 ' sFinCode is checked after this call. A non-empty code means an entry already
                 ' exists for this source and relief type, so delete is allowed.
                 .gf_RetrieveRecord(sFinCode, cboBizSource, cboTypeGroupRelief)
-                If sFinCode <> "" Then iDeleteDirty = 1
+                If sFinCode <> "" Then iDeleteDirty = 1 Else iDeleteDirty = 0
                 ' The stored entry, and the year's adjusted income or loss of the source.
                 .gs_RetrieveRecordIncludeBalBF(cboBizSource, cboTypeGroupRelief, txtSurrenderOrClaimCom, txtAmount, txtAdjIncome)
             End With
@@ -143,6 +143,7 @@ Public Class Trx_AR_GroupRelief
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.ReturnID("system", "Code")
         gs_ClearFormDetail()
     End Sub
