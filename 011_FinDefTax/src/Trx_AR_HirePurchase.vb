@@ -273,6 +273,7 @@ Public Class Trx_AR_HirePurchase
                 ' only when sFinCode holds a key afterwards; otherwise the zeroed panel starts a
                 ' new entry.
                 pclsTrxARHirePurchase.gf_RetrieveRecord(sFinCode, lngtemp, cboCAItem)
+                iDeleteDirty = 0
                 If sFinCode <> "" Then
                     If pclsTrxARHirePurchase.gf_RetrieveRecord(sFinCode, cboPeriod, cboAssetType, cboMainCat, cboSubCat, cboAssetItem, chkFilterOption, cboCAItem, txtPrincipleQualifying, txtPrincipleNonQualifying, txtInterestSuspenseQuali, txtInterestSuspenseNonQuali) Then
                         iDeleteDirty = 1
@@ -350,6 +351,7 @@ Public Class Trx_AR_HirePurchase
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboAssetType.Text = ""
         cboAssetType.Enabled = True
         cboMainCat.Text = ""
