@@ -127,6 +127,8 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
                 ' what gf_DeleteInfo is given.
                 If sFinCode <> "" Then
                     iDeleteDirty = 1
+                Else
+                    iDeleteDirty = 0
                 End If
 
                 .gs_RetrieveRecordIncludeBalBF(cboBizSource, sPeriod, txtNetAdjIncome, txtBalanceBF, txtHistoricalAdjustment, _
@@ -150,6 +152,7 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
     End Sub
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
         gs_ClearFormDetail()
     End Sub
