@@ -162,6 +162,8 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
                 ' gf_DeleteInfo when Delete is clicked.
                 If Not sFinCode = "" Then
                     iDeleteDirty = 1
+                Else
+                    iDeleteDirty = 0
                 End If
 
                 .gs_RetrieveRecordIncludeBalBF(cboBizSource, sFinPeriod, txtNetAdjIncome, txtBalanceBF, txtHistoricalAdjustment, txtCurrent, txtCurrentAmtForfeited, txtUtilised, txtBFCurrent, txtBFAmtForfeited, txtBFUtilised, txtRemarks)
@@ -190,6 +192,7 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
     Private Sub gs_ClearForm()
         'Clear Form Detail
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
         gs_ClearFormDetail()
     End Sub
