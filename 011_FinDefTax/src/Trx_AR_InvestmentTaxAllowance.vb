@@ -162,6 +162,8 @@ Public Class Trx_AR_InvestmentTaxAllowance
                 ' delete.
                 If sFinCode <> "" Then
                     iDeleteDirty = 1
+                Else
+                    iDeleteDirty = 0
                 End If
 
                 'Proceed with RetrieveRecord, to retrieve ITA U/F for forms with Period > 1
