@@ -146,7 +146,7 @@ Public Class Trx_AR_InvestmentTaxAllowance_Deduct
                 .gf_RetrieveRecord(sFinCode, sTaxPeriod, cboBizSource)
                 ' A non-empty sFinCode after the lookup means a stored record exists for this
                 ' source and period, which lets delete proceed.
-                If sFinCode <> "" Then iDeleteDirty = 1
+                If sFinCode <> "" Then iDeleteDirty = 1 Else iDeleteDirty = 0
                 .gs_RetrieveRecordIncludeBalBF(cboBizSource, sTaxPeriod, txtStatutory, txtBalanceBF, txtHistoricalAdjustment, txtCurrent, txtCurrentAmtForfeited, txtUtilised, txtBFCurrent, txtBFAmtForfeited, txtBFUtilised, txtRemarks)
             End With
             ps_ComputeTotal()
