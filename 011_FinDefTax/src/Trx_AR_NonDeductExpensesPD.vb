@@ -178,6 +178,7 @@ Public Class Trx_AR_NonDeductExpensesPD
                 ' is non-empty after it, so an unmatched combination stays a new entry with
                 ' cleared detail.
                 .gf_RetrieveRecord(sFinCode, lPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
+                iDeleteDirty = 0
                 If sFinCode <> "" Then
                     If .gf_RetrieveRecord(sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment, txtAmt, _
                                               chkDeductAggregateIncome, chkOffSet, cboBizIncome, txtOffsetAmt, _
@@ -404,6 +405,7 @@ Public Class Trx_AR_NonDeductExpensesPD
     ''' </summary>
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboItem.Text = ""
         cboBizSource.Text = ""
         cboLocation.Text = ""
