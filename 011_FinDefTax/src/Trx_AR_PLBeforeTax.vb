@@ -158,6 +158,7 @@ Public Class Trx_AR_PLBeforeTax
       And cboDepartment.Text.Trim <> "" _
       And cboPeriod.Text.Trim <> ""
 
+        iDeleteDirty = 0
         If blnFlag = True Then
             gs_ClearFormDetail()
             pnlData.Visible = True
@@ -187,6 +188,7 @@ Public Class Trx_AR_PLBeforeTax
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.Text = ""
         cboLocation.Text = ""
         cboDepartment.Text = ""
