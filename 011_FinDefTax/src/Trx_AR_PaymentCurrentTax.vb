@@ -125,7 +125,7 @@ Public Class Trx_AR_PaymentCurrentTax
                 ' sFinCode is checked after this call. A non-empty code means an entry already
                 ' exists for this period and source, so delete is allowed.
                 .gf_RetrieveRecord(sFinCode, cboPeriod.Text, cboBizSource)
-                If sFinCode <> "" Then iDeleteDirty = 1
+                If sFinCode <> "" Then iDeleteDirty = 1 Else iDeleteDirty = 0
                 .gf_RetrieveRecord(sFinCode, cboPeriod, cboBizSource, txtRemarks, txtAmount, False)
             End With
         Else
@@ -137,6 +137,7 @@ Public Class Trx_AR_PaymentCurrentTax
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.ReturnID("system", "Code")
         gs_ClearFormDetail()
     End Sub
