@@ -148,6 +148,7 @@ Public Class Trx_AR_PioneerLoss
                     .gf_RetrieveRecord(sFinCode, sCurrentFiscalMonth, cboBizSource)
                     ' The record is reloaded by code, and delete is enabled, only when the first
                     ' lookup leaves a non-empty sFinCode.
+                    iDeleteDirty = 0
                     If sFinCode <> "" Then
                         If .gf_RetrieveRecord(sFinCode, cboPeriod, cboBizSource) = True Then
                             iDeleteDirty = 1
