@@ -198,6 +198,8 @@ Public Class Trx_AR_ReinvestmentAllowance
                 ' marks that a stored record is loaded.
                 If sFinCode <> "" Then
                     iDeleteDirty = 1
+                Else
+                    iDeleteDirty = 0
                 End If
 
                 .gs_RetrieveRecordIncludeBalBF(cboBizSource, sPeriod, txtStatutory, _
@@ -232,6 +234,7 @@ Public Class Trx_AR_ReinvestmentAllowance
     
         '**Reset the form control to default value/format
         sFinCode = ""
+        iDeleteDirty = 0
 
         '**Clear information in the Setup
         cboBizSource.Text = ""
