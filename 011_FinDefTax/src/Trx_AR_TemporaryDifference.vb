@@ -195,6 +195,7 @@ Public Class Trx_AR_TemporaryDifference
                 ' The first lookup uses the period text. The record's amounts are loaded only when
                 ' sFinCode is not empty afterwards.
                 .gf_RetrieveRecord(sFinCode, sPeriodCode, cboItem, cboBizSource, cboLocation, cboDepartment)
+                iDeleteDirty = 0
                 If sFinCode <> "" Then
                     If .gf_RetrieveRecord(sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment, txtHistoricalAdjustment, txtClosingBalance) Then
                         iDeleteDirty = 1
@@ -220,6 +221,7 @@ Public Class Trx_AR_TemporaryDifference
     
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboItem.Text = ""
         cboBizSource.Text = ""
         cboLocation.Text = ""
