@@ -397,11 +397,12 @@ Partial Public Class Trx_AR_Transfer
                 ' This first call looks up the code of any transfer already saved for this period
                 ' and From/To selection. The full record is only loaded when a code is found.
                 .gf_RetrieveRecord(sFinCode, sPeriod, cboFromAssetItem, cboToAssetItem, cboFromCAItem, cboToCAItem, sFromTypeOFFinance, sToTypeOFFinance)
+                iDeleteDirty = 0
                 If sFinCode <> "" Then
                     If .gf_RetrieveRecord(sFinCode, cboPeriod, cboFromAssetType, cboFromMainCat, cboFromSubCat, cboFromAssetItem, cboFromCAItem, chkFromFilterOption, cboToAssetType, _
                                         cboToMainCat, cboToSubCat, cboToAssetItem, cboToCAItem, chkToFilterOption, txtRemarks, txtCVQualifying, txtCVNonQualifying, txtADQualifying, txtADNonQualifying, txtExpenditure, txtResidual) = True Then
-                        ' iDeleteDirty is set only when a saved transfer was loaded. Nothing in
-                        ' this method sets it back to 0.
+                        ' iDeleteDirty is set only when a saved transfer was loaded, and is 0
+                        ' otherwise.
                         iDeleteDirty = 1
                         mblnDirty = Modified.Clean
                     End If
@@ -417,6 +418,7 @@ Partial Public Class Trx_AR_Transfer
                 sPeriod = cboPeriod.Text
                 With pclsTrxARTransfer
                     .gf_RetrieveRecord(sFinCode, sPeriod, cboFromAssetItem, cboToAssetItem, cboFromCAItem, cboToCAItem, sFromTypeOFFinance, sToTypeOFFinance)
+                    iDeleteDirty = 0
                     If sFinCode <> "" Then
                         If .gf_RetrieveRecord(sFinCode, cboPeriod, cboFromAssetType, cboFromMainCat, cboFromSubCat, cboFromAssetItem, cboFromCAItem, chkFromFilterOption, cboToAssetType, _
                                         cboToMainCat, cboToSubCat, cboToAssetItem, cboToCAItem, chkToFilterOption, txtRemarks, txtCVQualifying, txtCVNonQualifying, txtADQualifying, txtADNonQualifying, txtExpenditure, txtResidual) = True Then
