@@ -161,6 +161,7 @@ Partial Public Class Trx_AR_Transfer
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
 
         Me.cboFromAssetType.Text = ""
         Me.cboFromAssetType.Enabled = True
