@@ -140,6 +140,7 @@ Public Class Trx_AR_TransferCA
                     ' non-empty, the full record is reloaded and iDeleteDirty is set to 1 so
                     ' delete is offered.
                     .gf_RetrieveRecord(sFinCode, sFiscalMonth, cboFromBizSource, cboToBizSource)
+                    iDeleteDirty = 0
                     If sFinCode <> "" Then
                         If .gf_RetrieveRecord(sFinCode, cboPeriod, cboFromBizSource, cboToBizSource) = True Then iDeleteDirty = 1
                     End If
@@ -160,6 +161,7 @@ Public Class Trx_AR_TransferCA
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         cboFromBizSource.Text = ""
         cboToBizSource.Text = ""
         gs_ClearFormDetail()
