@@ -156,6 +156,7 @@ Public Class Trx_AR_UnderOverProvCurrentTax
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
 
         cboBizSource.ReturnID("system", "Code")
         gs_ClearFormDetail()
