@@ -144,7 +144,7 @@ Public Class Trx_AR_UnderOverProvDeferTax
             With pclsTrxARUnderOverProvDeferTax
                 .gf_RetrieveRecord(sFinCode, sFiscalMonth, cboBizSource)
                 ' iDeleteDirty becomes 1 only if sFinCode is non-empty after the lookup.
-                If Not sFinCode = "" Then iDeleteDirty = 1
+                If Not sFinCode = "" Then iDeleteDirty = 1 Else iDeleteDirty = 0
                 .gf_RetrieveRecord(sFinCode, cboPeriod, cboBizSource, txtRemarks, txtAmount, False)
             End With
         Else
@@ -163,6 +163,7 @@ Public Class Trx_AR_UnderOverProvDeferTax
     Private Sub gs_ClearForm()
 
         sFinCode = ""
+        iDeleteDirty = 0
         cboBizSource.ReturnID("system", "Code")
 
         gs_ClearFormDetail()
