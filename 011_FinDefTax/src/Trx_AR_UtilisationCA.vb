@@ -189,6 +189,8 @@ Public Class Trx_AR_UtilisationCA
                 ' delete.
                 If sFinCode <> "" Then
                     iDeleteDirty = 1
+                Else
+                    iDeleteDirty = 0
                 End If
                 .gs_RetrieveRecordIncludeBalBF(cboBizSource, sFiscalMonth, txtCABF, txtHistBalanceBFAdj, txtNetBalancing, txtIA, txtAA, txtBFCAForfeited, txtCurrentCAForfeited, txtBFCAUtilised, txtCurrentCAUtilised, txtBFIBA, txtCurrentIBA, txtNetAdjIncome, txtTransferCA)
 
@@ -214,6 +216,7 @@ Public Class Trx_AR_UtilisationCA
 
     Private Sub gs_ClearForm()
         sFinCode = ""
+        iDeleteDirty = 0
         ' This fires cboLookUp_TextChanged, which clears the detail and marks the form dirty.
         cboBizSource.Text = ""
 
