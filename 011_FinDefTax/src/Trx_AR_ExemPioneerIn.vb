@@ -536,6 +536,7 @@ Public Class Trx_AR_ExemPioneerIn
 
 #Region "User Defined Function"
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' iCurRow stays within 0 to Rows.Count - 1. At either end the call does nothing.
             If iCurRow > 0 Then
@@ -547,10 +548,14 @@ Public Class Trx_AR_ExemPioneerIn
                 iCurRow -= 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow + 1).Cells("Fin_AR_ExemptedPioneerIncome_Code").Value
@@ -561,6 +566,9 @@ Public Class Trx_AR_ExemPioneerIn
                 iCurRow += 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
