@@ -387,10 +387,11 @@ Partial Public Class Trx_AR_FLEntry
 
     ''' <summary>
     ''' Moves to the previous row of the summary grid. At row 0 nothing happens. iCurRow is
-    ''' decremented only after RetrieveFormData returns, so an exception is swallowed and leaves
-    ''' iCurRow unchanged. With iCurRow = 3, row 2 is loaded.
+    ''' decremented only after RetrieveFormData returns, so an exception is reported and leaves
+    ''' iCurRow and sFinCode unchanged. With iCurRow = 3, row 2 is loaded.
     ''' </summary>
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             If iCurRow > 0 Then
                 sFinCode = CType(dgvSummary.dgvData.Rows.Item(iCurRow - 1).Cells("Fin_AR_FLEntry_Code").Value, String)
@@ -399,7 +400,9 @@ Partial Public Class Trx_AR_FLEntry
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
