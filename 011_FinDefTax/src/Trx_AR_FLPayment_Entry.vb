@@ -617,6 +617,7 @@ Public Class Trx_AR_FLPayment_Entry
         End With
     End Sub
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' On the first row nothing happens.
             If iCurRow > 0 Then
@@ -626,9 +627,13 @@ Public Class Trx_AR_FLPayment_Entry
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Stays within the grid rows. iCurRow moves only after the record has loaded without
             ' an exception.
@@ -639,6 +644,9 @@ Public Class Trx_AR_FLPayment_Entry
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
