@@ -647,10 +647,10 @@ Public Class Trx_AR_HirePurchase
 #End Region
 
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
-            ' iCurRow changes only after the record loads without an exception. A swallowed
-            ' exception leaves iCurRow unchanged, though sFinCode may already hold the
-            ' neighbouring row's key.
+            ' iCurRow changes only after the record loads without an exception. A reported
+            ' exception leaves iCurRow and sFinCode unchanged.
             If iCurRow > 0 Then
                 sFinCode = Me.dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_HPEntry_Code").Value
                 Call RetrieveFormData()
@@ -658,11 +658,14 @@ Public Class Trx_AR_HirePurchase
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-            'User navigates to invalid row
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' The last grid row has index Rows.Count - 1, so moving down stops there.
             If iCurRow < Me.dgvSummary.dgvData.Rows.Count - 1 Then
@@ -672,7 +675,9 @@ Public Class Trx_AR_HirePurchase
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-            'User navigates to invalid row
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
