@@ -558,8 +558,9 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
     End Sub
 
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
-            ' iCurRow is changed only after RetrieveFormData returns. If an exception is swallowed
+            ' iCurRow is changed only after RetrieveFormData returns. If an exception is reported
             ' here, the row index stays on the last record that loaded.
             If iCurRow > 0 Then
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_IndustrialAdjAllowance_Code").Value
@@ -568,11 +569,14 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-            'Just ignore, just do not want to give popup.
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' The last row index is Rows.Count - 1, so Down does nothing on the final row.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -582,7 +586,9 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-            'Just ignore, just do not want to give popup.
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
