@@ -510,6 +510,7 @@ Public Class Trx_AR_InvestmentTaxAllowance
         End If
     End Sub
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Nothing happens above row 0.
             If iCurRow > 0 Then
@@ -519,11 +520,15 @@ Public Class Trx_AR_InvestmentTaxAllowance
                 iCurRow -= 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub NavigateDown()
-        ' Exceptions are swallowed, and iCurRow moves only after retrieval returns without one, so
+        ' Exceptions are reported, and iCurRow moves only after retrieval returns without one, so
         ' a failure leaves the position unchanged.
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Stops at the last row, Rows.Count - 1.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -533,6 +538,9 @@ Public Class Trx_AR_InvestmentTaxAllowance
                 iCurRow += 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     Private Sub RetrieveFormData()
