@@ -715,6 +715,7 @@ Public Class Trx_AR_NonDeductExpensesPD
     ''' the first row does not wrap around.
     ''' </summary>
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             If iCurRow > 0 Then
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_NonDeductExpPD_Code").Value
@@ -723,11 +724,13 @@ Public Class Trx_AR_NonDeductExpensesPD
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-
+            sFinCode = sOldFinCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Rows.Count - 1 is the last row index, so moving down stops at the last row without
             ' wrapping.
@@ -738,7 +741,8 @@ Public Class Trx_AR_NonDeductExpensesPD
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
-
+            sFinCode = sOldFinCode
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
