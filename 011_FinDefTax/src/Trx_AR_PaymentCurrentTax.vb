@@ -413,8 +413,9 @@ Public Class Trx_AR_PaymentCurrentTax
     End Sub
 
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
-            ' iCurRow moves only after the row's code is read and retrieved. A swallowed exception
+            ' iCurRow moves only after the row's code is read and retrieved. A reported exception
             ' leaves the position unchanged.
             If iCurRow > 0 Then
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_PaymentCurrentTax_Code").Value
@@ -423,11 +424,14 @@ Public Class Trx_AR_PaymentCurrentTax
                 iCurRow -= 1
             End If
         Catch ex As Exception
-
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' With 10 rows the last reachable index is 9.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -437,6 +441,9 @@ Public Class Trx_AR_PaymentCurrentTax
                 iCurRow += 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 #End Region
