@@ -675,6 +675,7 @@ Public Class Trx_AR_ReinvestmentAllowance
 
     Private Sub NavigateUp()
     
+        Dim sOldFinCode As String = sFinCode
         Try
             '**Navigate one row up
             If iCurRow > 0 Then
@@ -691,12 +692,15 @@ Public Class Trx_AR_ReinvestmentAllowance
 
             End If
         Catch ex As Exception
-
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
 
+        Dim sOldFinCode As String = sFinCode
         Try
             '**Navigate one row down
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -712,7 +716,9 @@ Public Class Trx_AR_ReinvestmentAllowance
             End If
 
         Catch ex As Exception
-
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
