@@ -477,6 +477,7 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
 
 #Region "Toolbar Functions"
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Up stops at the first row.
             If iCurRow > 0 Then
@@ -487,10 +488,14 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Down stops at the last row.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -500,6 +505,9 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
