@@ -493,6 +493,7 @@ Public Class Trx_AR_TemporaryDifference
     End Sub
 
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Bounds are checked against the summary grid rows. iCurRow changes only after the
             ' retrieve succeeds, so an error leaves it unchanged.
@@ -502,10 +503,14 @@ Public Class Trx_AR_TemporaryDifference
             mblnDirty = clsData.Modified.Clean
             iCurRow = iCurRow - 1
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' The last valid row index is Rows.Count - 1, so moving down stops there.
             If iCurRow >= dgvSummary.dgvData.Rows.Count - 1 Then Exit Sub
@@ -514,6 +519,9 @@ Public Class Trx_AR_TemporaryDifference
             mblnDirty = clsData.Modified.Clean
             iCurRow = iCurRow + 1
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
