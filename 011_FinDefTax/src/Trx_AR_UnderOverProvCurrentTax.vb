@@ -439,6 +439,7 @@ Public Class Trx_AR_UnderOverProvCurrentTax
 
 #Region "Custom Private Function "
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' iCurRow must stay within 0 to Rows.Count - 1. It is updated only after the retrieval
             ' succeeds, so an exception leaves the position where it was.
@@ -449,10 +450,14 @@ Public Class Trx_AR_UnderOverProvCurrentTax
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow + 1).Cells("Fin_AR_UnderOverProvCurrentTax_Code").Value
@@ -461,6 +466,9 @@ Public Class Trx_AR_UnderOverProvCurrentTax
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
