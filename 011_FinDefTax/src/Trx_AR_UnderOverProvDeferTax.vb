@@ -520,6 +520,7 @@ Public Class Trx_AR_UnderOverProvDeferTax
 
     Private Sub NavigateUp()
 
+        Dim sOldFinCode As String = sFinCode
         Try
 
             ' iCurRow stays within 0 to Rows.Count - 1. It changes only after the retrieve, so an
@@ -532,11 +533,15 @@ Public Class Trx_AR_UnderOverProvDeferTax
             End If
 
         Catch ex As System.Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
 
+        Dim sOldFinCode As String = sFinCode
         Try
 
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -547,6 +552,9 @@ Public Class Trx_AR_UnderOverProvDeferTax
             End If
 
         Catch ex As System.Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
