@@ -682,9 +682,10 @@ Public Class Trx_AR_UtilisationCA
     End Sub
 
     Private Sub NavigateUp()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' There is no wrap-around; at the first row nothing happens. An exception before the
-            ' decrement leaves iCurRow unchanged, and it is swallowed.
+            ' decrement leaves iCurRow unchanged, and it is reported.
             If iCurRow > 0 Then
                 sFinCode = dgvSummary.dgvData.Rows(iCurRow - 1).Cells("Fin_AR_UtilisationCA_Code").Value
                 RetrieveFormData()
@@ -692,11 +693,14 @@ Public Class Trx_AR_UtilisationCA
                 iCurRow = iCurRow - 1
             End If
         Catch ex As Exception
-
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
     Private Sub NavigateDown()
+        Dim sOldFinCode As String = sFinCode
         Try
             ' Stops at the last row; same exception rule as NavigateUp.
             If iCurRow < dgvSummary.dgvData.Rows.Count - 1 Then
@@ -706,6 +710,9 @@ Public Class Trx_AR_UtilisationCA
                 iCurRow = iCurRow + 1
             End If
         Catch ex As Exception
+            sFinCode = sOldFinCode
+            blnDoubleClick = False
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
