@@ -801,7 +801,9 @@ Public Class Trx_AR_UtilisationCA
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
-
+            AnimatedSplashFrom.LoadingCircle1.Active = False
+            Application.DoEvents()
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
