@@ -53,4 +53,24 @@ Public Class UnsavedEditTests
             Query("DELETE FROM M_AR_Location")
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AssetType_CloseAnsweredCancel_KeepsTheEdits_AndTheNextCloseSavesThem()
+        Try
+            Using scr As New Screen(New FinDefTax.M_AR_AssetType)
+                scr.AddNew()
+                scr.Type("txtMainCategoryCode", "FA")
+                scr.Type("txtDescription", "Fixed assets")
+
+                scr.Press("btnClose", "Cancel")
+                Assert.True(scr.Form.Visible)
+                Assert.Equal("Fixed assets", scr.Field(Of Control)("txtDescription").Text)
+
+                scr.Press("btnClose", "Yes")
+            End Using
+            Assert.Equal(1, Query("SELECT Description FROM M_AR_AssetsType WHERE CompanyID = " & dbMasters.CompanyID & " AND Code = 'FA'").Rows.Count)
+        Finally
+            Query("DELETE FROM M_AR_AssetsType")
+        End Try
+    End Sub
 End Class
