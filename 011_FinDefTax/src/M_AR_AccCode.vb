@@ -300,11 +300,12 @@ Partial Public Class M_AR_AccCode
         ' Leave also fires while focus is moving elsewhere. The prompt runs only when the tab
         ' control actually takes focus.
         If tabInfomation.Focused = True Then
-            ' Yes saves through the Save & New path. Any other answer discards the edits and
-            ' clears the form.
-            If gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            ' Yes saves through the Save & New path. Cancel keeps the edits. Any other answer
+            ' discards them and clears the form.
+            Dim lCloseForm As Windows.Forms.DialogResult = gf_CloseForm(mblnDirty)
+            If lCloseForm = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lCloseForm <> Windows.Forms.DialogResult.Cancel Then
                 With pclsMARAccCode
                     .gf_ClearFormVer2(Me)
                     ClearForm()
@@ -318,6 +319,10 @@ Partial Public Class M_AR_AccCode
     End Sub
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             With pclsMARAccCode
                 .gf_ClearFormVer2(Me)
                 ClearForm()
