@@ -501,6 +501,10 @@ Public Class M_AR_AssetRegister
         ' Index 0 is the summary tab. Returning to it always discards the details form and reloads
         ' the lookups.
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             pclsMARAssetRegister.gf_ClearFormVer2(Me)
             ps_ClearForm()
             pclsMARAssetRegister.gf_IntializeForm(dgvSummary, cboAssetType, cboBizSource, cboLocation, cboDepartment, _
@@ -556,9 +560,10 @@ Public Class M_AR_AssetRegister
         If iClickTime = 1 Then
 
         Else
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            Dim lCloseForm As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lCloseForm <> DialogResult.Cancel Then
                 pclsMARAssetRegister.gf_ClearFormVer2(Me)
                 ps_ClearForm()
                 pclsMARAssetRegister.gf_IntializeForm(dgvSummary, cboAssetType, cboBizSource, cboLocation, cboDepartment, _
