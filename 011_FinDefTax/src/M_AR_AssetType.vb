@@ -239,6 +239,10 @@ Public Class M_AR_AssetType
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             pclsMARAssetType.gf_ClearFormVer2(Me)
             pclsMARAssetType.gf_IntializeForm(dgvSummary)
             mdiMain.ErrorProvider.Clear()
@@ -278,11 +282,12 @@ Public Class M_AR_AssetType
         ' Skipped while a close is in progress, since the close already asks about unsaved
         ' changes.
         If iClickTime = 1 Then Exit Sub
-        If gf_CloseForm(mblnDirty) = DialogResult.Yes Then
-            ' Yes saves and clears for a new record; otherwise edits are dropped and the grid
-            ' reloaded.
+        Dim lCloseForm As DialogResult = gf_CloseForm(mblnDirty)
+        If lCloseForm = DialogResult.Yes Then
+            ' Yes saves and clears for a new record; Cancel keeps the edits; otherwise edits are
+            ' dropped and the grid reloaded.
             tlbBsForm_ToolBarbtnSaveNNew_Click()
-        Else
+        ElseIf lCloseForm <> DialogResult.Cancel Then
             pclsMARAssetType.gf_ClearFormVer2(Me)
             pclsMARAssetType.gf_IntializeForm(dgvSummary)
             mblnDirty = clsData.Modified.Clean
