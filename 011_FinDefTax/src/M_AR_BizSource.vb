@@ -287,6 +287,10 @@ Public Class M_AR_BizSource
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         '   >>Dong bo du lieu k bi mat dong khi chuyen lai tabSummary
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             pclsMARBizSource.gf_ClearFormVer2(Me)
             '       >>Dong bo du lieu
             pclsMARBizSource.gf_IntializeForm(dgvSummary)
@@ -326,9 +330,10 @@ Public Class M_AR_BizSource
         If iClickTime = 1 Then
         Else
             ' Yes saves and clears for a new entry; No discards the edits and reloads the grid.
-            If clsData.gf_CloseForm(mblnDirty) = MsgBoxResult.Yes Then
+            Dim lCloseForm As MsgBoxResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = MsgBoxResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lCloseForm <> MsgBoxResult.Cancel Then
                 pclsMARBizSource.gf_ClearFormVer2(Me)
                 '       >>Dong bo du lieu
                 pclsMARBizSource.gf_IntializeForm(dgvSummary)
