@@ -260,6 +260,10 @@ Public Class M_AR_CAClass
         Dim iCol As Integer
 
         If Me.tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                Me.tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             With pclsMARCAClass
                 .gf_ClearFormVer2(Me)
                 .gf_IntializeForm(dgvSummary)
@@ -306,11 +310,12 @@ Public Class M_AR_CAClass
         If iClickTime = 1 Then    'Enhance for Search button
             Exit Sub
         End If
-        ' Unsaved edits are saved through Save & New, which also clears the form. Otherwise the
-        ' form is cleared and the grid reloaded.
-        If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        ' Unsaved edits are saved through Save & New, which also clears the form. Cancel keeps
+        ' the edits. Otherwise the form is cleared and the grid reloaded.
+        Dim lCloseForm As Windows.Forms.DialogResult = clsData.gf_CloseForm(mblnDirty)
+        If lCloseForm = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNNew_Click()
-        Else
+        ElseIf lCloseForm <> Windows.Forms.DialogResult.Cancel Then
             With pclsMARCAClass
                 .gf_ClearFormVer2(Me)
                 .gf_IntializeForm(dgvSummary)
