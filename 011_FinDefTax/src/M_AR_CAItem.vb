@@ -475,6 +475,10 @@ Public Class M_AR_CAItem
         ' Index 0 is the summary tab. Going back there discards the detail edits and reapplies the
         ' saved filter.
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             pclsMARCAItem.gf_ClearFormVer2(Me)
             pclsMARCAItem.gf_IntializeForm(dgvSummary, cboAssetType, cboCAClass)
             gs_ClearForm()
@@ -521,11 +525,12 @@ Public Class M_AR_CAItem
         ' This is skipped while a close is in progress (iClickTime = 1), so the user is not asked
         ' twice.
         If iClickTime <> 1 Then
-            ' Yes goes through Save and New. Any other answer discards the edits by resetting the
-            ' form.
-            If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            ' Yes goes through Save and New. Cancel keeps the edits. Any other answer discards
+            ' them by resetting the form.
+            Dim lCloseForm As Windows.Forms.DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lCloseForm <> Windows.Forms.DialogResult.Cancel Then
                 pclsMARCAItem.gf_ClearFormVer2(Me)
                 pclsMARCAItem.gf_IntializeForm(dgvSummary, cboAssetType, cboCAClass)
                 gs_ClearForm()
