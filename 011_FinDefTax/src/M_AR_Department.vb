@@ -273,6 +273,10 @@ Public Class M_AR_Department
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         Dim i As Integer
         If tabInfomation.SelectedIndex = 0 Then 'tabSummary
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             pclsMARDepartment.gf_ClearFormVer2(Me)
             pclsMARDepartment.gf_IntializeForm(dgvSummary)
 
@@ -327,9 +331,10 @@ Public Class M_AR_Department
         Else
             ' Leaving Details with edits asks whether to save. Yes saves and clears the form; No
             ' drops the edits and reloads the grid.
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            Dim lCloseForm As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lCloseForm <> DialogResult.Cancel Then
                 'Without saving + leave to tabpSummary
                 pclsMARDepartment.gf_ClearFormVer2(Me)
                 pclsMARDepartment.gf_IntializeForm(dgvSummary)
