@@ -265,6 +265,10 @@ Public Class M_AR_Location
             ' Index 0 is the summary tab: the details are discarded, the grid is reloaded and the
             ' remembered filter is applied again.
             If tabInfomation.SelectedIndex = 0 Then
+                If mblnDirty = clsData.Modified.Dirty Then
+                    tabInfomation.SelectTab("tabpDetails")
+                    Exit Sub
+                End If
                 .gf_ClearFormVer2(CType((Me), System.Windows.Forms.Form))
                 .gf_IntializeForm(dgvSummary)
                 mdiMain.ErrorProvider.Clear()
@@ -307,11 +311,12 @@ Public Class M_AR_Location
         ' Set to 1 while the form is closing, so leaving the details tab does not prompt a second
         ' time.
         If iClickTime = 1 Then Exit Sub
-        ' Yes saves through Save & New; otherwise the edits are discarded and the grid is
-        ' reloaded.
-        If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+        ' Yes saves through Save & New; Cancel keeps the edits; otherwise the edits are
+        ' discarded and the grid is reloaded.
+        Dim lCloseForm As Windows.Forms.DialogResult = clsData.gf_CloseForm(mblnDirty)
+        If lCloseForm = Windows.Forms.DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNNew_Click()
-        Else
+        ElseIf lCloseForm <> Windows.Forms.DialogResult.Cancel Then
             pclsMARLocation.gf_ClearFormVer2(CType((Me), System.Windows.Forms.Form))
             pclsMARLocation.gf_IntializeForm(dgvSummary)
 
