@@ -274,6 +274,10 @@ Public Class M_AR_MainCategory
 
         Dim iCounter As Integer
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
 
             pclsMARMainCategory.gf_ClearFormVer2(Me)
             pclsMARMainCategory.gf_IntializeForm(dgvSummary, cboType)
@@ -317,11 +321,12 @@ Public Class M_AR_MainCategory
         If iClickTime = 1 Then
             Exit Sub
         End If
-        ' Yes saves through the Save and New path; otherwise the edits are dropped and the grid is
-        ' reloaded.
-        If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+        ' Yes saves through the Save and New path; Cancel keeps the edits; otherwise the edits are
+        ' dropped and the grid is reloaded.
+        Dim lCloseForm As DialogResult = clsData.gf_CloseForm(mblnDirty)
+        If lCloseForm = DialogResult.Yes Then
             tlbBsForm_ToolBarbtnSaveNNew_Click()
-        Else
+        ElseIf lCloseForm <> DialogResult.Cancel Then
             pclsMARMainCategory.gf_ClearFormVer2(Me)
             pclsMARMainCategory.gf_IntializeForm(dgvSummary, cboType)
             mblnDirty = clsData.Modified.Clean
