@@ -383,6 +383,10 @@ Public Class M_AR_SubCategory
         ' Index 0 is the summary tab. Returning to it discards the current record and reloads the
         ' list.
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             With pclsMARSubCategory
                 .gf_ClearFormVer2(Me)                                       'Reset the value of form object
                 .gf_IntializeForm(dgvSummary, cboMainCategory)    'Populate the master table data and related infomation onto the datagridview, if required
@@ -438,11 +442,12 @@ Public Class M_AR_SubCategory
         tabInfomation.Focus()
         ' Prompt only if focus actually reached the tab control.
         If tabInfomation.Focused = True Then
-            ' Yes saves and resets for a new entry. Any other answer discards the edits and
-            ' reloads the list.
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            ' Yes saves and resets for a new entry. Cancel keeps the edits. Any other answer
+            ' discards them and reloads the list.
+            Dim lCloseForm As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = DialogResult.Yes Then
                 Call tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lCloseForm <> DialogResult.Cancel Then
                 With pclsMARSubCategory
                     .gf_ClearFormVer2(Me)
                     .gf_IntializeForm(dgvSummary, cboMainCategory)
