@@ -1043,6 +1043,10 @@ Public Class M_GroupAccess
     Private Sub TabInfomation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                Me.tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             sGroupID = ""
             Call pclsGroupAccess.gf_IntializeForm(Me.dgvSummary, Me.cboGroup) 'Call procedure to retrieved only summary information
             Call pclsGroupAccess.gf_IntializeDataTableData(CStr(Me.cboGroup.SelectedValue))
@@ -1104,7 +1108,9 @@ Public Class M_GroupAccess
     Private Sub tabpDetails_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabpDetails.Leave
         If iClickTime = 1 Then Exit Sub
         If Me.tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = vbYes Then
+            Dim lCloseForm As MsgBoxResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = vbCancel Then Exit Sub
+            If lCloseForm = vbYes Then
                 Call tlbBsForm_ToolBarbtnSaveNNew_Click()
             Else
                 mblnDirty = clsData.Modified.Clean
