@@ -184,6 +184,12 @@ Partial Public Class M_QualifyingAndNon
 
 #Region "Tab Control"
     Private Sub tabQualifyingAndNon_Selected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles tabQualifyingAndNon.Selected
+        If tabQualifyingAndNon.SelectedIndex = 0 And mblnDirty = clsData.Modified.Dirty Then
+            SubClick = 0
+            tabQualifyingAndNon.SelectTab("tabpQualifyingAndNon")
+            mblnDirty = clsData.Modified.Dirty
+            Exit Sub
+        End If
         ' While this flag is InitializeStart, DataTextChanged skips record retrieval and dirty
         ' marking, so filling the combos below does not reload data or flag edits.
         mblnInitialize = clsData.FormInitialize.InitializeStart
@@ -329,8 +335,11 @@ Partial Public Class M_QualifyingAndNon
         If CloseToolStripButton.Pressed = True Then Exit Sub
 
         ' A Yes answer saves through the toolbar Save handler before the tab switch completes.
-        If gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+        Dim lCloseForm As DialogResult = gf_CloseForm(mblnDirty)
+        If lCloseForm = DialogResult.Yes Then
             ToolBar_Click(SaveToolStripButton, e)
+        ElseIf lCloseForm = DialogResult.Cancel Then
+            Exit Sub
         End If
         ' Asked once: the next Leave (Mono raises a second one for the focus) and Close find nothing changed.
         mblnDirty = clsData.Modified.Clean
