@@ -201,9 +201,10 @@ Public Class M_User
             Exit Sub
         End If
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            Dim lCloseForm As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lCloseForm <> DialogResult.Cancel Then
                 With pclsUser
                     .gf_ClearFormVer2(Me)
                     ClearForm()
@@ -216,6 +217,10 @@ Public Class M_User
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             With pclsUser
                 .gf_ClearFormVer2(Me)
                 ClearForm()
