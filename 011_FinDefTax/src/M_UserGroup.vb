@@ -218,13 +218,16 @@ Public Class M_UserGroup
 
         'Ask to save or clear the form if focus moves to summary tab page from details tab
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            Dim lCloseForm As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If lCloseForm = DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
                 If mblnDirty <> clsData.Modified.Clean Then
                     ' Not saved, so stay on the details tab with the edits.
                     tabInfomation.SelectTab("tabpDetails")
                     Exit Sub
                 End If
+            ElseIf lCloseForm = DialogResult.Cancel Then
+                Exit Sub
             Else
                 With pclsUserGroup
                     .gf_ClearFormVer2(Me)
@@ -241,6 +244,10 @@ Public Class M_UserGroup
 
         ' Index 0 is the summary tab; any other index is the details tab.
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             'Clear all data
             sGroupID = ""
             With pclsUserGroup
