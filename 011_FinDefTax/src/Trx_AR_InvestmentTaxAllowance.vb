@@ -274,10 +274,12 @@ Public Class Trx_AR_InvestmentTaxAllowance
             ' Prompts only when focus moved to the tab strip itself, and never while a close is in
             ' progress (iClickTime = 1).
             If tabInfomation.Focused Then
-                If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
-                    ' Yes saves and clears for a new record; any other answer discards the edits.
+                Dim dlgResult As DialogResult = clsData.gf_CloseForm(mblnDirty)
+                If dlgResult = DialogResult.Yes Then
+                    ' Yes saves and clears for a new record; Cancel keeps the edits; any other answer
+                    ' discards them.
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
-                Else
+                ElseIf dlgResult <> DialogResult.Cancel Then
                     With pclsTrxAR_InvestmentTaxAllowance
                         .gf_ClearFormVer2(Me)
 
@@ -296,6 +298,10 @@ Public Class Trx_AR_InvestmentTaxAllowance
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         'To add a new record if press add new 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxAR_InvestmentTaxAllowance
                 .gf_ClearFormVer2(Me)
