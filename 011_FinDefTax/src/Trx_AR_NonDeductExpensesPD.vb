@@ -500,6 +500,7 @@ Public Class Trx_AR_NonDeductExpensesPD
             Select Case clsData.gf_CloseForm(mblnDirty)
                 Case MsgBoxResult.Yes
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
+                Case MsgBoxResult.Cancel
                 Case Else
                     With pclsTrxARNonDeductExpensesPD
                         .gf_ClearFormVer2(Me)
@@ -522,6 +523,10 @@ Public Class Trx_AR_NonDeductExpensesPD
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         Dim iCtr As Integer
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             With pclsTrxARNonDeductExpensesPD
                 .gf_ClearFormVer2(Me)
                 gs_ClearForm()
