@@ -261,11 +261,12 @@ Public Class Trx_AR_PLBeforeTax
         ' Prompts only when the tab control has focus, so moving focus inside the page does not
         ' ask to save.
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
-                ' Yes saves through Save & New; any other answer drops the entry and resets the
-                ' detail tab.
+            Dim DResult As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If DResult = DialogResult.Yes Then
+                ' Yes saves through Save & New; Cancel keeps the entry; any other answer drops the
+                ' entry and resets the detail tab.
                 Call tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf DResult <> DialogResult.Cancel Then
                 With pclsTrxARPLBeforeTax
                     .gf_ClearFormVer2(Me)
                     Call gs_ClearForm()
@@ -283,6 +284,10 @@ Public Class Trx_AR_PLBeforeTax
     ''' </summary>
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             With pclsTrxARPLBeforeTax
                 .gf_ClearFormVer2(Me)
                 Call gs_ClearForm()
