@@ -279,9 +279,10 @@ Public Class Trx_AR_PioneerLoss
 
         ' The prompt appears only when the tab strip itself holds focus.
         If tabInfomation.Focused = True Then
-            If clsData.gf_CloseForm(mblnDirty) = MsgBoxResult.Yes Then
+            Dim closeResult As MsgBoxResult = clsData.gf_CloseForm(mblnDirty)
+            If closeResult = MsgBoxResult.Yes Then
                 Call tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf closeResult <> MsgBoxResult.Cancel Then
                 With pclsTrxARPioneerLoss
                     .gf_ClearFormVer2(Me)
                     Call gs_ClearForm()
@@ -296,6 +297,10 @@ Public Class Trx_AR_PioneerLoss
 
         Dim i As Integer
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
 
             With pclsTrxARPioneerLoss
