@@ -351,12 +351,13 @@ Public Class Trx_AR_ReinvestmentAllowance
         End If
 
         ' The prompt appears only when the tab control has focus, as when its header is clicked.
-        ' Any answer but Yes discards the entry and resets the form.
+        ' Cancel keeps the entry; any other answer but Yes discards it and resets the form.
         If tabInfomation.Focused Then
             '** Check if got modify before leaving the form
-            If clsData.gf_CloseForm(mblnDirty) = MsgBoxResult.Yes Then
+            Dim iResponse As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If iResponse = MsgBoxResult.Yes Then
                 Me.tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf iResponse <> MsgBoxResult.Cancel Then
 
                 pclsTrxARReinvestmentAllowance.gf_ClearFormVer2(Me)
                 gs_ClearForm()
@@ -374,6 +375,10 @@ Public Class Trx_AR_ReinvestmentAllowance
         Dim iCount As Integer
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
 
             blnFormLoad = True
 
