@@ -247,11 +247,12 @@ Public Class Trx_AR_ReinvestmentAllowance_Deduct
     Private Sub tabpDetails_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabpDetails.Leave
         If iClickTime = 1 Then Exit Sub
         ' Prompting happens only when the tab strip itself has focus. Yes saves and starts a new
-        ' entry; any other answer discards the detail.
+        ' entry; Cancel keeps the detail; any other answer discards it.
         If tabInfomation.Focused Then
-            If (clsData.gf_CloseForm(mblnDirty)) = DialogResult.Yes Then
+            Dim dlgResult As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgResult = DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> DialogResult.Cancel Then
                 With pclsTrxARReinvestmentAllowanceDeduct
                     .gf_ClearFormVer2(Me)
                     gs_ClearForm()
