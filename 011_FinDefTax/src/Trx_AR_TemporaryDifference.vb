@@ -298,9 +298,10 @@ Public Class Trx_AR_TemporaryDifference
         If iClickTime = 1 Then Exit Sub
         ' Runs only when focus moved to the tab control itself, meaning the user clicked a tab.
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = System.Windows.Forms.DialogResult.Yes Then
+            Dim dlgResult As System.Windows.Forms.DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgResult = System.Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> System.Windows.Forms.DialogResult.Cancel Then
                 With pclsTrxARTemporaryDifference
                     .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
                     gs_ClearForm()
@@ -313,6 +314,10 @@ Public Class Trx_AR_TemporaryDifference
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARTemporaryDifference
                 .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
