@@ -299,11 +299,12 @@ Partial Public Class Trx_AR_Transfer
         ' Only prompts when the tab strip itself has focus, meaning the user clicked another tab
         ' rather than focus moving inside the form.
         If tabInfomation.Focused = True Then
-            ' Yes saves through Save & New. Any other answer throws the edits away by resetting
-            ' the form.
-            If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            ' Yes saves through Save & New. Cancel keeps the edits. Any other answer throws them
+            ' away by resetting the form.
+            Dim dlgCloseResult As Windows.Forms.DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
                 Call tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgCloseResult <> Windows.Forms.DialogResult.Cancel Then
                 With pclsTrxARTransfer
                     .gf_ClearFormVer2(Me)
                     gs_ClearForm()
@@ -318,6 +319,10 @@ Partial Public Class Trx_AR_Transfer
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
 
             With pclsTrxARTransfer
                 .gf_ClearFormVer2(Me)
