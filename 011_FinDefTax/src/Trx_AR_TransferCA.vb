@@ -241,9 +241,10 @@ Public Class Trx_AR_TransferCA
         ' Leave fires on any focus change out of the tab. The save prompt runs only when focus has
         ' moved to the tab control itself.
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            Dim dlgResult As Windows.Forms.DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgResult = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
                 'Re-initialize the form
                 pclsTrxARTransferCA.gf_ClearFormVer2(Me)
                 gs_ClearForm()
@@ -258,6 +259,10 @@ Public Class Trx_AR_TransferCA
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARTransferCA
                 .gf_ClearFormVer2(Me)
