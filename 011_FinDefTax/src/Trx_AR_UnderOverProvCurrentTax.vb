@@ -228,9 +228,10 @@ Public Class Trx_AR_UnderOverProvCurrentTax
             ' The prompt is shown only when focus has moved to the tab strip, meaning the user
             ' clicked a tab.
             If tabInfomation.Focused = True Then
-                If gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+                Dim iChoice As Windows.Forms.DialogResult = gf_CloseForm(mblnDirty)
+                If iChoice = Windows.Forms.DialogResult.Yes Then
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
-                Else
+                ElseIf iChoice <> Windows.Forms.DialogResult.Cancel Then
                     blnFormLoad = True
                     With pclsTrxARUnderOverProvCurrentTax
                         .gf_ClearFormVer2(Me)
@@ -246,6 +247,10 @@ Public Class Trx_AR_UnderOverProvCurrentTax
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARUnderOverProvCurrentTax
                 .gf_ClearFormVer2(Me)
