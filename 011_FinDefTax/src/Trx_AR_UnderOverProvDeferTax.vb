@@ -243,11 +243,12 @@ Public Class Trx_AR_UnderOverProvDeferTax
         ' Acts only when focus went to the tab strip, which means the user clicked a tab header.
         If tabInfomation.Focused Then
 
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            Dim dlgResult As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgResult = DialogResult.Yes Then
 
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
 
-            Else
+            ElseIf dlgResult <> DialogResult.Cancel Then
 
                 blnFormLoad = True
 
@@ -270,6 +271,10 @@ Public Class Trx_AR_UnderOverProvDeferTax
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
 
             blnFormLoad = True
 
