@@ -334,11 +334,12 @@ Public Class Trx_AR_UtilisationCA
         If (iClickTime = 1) Then Exit Sub
 
         ' Only when the tab header has focus, meaning the user is switching tabs. Yes saves
-        ' through Save & New; otherwise the entry is discarded.
+        ' through Save & New; Cancel keeps the entry; otherwise it is discarded.
         If tabInfomation.Focused Then
-            If gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            Dim dlgResult As Windows.Forms.DialogResult = gf_CloseForm(mblnDirty)
+            If dlgResult = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
                 blnFormLoad = True
                 With pclsTrxARUtilisationCA
                     .gf_ClearFormVer2(Me)
@@ -356,6 +357,10 @@ Public Class Trx_AR_UtilisationCA
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty = clsData.Modified.Dirty Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
 
             blnFormLoad = True
             With pclsTrxARUtilisationCA
