@@ -313,6 +313,8 @@ Public Class Trx_AR_BusinessLoss
                 Case System.Windows.Forms.DialogResult.Yes
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
 
+                Case System.Windows.Forms.DialogResult.Cancel
+
                 Case Else
                     blnFormLoad = True
                     pclsTrxARBusinessLoss.gf_ClearFormVer2(Me)
