@@ -496,7 +496,7 @@ Public Class Trx_AR_CAEntry
                 'Save Code Here
 
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf intRtn <> Windows.Forms.DialogResult.Cancel Then
                 blnFormLoad = True
                 With pclsTrxARCAEntry
                     .gf_ClearFormVer2(Me)
