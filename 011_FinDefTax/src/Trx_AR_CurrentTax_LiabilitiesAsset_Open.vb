@@ -243,11 +243,12 @@ Public Class Trx_AR_CurrentTax_LiabilitiesAsset_Open
         ' Skipped while a close is in progress; the close path does its own prompting.
         If iClickTime <> 1 Then
             ' Only when the tab strip holds focus, meaning the user is switching tabs. Yes saves
-            ' through Save & New; any other answer discards the entries.
+            ' through Save & New; Cancel keeps the edits; any other answer discards the entries.
             If tabInfomation.Focused Then
-                If gf_CloseForm(mblnDirty) = vbYes Then
+                Dim dlgCloseResult As DialogResult = gf_CloseForm(mblnDirty)
+                If dlgCloseResult = vbYes Then
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
-                Else
+                ElseIf dlgCloseResult <> DialogResult.Cancel Then
                     blnFormLoad = True
                     With pclsTrxARCurrentTaxLiabilitiesAssetOpen
                         .gf_ClearFormVer2(Me)
