@@ -249,11 +249,12 @@ Public Class Trx_AR_DefferedTaxAssetsNotRecog
         ' Prompts only when the tab control itself has focus, i.e. the user clicked a tab header
         ' to leave the details page.
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
-                ' Yes saves through Save & New; any other answer discards the edits by
-                ' reinitialising the form.
+            Dim dlgCloseResult As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
+                ' Yes saves through Save & New; Cancel keeps the edits; any other answer discards
+                ' the edits by reinitialising the form.
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgCloseResult <> Windows.Forms.DialogResult.Cancel Then
                 With pclsTrxARDefferedTaxAssetsNotRecog
                     Call .gf_ClearFormVer2(Me)
                     Call .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboBizSource)
