@@ -374,12 +374,13 @@ Partial Public Class Trx_AR_Disposal
             Exit Sub
         End If
         ' Only when the tab control itself has focus, that is, when the user is switching tabs.
-        ' Yes saves and starts a new entry. Any other answer discards the changes and resets the
-        ' form.
+        ' Yes saves and starts a new entry. Cancel keeps the edits. Any other answer discards the
+        ' changes and resets the form.
         If Me.tabInfomation.Focused = True Then
-            If gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            Dim dlgCloseResult As DialogResult = gf_CloseForm(mblnDirty)
+            If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgCloseResult <> Windows.Forms.DialogResult.Cancel Then
                 blnFormLoad = True
                 pclsTrxARDisposal.gf_ClearFormVer2(Me)
                 gs_ClearForm()
