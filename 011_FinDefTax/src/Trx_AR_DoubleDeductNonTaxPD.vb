@@ -235,9 +235,10 @@ Public Class Trx_AR_DoubleDeductNonTaxPD
 
         ' Prompts only when focus has moved to the tab strip, meaning the user clicked a tab.
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = MsgBoxResult.Yes Then  'Yes = Save, else discard
+            Dim closeResult As MsgBoxResult = clsData.gf_CloseForm(mblnDirty)
+            If closeResult = MsgBoxResult.Yes Then  'Yes = Save, Cancel = keep the edits, else discard
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf closeResult <> MsgBoxResult.Cancel Then
                 pclsTrxARDoubleDeductNonTaxPD.gf_ClearFormVer2(Me)
                 gs_ClearForm()
                 pclsTrxARDoubleDeductNonTaxPD.gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod,
