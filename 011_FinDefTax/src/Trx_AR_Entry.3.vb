@@ -300,11 +300,12 @@ Partial Public Class Trx_AR_Entry
         ' The prompt is shown only when focus has moved to the tab header, meaning the user is
         ' switching tabs.
         If tabInfomation.Focused Then
-            ' Yes saves and starts a new entry. Any other answer drops the edits and resets the
-            ' form.
-            If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            ' Yes saves and starts a new entry. Cancel keeps the edits. Any other answer drops the
+            ' edits and resets the form.
+            Dim dlgCloseResult As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgCloseResult = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgCloseResult <> Windows.Forms.DialogResult.Cancel Then
                 blnFormLoad = True
                 With pclsTrxAREntry
                     .gf_ClearFormVer2(Me)
