@@ -295,9 +295,10 @@ Partial Public Class Trx_AR_EquityComponent
         If iClickTime = 1 Then Exit Sub
         ' Only prompts when focus has moved to the tab strip, meaning the user picked another tab.
         If tabInfomation.Focused Then
-            If gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            Dim dlgResult As DialogResult = gf_CloseForm(mblnDirty)
+            If dlgResult = DialogResult.Yes Then
                 Call tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> DialogResult.Cancel Then
                 blnFormLoad = True
 
                 With pclsTrxAREquityComponent

@@ -6,6 +6,10 @@ Partial Public Class Trx_AR_EquityComponent
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             ' While this flag is True, DataTextChanged ignores the clearing and reloading, so a
             ' reset form is not marked dirty.
             blnFormLoad = True
