@@ -271,10 +271,11 @@ Public Class Trx_AR_ExemPioneerIn
         ' This prompts only when focus moved to the tab control itself, that is, when a tab header
         ' was clicked.
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = vbYes Then
+            Dim lAnswer As MsgBoxResult = clsData.gf_CloseForm(mblnDirty)
+            If lAnswer = vbYes Then
                 'save data
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf lAnswer <> vbCancel Then
                 'cancel the data changes
                 'Step 1 - Clear the user controls
                 With pclsTrxARExemPioneerIn
@@ -293,6 +294,10 @@ Public Class Trx_AR_ExemPioneerIn
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         Dim ctr As Integer
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             'Step 1 - Clear the user controls
             With pclsTrxARExemPioneerIn
