@@ -146,11 +146,12 @@ Partial Public Class Trx_AR_FLEntry
         If iClickTime = 1 Then Exit Sub
         ' Only acts when the tab strip itself has focus, that is, when the user clicked a tab.
         If tabInfomation.Focused = True Then
-            ' Yes saves and starts a new entry. Any other answer discards the edits by clearing
-            ' and reinitialising the form.
-            If gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            ' Yes saves and starts a new entry. Cancel keeps the edits. Any other answer discards
+            ' the edits by clearing and reinitialising the form.
+            Dim dlgResult As Windows.Forms.DialogResult = gf_CloseForm(mblnDirty)
+            If dlgResult = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
                 blnFormLoad = True
 
                 With pclsTrxARFLEntry
@@ -171,6 +172,10 @@ Partial Public Class Trx_AR_FLEntry
         Dim liCount As Integer
         Dim liMaxcolumn As Integer
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARFLEntry
                 .gf_ClearFormVer2(Me)
