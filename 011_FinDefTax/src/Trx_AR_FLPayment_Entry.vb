@@ -403,6 +403,7 @@ Public Class Trx_AR_FLPayment_Entry
             Select Case gf_CloseForm(mblnDirty)
                 Case Windows.Forms.DialogResult.Yes
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
+                Case Windows.Forms.DialogResult.Cancel
                 Case Else
                     blnFormLoad = True
                     With pclsTrxARFLPaymentEntry
@@ -418,6 +419,10 @@ Public Class Trx_AR_FLPayment_Entry
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARFLPaymentEntry
                 .gf_ClearFormVer2(Me)
