@@ -210,9 +210,10 @@ Public Class Trx_AR_GroupRelief
         If iClickTime = 1 Then Exit Sub
         ' Prompts only when focus went to the tab strip itself, not on other focus moves.
         If tabInfomation.Focused Then
-            If gf_CloseForm(mblnDirty) = MsgBoxResult.Yes Then
+            Dim dlgResult As MsgBoxResult = gf_CloseForm(mblnDirty)
+            If dlgResult = MsgBoxResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> MsgBoxResult.Cancel Then
                 blnFormLoad = True
                 With pclsTrxARGroupRelief
                     .gf_ClearFormVer2(Me)
@@ -228,6 +229,10 @@ Public Class Trx_AR_GroupRelief
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARGroupRelief
                 .gf_ClearFormVer2(Me)
