@@ -440,12 +440,13 @@ Public Class Trx_AR_HirePurchase
         If iClickTime = 1 Then
             Exit Sub
         End If
-        ' Prompts only when the tab strip itself has focus. Yes saves through Save and New; any
-        ' other answer discards the entry and resets the form.
+        ' Prompts only when the tab strip itself has focus. Yes saves through Save and New; Cancel
+        ' keeps the edits; any other answer discards the entry and resets the form.
         If tabInfomation.Focused Then
             Select Case gf_CloseForm(mblnDirty)
                 Case MsgBoxResult.Yes
                     tlbBsForm_ToolBarbtnSaveNNew_Click()
+                Case MsgBoxResult.Cancel
                 Case Else
                     blnFormLoad = True
                     pclsTrxARHirePurchase.gf_ClearFormVer2(Me)
@@ -460,6 +461,10 @@ Public Class Trx_AR_HirePurchase
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         Dim intCol As Integer
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             pclsTrxARHirePurchase.gf_ClearFormVer2(Me)
             gs_ClearForm()
