@@ -248,9 +248,10 @@ Public Class Trx_AR_IndustrialAdjAllowance_Deduct
         End If
 
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
+            Dim dlgResult As Windows.Forms.DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgResult = Windows.Forms.DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> Windows.Forms.DialogResult.Cancel Then
                 With pclsTrxARIndustrialAdjAllowanceDeduct
                     .gf_ClearFormVer2(Me)
                     gs_ClearForm()
