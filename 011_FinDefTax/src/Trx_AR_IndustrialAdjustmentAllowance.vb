@@ -301,9 +301,10 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
     Private Sub tabpDetails_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabpDetails.Leave
         If iClickTime = 1 Then Exit Sub
         If tabInfomation.Focused Then
-            If clsData.gf_CloseForm(mblnDirty) = DialogResult.Yes Then
+            Dim dlgResult As DialogResult = clsData.gf_CloseForm(mblnDirty)
+            If dlgResult = DialogResult.Yes Then
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
-            Else
+            ElseIf dlgResult <> DialogResult.Cancel Then
                 With pclsTrxARIndustrialAdjustmentAllowance
                     .gf_ClearFormVer2(Me)
                     gs_ClearForm()
@@ -316,6 +317,10 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
 
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         If tabInfomation.SelectedIndex = 0 Then
+            If mblnDirty <> clsData.Modified.Clean Then
+                tabInfomation.SelectTab("tabpDetails")
+                Exit Sub
+            End If
             blnFormLoad = True
             With pclsTrxARIndustrialAdjustmentAllowance
                 .gf_ClearFormVer2(Me)
