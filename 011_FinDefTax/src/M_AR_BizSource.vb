@@ -266,20 +266,6 @@ Public Class M_AR_BizSource
         End With
     End Sub
 
-    Private Function EscapeLikeValue(ByVal sValue As String) As String
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In sValue
-            If c = "["c OrElse c = "]"c OrElse c = "*"c OrElse c = "%"c Then
-                sb.Append("[").Append(c).Append("]")
-            ElseIf c = "'"c Then
-                sb.Append("''")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString()
-    End Function
-
 #End Region
 
 #Region "Tab"
@@ -306,7 +292,7 @@ Public Class M_AR_BizSource
                 If dtTable.Columns(i).DataType.Equals(GetType(String)) Then
                     ' Single quotes are doubled for the filter expression: O'Brien becomes
                     ' O''Brien.
-                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & EscapeLikeValue(lFilter) & "%'"
+                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
                 End If
                 ' The loop stops at the first column with a positive MaxLength whose filter leaves
                 ' rows. If no column qualifies, the last filter applied stays in place.

@@ -246,20 +246,6 @@ Public Class M_AR_Location
     Private Sub RetrieveFormData()
         pclsMARLocation.gf_RetrieveRecord(sFinCode, txtMainCategoryCode, txtDescription)
     End Sub
-    Private Function EscapeLikeValue(ByVal sValue As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In sValue
-            Select Case c
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
         With pclsMARLocation
             ' Index 0 is the summary tab: the details are discarded, the grid is reloaded and the
@@ -287,7 +273,7 @@ Public Class M_AR_Location
                     If dtTable.Columns(i).DataType.Equals(GetType(System.String)) Then
                         ' Single quotes are doubled for the DataView expression, so a filter of
                         ' O'Brien becomes Like '%O''Brien%'.
-                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like " & "'%" & EscapeLikeValue(lFilter) & "%'"
+                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like " & "'%" & lFilter.Replace("'", "''") & "%'"
                     End If
                     If dtTable.Columns(i).MaxLength > 0 Then
                         If dtTable.DefaultView.Count > 0 Then

@@ -256,20 +256,6 @@ Public Class M_AR_MainCategory
             .gf_RetrieveRecord(sFinMainCategoryCode, txtMainCategoryCode, txtDescription, cboType)
         End With
     End Sub
-    Private Function EscapeLikeValue(ByVal sValue As String) As String
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In sValue
-            Select Case c
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
     Private Sub TabInfomation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabInfomation.Click
 
         Dim iCounter As Integer
@@ -295,7 +281,7 @@ Public Class M_AR_MainCategory
             For iCounter = 1 To dtTable.Columns.Count - 2
                 If dtTable.Columns(iCounter).DataType.Equals(GetType(System.String)) Then
                     ' Quotes are doubled for the RowFilter literal, so O'Neil becomes 'O''Neil'.
-                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(iCounter).ColumnName & " Like '%" & EscapeLikeValue(lFilter) & "%'"
+                    dtTable.DefaultView.RowFilter = "" & dtTable.Columns(iCounter).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
                 End If
                 If dtTable.Columns(iCounter).MaxLength > 0 Then
                     If dtTable.DefaultView.Count > 0 Then

@@ -45,7 +45,7 @@ Partial Public Class Trx_AR_EquityComponent
                     If dtTable.Columns(i).DataType.Equals(GetType(System.String)) Then
                         ' Single quotes are doubled so the text stays a valid DataView literal,
                         ' e.g. A'B becomes 'A''B'.
-                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & EscapeLikeValue(lFilter) & "%'"
+                        dtTable.DefaultView.RowFilter = "" & dtTable.Columns(i).ColumnName & " Like '%" & lFilter.Replace("'", "''") & "%'"
                     End If
 
                     If dtTable.Columns(i).MaxLength > 0 Then
@@ -327,18 +327,4 @@ Partial Public Class Trx_AR_EquityComponent
             ps_ComputeTotal()
         End If
     End Sub
-
-    Private Function EscapeLikeValue(ByVal value As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In value
-            If c = "["c OrElse c = "]"c OrElse c = "*"c OrElse c = "%"c Then
-                sb.Append("[").Append(c).Append("]")
-            ElseIf c = "'"c Then
-                sb.Append("''")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString()
-    End Function
 End Class

@@ -347,7 +347,7 @@ Partial Public Class Trx_AR_Transfer
             ' column with MaxLength > 0 whose filtered view still has rows.
             For i As Integer = 1 To Me.dtTable.Columns.Count - 2
                 If dtTable.Columns(i).DataType.Equals(GetType(String)) Then
-                    Me.dtTable.DefaultView.RowFilter = ("" & Me.dtTable.Columns(i).ColumnName & " Like '%" & gf_EscapeLikeValue(lFilter) & "%'")
+                    Me.dtTable.DefaultView.RowFilter = ("" & Me.dtTable.Columns(i).ColumnName & " Like '%" & lFilter & "%'")
                 End If
 
                 If Me.dtTable.Columns(i).MaxLength > 0 Then
@@ -371,21 +371,6 @@ Partial Public Class Trx_AR_Transfer
             lFilter = Me.dgvSummary.lblFilter.Text
         End If
     End Sub
-
-    Private Function gf_EscapeLikeValue(ByVal sValue As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In sValue
-            Select Case c
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
 
     Private Sub tlbBsForm_ToolBarbtnSaveNClose_Click() Handles tlbBsForm.ToolBarbtnSaveNClose_Click
         With pclsTrxARTransfer
