@@ -94,6 +94,7 @@ Partial Public Class Trx_BalancingAllowanceCharges
                 ' recursing.
                 If gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
                     Call ToolBar_Click(SaveToolStripButton, e)
+                    If mblnDirty <> Modified.Clean Then Exit Sub
                     mblnDirty = Modified.Clean
                     Call ToolBar_Click(CloseToolStripButton, e)
                 End If
@@ -138,9 +139,9 @@ Partial Public Class Trx_BalancingAllowanceCharges
                     Case "cmbCatOfAsset"
                         If cmbCatOfAsset.Items.Count < 0 Then Exit Select
                         pclsBalancingAllowanceCharges.gf_LoadFinanceLeaseDesc(Me)
-                        txtItemDesc.Text = cmbItemDesc.SelectedText
+                        txtItemDesc.Text = cmbItemDesc.Text
                     Case "cmbItemDesc"
-                        txtItemDesc.Text = cmbItemDesc.SelectedText
+                        txtItemDesc.Text = cmbItemDesc.Text
                 End Select
             End If
             If sender.Equals(cmbPeriod) Or sender.Equals(cmbCatOfAsset) Or sender.Equals(cmbItemDesc) Then
@@ -315,6 +316,7 @@ Partial Public Class Trx_BalancingAllowanceCharges
                 ' The new description is set after reinitialising, so the reload does not
                 ' overwrite it.
                 cmbItemDesc.Text = frmDesc.NewDesc
+                frmDesc.Dispose()
 
             End If
         End With

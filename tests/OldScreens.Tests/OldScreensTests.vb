@@ -198,6 +198,38 @@ Public Class OldScreensTests
     End Sub
 
     <Fact>
+    Public Sub Disposal_ClosedWithYesButNotValid_StaysOpenWithItsEntry()
+        Using scr As New Screen(New FinDefTax.Trx_BalancingAllowanceCharges)
+            scr.Run(Sub() CType(scr.Control("tabBalanceAllowanceCharges"), TabControl).SelectedIndex = 1)
+            scr.Run(Sub() CType(scr.Control("cmbCatOfAsset"), ComboBox).SelectedIndex = 0)
+            scr.Run(Sub() CType(scr.Control("cmbPeriod"), ComboBox).SelectedValue = "3")
+            scr.Type("cmbItemDesc", "Lathe")
+            ' More depreciation than cost: the save refuses it.
+            scr.Type("txtQualiCost", "1000")
+            scr.Type("txtQualiAccDepreciation", "1500")
+            ' Close clicked (held pressed while its click runs, as the mouse holds it), Yes to "Save the changes?".
+            Dim tsbClose As ToolStripItem = CType(scr.Control("tsBalAllChanges"), ToolStrip).Items("CloseToolStripButton")
+            GetType(ToolStripItem).GetField("is_pressed", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(tsbClose, True)
+            Dim tmrYes As New Timer With {.Interval = 100}
+            AddHandler tmrYes.Tick, Sub()
+                                        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+                                            If frmOpen IsNot scr.Form AndAlso frmOpen.Modal Then
+                                                frmOpen.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+                                            End If
+                                        Next
+                                    End Sub
+            tmrYes.Start()
+            tsbClose.PerformClick()
+            Application.DoEvents()
+            tmrYes.Dispose()
+
+            Assert.False(scr.Form.IsDisposed)
+            Assert.Equal(1500D, scr.Amount("txtQualiAccDepreciation"))
+        End Using
+        Assert.Equal(0, dbOld.Query("SELECT TrxID FROM Trx_BalanceAllowanceCharges_Details").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub Disposal_EditedThenDeleted_TheDatabaseAgrees()
         Using scr As New Screen(New FinDefTax.Trx_BalancingAllowanceCharges)
             SaveLathe(scr, "900")
