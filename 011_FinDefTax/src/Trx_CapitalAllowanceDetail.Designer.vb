@@ -147,7 +147,7 @@ Partial Class Trx_CapitalAllowanceDetail
         Me.pnlHeader.Controls.Add(Me.lblYearOfPurchase)
         Me.pnlHeader.Location = New System.Drawing.Point(3, 6)
         Me.pnlHeader.Name = "pnlHeader"
-        Me.pnlHeader.Size = New System.Drawing.Size(615, 158)
+        Me.pnlHeader.Size = New System.Drawing.Size(615, 182)
         Me.pnlHeader.TabIndex = 6
         '
         'chkUseFormula
