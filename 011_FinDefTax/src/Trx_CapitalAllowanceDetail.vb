@@ -230,11 +230,12 @@ Public Class Trx_CapitalAllowanceDetail
 
             Case "CloseToolStripButton"
                 If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
-                    ' The form is marked clean before the recursive close, so the second pass does
-                    ' not offer to save again.
+                    ' A successful save marks the form clean, so the form closes only then, and the
+                    ' second pass does not offer to save again.
                     ToolBar_Click(SaveToolStripButton, e) 'Save Datatable
-                    mblnDirty = clsData.Modified.Clean
-                    ToolBar_Click(CloseToolStripButton, e) 'Close Form
+                    If mblnDirty = clsData.Modified.Clean Then
+                        ToolBar_Click(CloseToolStripButton, e) 'Close Form
+                    End If
                 End If
         End Select
 
@@ -581,6 +582,7 @@ Public Class Trx_CapitalAllowanceDetail
                 cmbDescription.Text = objHeaderDesc.NewDesc
                 cmbHeader.Text = sDesc
             End If
+            objHeaderDesc.Dispose()
         End If
     End Sub
 
