@@ -126,12 +126,13 @@ Public Class Trx_GroupRelief
                 End With
 
             Case "CloseToolStripButton"
-                ' After saving, the flag is set to Clean before re-entering the Close case, so the
-                ' repeated gf_CloseForm call receives Clean.
+                ' A successful save sets the flag to Clean, and only then is the Close case
+                ' re-entered, so the repeated gf_CloseForm call receives Clean.
                 If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
                     ToolBar_Click(SaveToolStripButton, e)
-                    mblnDirty = clsData.Modified.Clean
-                    ToolBar_Click(CloseToolStripButton, e)
+                    If mblnDirty = clsData.Modified.Clean Then
+                        ToolBar_Click(CloseToolStripButton, e)
+                    End If
                 End If
         End Select
     End Sub
