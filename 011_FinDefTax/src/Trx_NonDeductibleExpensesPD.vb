@@ -128,11 +128,12 @@ Public Class Trx_NonDeductibleExpensesPD
 
             Case "CloseToolStripButton"
                 If clsData.gf_CloseForm(Me, mblnDirty) = Windows.Forms.DialogResult.Yes Then
-                    ' mblnDirty is set Clean before the recursive close, so the second pass sees
-                    ' no pending changes.
+                    ' A successful save sets mblnDirty Clean before the recursive close, so the
+                    ' second pass sees no pending changes.
                     ToolBar_Click(SaveToolStripButton, e)
-                    mblnDirty = clsData.Modified.Clean
-                    ToolBar_Click(CloseToolStripButton, e)
+                    If mblnDirty = clsData.Modified.Clean Then
+                        ToolBar_Click(CloseToolStripButton, e)
+                    End If
                 End If
         End Select
     End Sub
@@ -161,8 +162,9 @@ Public Class Trx_NonDeductibleExpensesPD
             If clsData.gf_CloseForm(mblnDirty) = Windows.Forms.DialogResult.Yes Then
                 ToolBar_Click(SaveToolStripButton, e)
 
+            Else
+                mblnDirty = clsData.Modified.Dirty
             End If
-            mblnDirty = clsData.Modified.Dirty
         End If
     End Sub
 #End Region
