@@ -40,6 +40,7 @@ Public Class bsForm
             Next
         Else
             If Me.dgvSummary.lblFilter.Text = ".........." Then
+                lFilter = ""
                 Exit Sub
             End If
             ' Captured on leaving the Summary tab so that returning re-applies it.
