@@ -1,5 +1,5 @@
 ''' <summary>
-''' Shared setup and required-field checks for receivables lookups, all filtered to gCompanyID. The
+''' Shared setup and required-field checks for receivables lookups, all filtered to gCompanyID. Some
 ''' setup subs swallow exceptions without a message, so a failure can leave a lookup partly
 ''' configured.
 ''' </summary>
@@ -43,7 +43,7 @@ Public Class clsARExtended
                 lblPeriod.Visible = True
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Sub
 
@@ -154,7 +154,7 @@ Public Class clsARExtended
                 ds = Nothing
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Sub
 
