@@ -649,7 +649,7 @@ Public Class clsBalancingAllowanceCharges
                 If bRestrict = True Then
                     ' Example: carry-forward 50,000 and threshold 45,000. A cost of 10,000 leaves
                     ' 40,000 and passes, while a cost of 2,000 leaves 48,000 and fails.
-                    If dCFAmount - CDbl(inForm.txtQualiCost.Text) > dThreshold Then
+                    If dCFAmount - clsExtended.IsDBNumberNull(inForm.txtQualiCost.Text) > dThreshold Then
                         mdiMain.ErrorProvider.SetError(inForm.txtQualiCost, clsError.resourcesError.GetString("RestrictDisposalToThreshold"))
                         gf_ThresholdValidate = False
                     End If
@@ -658,13 +658,14 @@ Public Class clsBalancingAllowanceCharges
                 If bRestrict = True Then
                     ' On delete the cost goes back into the pool. Example: carry-forward 40,000
                     ' plus cost 10,000 is 50,000, which exceeds a 45,000 threshold.
-                    If dCFAmount + CDbl(inForm.txtQualiCost.Text) > dThreshold Then
+                    If dCFAmount + clsExtended.IsDBNumberNull(inForm.txtQualiCost.Text) > dThreshold Then
                         gf_ThresholdValidate = False
                     End If
                 End If
             End If
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            gf_ThresholdValidate = False
         End Try
 
     End Function
@@ -692,7 +693,7 @@ Public Class clsBalancingAllowanceCharges
             SQLParam_TrxID = New SqlParameter("@TrxID", SqlDbType.Int)
             SQLParam_CompanyID = New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
             SQLParam_SubCat = New SqlParameter("@SubCategoryID", SqlDbType.NVarChar, 20)
-            sOldValues = gf_RetrieveRecord(inform.cmbCatOfAsset.SelectedValue, sFPeriod)
+            sOldValues = gf_RetrieveRecord(TransID.ToString(), sFPeriod)
             'code end: bug bal-044
 
             'insert log file for audit trail
@@ -813,7 +814,7 @@ Public Class clsBalancingAllowanceCharges
             'insert log file for audit trail
             With inForm
                 bTrail = clsExtended.gf_AuditTrialInsert(.Name, "", "", "", "", "", "", .cmbCatOfAsset.Text, "", "", _
-                                            SQLParamatars_DFiscalYear.Value, SQLParamatars_DFiscalMonth.Value, sNewValues, _
+                                            gCurrentYear, .cmbPeriod.SelectedValue, sNewValues, _
                                             sTransType, False)
                 If bTrail = False Then
                     gf_SaveRecord = False
@@ -1133,7 +1134,7 @@ Public Class clsBalancingAllowanceCharges
                         "      A.CompanyID='" & gCompanyID & "' AND " & _
                         "C.CompanyID='" & gCompanyID & "' AND " & _
                         "      B.SubCategoryId='" & SqlLiteral(inForm.cmbCatOfAsset.SelectedValue) & "' " & _
-                        "UNION ALL " & _
+                        "UNION " & _
                         "SELECT DISTINCT B.Description " & _
                         "FROM M_SubCategory A WITH (NOLOCK) " & _
                         "INNER JOIN Trx_BalanceAllowanceCharges_Main B WITH (NOLOCK) ON " & _

@@ -258,6 +258,17 @@ Public Class OldScreensTests
     End Sub
 
     <Fact>
+    Public Sub Disposal_Saved_TheAuditTrailHasItsYearAndPeriod()
+        Using scr As New Screen(New FinDefTax.Trx_BalancingAllowanceCharges)
+            SaveLathe(scr, "900")
+            Assert.Empty(scr.Messages)
+        End Using
+        Dim dtAudit As DataTable = dbOld.Query("SELECT FinancialYear, FinancialPeriod FROM Sys_Audit_Trial WHERE FormName = 'Trx_BalancingAllowanceCharges' AND FormAction = 'Insert'")
+        Dim rowAudit As DataRow = Assert.Single(dtAudit.Rows.Cast(Of DataRow))
+        Assert.Equal({"2026", "3"}, {rowAudit("FinancialYear").ToString, rowAudit("FinancialPeriod").ToString})
+    End Sub
+
+    <Fact>
     Public Sub QualifyingAndNon_DepreciationAtTheSubCategoryPercentage_SpreadOverThePeriods()
         Using scr As New Screen(New FinDefTax.M_QualifyingAndNon)
             scr.Run(Sub() CType(scr.Control("tabQualifyingAndNon"), TabControl).SelectedIndex = 1)
