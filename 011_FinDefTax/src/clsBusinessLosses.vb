@@ -107,6 +107,7 @@ Public Class clsBusinessLosses
             pFiscalMonth.Value = sPeriod
             pCode.Value = "BUSSINESSFORFEITED"
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, pCompanyID, pFiscalYear, pFiscalMonth, pCode)
+            gf_DeleteRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -141,7 +142,7 @@ Public Class clsBusinessLosses
                 sAction = "Update"
             Else
                 sSPName = "Finproc_Trx_GeneralValueInsert"
-                pFiscalYear.Value = gCurrentYear
+                pFiscalYear.Value = sYear
                 sAction = "Insert"
             End If
 
@@ -168,7 +169,7 @@ Public Class clsBusinessLosses
                 pFiscalYear.Value = sYear
             Else
                 sSPName = "Finproc_Trx_GeneralValueInsert"
-                pFiscalYear.Value = gCurrentYear
+                pFiscalYear.Value = sYear
             End If
 
             pCompanyID.Value = gCompanyID
@@ -177,6 +178,7 @@ Public Class clsBusinessLosses
             pDescription.Value = "Business forfeited"
             pAmount.Value = clsExtended.IsDBNumberNull(inForm.txtForfeithed.Text)
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, pCompanyID, pFiscalYear, pFiscalMonth, pCode, pDescription, pAmount, Nothing)
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
