@@ -98,6 +98,7 @@ Public Class clsCapitalAllowance
             Else
 
                 clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoreProcedureName, param1, param2, param3)
+                Return True
 
             End If
         Catch ex As Exception
@@ -173,6 +174,7 @@ Public Class clsCapitalAllowance
                 ' The output parameter is passed only on insert, where the procedure returns the
                 ' new class ID through it.
                 clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoreName, param1, param2, param3, param4, param5, param6, IIf(sClassID = "", param7, Nothing))
+                Return True
             End If
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
