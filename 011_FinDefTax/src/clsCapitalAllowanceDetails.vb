@@ -271,6 +271,7 @@ Public Class clsCapitalAllowanceDetails
 
             sSQL = "Finproc_Trx_CapitalAllowance_MainDelete"
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSQL, paraTrxID)
+            gf_DeleteRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -432,6 +433,7 @@ Public Class clsCapitalAllowanceDetails
                                             sSQL, paraCompanyID, paraYear, paraMonth, paraSubCategoryID, _
                                             paraTrxID, paraItemNo, paraDataType, paraHisAdju, paraAdditions, paraDisposal, Nothing)
             Next
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -572,7 +574,7 @@ Public Class clsCapitalAllowanceDetails
             Dim sDesc As String
             Dim objDS As DataSet
 
-            sDesc = inform.cmbDescription.SelectedValue
+            sDesc = inform.cmbDescription.Text
             'sql injection fix
             sDesc = sDesc.Replace("'", "''")
             sSQL = "SELECT Distinct(ClassID) FROM Trx_CapitalAllowance_Detail WITH (NOLOCK) " & _
