@@ -152,15 +152,14 @@ Public Class clsCurrentTaxLiabilities
             dsOption = clsConnection.gf_ExecuteDataset("Select Amount From Trx_GeneralValue Where CompanyID ='" & Replace(gCompanyID, "'", "''") & "'" _
             & " AND FiscalYear = '" & Replace(sYear, "'", "''") & "' AND CAST(FiscalMonth as int) = '" & Replace(inForm.cmbPeriod.SelectedValue, "'", "''") & "' AND Code = 'TAXLIABILITIES'")
 
-            ' The existence check and the update use sYear, but an insert always writes under
-            ' gCurrentYear.
+            ' The existence check, the update and the insert all use sYear.
             If dsOption.Tables(0).Rows.Count > 0 Then
                 sSPName = "Finproc_Trx_GeneralValueUpdate"
                 prmYear.Value = sYear
                 sStatus = "Update"
             Else
                 sSPName = "Finproc_Trx_GeneralValueInsert"
-                prmYear.Value = gCurrentYear
+                prmYear.Value = sYear
                 sStatus = "Insert"
             End If
 
