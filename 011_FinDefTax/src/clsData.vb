@@ -440,7 +440,7 @@ Public MustInherit Class clsData
                             txtbx.MaxLength = inDataset.Tables(0).Columns.Item(txtbx.Tag).MaxLength
                         End If
                     Else
-                        gf_SetMaxlength(inCtrl, inDataset)
+                        gf_SetMaxlengthVer2(inCtrl, inDataset)
 
                     End If
 
@@ -475,7 +475,7 @@ Public MustInherit Class clsData
 
                             Case Else
                                 If inCtrl.Controls.Count > 0 Then
-                                    gf_SetMaxlength(inCtrl, inDataset)
+                                    gf_SetMaxlengthVer2(inCtrl, inDataset)
                                 End If
 
                         End Select
@@ -951,6 +951,7 @@ Public MustInherit Class clsData
             If Not (frm.Text = "Generate Template (Capital Allowance)" Or frm.Text = "Generate Template (Qualifying and Non Qualifying)") Then
                 mdiMain.FinDeferHelp.SetHelpKeyword(mdiMain, (frm.Text).TrimEnd(" "))
             End If
+            If Count <> "" Then frm.Dispose()
         Catch ex As Exception
             ' Any failure, including an unknown frmName, is shown as the full exception text.
             MessageBox.Show(ex.ToString)
