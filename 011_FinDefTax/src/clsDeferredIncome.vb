@@ -249,6 +249,8 @@ Public Class clsDeferredIncome
             End Try
         Else
             detailAction = "Insert"
+            FinancialCode.Value = inForm.cmbFinancialYear.SelectedValue
+            FinancialMonth.Value = inForm.cmbPeriod.SelectedValue
         End If
 
         spName = "Finproc_Trx_DeferredIncomeTDInsert"
@@ -263,7 +265,7 @@ Public Class clsDeferredIncome
             Return False
         Else
             FinancialYear.Value = gCompanyID
-            FinancialCode.Value = gCurrentYear
+            FinancialCode.Value = inForm.cmbFinancialYear.SelectedValue
             FinancialMonth.Value = inForm.cmbPeriod.SelectedValue
             HistoryAdjust.Value = IsDBNumberNull(inForm.txtHistoricalAdj.Text)
             ClosingBal.Value = IsDBNumberNull(inForm.txtClosing.Text)
@@ -275,6 +277,7 @@ Public Class clsDeferredIncome
                     HistoryAdjust, _
                     ClosingBal, _
                     Nothing)
+            gf_SaveRecord = True
 
 
         End If
@@ -311,6 +314,7 @@ Public Class clsDeferredIncome
                 Return False
             End If
             Call gf_ExecuteStoredProcedure(CommandType.StoredProcedure, spName, CompanyId, FinancialYear, FinancialMonth, FinancialCode)
+            gf_DeleteRecord = True
         Catch myException As Exception
             gclsError.gf_ErrorHandler(myException, True)
         End Try
