@@ -143,6 +143,7 @@ Public Class clsDefferedTaxAssets
         End If
 
         gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, sprmCompanyID, sprmYear, sprmMonth, sprmHistoricalAdjustment, sprmCurrentAmount)
+        Return True
 
     End Function
 
@@ -165,6 +166,7 @@ Public Class clsDefferedTaxAssets
         End If
 
         gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, sprmCompanyID, sprmYear, sprmMonth)
+        Return True
     End Function
 
     Public Overloads Function gf_Validate(ByRef inForm As Object) As Boolean
