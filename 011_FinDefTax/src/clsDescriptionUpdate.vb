@@ -29,6 +29,7 @@ Public Class clsDescriptionUpdate
             inform.txtOrgDesc.Enabled = False
             inform.NewToolStripButton.Visible = False
             inform.DeleteToolStripButton.Visible = False
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -80,6 +81,7 @@ Public Class clsDescriptionUpdate
                     gf_ExecuteDataset(sSQLUpdate)
             End Select
             NewDesc = inform.txtNewDesc.Text
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler("InvalidName", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, True)
         End Try
