@@ -632,8 +632,8 @@ Public Class clsEquityComponent
             SparYear = New SqlParameter("@sYear", SqlDbType.NVarChar, 20)
             SparPeriod = New SqlParameter("@sPeriod", SqlDbType.NVarChar, 20)
             SparCompanyID = New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
-            SparFromItemDesc = New SqlParameter("@sFromItemDesc", SqlDbType.NVarChar, 20)
-            SparToItemDesc = New SqlParameter("@sToItemDesc", SqlDbType.NVarChar, 20)
+            SparFromItemDesc = New SqlParameter("@sFromItemDesc", SqlDbType.NVarChar, 100)
+            SparToItemDesc = New SqlParameter("@sToItemDesc", SqlDbType.NVarChar, 100)
 
             SparReturnResult = New SqlParameter("@bReturnResult", SqlDbType.Bit)
 
@@ -826,6 +826,9 @@ Public Class clsEquityComponent
             Else
                 .lblHistoricalAdj.Visible = True
                 .txtHACarryingAmount.Visible = True
+                .txtHATaxBase.Visible = True
+                .txtHATempDiff.Visible = True
+                .txtHATaxRateDiff.Visible = True
                 .txtHATaxRate.Visible = True
                 .txtHALiabilities.Visible = True
                 .lblHAPercent.Visible = True
