@@ -242,6 +242,8 @@ Public Class clsExpendituresUnrealisedGain
 
         Else
             sUserFullName = "Insert"
+            prmFiscalYear.Value = inForm.cmbFinancialYear.SelectedValue
+            prmFiscalMonth.Value = inForm.cmbPeriod.SelectedValue
         End If
 
 
@@ -263,6 +265,7 @@ Public Class clsExpendituresUnrealisedGain
 
         clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoredProcedure,
             New SqlParameter() {prmCID, prmFiscalYear, prmFiscalMonth, prmAccCode, prmHistoricalAdj, prmClosingBal, Nothing})
+        gf_SaveRecord = True
 
     End Function
     Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
@@ -293,6 +296,7 @@ Public Class clsExpendituresUnrealisedGain
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoredProcedure, New SqlParameter() _
             {prmCID, prmFiscalYear, prmFiscalMonth, prmAccCode})
+            gf_DeleteRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
