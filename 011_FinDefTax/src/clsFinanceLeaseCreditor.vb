@@ -241,12 +241,12 @@ Public Class clsFinanceLeaseCreditor
             sp_Parameter_ReturnResult.Direction = ParameterDirection.Output
 
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcedure_Name, sp_Parameter_CompanyID, sp_Parameter_FiscalYear, sp_Parameter_FiscalPeriod, sp_Parameter_SubCategoryID, sp_Parameter_ItemDescription, sp_Parameter_ReturnResult)
-            ' A True output bit marks failure. The function then returns False, but execution
-            ' continues, so the audit entry below is still written.
+            ' A True output bit marks failure. The function then returns False without writing
+            ' the audit entry below.
             If sp_Parameter_ReturnResult.Value = True Then
                 gclsError.gf_ErrorHandler("FinanceLeaseDeteleFailed", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 gf_DeleteRecord = False
-
+                Exit Function
             End If
             ' A delete audit entry has an empty new-record text. If the audit insert fails, the
             ' function returns False.
@@ -365,6 +365,7 @@ Public Class clsFinanceLeaseCreditor
                                           , sp_Parameter_SubCategoryID, sp_Parameter_DataType, sp_Parameter_CodeType, sp_Parameter_HistoricalAdjustment, sp_Parameter_Addition, sp_Parameter_Repayment _
                                           , sp_Parameter_Settlement)
             Next
+            gf_SaveRecord = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex)
         End Try
