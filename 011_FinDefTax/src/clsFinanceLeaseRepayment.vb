@@ -392,6 +392,7 @@ Public Class clsFinanceLeaseRepayment
             ' This runs after the detail rows are rewritten so the creditor movement sees the new
             ' amounts.
             UpdateFinanceLeaseCreditor(inForm)
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -687,7 +688,7 @@ Public Class clsFinanceLeaseRepayment
         Dim srSqlCompanyID As New SqlClient.SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
         Dim srSqlFiscalYear As New SqlClient.SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
         Dim srSqlFiscalMonth As New SqlClient.SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
-        Dim srSqlItemDesc As New SqlClient.SqlParameter("@ItemDescription", SqlDbType.NVarChar, 40)
+        Dim srSqlItemDesc As New SqlClient.SqlParameter("@ItemDescription", SqlDbType.NVarChar, 100)
         Dim srSqlTypePay As New SqlClient.SqlParameter("@TypeOfPayment", SqlDbType.NVarChar, 20)
         Dim sStoredProc As String
 
