@@ -158,6 +158,7 @@ Partial Public Class clsImport
     Private Function gf_DropData(ByRef lDataSet As DataSet) As Boolean
 
         Try
+            gf_DropData = True
 
             Dim strSQL As String
             Dim i As Integer
@@ -173,7 +174,7 @@ Partial Public Class clsImport
                                 ' stays one identifier. For example, a]b becomes [a]]b].
                                 strSQL = "DROP TABLE [" & Replace(Convert.ToString(.Rows(i).Item("Name")), "]", "]]") & "]"
                                 ' Each DROP runs on its own. An exception stops the remaining
-                                ' drops and is ignored by the empty Catch.
+                                ' drops and makes the call return False.
                                 gf_ExecuteDataset(strSQL)
                             Next
                         End If
@@ -182,7 +183,7 @@ Partial Public Class clsImport
             End With
 
         Catch ex As Exception
-
+            gf_DropData = False
         End Try
     End Function
 
@@ -274,6 +275,7 @@ Partial Public Class clsImport
                                     "Fin_AR_New_AccCode Fin_Code_Int NULL" + _
                                     ")"
             End Select
+            gf_CreateCommonTblStr = (sSQL <> "")
 
         Catch ex As Exception
 
