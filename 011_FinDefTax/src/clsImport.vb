@@ -49,7 +49,7 @@ Partial Public Class clsImport
 
                                         lstrSql = ""
 
-                                        If sDatePattern = "dd/MM/yyyy" Or sDatePattern = "dd-MM-yy" Or sDatePattern = "dd-MM-yyyy" Or sDatePattern = "dd/MM/yy" Then
+                                        If sDatePattern.StartsWith("d", StringComparison.OrdinalIgnoreCase) Then
                                             lstrSql = "SET IDENTITY_INSERT " & ldataset.Tables(lTableCounter).TableName & " ON SET DATEFORMAT DMY INSERT INTO " & ldataset.Tables(lTableCounter).TableName & "("
                                         Else
                                             lstrSql = "SET IDENTITY_INSERT " & ldataset.Tables(lTableCounter).TableName & " ON INSERT INTO " & ldataset.Tables(lTableCounter).TableName & "("
@@ -57,9 +57,9 @@ Partial Public Class clsImport
                                         lstrSqlValues = "Values ("
                                         For lColumnCounter = 0 To ldataset.Tables(lTableCounter).Columns.Count - 1
                                             If lColumnCounter <> ldataset.Tables(lTableCounter).Columns.Count - 1 Then
-                                                lstrSql = lstrSql & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName & ","
+                                                lstrSql = lstrSql & "[" & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName.Replace("]", "]]") & "],"
                                             Else
-                                                lstrSql = lstrSql & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName & ") "
+                                                lstrSql = lstrSql & "[" & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName.Replace("]", "]]") & "]) "
                                             End If
                                             If ldataset.Tables(lTableCounter).Columns(lColumnCounter).DataType.Equals(GetType(String)) Or ldataset.Tables(lTableCounter).Columns(lColumnCounter).DataType.Equals(GetType(Date)) Or ldataset.Tables(lTableCounter).Columns(lColumnCounter).DataType.Equals(GetType(Boolean)) Then
                                                 If ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName = "CompanyID" Then
@@ -93,7 +93,7 @@ Partial Public Class clsImport
                                                         lstrSqlValues = lstrSqlValues & "0,"
                                                     Else
                                                         Try
-                                                            lstrSqlValues = lstrSqlValues & ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter) & ","
+                                                            lstrSqlValues = lstrSqlValues & Convert.ToString(ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter), CultureInfo.InvariantCulture) & ","
                                                         Catch ex As Exception
                                                             gclsError.gf_ErrorHandler(ex, True)
                                                         End Try
@@ -103,7 +103,7 @@ Partial Public Class clsImport
                                                     If ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter).ToString() = "" Then
                                                         lstrSqlValues = lstrSqlValues & "0)"
                                                     Else
-                                                        lstrSqlValues = lstrSqlValues & ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter) & ")"
+                                                        lstrSqlValues = lstrSqlValues & Convert.ToString(ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter), CultureInfo.InvariantCulture) & ")"
                                                     End If
                                                 End If
                                             End If
@@ -119,6 +119,7 @@ Partial Public Class clsImport
                                     Exit For
                                 End If
                             Next
+                            If ImportData = False Then Exit For
                         End If
                         inForm.ProgressBar.Increment(1)
 
@@ -515,7 +516,7 @@ Partial Public Class clsImport
 
                                     lstrSql = ""
 
-                                    If sDatePattern = "dd/MM/yyyy" Or sDatePattern = "dd-MM-yy" Or sDatePattern = "dd-MM-yyyy" Or sDatePattern = "dd/MM/yy" Then
+                                    If sDatePattern.StartsWith("d", StringComparison.OrdinalIgnoreCase) Then
                                         If lrsGs.Tables(0).Rows(li_maxTable).Item("Fin_Identity") Then
                                             lstrSql = "SET IDENTITY_INSERT " & ldataset.Tables(lTableCounter).TableName & " ON SET DATEFORMAT DMY INSERT INTO " & ldataset.Tables(lTableCounter).TableName & "("
                                         Else
@@ -531,9 +532,9 @@ Partial Public Class clsImport
                                     lstrSqlValues = "Values ("
                                     For lColumnCounter = 0 To ldataset.Tables(lTableCounter).Columns.Count - 1
                                         If lColumnCounter <> ldataset.Tables(lTableCounter).Columns.Count - 1 Then
-                                            lstrSql = lstrSql & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName & ","
+                                            lstrSql = lstrSql & "[" & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName.Replace("]", "]]") & "],"
                                         Else
-                                            lstrSql = lstrSql & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName & ") "
+                                            lstrSql = lstrSql & "[" & ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName.Replace("]", "]]") & "]) "
                                         End If
                                         If ldataset.Tables(lTableCounter).Columns(lColumnCounter).DataType.Equals(GetType(String)) Or ldataset.Tables(lTableCounter).Columns(lColumnCounter).DataType.Equals(GetType(Date)) Or ldataset.Tables(lTableCounter).Columns(lColumnCounter).DataType.Equals(GetType(Boolean)) Then
                                             If ldataset.Tables(lTableCounter).Columns(lColumnCounter).ColumnName = "CompanyID" Then
@@ -567,7 +568,7 @@ Partial Public Class clsImport
                                                     lstrSqlValues = lstrSqlValues & "0,"
                                                 Else
                                                     Try
-                                                        lstrSqlValues = lstrSqlValues & ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter) & ","
+                                                        lstrSqlValues = lstrSqlValues & Convert.ToString(ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter), CultureInfo.InvariantCulture) & ","
                                                     Catch ex As Exception
                                                         gclsError.gf_ErrorHandler(ex, True)
                                                     End Try
@@ -577,7 +578,7 @@ Partial Public Class clsImport
                                                 If ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter).ToString() = "" Then
                                                     lstrSqlValues = lstrSqlValues & "0)"
                                                 Else
-                                                    lstrSqlValues = lstrSqlValues & ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter) & ")"
+                                                    lstrSqlValues = lstrSqlValues & Convert.ToString(ldataset.Tables(lTableCounter).Rows(lRowCount).Item(lColumnCounter), CultureInfo.InvariantCulture) & ")"
                                                 End If
                                             End If
                                         End If
@@ -593,6 +594,7 @@ Partial Public Class clsImport
                                 Exit For
                             End If
                         Next
+                        If ImportData = False Then Exit For
                         inForm.ProgressBar.Increment(1)
 
                 End Select

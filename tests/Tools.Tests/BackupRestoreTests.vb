@@ -104,6 +104,24 @@ Public Class BackupRestoreTests
     End Sub
 
     <Fact>
+    Public Sub BackupRestoredOverTheCurrentCompanyOnADayFirstDecimalCommaCultureKeepsItsRows()
+        dbTools.Database.Query("INSERT INTO M_AccCode (CompanyID, Description, GroupType) VALUES (" & dbTools.CompanyID & ", 'Donations', 'PD')")
+        dbTools.Database.Query("INSERT INTO Trx_NonDeductableExpensesPD (CompanyID, FiscalYear, FiscalMonth, AccCode, Amount) SELECT CompanyID, '2026', '4', MAX(AccCode), 250.5 FROM M_AccCode WHERE CompanyID = " & dbTools.CompanyID & " GROUP BY CompanyID")
+        Dim sFile As String = Backup("")
+        Dim sBefore()() As String = sCompanyRows.Select(Function(sSQL) Rows(sSQL, dbTools.CompanyID)).ToArray
+        ' The user's culture writes 31.01.2026 and 250,50.
+        Dim ciUser As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal({"The import has been completed."}, Restore(sFile, "", False))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = ciUser
+        End Try
+
+        Assert.Equal(sBefore, sCompanyRows.Select(Function(sSQL) Rows(sSQL, dbTools.CompanyID)).ToArray)
+    End Sub
+
+    <Fact>
     Public Sub EncryptedBackupRefusesAWrongPassword()
         Dim sFile As String = Backup("secret")
         Assert.DoesNotContain("Tools Co", File.ReadAllText(sFile))
