@@ -240,6 +240,10 @@ Public Class clsIndustrialAdjustmentAllowance
             CampID = dtTable.Rows(0)("CompanyID")
             Fyear = dtTable.Rows(0)("FiscalYear")
             Fmonth = dtTable.Rows(0)("FiscalMonth")
+        Else
+            CampID = Nothing
+            Fyear = Nothing
+            Fmonth = Nothing
         End If
         dtTable = Nothing
 
