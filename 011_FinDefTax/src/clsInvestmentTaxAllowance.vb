@@ -210,7 +210,7 @@ Public Class clsInvestmentTaxAllowance
             Dim sSql As String
 
             sSql = "SELECT Description FROM Trx_InvestmentTaxAllowance Where CompanyID ='" & gCompanyID & _
-                        "' AND FiscalYear ='" & gCurrentYear & _
+                        "' AND FiscalYear ='" & inForm.cmbYear.SelectedValue & _
                         "' AND CAST(FiscalMonth as int)='" & (sMonthID) & "' "
 
             DS_Grid = clsConnection.gf_ExecuteDataset(sSql)
@@ -257,6 +257,10 @@ Public Class clsInvestmentTaxAllowance
                 CampID = .Rows(0)("CompanyID")
                 Fyear = .Rows(0)("FiscalYear")
                 Fmonth = .Rows(0)("FiscalMonth")
+            Else
+                CampID = ""
+                Fyear = ""
+                Fmonth = ""
         End If
         End With
 
@@ -296,6 +300,7 @@ Public Class clsInvestmentTaxAllowance
         If Not clsExtended.gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", "", "", "", cmYear.Value, cmPeriod.Value, "", sMode, False) Then Return False
 
         Call clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, cmCompanyID, cmYear, cmPeriod, cmHistorical, cmCurrent, cmAmount, cmOther, cmUtilised, cmDesc, Nothing)
+        Return True
 
     End Function
 
@@ -319,6 +324,7 @@ Public Class clsInvestmentTaxAllowance
         If Not clsExtended.gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", "", "", "", cmYear.Value, cmPeriod.Value, "", "Delete", False) Then Return False
 
         Call clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, cmCompanyID, cmYear, cmPeriod)
+        Return True
 
     End Function
 
