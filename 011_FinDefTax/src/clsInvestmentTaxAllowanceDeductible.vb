@@ -203,6 +203,10 @@ Public Class clsInvestmentTaxAllowanceDeductible
                 CampID = CStr(.Rows(0)("CompanyID"))
                 Fyear = CStr(.Rows(0)("FiscalYear"))
                 Fmonth = CStr(.Rows(0)("FiscalMonth"))
+            Else
+                CampID = ""
+                Fyear = ""
+                Fmonth = ""
             End If
         End With
 
@@ -239,6 +243,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
         If Not gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", "", "", "", _param5.Value, _param4.Value, "", strErrMsg, False) Then Return False
         gf_ExecuteStoredProcedure(CommandType.StoredProcedure, pvSPName, _param1, _param5, _param4, _param10, _param7, _param2, _param8, _param9, _param6, _param3)
+        gf_SaveRecord = True
 
     End Function
 
@@ -256,6 +261,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
         If Not gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", "", "", "", _param2.Value, _param3.Value, "", "Delete", False) Then Return False
         gf_ExecuteStoredProcedure(CommandType.StoredProcedure, pvSPName, _param1, _param2, _param3)
+        gf_DeleteRecord = True
 
     End Function
 
