@@ -268,6 +268,7 @@ sExit:
 ProcessExit:
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            gf_Validate = False
         End Try
 
 
@@ -284,7 +285,10 @@ ProcessExit:
             End If
 
             iCountValidated = 0
-            gf_Validate(sCode, iCountValidated)
+            If Not gf_Validate(sCode, iCountValidated) Then
+                gf_Validate = False
+                Exit Try
+            End If
 
             ' A count above 0 means the code is in use. Deletion is refused with a stop message.
             If iCountValidated > 0 Then
