@@ -64,6 +64,7 @@ Public Class clsMARBizSource
                 .Columns("Description").HeaderText = "Business Source Description"
                 .Columns("Description").Width = 250
             End With
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -165,7 +166,7 @@ Public Class clsMARBizSource
             Return gf_Validate
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
-            Exit Function
+            Return False
         End Try
     End Function
    
@@ -185,7 +186,9 @@ Public Class clsMARBizSource
 
             iCountValidated = 0
 
-            Call gf_Validate(sFinCode, iCountValidated)
+            If Not gf_Validate(sFinCode, iCountValidated) Then
+                Return False
+            End If
             If iCountValidated > 0 Then
                 gclsError.gf_ErrorHandler("MainCategoryUsed", MessageBoxButtons.OK, MessageBoxIcon.Hand, True)
                 Return False
