@@ -131,6 +131,7 @@ Public Class clsMARCAClass
             End With
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            gf_Validate = False
         End Try
     End Function
 
@@ -142,7 +143,10 @@ Public Class clsMARCAClass
                 gf_Validate = False
                 Exit Function
             End If
-            gf_Validate(sFinCode, iCountValidated)
+            If gf_Validate(sFinCode, iCountValidated) = False Then
+                gf_Validate = False
+                Exit Function
+            End If
             If iCountValidated > 0 Then
                 gclsError.gf_ErrorHandler("DataDependencies", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Hand, True)
                 gf_Validate = False
@@ -215,7 +219,10 @@ Public Class clsMARCAClass
 
             Else
                 'Get original value
-                Call gf_RetrieveRecord(sFinCode, sCode_Origin, sDescription_Origin)
+                If gf_RetrieveRecord(sFinCode, sCode_Origin, sDescription_Origin) = False Then
+                    gf_SaveRecord = False
+                    Exit Function
+                End If
 
                 If sCode_Origin <> txtCode.Text Then
                     sAuditTrial = "Code has been change from """ & sCode_Origin & """ to """ & txtCode.Text & """"
@@ -263,7 +270,10 @@ Public Class clsMARCAClass
             gf_DeleteRecord = True
             If sFinCode = "" Then Exit Function
             pFinCode = New SqlParameter("@Fin_Class_Code", SqlDbType.NVarChar, 20)
-            gf_RetrieveRecord(sFinCode, sAuditCode, sAuditDescription)
+            If gf_RetrieveRecord(sFinCode, sAuditCode, sAuditDescription) = False Then
+                gf_DeleteRecord = False
+                Exit Function
+            End If
             sStoreProcedure = "Finproc_M_AR_RateOfCapitalAllowanceDelete"
             pFinCode.Value = sFinCode
 
@@ -282,6 +292,7 @@ Public Class clsMARCAClass
         Dim dsTemp As DataSet
         Dim sSQL As String
         Try
+            gf_RetrieveRecord = True
             dsTemp = New DataSet
             sSQL = "SELECT Code, Description FROM M_AR_RateOfCapitalAllowance WITH (NOLOCK) WHERE CompanyID = '" & gCompanyID & "' AND Fin_Class_Code = '" & sFinCode.Replace("'", "''") & "'"
             dsTemp = clsConnection.gf_ExecuteDataset(sSQL)
@@ -297,6 +308,8 @@ Public Class clsMARCAClass
                 End If
             End With
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, False)
+            gf_RetrieveRecord = False
         End Try
     End Function
 
