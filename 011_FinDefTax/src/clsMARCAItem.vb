@@ -335,6 +335,7 @@ Public Class clsMARCAItem
             End With
         Catch Ex As Exception
             gclsError.gf_ErrorHandler(Ex, False)
+            gf_Validate = False
         End Try
     End Function
 
@@ -356,9 +357,11 @@ Public Class clsMARCAItem
             End If
 
             iCountValidated = 0
-            ' The return value is not read. If the count procedure fails, iCountValidated stays 0
-            ' and this check passes.
-            gf_Validate(sFinCode, iCountValidated)
+            ' If the count procedure fails or returns no count, the check fails.
+            If gf_Validate(sFinCode, iCountValidated) = False Then
+                gf_Validate = False
+                Exit Try
+            End If
 
             If iCountValidated > 0 Then
                 gclsError.gf_ErrorHandler("MainCategoryUsed", MessageBoxButtons.OK, MessageBoxIcon.Error, True)
@@ -556,6 +559,7 @@ Public Class clsMARCAItem
 
         Catch Ex As Exception
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
     End Function
 
