@@ -61,6 +61,8 @@ Public Class clsMARDepartment
                 .Columns("Description").Width = 250
             End With
 
+            gf_IntializeForm = True
+
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex)
         End Try
@@ -189,6 +191,7 @@ Public Class clsMARDepartment
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            gf_Validate = False
 
         Finally
 
@@ -211,7 +214,10 @@ Public Class clsMARDepartment
             End If
 
             iCountValidated = 0
-            Call gf_Validate(sFinCode, iCountValidated)
+            If Not gf_Validate(sFinCode, iCountValidated) Then
+                gf_Validate = False
+                Exit Function
+            End If
             If iCountValidated > 0 Then
                 gclsError.gf_ErrorHandler("MainCategoryUsed", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 gf_Validate = False
