@@ -48,6 +48,7 @@ Public Class clsMARLocation : Inherits clsData
                 .Columns("Description").HeaderText = "Location Description"
                 .Columns("Description").Width = 250
             End With
+            gf_IntializeForm = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -170,6 +171,7 @@ Public Class clsMARLocation : Inherits clsData
             gf_Validate = gf_Validate
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            gf_Validate = False
         End Try
     End Function
 #End Region
@@ -188,7 +190,10 @@ Public Class clsMARLocation : Inherits clsData
             iCountValidated = 0
             ' The procedure returns, through the output parameter, a count of places that use this
             ' location. Any count above zero blocks deletion.
-            gf_Validate(sFinCode, iCountValidated)
+            If Not gf_Validate(sFinCode, iCountValidated) Then
+                gf_Validate = False
+                Exit Function
+            End If
             If iCountValidated > 0 Then
                 gclsError.gf_ErrorHandler("MainCategoryUsed", MessageBoxButtons.OK, MessageBoxIcon.Hand, True)
                 gf_Validate = False
