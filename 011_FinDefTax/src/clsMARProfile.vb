@@ -106,6 +106,7 @@ Public Class clsMARProfile
                 End If
             End With
 
+            Return True
         Catch ex As Exception
             Call gclsError.gf_ErrorHandler(ex, True)
             Return False
@@ -160,7 +161,7 @@ Public Class clsMARProfile
             ' The two checks below keep the offset in the range above 0 up to 100. For example,
             ' 100 passes, while 0 and 100.5 are rejected. The empty-text check above has already
             ' run, so this catches a typed zero.
-            If clsExtended.IsDBNumberNull(txtNonDeductExpPercentageOffset.Text) = 0 Then
+            If clsExtended.IsDBNumberNull(txtNonDeductExpPercentageOffset.Text) <= 0 Then
                 ErrorProvider.SetError(txtNonDeductExpPercentageOffset, clsError.resourcesError.GetString("InvARNonDeductExpPercentageOffSet"))
                 TabDetails.SelectTab("tabpDefault")
                 Return False
@@ -180,7 +181,7 @@ Public Class clsMARProfile
             End If
 
             ' The same range rule applies as for the offset: above 0 and at most 100.
-            If clsExtended.IsDBNumberNull(txtPioneerStatusPercentage.Text) = 0 Then
+            If clsExtended.IsDBNumberNull(txtPioneerStatusPercentage.Text) <= 0 Then
                 ErrorProvider.SetError(txtPioneerStatusPercentage, clsError.resourcesError.GetString("InvARPioneerStatusPercentage"))
                 TabDetails.SelectTab("tabpDefault")
                 Return False
