@@ -217,6 +217,7 @@ Public Class clsMARSubCategory
             End With
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            gf_Validate = False
         End Try
     End Function
 
