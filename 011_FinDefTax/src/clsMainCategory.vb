@@ -91,6 +91,8 @@ Public Class clsMainCategory
             ''Execute Stored Procedure for delete
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, spCompCode, spCatID)
 
+            gf_DeleteRecord = True
+
         Catch ex As Exception
 
             ''Display error message
@@ -179,6 +181,8 @@ Public Class clsMainCategory
 
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, spCompCode, spCatID, spDesc, _
                                       IIf(sCategoryID = "", spCatIDRet, Nothing))
+
+            gf_SaveRecord = True
 
         Catch ex As Exception
             ' display error message
@@ -332,6 +336,7 @@ Public Class clsMainCategory
 
             'Display error message
             gclsError.gf_ErrorHandler(ex, False)
+            gf_Validate = False
             Exit Function
 
         End Try
