@@ -191,8 +191,8 @@ Public Class clsMenu
         sSQL = "SELECT * FROM M_MENU  WHERE Parent='" & Replace(sCode, "'", "''") & "' AND Parent<>'Top' " & "ORDER BY SortSeq"
         ds = clsConnection.gf_ExecuteDataset(sSQL)
 
-        ' Only the newest panel is held here. btn_click removes this one before the next AddNode
-        ' call.
+        ' Only the newest panel is held here. btn_click removes the selected page's panel before the
+        ' next AddNode call.
         currentPanel = New System.Windows.Forms.Panel
         currentPanel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom _
                     Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -259,7 +259,7 @@ Public Class clsMenu
 
     ''' <summary>
     ''' Removes the previous child list from the selected page and shows the children of the clicked
-    ''' button's code. The Count check only skips the removal on an empty page.
+    ''' button's code. The lists of the other pages stay.
     ''' </summary>
     Public Sub btn_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
@@ -269,8 +269,16 @@ Public Class clsMenu
 
 
         'Remove Any Controls
-        If (Me.currentTab.TabPages(Me.currentTab.SelectedIndex).Controls.Count > 0) Then
-            Me.currentTab.TabPages(Me.currentTab.SelectedIndex).Controls.Remove(currentPanel)
+        ' The list panel of the selected page is the one replaced; other pages keep theirs.
+        Dim pnlOld As Control = Me.currentTab.TabPages(Me.currentTab.SelectedIndex).Controls("Secpanel")
+        If pnlOld IsNot Nothing Then
+            For Each ctl As Control In pnlOld.Controls
+                If TypeOf ctl Is ListView AndAlso CType(ctl, ListView).SmallImageList IsNot Nothing Then
+                    CType(ctl, ListView).SmallImageList.Dispose()
+                End If
+            Next
+            ' Dispose also removes the panel from the page.
+            pnlOld.Dispose()
         End If
 
 
@@ -340,6 +348,7 @@ Public Class clsMenu
                     ' .Text changes the keyword too.
                     mdiMain.FinDeferHelp.SetHelpKeyword(mdiMain, .Text.TrimEnd(" "))
                     .ShowDialog()
+                    .Dispose()
                 End With
             Else
                 Dim sScreen As String = ScreenOf(lvItem.SubItems(1).Text)
