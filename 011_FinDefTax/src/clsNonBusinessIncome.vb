@@ -241,6 +241,7 @@ Public Class clsNonBusinessIncome
             inForm.txtBalBF.Text = nOpeningBalance + nResult
             inForm.txtIncome.Text = FormatNumber(CDbl(inForm.txtBalBF.Text) + CDbl(inForm.txtHistoricalAdj.Text) + CDbl(inForm.txtTotCurrentYear.Text) - CDbl(inForm.txtClosingBalance.Text), 0)
             inForm.txtLiabilities.Text = FormatNumber(CDbl(inForm.txtClosingBalance.Text) - CDbl(inForm.txtBalBF.Text) - CDbl(inForm.txtHistoricalAdj.Text), -1)
+            gf_RetrieveRecord = True
 
         Catch ex As Exception
             Call gclsError.gf_ErrorHandler(ex, False)
@@ -318,6 +319,8 @@ Public Class clsNonBusinessIncome
             End Try
         Else
             strSQL = "Insert"
+            pFiscalYear.Value = inForm.cmbYear.SelectedValue
+            pFiscalMonth.Value = inForm.cmbPeriod.SelectedValue
         End If
 
         If clsExtended.gf_AuditTrialInsert(inForm.Name, "", "", "", "", "", "", pDesc.Value, "", "", pFiscalYear.Value, pFiscalMonth.Value, "", strSQL, False) = False Then
@@ -333,7 +336,7 @@ Public Class clsNonBusinessIncome
             pAccCode.Value = CInt(AccCode)
         End If
         pCompanyID2.Value = gCompanyID
-        pFiscalYear.Value = gCurrentYear
+        pFiscalYear.Value = inForm.cmbYear.SelectedValue
         pFiscalMonth.Value = inForm.cmbPeriod.SelectedValue
         pHistoricalAdjustment.Value = clsExtended.IsDBNumberNull(inForm.txtHistoricalAdj.Text)
         pIncomeCurrentYear.Value = clsExtended.IsDBNumberNull(inForm.txtCurrentYear.Text)
@@ -341,6 +344,7 @@ Public Class clsNonBusinessIncome
         pTaxAtSource.Value = clsExtended.IsDBNumberNull(inForm.txtTaxAtSource.Text)
 
         clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, procName, New SqlParameter() {pCompanyID2, pFiscalYear, pFiscalMonth, pAccCode, pHistoricalAdjustment, pIncomeCurrentYear, pClosingBalance, pTaxAtSource, Nothing})
+        gf_SaveRecord = True
     End Function
 
     Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
@@ -370,6 +374,7 @@ Public Class clsNonBusinessIncome
             End If
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, procName, New SqlParameter() {pCompanyID, pFiscalYear, pFiscalMonth, pAccCode})
+            gf_DeleteRecord = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
