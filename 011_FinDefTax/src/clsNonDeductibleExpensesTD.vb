@@ -261,6 +261,8 @@ Public Class clsNonDeductibleExpensesTD
             End Try
         Else
             tblView = "Insert"
+            ParamFiscalYear.Value = inForm.cmbYear.SelectedValue
+            ParamFiscalMonth.Value = inForm.cmbPeriod.SelectedValue
         End If
 
 
