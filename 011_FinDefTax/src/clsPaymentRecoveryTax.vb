@@ -315,7 +315,7 @@ Public Class clsPaymentRecoveryTax
 #End Region
 
     ''' <summary>
-    ''' Returns the TrxID of this period's entry in the current year, or "0" if there is none. Save
+    ''' Returns the TrxID of this period's entry in the year selected on the form, or "0" if there is none. Save
     ''' treats "0" as insert, so an error here also leads to an insert.
     ''' </summary>
     Public Function gf_CheckTransID(ByRef inForm As Object, ByVal sMonth As String) As String
@@ -326,7 +326,7 @@ Public Class clsPaymentRecoveryTax
         Try
             ' FiscalMonth is compared as an int, so a stored "01" matches a requested 1.
             sSQLStr = ("select TrxID from Trx_UnderOverProvision WHERE CompanyID ='" & SqlStr(gCompanyID) & "' " & _
-            "AND FiscalYear ='" & SqlStr(gCurrentYear) & "' " & _
+            "AND FiscalYear ='" & SqlStr(inForm.cmbYear.Text) & "' " & _
             "AND CAST(FiscalMonth as int)='" & SqlStr(sMonth) & "' " & _
             "AND GroupType='PAYMENTRECOVERY' ")
 
