@@ -115,6 +115,7 @@ Public Class clsProfitLossBeforeTax
                 Return False
             End If
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSQLCmd, New SqlParameter() {pCompanyID, pFiscalYear, pFiscalMonth, pCode})
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
 
@@ -146,7 +147,7 @@ Public Class clsProfitLossBeforeTax
                 sTrxAction = "Update"
             Else
                 sSQLCmd = "Finproc_Trx_GeneralValueInsert"
-                pFIscalYear.Value = gCurrentYear
+                pFIscalYear.Value = sYear
                 sTrxAction = "Insert"
             End If
             pCompanyID.Value = gCompanyID
@@ -160,6 +161,7 @@ Public Class clsProfitLossBeforeTax
                 Return False
             End If
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSQLCmd, New SqlParameter() {pCompanyID, pFIscalYear, pFiscalMonth, pCode, pDescription, pAmount, Nothing})
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -195,6 +197,7 @@ Public Class clsProfitLossBeforeTax
                 End If
 
             End With
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
