@@ -184,6 +184,10 @@ Public Class clsReinvestmentAllowance
             CampID = dtblReinvestmentAllowance.Rows(0)("CompanyID")
             Fyear = dtblReinvestmentAllowance.Rows(0)("FiscalYear")
             Fmonth = dtblReinvestmentAllowance.Rows(0)("FiscalMonth")
+        Else
+            CampID = ""
+            Fyear = ""
+            Fmonth = ""
         End If
         dtblReinvestmentAllowance = Nothing
 
@@ -228,6 +232,7 @@ Public Class clsReinvestmentAllowance
                         Description, _
                         Nothing)
 
+        Return True
     End Function
 
     Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
@@ -249,6 +254,7 @@ Public Class clsReinvestmentAllowance
                                                     CompanyID, _
                                                     FiscalYear, _
                                                     FiscalMonth)
+        Return True
     End Function
 
 
@@ -350,6 +356,7 @@ Public Class clsReinvestmentAllowance
         inform.txtForfeithed.Text = "0"
         inform.txtOthers.Text = "0"
         inform.txtUtilised.Text = "0"
+        inform.txtHistoricalAdj.Text = "0"
 
     End Function
 
