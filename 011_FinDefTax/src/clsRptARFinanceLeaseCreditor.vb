@@ -128,10 +128,10 @@ Public Class clsRptARFinanceLeaseCreditor
             sqlPrmPeriod.Value = inForm.cboPeriod.Text("FiscalMonth")
             sqlPrmCompanyID.Value = gCompanyID
 
-            ' For All, "1" to 20 lower-case z, which is the parameter size, is meant to span every
+            ' For All, an empty string to 20 lower-case z, which is the parameter size, is meant to span every
             ' code. If no button is checked, both item values stay unset.
             If inForm.rdnAll.Checked Then
-                sqlPFromItemCode.Value = "1"
+                sqlPFromItemCode.Value = ""
                 sqlPrmToItemCode.Value = "zzzzzzzzzzzzzzzzzzzz"
             ElseIf inForm.rdnrange.Checked Then
                 ' Sends the Code column of each selection, although the lookup returns Description
