@@ -71,6 +71,7 @@ Public Class clsRptAuditTrialGroupFile
                 clsData.ShowForm(gclsReport.gf_ExecuteReport(ds, ReportCaption, ReportDataMember, ReportName, gCompanyName), MdiMain)
             End If
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex)
         End Try
     End Sub
 #End Region
