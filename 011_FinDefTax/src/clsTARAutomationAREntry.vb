@@ -260,6 +260,7 @@ Public Class clsTARAutomationAREntry
             ' instance no longer holds the file during the read. From here on, each exit only
             ' resets the progress bar; Excel does not need closing again.
             clsExtended.gf_KillExcelProcess(objExcel, objWorkBook)
+            objExcel = Nothing
             ProgressBar.Increment(5)
             Application.DoEvents()
 
@@ -420,6 +421,9 @@ Public Class clsTARAutomationAREntry
                 Exit Function
             End If
         Catch ex As Exception
+            If Not objExcel Is Nothing Then
+                clsExtended.gf_KillExcelProcess(objExcel, objWorkBook)
+            End If
             gclsError.gf_ErrorHandler(ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error, True)
             gf_ImportARCAEntry = False
         End Try
@@ -1903,7 +1907,7 @@ Public Class clsTARAutomationAREntry
                         If bytRestrict Then
                             ' The pclsTrxAREntry routines return their figures through number
                             ' boxes. Throwaway boxes are created for each item and disposed once
-                            ' the item passes.
+                            ' the item's check ends.
                             txtCSRQualiBalBF = New DrateTix.FMerge_NumberBox
                             txtCSRNonQualiBalBF = New DrateTix.FMerge_NumberBox
                             txtAPQualiBalBF = New DrateTix.FMerge_NumberBox
@@ -1918,6 +1922,7 @@ Public Class clsTARAutomationAREntry
                             txtAPNonQualiHistoricalAdjustment = New DrateTix.FMerge_NumberBox
                             txtAPQualiAddition = New DrateTix.FMerge_NumberBox
                             txtAPNonQualiAddition = New DrateTix.FMerge_NumberBox
+                            Try
 
                             pclsTrxAREntry.gs_RetrieveBalBF(strItemCode, sFiscalPeriod, strTypeOfFinancingCode, txtCSRQualiBalBF, txtCSRNonQualiBalBF, txtAPQualiBalBF, txtAPNonQualiBalBF)
                             pclsTrxAREntry.gs_RetrieveCurrentPeriodLinkage(strItemCode, sFiscalPeriod, strTypeOfFinancingCode, txtCSRQualiHistoricalAdjustment, txtCSRNonQualiHistoricalAdjustment, txtCSRQualiAddition, txtCSRNonQualiAddition, txtCSRQualiAdjImpairment, txtCSRNonQualiAdjImpairment, txtAPQualiHistoricalAdjustment, txtAPNonQualiHistoricalAdjustment, txtAPQualiAddition, txtAPNonQualiAddition)
@@ -1937,6 +1942,7 @@ Public Class clsTARAutomationAREntry
                                 Exit Function
                             End If
 
+                            Finally
                             txtCSRQualiBalBF.Dispose()
                             txtCSRNonQualiBalBF.Dispose()
                             txtAPQualiBalBF.Dispose()
@@ -1956,6 +1962,7 @@ Public Class clsTARAutomationAREntry
 
                             txtAPQualiAddition.Dispose()
                             txtAPNonQualiAddition.Dispose()
+                            End Try
                         End If
                     Next
                 End If
@@ -2420,7 +2427,10 @@ Public Class clsTARAutomationAREntry
                 strFilter = "ABC"
                 Call globalModule.gclsReport.gf_ExecuteExcel(True, rptInitial, lDSExport, strPath, strDataSetName, strRDLCName, strFileName, strFilter, strTitle, strExportPath, "")
                 'Call the function to rename the worksheetname
-                Call gf_ChangeWorksheetName(strExportPath, strFileName)
+                If Not gf_ChangeWorksheetName(strExportPath, strFileName) Then
+                    gf_ExportTemplate = False
+                    Exit Function
+                End If
 
                 ' The filled export logs the file name without its extension, while the blank one
                 ' logs it with the extension.
@@ -2600,9 +2610,11 @@ Public Class clsTARAutomationAREntry
             objWorkBook.Save()
 
             Call clsExtended.gf_KillExcelProcess(objExcel, objWorkBook)
+            gf_ChangeWorksheetName = True
         Catch ex As Exception
             objExcel.DisplayAlerts = False
             Call clsExtended.gf_KillExcelProcess(objExcel, objWorkBook)
+            gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Function
 
