@@ -151,6 +151,7 @@ Partial Public Class clsTARAutomationARItem
 
                 .Rows(iErrorLogCount)("ErrorMsg") = strErrorMsg
             End With
+            Return True
         Catch ex As Exception
 
 
@@ -159,12 +160,13 @@ Partial Public Class clsTARAutomationARItem
     End Function
 
     Public Function gf_ExportErrorWorkSheet(ByRef strLocation As String, ByRef tblErrorLog As DataTable, ByRef sOriWorksheetName As String, ByRef sErrorWsName As String, ByRef blnIsAfterOriWorksheet As Boolean) As Boolean
+        Dim oExcel As Excel.Application = Nothing
+        Dim oBooks As Excel.Workbook = Nothing
         Try
             Dim sErrorLink As String
             Dim intCount As Integer
             Dim intStartRowCode As Integer
-            Dim oExcel As New Excel.Application
-            Dim oBooks As Excel.Workbook
+            oExcel = New Excel.Application
             Dim oSheet As Excel.Worksheet
 
             ' Stops other programs that open Excel files from attaching to this instance while it
@@ -263,9 +265,10 @@ Partial Public Class clsTARAutomationARItem
             ' Runs only after the save, because ending the Excel process earlier would lose the
             ' new sheet.
             clsExtended.gf_KillExcelProcess(oExcel, oBooks)
+            Return True
         Catch ex As Exception
-
-
+            If oExcel IsNot Nothing Then clsExtended.gf_KillExcelProcess(oExcel, oBooks)
+            Return False
         End Try
     End Function
 
