@@ -1350,8 +1350,8 @@ Partial Public Class clsTARAutomationARItem
                                             Else
 
                                                 lowSelectedNew("DepreciationRatePercentage") = 0
-                                                lowSelectedNew("DepreciationRateDenominator") = Numerator
-                                                lowSelectedNew("DepreciationRateNumerator") = Denominator
+                                                lowSelectedNew("DepreciationRateDenominator") = Denominator
+                                                lowSelectedNew("DepreciationRateNumerator") = Numerator
                                             End If
 
 

@@ -120,6 +120,21 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ARItemScreen_ImportsARateGivenAsAFraction()
+        ' No percentage: the rate is the numerator over the denominator, 1/4.
+        Dim sPath As String = dbExcel.Workbook("ARItemFraction.xlsx", "AR_Item_Setup", sItemHeadings, _
+            New Object() {"TOOL", "Tools", "HAND", "Hand tools", "FRAC", "By fraction", "FR1", "Fraction one", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
+                          Nothing, Nothing, Nothing, Nothing, 1, 4, 2})
+        Using scr As New Screen(New FinDefTax.T_AR_Automation_ARItem)
+            scr.Type("txtDefaultLoc", sPath)
+            Dim sMessages As String = Process(scr)
+            Dim dtItem As DataTable = dbExcel.Database.Query("SELECT DepreciationRateNumerator, DepreciationRateDenominator FROM M_AR_AssetItem WHERE CompanyID = " & dbExcel.CompanyID & " AND Code = 'FR1'")
+            Assert.True(dtItem.Rows.Count = 1, sMessages)
+            Assert.Equal({1D, 4D}, {CDec(dtItem.Rows(0)(0)), CDec(dtItem.Rows(0)(1))})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ARItemScreen_CellRulesListEachBadRowOnce()
         Dim sPath As String = dbExcel.Workbook("ARItemRules.xlsx", "AR_Item_Setup", sItemHeadings, _
             New Object() {"PLANT", "Plant", "MACH", "Machinery", "PRESS", "Presses", "P1", "Press one", "CA-P1", "Press one allowance", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
