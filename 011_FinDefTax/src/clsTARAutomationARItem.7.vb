@@ -32,8 +32,8 @@ Partial Public Class clsTARAutomationARItem
                 strFileName = txtFileName.Text.Trim
                 ' Strip ".xlsx" before ".xls"; in the reverse order "Book.xlsx" would become
                 ' "Bookx".
-                strFileName = System.Text.RegularExpressions.Regex.Replace(strFileName, ".xlsx", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-                strFileName = System.Text.RegularExpressions.Regex.Replace(strFileName, ".xls", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                strFileName = System.Text.RegularExpressions.Regex.Replace(strFileName, "\.xlsx$", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                strFileName = System.Text.RegularExpressions.Regex.Replace(strFileName, "\.xls$", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             End If
 
             ' The blank template is .xlsx and the data export is .xls. The .xls extension must
@@ -75,7 +75,10 @@ Partial Public Class clsTARAutomationARItem
                 ' it, a second export would repeat every row.
                 gf_ClearDatatable() ' Clear datatable
 
-                gf_InitializeExportDataTable() ' Fill data
+                If gf_InitializeExportDataTable() = False Then ' Fill data
+                    gf_ExportTemplate = False
+                    Exit Function
+                End If
 
                 Dim sFilter As String = ""
 
@@ -89,7 +92,10 @@ Partial Public Class clsTARAutomationARItem
 
                 ' The report writes the file first. The worksheet is then reopened to rename,
                 ' colour and freeze it.
-                gf_ChangeWorksheetName(strExportPath, strFileName)
+                If gf_ChangeWorksheetName(strExportPath, strFileName) = False Then
+                    gf_ExportTemplate = False
+                    Exit Function
+                End If
 
                 If clsExtended.gf_AuditTrialInsert(sFormName, strExportPath, strFileName, "", "", "", "", "", "", "", "", "", "", "Export", False) = False Then
                     gf_ExportTemplate = False
@@ -281,11 +287,14 @@ Partial Public Class clsTARAutomationARItem
             ' would stall the export.
             xlApp.DisplayAlerts = False
             xlWorkBook.Save()
+            gf_ChangeWorksheetName = True
 
             clsExtended.gf_KillExcelProcess(xlApp, xlWorkBook)
 
         Catch ex As Exception
             ' On error the workbook is closed without being saved.
+            gclsError.gf_ErrorHandler(ex, False)
+            gf_ChangeWorksheetName = False
             xlApp.DisplayAlerts = False
             clsExtended.gf_KillExcelProcess(xlApp, xlWorkBook)
         End Try
