@@ -87,6 +87,8 @@ EndProcedure:
         Dim dtblARType As New DataTable
         Dim strLocation As Object
         Dim xlSheet As Excel.Worksheet
+        Dim xlApp As Excel.Application = Nothing
+        Dim xlBook As Excel.Workbook = Nothing
         Try
             blnErrorChk = True
             strLocation = txtDefaultLoc.Text.Trim
@@ -98,12 +100,12 @@ EndProcedure:
             ' ErrorMsg. Any other type leaves the table empty.
             gf_BuildDatatable(dtbCellErrorValues, strDataTableTypeError)
             gf_BuildImportDataTable(dtARItem, dtblCAItem, dtARSubCat, dtARMainCat, dtblARType)
-            Dim xlApp As New Excel.Application
+            xlApp = New Excel.Application
             ' Suppresses Excel prompts so opening, deleting and saving never wait on a dialog.
             ' IgnoreRemoteRequests keeps other DDE requests out of this instance.
             xlApp.DisplayAlerts = False
             xlApp.IgnoreRemoteRequests = True
-            Dim xlBook As Excel.Workbook = xlApp.Workbooks.Open(strLocation)
+            xlBook = xlApp.Workbooks.Open(strLocation)
             ' xlSheet is the method's own variable, so after Exit For it still holds the matching
             ' sheet. The name test ignores case.
             For Each xlSheet In xlBook.Worksheets
@@ -134,6 +136,8 @@ EndProcedure:
             ' From here on the file is only read or written by path, through OLE DB and the error
             ' export.
             clsExtended.gf_KillExcelProcess(xlApp, xlBook)
+            xlBook = Nothing
+            xlApp = Nothing
             ProgressBar.Increment(10)
             Application.DoEvents()
 
@@ -254,6 +258,7 @@ EndProcedure:
             End If
 EndofProcedure:
         Catch ex As Exception
+            If xlApp IsNot Nothing Then clsExtended.gf_KillExcelProcess(xlApp, xlBook)
             gclsError.gf_ErrorHandler(ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error, True)
             blnErrorChk = False
         End Try
