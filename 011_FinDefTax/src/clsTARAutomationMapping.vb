@@ -126,6 +126,9 @@ Public Class clsTARAutomationMapping
     Public Function gf_ImportCOAMapping(ByRef txtDefaultLoc As DrateTix.FMerge_TextBox, ByRef ErrorProvider As System.Windows.Forms.ErrorProvider, _
                                         ByRef ProgressBar As System.Windows.Forms.ProgressBar, ByRef sFormName As String) As Boolean
 
+        Dim xlsExcel As Excel.Application = Nothing
+        Dim xlsWorkBook As Excel.Workbook = Nothing
+        Dim xlsWorkSheet As Excel.Worksheet = Nothing
 
         Try
             gf_ImportCOAMapping = True
@@ -140,10 +143,6 @@ Public Class clsTARAutomationMapping
             Dim lLastRow As Integer
             Dim sFileLocationNFilename As Object
             Dim strMessageCOA As String
-
-            Dim xlsExcel As Excel.Application
-            Dim xlsWorkBook As Excel.Workbook
-            Dim xlsWorkSheet As Excel.Worksheet
 
             sFileLocationNFilename = CStr(txtDefaultLoc.Text).Trim
 
@@ -202,6 +201,7 @@ Public Class clsTARAutomationMapping
             ' later written by gf_ExportErrorWorkSheet. Later exits therefore have no Excel
             ' instance to release.
             clsExtended.gf_KillExcelProcess(xlsExcel, xlsWorkBook)
+            xlsExcel = Nothing
 
             ProgressBar.Increment(10)
             Application.DoEvents()
@@ -324,6 +324,10 @@ Public Class clsTARAutomationMapping
             End If
 
         Catch ex As Exception
+            If xlsExcel IsNot Nothing Then
+                xlsExcel.DisplayAlerts = False
+                clsExtended.gf_KillExcelProcess(xlsExcel, xlsWorkBook)
+            End If
             gclsError.gf_ErrorHandler(ex.Message, _
                                        MessageBoxButtons.OK, _
                                        MessageBoxIcon.Error, True)
@@ -790,12 +794,22 @@ Public Class clsTARAutomationMapping
                                     ' "7", row "5002","Entertainment" fails with "13", and row
                                     ' "5001","Entertainment" reuses the existing id.
                                     If clsExtended.IsDBStrNull(.Rows(iCount)("ExpCode")) <> "" Or clsExtended.IsDBStrNull(.Rows(iCount)("ExpDesc")) <> "" Then
+                                        If Trim(.Rows(iCount)("ExpCode")).Length > 20 Then
+                                            pclsTARAutomationARItem.ps_ImportExcelValidation(tblErrorLog, "E", iCount + 1, "2", "twenty (20)", "", "")
+                                            gf_ValidatedImportCOAExcel = False
+                                            Validate = False
+                                        ElseIf Trim(.Rows(iCount)("ExpDesc")).Length > 100 Then
+                                            pclsTARAutomationARItem.ps_ImportExcelValidation(tblErrorLog, "F", iCount + 1, "2", "hundred (100)", "", "")
+                                            gf_ValidatedImportCOAExcel = False
+                                            Validate = False
+                                        End If
+
                                         ' The Boolean result is not used. An empty sFin_AR_AccCode
                                         ' is what signals "not found". This works only because
                                         ' sFin_AR_AccCode is reset to "" at the start of every
                                         ' row.
                                         gf_ValidatedAccCode(Trim(.Rows(iCount)("ExpCode")), Trim(.Rows(iCount)("ExpDesc")), sFin_AR_AccCode)
-                                        If sFin_AR_AccCode = "" Then
+                                        If Validate = True And sFin_AR_AccCode = "" Then
                                             If gf_ValidatedAccCodeDuplicated(Trim(.Rows(iCount)("ExpCode")), Trim(.Rows(iCount)("ExpDesc"))) = True Then
                                                 pclsTARAutomationARItem.ps_ImportExcelValidation(tblErrorLog, "E", iCount + 1, "7", "Exp Code", "", "")
                                                 gf_ValidatedImportCOAExcel = False
