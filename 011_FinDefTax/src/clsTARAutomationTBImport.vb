@@ -152,7 +152,7 @@ Public Class clsTARAutomationTBImport
                         If .Rows.Count > 0 Then
                             If (IsDBStrNull(.Rows(0).Item("MaxFiscalPeriod")) <> "") Then
                                 sSQLCmd = "SELECT * FROM Trx_AR_TBImport WITH (NOLOCK) WHERE CompanyID = '" & gCompanyID & "' AND FiscalYear = '" + gCurrentYear + "' AND " & _
-                               "      CAST(FiscalMonth AS INT) > '" & .Rows(0).Item("MaxFiscalPeriod") & "'"
+                               "      CAST(FiscalMonth AS INT) >= '" & .Rows(0).Item("MaxFiscalPeriod") & "'"
 
                                 dsPeriod = gf_ExecuteDataset(sSQLCmd)
 
@@ -217,6 +217,8 @@ Public Class clsTARAutomationTBImport
 
     Public Function gf_ImportTB(ByRef txtDefaultLoc As DrateTix.FMerge_TextBox, ByRef ErrorProvider As ErrorProvider, ByRef cboPeriod As DrateTix.FMerge_LookUp, ByRef ProgressBar As ProgressBar, ByRef sFormName As String) As Boolean
 
+        Dim oXLApp As Excel.Application = Nothing
+        Dim oXLWb As Excel.Workbook = Nothing
         Try
             gf_ImportTB = True
             Dim dtblTB As New DataTable 'Final Table to insert into table
@@ -245,8 +247,7 @@ Public Class clsTARAutomationTBImport
 
             gf_BuildImportDataTable(dtblTB, dtblExpValidated, dtblMissingMap)
 
-            Dim oXLApp As New Excel.Application
-            Dim oXLWb As Excel.Workbook
+            oXLApp = New Excel.Application
             Dim oXLWs As Excel.Worksheet
 
             oXLApp.DisplayAlerts = False
@@ -282,6 +283,7 @@ Public Class clsTARAutomationTBImport
             'Delete error sheet if exist before create.
             pclsTARAutomationARItem.gf_DeleteErrorWs(oXLApp, oXLWb, oXLWs, svarLocation, strErrorWsNme)
             gf_KillExcelProcess(oXLApp, oXLWb)
+            oXLApp = Nothing
 
             ProgressBar.Increment(5)
             Application.DoEvents()
@@ -380,6 +382,7 @@ Public Class clsTARAutomationTBImport
             End If
 
         Catch ex As Exception
+            If oXLApp IsNot Nothing Then gf_KillExcelProcess(oXLApp, oXLWb)
             gclsError.gf_ErrorHandler(ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error, False)
             gf_ImportTB = False
         End Try
@@ -699,6 +702,7 @@ Public Class clsTARAutomationTBImport
 
         Catch ex As Exception
             gf_ValidatedCOAMapping = False
+            Throw
 
         End Try
     End Function
@@ -742,6 +746,8 @@ Public Class clsTARAutomationTBImport
                 fs.Close()
             Catch ex As Exception
                 gclsError.gf_ErrorHandler("File is opened. Please close it.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, True)
+                gf_KillExcelProcess(xlApp, Nothing)
+                gf_KillExcelProcess(xlApp2, Nothing)
                 Return False
             End Try
 
@@ -937,8 +943,8 @@ Public Class clsTARAutomationTBImport
             Else
                 'Replace ".xlsx" string if user key in. For checking purposes. We will add the file extension when creating files.
                 Dim sTemp As String = sTempFileName
-                sTemp = Regex.Replace(sTemp, ".xlsx", "", RegexOptions.IgnoreCase)
-                sTemp = Regex.Replace(sTemp, ".xls", "", RegexOptions.IgnoreCase)
+                sTemp = Regex.Replace(sTemp, "\.xlsx$", "", RegexOptions.IgnoreCase)
+                sTemp = Regex.Replace(sTemp, "\.xls$", "", RegexOptions.IgnoreCase)
                 sFileName = sTemp
             End If
 
