@@ -235,6 +235,7 @@ Public Class clsTARBatchDeleteAssetRegister
                     Application.DoEvents()
                 End With
             End With
+            gf_DeleteRecord = True
 			Exit Function
 			
 		Catch ex As Exception
