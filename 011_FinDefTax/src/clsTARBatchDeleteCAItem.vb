@@ -233,6 +233,7 @@ Public Class clsTARBatchDeleteCAItem
                     Application.DoEvents()
                 End With
             End With
+            gf_DeleteRecord = True
             Exit Function
 
         Catch ex As Exception
