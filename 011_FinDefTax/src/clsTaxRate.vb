@@ -109,6 +109,7 @@ Public Class clsTaxRate
             pmrYear.Value = sYear
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoredProc, prmCompanyID, pmrYear)
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -178,6 +179,7 @@ Public Class clsTaxRate
             End If
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoredProc, prmCompanyID, prmFiscalYear, prmFromChargeIncome, prmToChargeIncome, prmFromTaxRate, prmAboveChargeIncome, prmAboveTaxRate, prmAverageTaxRate, prmRA, prmITA, prmIAA)
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -276,6 +278,7 @@ Public Class clsTaxRate
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            gf_Validate = False
         End Try
     End Function
 
