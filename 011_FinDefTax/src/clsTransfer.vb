@@ -221,6 +221,7 @@ Public Class clsTransfer
             End If
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSQL, param1, param2, param3)
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -323,6 +324,7 @@ Public Class clsTransfer
                 ' argument is Nothing.
                 clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSQL, param1, param5, param3, param4, param7, param6, param9, param10, param8, param11, param12, param2, IIf(sTransferID = "", param13, Nothing))
             Next
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -483,7 +485,7 @@ Public Class clsTransfer
             ' sum at exactly 10,000 passes.
             If blnRestrictCarryForward = True Then
                 If inForm.cmbToAtCost2.SelectedValue = "QUALIFYING" Then
-                    If dBal + CDbl(inForm.txtAmountAtCost2.Text) > dThresholdAmt Then
+                    If dBal + clsExtended.IsDBNumberNull(inForm.txtAmountAtCost2.Text) > dThresholdAmt Then
                         mdiMain.ErrorProvider.SetError(inForm.txtAmountAtCost2, clsError.resourcesError.GetString("RestrictTransferToThreshold"))
                         gf_Validate = False
                     End If
@@ -607,20 +609,21 @@ Public Class clsTransfer
                 For I = 0 To .Rows.Count - 1
                     If .Rows(I)("CodeType") = "AP" Then
                         If .Rows(I)("DataType") = "QUALIFYING" Then
-                            NonQualiDepTrf = (.Rows(I)("TrfBF"))
-                        Else
                             QualiDepTrf = (.Rows(I)("TrfBF"))
+                        Else
+                            NonQualiDepTrf = (.Rows(I)("TrfBF"))
                         End If
                     Else
                         If .Rows(I)("DataType") = "QUALIFYING" Then
-                            NonQualiACTrf = (.Rows(I)("TrfBF"))
-                        Else
                             QualiACTrf = (.Rows(I)("TrfBF"))
+                        Else
+                            NonQualiACTrf = (.Rows(I)("TrfBF"))
                         End If
                     End If
                 Next
             End With
 
+            QualiDepBalCF = QualiDepBalBF + HistoQualiAmount1 + AddQualiAmount1 - DispQualiAmount1 + QualiDepTrf
             NonQualiDepBalCF = NonQualiDepBalBF + HistoNonQualiAmount1 + AddNonQualiAmount1 - DispNonQualiAmount1 + NonQualiDepTrf
             QualiACBalCF = (QualiACBalBF + HistoQualiAmount2 + AddQualiAmount2 - DispQualiAmount2) + (QualiACTrf)
             NonQualiACBalCF = NonQualiACBalBF + HistoNonQualiAmount2 + AddNonQualiAmount2 - DispNonQualiAmount2 _
@@ -631,7 +634,7 @@ Public Class clsTransfer
     End Sub
     ''' <summary>
     ''' Builds the brought-forward balances for sSubCategory. It adds the previous year's period-99
-    ''' transfers (sign flipped by *-1), the previous year's period-99 activity, and this year's
+    ''' transfers (outgoing ones sign flipped by *-1), the previous year's period-99 activity, and this year's
     ''' activity in periods before sFiscalMonth. There is no Try here, so errors surface in the
     ''' caller's handler.
     ''' </summary>
@@ -672,7 +675,7 @@ Public Class clsTransfer
                 End If
             Next
         End With
-        sSQL = "SELECT DataType, CodeType, Isnull(Sum(Amount)*-1,0) As TrfBF " & _
+        sSQL = "SELECT DataType, CodeType, Isnull(Sum(Amount)*1,0) As TrfBF " & _
         " FROM M_QualifyingAndNon_Details " & _
             "  WHERE (FiscalYear='" & SqlLiteral(PreviousYear) & "' AND CAST(FiscalMonth AS int) ='99') AND ToSubCategoryID='" & SqlLiteral(sSubCategory) & "' " & _
         "AND CompanyID='" & SqlLiteral(gCompanyID) & "'  GROUP BY CodeType, DataType"
@@ -682,21 +685,21 @@ Public Class clsTransfer
             For i = 0 To .Rows.Count - 1
                 If .Rows(i)("CodeType") = "AP" Then
                     If .Rows(i)("DataType") = "QUALIFYING" Then
-                        QualiDepTrf = (.Rows(i)("TrfBF"))
+                        QualiDepTrf += CDbl(.Rows(i)("TrfBF"))
                     Else
-                        NonQualiDepTrf = (.Rows(i)("TrfBF"))
+                        NonQualiDepTrf += CDbl(.Rows(i)("TrfBF"))
                     End If
                 Else
                     If .Rows(i)("DataType") = "QUALIFYING" Then
-                        QualiACTrf = (.Rows(i)("TrfBF"))
+                        QualiACTrf += CDbl(.Rows(i)("TrfBF"))
                     Else
-                        NonQualiACTrf = (.Rows(i)("TrfBF"))
+                        NonQualiACTrf += CDbl(.Rows(i)("TrfBF"))
                     End If
                 End If
             Next
         End With
 
-        sSQL = "SELECT DataType, CodeType, ISNULL(SUM(Addition) + SUM(Disposal) + SUM(HistoricalAdjustment),0) As PrvBF " & _
+        sSQL = "SELECT DataType, CodeType, ISNULL(SUM(Addition) - SUM(Disposal) + SUM(HistoricalAdjustment),0) As PrvBF " & _
       "FROM Select_QualifyingandNon " & _
       "WHERE (FiscalYear='" & SqlLiteral(PreviousYear) & "' AND CAST(FiscalMonth AS int) ='99') AND SubCategoryID='" & SqlLiteral(sSubCategory) & "' " & _
       "AND CompanyID='" & SqlLiteral(gCompanyID) & "'  GROUP BY CodeType, DataType"
@@ -721,7 +724,7 @@ Public Class clsTransfer
         End With
 
         'Retrieve All
-        sSQL = "SELECT DataType, CodeType, ISNULL(SUM(Addition) + SUM(Disposal) + SUM(HistoricalAdjustment),0) As PrvBF " & _
+        sSQL = "SELECT DataType, CodeType, ISNULL(SUM(Addition) - SUM(Disposal) + SUM(HistoricalAdjustment),0) As PrvBF " & _
     "FROM Select_QualifyingandNon WHERE (FiscalYear='" & SqlLiteral(gCurrentYear) & "' AND CAST(FiscalMonth AS int) <'" & SqlLiteral(sFiscalMonth) & "') " & _
     "AND SubCategoryID='" & SqlLiteral(sSubCategory) & "' " & _
     "AND CompanyID='" & SqlLiteral(gCompanyID) & "'  GROUP BY CodeType, DataType"
