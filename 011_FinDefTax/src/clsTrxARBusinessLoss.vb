@@ -185,7 +185,7 @@ Public Class clsTrxARBusinessLoss
             txtBF.Text = FormatNumber(IsDBNumberNull(ParamSqlBalBF.Value), False)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
@@ -494,7 +494,7 @@ Public Class clsTrxARBusinessLoss
 
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
