@@ -207,7 +207,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
             numPrePeriodIA = sparInitialAllowances.Value
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -338,7 +338,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
         Dim dsTemp As DataSet
         Dim sSQL As String
 
-        ' sFiscalMonth must convert with CDbl. Any failure is swallowed and leaves numComputeAA
+        ' sFiscalMonth must convert with CDbl. Any failure is reported and leaves numComputeAA
         ' holding whatever value it had at that point.
         Try
             dsTemp = New DataSet
@@ -400,7 +400,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
                 numComputeAA = 0
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
