@@ -52,6 +52,8 @@ Public Class clsTrxARComputeDepn
                 .ReturnValue = "Description"
             End With
 
+            gf_IntializeForm = True
+
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -293,6 +295,7 @@ Public Class clsTrxARComputeDepn
                 .SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
             End With
 
+            gf_RetrieveQualiyingAndNon = True
             Exit Function
 
         Catch ex As Exception
@@ -450,7 +453,7 @@ Public Class clsTrxARComputeDepn
                                             ByRef sCodeType As String, _
                                             ByRef numHistoricalAdjustment As Double, _
                                             ByRef numBroughtForward As Double, _
-                                            ByVal numAddition As Double, _
+                                            ByRef numAddition As Double, _
                                             ByRef numHP As Double, _
                                             ByRef numTransfer As Double, _
                                             ByRef numDisposal As Double, _
@@ -524,6 +527,7 @@ Public Class clsTrxARComputeDepn
                            numDisposal + _
                            numAdj
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
