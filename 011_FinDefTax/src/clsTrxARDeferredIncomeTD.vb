@@ -89,6 +89,7 @@ Public Class clsTrxARDeferredIncomeTD
             gs_ARTranxInitializePeriod(txtYear, cboPeriod, lblPeriod)
             gs_ARTranxInitializeBizLocDepart(cboBizSource, cboLocation, cboDepartment, True, True)
             gs_ARTranxInitializeARAcc(cboItem, "DeferredIncomeTD")
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -149,12 +150,12 @@ Public Class clsTrxARDeferredIncomeTD
                 End If
             End With
 
-            ' Any exception in this routine is swallowed, so the box keeps whatever it showed
-            ' before.
+            ' Any exception in this routine goes to the error handler, and the box keeps whatever
+            ' it showed before.
             txtBalanceBF.Text = FormatNumber(dblBalanceBF, False)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -275,7 +276,9 @@ Public Class clsTrxARDeferredIncomeTD
             ' Values come back by position: strOldValue gets FiscalYear, strOldCode gets
             ' FiscalMonth, strOldDesc the item code and strFieldLabel the item description. This
             ' must run before the delete, while the row can still be read.
-            gf_RetrieveExistingCode(sFinCode, strOldValue, strOldCode, strOldDesc, strFieldLabel, strBizSource, strLocation, strDepartment)
+            If gf_RetrieveExistingCode(sFinCode, strOldValue, strOldCode, strOldDesc, strFieldLabel, strBizSource, strLocation, strDepartment) = False Then
+                Return False
+            End If
 
             ' The audit row is written first; if it fails the function returns False and the
             ' record is not deleted.
@@ -412,7 +415,10 @@ Public Class clsTrxARDeferredIncomeTD
                     End With
                 End If
             End With
+            Return True
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
+            Return False
         End Try
     End Function
 
