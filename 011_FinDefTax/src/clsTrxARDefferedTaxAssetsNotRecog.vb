@@ -127,6 +127,11 @@ Public Class clsTrxARDefferedTaxAssetsNotRecog
 
         Catch ex As Exception
             'error
+            txtHistoricalAdjustment.Text = ""
+            txtBalanceBF.Text = ""
+            txtBFCurrent.Text = ""
+            txtCurrent.Text = ""
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
