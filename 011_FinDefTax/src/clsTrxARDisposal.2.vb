@@ -536,7 +536,7 @@ Partial Public Class clsTrxARDisposal
             dTotalExpenditureCarryForward = paraQlyBF.Value
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Sub
 End Class
