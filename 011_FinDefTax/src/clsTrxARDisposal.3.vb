@@ -131,6 +131,7 @@ ByRef sFormName As String) As Boolean
         Dim oDs As DataSet
         Dim sQuery As String
         Dim sItemCode As String
+        Dim bCommitted As Boolean = False
 
         Try
 
@@ -251,6 +252,7 @@ ByRef sFormName As String) As Boolean
 
             ' The flag updates below run after the commit, outside the transaction.
             Call clsConnection.gf_CommitTrans()
+            bCommitted = True
             oDs = New DataSet
             iNumOfRecForItem = 0
             iNumOfRecForItemNDCF = 0
@@ -405,12 +407,15 @@ ByRef sFormName As String) As Boolean
             gf_SaveRecord = True
 
         Catch myex As Exception
-            ' Any failure rolls back and returns False, and the error is reported through the
+            ' A failure before the commit rolls back and returns False; a failure after the commit
+            ' keeps the saved disposal and returns True. The error is reported through the
             ' shared handler.
             gf_SaveRecord = False
-            Call clsConnection.gf_RollbackTrans()
+            If Not bCommitted Then
+                Call clsConnection.gf_RollbackTrans()
+            End If
             gclsError.gf_ErrorHandler(myex, True)
-            gf_SaveRecord = False
+            gf_SaveRecord = bCommitted
             Exit Function
         End Try
     End Function
@@ -547,17 +552,18 @@ ByRef sFormName As String) As Boolean
                 If .Tables.Count > 0 Then
                     With .Tables(0)
                         If .Rows.Count > 0 Then
-                            sFiscalYear = .Rows(0).Item("FiscalYear")
-                            sFiscalMonth = .Rows(0).Item("FiscalMonth")
-                            sCode = .Rows(0).Item("Code")
-                            sDescription = .Rows(0).Item("Description")
-                            sTypeFinancingDesc = .Rows(0).Item("TypeFinancingDesc")
+                            sFiscalYear = Convert.ToString(.Rows(0).Item("FiscalYear"))
+                            sFiscalMonth = Convert.ToString(.Rows(0).Item("FiscalMonth"))
+                            sCode = Convert.ToString(.Rows(0).Item("Code"))
+                            sDescription = Convert.ToString(.Rows(0).Item("Description"))
+                            sTypeFinancingDesc = Convert.ToString(.Rows(0).Item("TypeFinancingDesc"))
                         End If
                     End With
                 End If
             End With
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
