@@ -459,9 +459,10 @@ Partial Public Class clsTrxARDisposal : Inherits clsData
             dTotalNonQualiCostAmt = dHPEntryCarryforwardAmt1 + dDisposeAmt1 + dTrfrAmt1 + dTotalNonQualiCostAmt1 + dEntryCarryforwardAmt1 - dTrfrAmt2
 
         Catch ex As Exception
-            ' The exception is passed to the shared handler and not rethrown, so the caller cannot
+            ' The exception is passed to the shared handler and then rethrown, so the caller can
             ' tell a failure from a real total.
             gclsError.gf_ErrorHandler(ex, False)
+            Throw
         End Try
     End Sub
 
