@@ -325,8 +325,8 @@ Public Class clsTrxARDoubleDeductNonTaxPD
     End Function
 
     ''' <summary>
-    ''' Fills the ByRef outputs from the first matching row. If there is no row or any exception
-    ''' occurs, the outputs keep the values passed in, and the function never sets True.
+    ''' Fills the ByRef outputs from the first matching row. If there is no row, the outputs keep
+    ''' the values passed in; an exception is passed on to the caller. The function never sets True.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, ByRef sFiscalYear As String, ByRef sFiscalMonth As String, _
                                              ByRef sCode As String, ByRef sDescription As String, ByRef sBizSource As String, _
@@ -366,7 +366,7 @@ Public Class clsTrxARDoubleDeductNonTaxPD
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
@@ -401,10 +401,9 @@ Public Class clsTrxARDoubleDeductNonTaxPD
                         cboBizSource.ReturnID(IsDBStrNull(dttTranx.Rows(0).Item("Fin_AR_BizSource_Code")), "Fin_AR_BizSource_Code")
                         cboLocation.ReturnID(IsDBStrNull(dttTranx.Rows(0).Item("Fin_AR_Location_Code")), "Fin_AR_Location_Code")
                         cboDepartment.ReturnID(IsDBStrNull(dttTranx.Rows(0).Item("Fin_AR_Department_Code")), "Fin_AR_Department_Code")
-                        ' False is converted to 0 digits after the decimal point, so 1234.56 is
-                        ' shown rounded to a whole number, plus any group separators from the
-                        ' regional settings.
-                        txtAmt.Text = FormatNumber(IsDBNumberNull(dttTranx.Rows(0).Item("Amount")), False)
+                        ' The amount is shown with the digits after the decimal point and any
+                        ' group separators from the regional settings.
+                        txtAmt.Text = FormatNumber(IsDBNumberNull(dttTranx.Rows(0).Item("Amount")))
                     End If
                     dttTranx = Nothing
                 End If
