@@ -138,7 +138,7 @@ Public Class clsTrxAREntry
                 End If
             End With
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Function
@@ -414,7 +414,7 @@ Public Class clsTrxAREntry
             txtADQualifingBalBF.Text = FormatNumber(numADQualifyingBFHCBfAmt + numADQualifyingBFTransfer + numADQualifyingBFDispAcq, False)
             txtADNonQualifingBalBF.Text = FormatNumber(numADNonQualifyingBFOBfAmt + numADNonQualifyingBFTransfer + numADNonQualifyingBFDispAcq, False)
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
@@ -669,7 +669,7 @@ Public Class clsTrxAREntry
                 End If
             End With
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -915,7 +915,7 @@ Public Class clsTrxAREntry
             txtADNonQualifyingDisposal.Text = FormatNumber(numDispADNonQualifying, False)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
@@ -1469,7 +1469,7 @@ Public Class clsTrxAREntry
                     With .Tables(0)
                         If .Rows.Count > 0 Then
                             With .Rows(0)
-                                If .Item("NetBookValueRestriction") = True Then
+                                If IsDBBitNull(.Item("NetBookValueRestriction")) = True Then
                                     If IsDBStrNull(.Item("NetBookValueRestrictionType")) = "QUALIFYING" Then
                                         iRestricType = 1
                                     End If
@@ -1487,7 +1487,7 @@ Public Class clsTrxAREntry
 
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -1727,7 +1727,7 @@ Public Class clsTrxAREntry
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
