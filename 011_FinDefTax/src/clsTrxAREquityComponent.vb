@@ -186,7 +186,7 @@ Public Class clsTrxAREquityComponent
             End With
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Function
@@ -420,7 +420,7 @@ Public Class clsTrxAREquityComponent
             If clsExtended.IsDBNumberNull(DirectCast(txtPrevTaxRate, TextBox).Text) < 0 Or _
                clsExtended.IsDBNumberNull(DirectCast(txtPrevTaxRate, TextBox).Text) > 100 Then
 
-                mdiMain.ErrorProvider.SetError(txtPrevTaxRate, resourcesError.GetString("PercentErr"))
+                ErrorProvider.SetError(txtPrevTaxRate, resourcesError.GetString("PercentErr"))
                 Return False
             End If
 
@@ -428,7 +428,7 @@ Public Class clsTrxAREquityComponent
             If clsExtended.IsDBNumberNull(DirectCast(txtCurrentTaxRate, TextBox).Text) < 0 Or _
                clsExtended.IsDBNumberNull(DirectCast(txtCurrentTaxRate, TextBox).Text) > 100 Then
 
-                mdiMain.ErrorProvider.SetError(txtCurrentTaxRate, resourcesError.GetString("PercentErr"))
+                ErrorProvider.SetError(txtCurrentTaxRate, resourcesError.GetString("PercentErr"))
                 Return False
             End If
 
