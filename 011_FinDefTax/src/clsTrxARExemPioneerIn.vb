@@ -279,6 +279,7 @@ Public Class clsTrxARExemPioneerIn
             ' FormatNumber is called with False as its second argument.
             txtAdjustedIncome.Text = FormatNumber(AdjustedIncomeParam.Value, False)
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -579,6 +580,7 @@ Public Class clsTrxARExemPioneerIn
                 End If
             End With
         Catch ex As Exception
+            Throw
         End Try
 
     End Function
