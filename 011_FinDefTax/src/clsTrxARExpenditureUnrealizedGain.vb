@@ -70,6 +70,7 @@ Public Class clsTrxARExpenditureUnrealizedGain
             clsARExtended.gs_ARTranxInitializeBizLocDepart(cboBizSource, cboLocation, cboDepartment, True, True)
 
             clsARExtended.gs_ARTranxInitializeARAcc(cboItem, "ExpendUnrealGainTD")
+            gf_IntializeForm = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -79,7 +80,7 @@ Public Class clsTrxARExpenditureUnrealizedGain
     ''' <summary>
     ''' Fills txtBalanceBF with the closing balance of the period before sFiscalMonth, for the
     ''' chosen item, business source, location and department. With no matching row the box shows
-    ''' zero, since dBalanceBF starts at 0. Errors are ignored silently.
+    ''' zero, since dBalanceBF starts at 0. On an error the box is cleared and the error is reported.
     ''' </summary>
     Public Sub gs_RetrieveBalBF(ByRef cboItem As FMerge_LookUp, ByRef cboBizSource As FMerge_LookUp, ByRef cboLocation As FMerge_LookUp, ByRef cboDepartment As FMerge_LookUp, ByRef sFiscalMonth As String, ByRef txtBalanceBF As FMerge_NumberBox)
 
@@ -121,10 +122,9 @@ Public Class clsTrxARExpenditureUnrealizedGain
                 If .Tables.Count > 0 Then
                     With .Tables(0)
                         If .Rows.Count > 0 Then
-                            ' Only the first matching row is used. A NULL ClosingBalance fails the
-                            ' conversion to Double, the empty Catch swallows it, and the balance
-                            ' box keeps its old text.
-                            dBalanceBF = .Rows(0).Item("ClosingBalance") 'call back value from target fiscal year
+                            ' Only the first matching row is used. A NULL ClosingBalance is read
+                            ' as zero.
+                            dBalanceBF = clsExtended.IsDBNumberNull(.Rows(0).Item("ClosingBalance")) 'call back value from target fiscal year
                         End If
                     End With
                 End If
@@ -132,7 +132,8 @@ Public Class clsTrxARExpenditureUnrealizedGain
             End With
             txtBalanceBF.Text = clsExtended.FormatNumber(dBalanceBF, False)
         Catch ex As Exception
-
+            txtBalanceBF.Text = ""
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
