@@ -313,7 +313,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
     ''' <summary>
     ''' Adds current-year totals for months strictly before sFiscalMonth into the accumulators
     ''' passed in. It never assigns them. Payments are negated as in the period 99 queries. Errors
-    ''' are swallowed and leave whatever was added before the failure.
+    ''' are passed on to the caller, with whatever was added before the failure left in place.
     ''' </summary>
     Public Sub gs_RetrievePrincipleInterestPreviousPeriod(ByRef sFin_AR_Item_Code As String, ByRef sFiscalMonth As String, _
                                                     ByRef numBfRepaymentPrincipleQualifying As Double, ByRef numBfRepaymentPrincipleNonQualifying As Double, _
@@ -438,6 +438,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
             End With
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
@@ -891,6 +892,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
                 End If
             End With
         Catch ex As Exception
+            Throw
         End Try
 
     End Function
