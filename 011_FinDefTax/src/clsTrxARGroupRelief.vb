@@ -110,9 +110,9 @@ Public Class clsTrxARGroupRelief
                     With .Tables(0)
                         If .Rows.Count > 0 Then
                             txtSurrenderOrClaimCom.Text = IsDBStrNull(.Rows(0)("Description"))
-                            ' False is passed as the digit count, which means zero decimals.
-                            ' For example, 1234.56 shows as 1,235 under comma grouping.
-                            txtAmount.Text = FormatNumber(IsDBNumberNull(.Rows(0)("Amount")), False)
+                            ' The stored amount is shown with all of its decimals, so saving it
+                            ' back from this box keeps the same value.
+                            txtAmount.Text = Convert.ToString(IsDBNumberNull(.Rows(0)("Amount")))
                         End If
                     End With
                 End If
@@ -122,7 +122,7 @@ Public Class clsTrxARGroupRelief
             ' selection.
             getAdjustedIncomeLosses(cboBizSource, txtAdjIncome)
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -149,7 +149,8 @@ Public Class clsTrxARGroupRelief
             ' adjusted figure is rounded for display.
             txtAdjIncome.Text = FormatNumber(IsDBNumberNull(nAdjIncomeLosses.Value), False)
         Catch ex As Exception
-
+            txtAdjIncome.Text = ""
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -248,7 +249,9 @@ Public Class clsTrxARGroupRelief
 
             ' The audit details have to be read before the delete runs, because the joined
             ' code, description and type can no longer be looked up once the row is gone.
-            gf_RetrieveExistingCode(sFinCode, sFiscalYear, sCode, sDescription, sGroupReliefType)
+            If gf_RetrieveExistingCode(sFinCode, sFiscalYear, sCode, sDescription, sGroupReliefType) = False Then
+                Return False
+            End If
 
             ' A False audit result returns before the procedure runs, so no row is deleted
             ' without its audit entry.
@@ -357,9 +360,10 @@ Public Class clsTrxARGroupRelief
                     End With
                 End If
             End With
-
+            Return True
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
+            Return False
         End Try
     End Function
     ''' <summary>
