@@ -188,7 +188,7 @@ Public Class clsTrxARIndustrialAdjAllowanceDeduct
                 If .Tables.Count > 0 Then
                     With .Tables(0)
                         If .Rows.Count > 0 Then
-                            txtRemarks.Text = .Rows(0)("Description")
+                            txtRemarks.Text = clsExtended.IsDBStrNull(.Rows(0)("Description"))
                         Else
                             txtRemarks.Text = ""
                         End If
@@ -196,6 +196,7 @@ Public Class clsTrxARIndustrialAdjAllowanceDeduct
                 End If
             End With
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
     ''' <summary>
