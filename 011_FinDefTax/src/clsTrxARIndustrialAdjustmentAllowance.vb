@@ -130,7 +130,7 @@ Public Class clsTrxARIndustrialAdjustmentAllowance
         Dim strProcedure As String
         Dim paraCompany, paraBfCurrent, paraBfAmtForfeit, paraBfUtilise, paraCompanyYear, paraCompanyMonth, paraCompanyCode, paraIAA_Utilise, paraIBA_Utilise, paraNetAdjIncome, paraAdjIncome, paraCurr, paraAmtForfeit, paraUtilise, paraHistoricalAdjustment, paraCurrentYear, paraAmountForfeithed, paraUtilised As SqlParameter
         Dim sSQLCmd As String
-        ' Any error, including a failed procedure call, is swallowed with no message. Boxes filled
+        ' Any error, including a failed procedure call, is reported to the user. Boxes filled
         ' before the failure keep their new values, and the rest keep whatever they showed before.
         Try
             dts = New DataSet
@@ -220,6 +220,7 @@ Public Class clsTrxARIndustrialAdjustmentAllowance
                 End If
             End With
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
@@ -439,8 +440,8 @@ Public Class clsTrxARIndustrialAdjustmentAllowance
         Dim sSQLCmd As String
         Try
 
-            ' Errors are swallowed. The ByRef outputs then keep the values the caller passed in,
-            ' which gf_DeleteRecord sets to "".
+            ' Errors are passed up to the caller, so gf_DeleteRecord reports them and does not
+            ' delete. If no row is found, the ByRef outputs keep the values the caller passed in.
             dtsResult = New DataSet
             'Load data from database
             sSQLCmd = "SELECT FiscalYear, FiscalMonth, Code, B.Description " & _
@@ -462,6 +463,7 @@ Public Class clsTrxARIndustrialAdjustmentAllowance
                 End If
             End With
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
