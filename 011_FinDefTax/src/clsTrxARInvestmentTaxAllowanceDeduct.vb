@@ -200,6 +200,7 @@ Public Class clsTrxARInvestmentTaxAllowanceDeduct
             End With
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
 
         End Try
 
