@@ -115,7 +115,7 @@ Public Class clsTrxARNonBusinessIncome
     ''' <summary>
     ''' Fills the Balance B/F and current-income boxes for the chosen item, source, location,
     ''' department and period. Both boxes are set only after both queries succeed. Any exception is
-    ''' caught here and leaves them unchanged with no message.
+    ''' reported and both boxes are cleared.
     ''' </summary>
     Public Sub gs_RetrieveBalBF(ByRef cboItem As DrateTix.FMerge_LookUp, _
                                 ByRef cboBizSource As DrateTix.FMerge_LookUp, _
@@ -166,7 +166,7 @@ Public Class clsTrxARNonBusinessIncome
                 If .Tables.Count > 0 Then
                     With .Tables(0)
                         If .Rows.Count > 0 Then
-                            dBalanceBF = .Rows(0).Item("ClosingBalance")
+                            dBalanceBF = IsDBNumberNull(.Rows(0).Item("ClosingBalance"))
                         End If
                     End With
                 End If
@@ -207,7 +207,9 @@ Public Class clsTrxARNonBusinessIncome
             txtBFCurrent.Text = FormatNumber(dIncomeCurrentYear, False)
 
         Catch ex As Exception
-
+            txtBalanceBF.Text = ""
+            txtBFCurrent.Text = ""
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
 
@@ -613,9 +615,9 @@ Public Class clsTrxARNonBusinessIncome
                             cboBizSource.ReturnID(IsDBStrNull(.Rows(0).Item("Fin_AR_BizSource_Code")), "Fin_AR_BizSource_Code")
                             cboLocation.ReturnID(IsDBStrNull(.Rows(0).Item("Fin_AR_Location_Code")), "Fin_AR_Location_Code")
                             cboDepartment.ReturnID(IsDBStrNull(.Rows(0).Item("Fin_AR_Department_Code")), "Fin_AR_Department_Code")
-                            txtHistoricalAdjustment.Text = FormatNumber(IsDBNumberNull(.Rows(0).Item("HistoricalAdjustment")), False)
-                            txtCurrent.Text = FormatNumber(IsDBNumberNull(.Rows(0).Item("IncomeCurrentYear")), False)
-                            txtClosingBalance.Text = FormatNumber(IsDBNumberNull(.Rows(0).Item("ClosingBalance")), False)
+                            txtHistoricalAdjustment.Text = FormatNumber(IsDBNumberNull(.Rows(0).Item("HistoricalAdjustment")))
+                            txtCurrent.Text = FormatNumber(IsDBNumberNull(.Rows(0).Item("IncomeCurrentYear")))
+                            txtClosingBalance.Text = FormatNumber(IsDBNumberNull(.Rows(0).Item("ClosingBalance")))
                         End If
                     End With
                 End If
