@@ -117,6 +117,7 @@ Public Class clsTrxARNonDeductExpensesPD
         Dim sSQL As String
 
         Try
+            gf_IntializeForm = True
             ' Populate Offset Non Biz Income
             ' The Offset Non Biz Income wil be tied up to the related Non Deduct 
             '   Exp Transaction
@@ -155,6 +156,8 @@ Public Class clsTrxARNonDeductExpensesPD
             End With
 
         Catch ex As Exception
+            Call gclsError.gf_ErrorHandler(ex, True)
+            gf_IntializeForm = False
         End Try
 
     End Function
