@@ -148,7 +148,7 @@ Public Class clsTrxARNonDeductExpensesTD
                         If .Rows.Count > 0 Then
                             ' If no earlier entry exists, dBalBF keeps the Double default of 0 and
                             ' the box shows zero.
-                            dBalBF = .Rows(0)("ClosingBalance")
+                            dBalBF = IsDBNumberNull(.Rows(0)("ClosingBalance"))
                         End If
                     End With
                 End If
@@ -157,7 +157,8 @@ Public Class clsTrxARNonDeductExpensesTD
             txtBalanceBF.Text = FormatNumber(dBalBF, False)
 
         Catch ex As Exception
-
+            txtBalanceBF.Text = ""
+            gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Sub
 
