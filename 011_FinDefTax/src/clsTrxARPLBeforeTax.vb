@@ -63,6 +63,7 @@ Public Class clsTrxARPLBeforeTax
             'Initialize combobox data
             gs_ARTranxInitializePeriod(txtYear, cboPeriod, lblPeriod)
             gs_ARTranxInitializeBizLocDepart(cboBizSource, cboLocation, cboDepartment, True, True)
+            gf_IntializeForm = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
