@@ -80,6 +80,7 @@ Public Class clsTrxARPaymentCurrentTax
             'Fastform Period
             Call clsARExtended.gs_ARTranxInitializePeriod(txtYear, cboPeriod, lblPeriod)
             Call clsARExtended.gs_ARTranxInitializeBiz(cboBizSource, True, False)
+            gf_IntializeForm = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -170,7 +171,10 @@ Public Class clsTrxARPaymentCurrentTax
 
             ' The year, month, business source code and description are read before the delete,
             ' because the audit entry needs them and the row is gone afterwards.
-            Call gf_RetrieveExistingCode(sFinCode, sFiscalYear, sFiscalMonth, sCode, sDescription)
+            If Not gf_RetrieveExistingCode(sFinCode, sFiscalYear, sFiscalMonth, sCode, sDescription) Then
+                gf_DeleteRecord = False
+                Exit Function
+            End If
 
             ' The audit entry is written first; if it fails, the delete is not run and False is
             ' returned.
@@ -256,7 +260,7 @@ Public Class clsTrxARPaymentCurrentTax
 
     ''' <summary>
     ''' Fills the outputs from the first matching row. On no match or any error, the outputs keep
-    ''' the values passed in, and no error is shown.
+    ''' the values passed in; on an error it is shown and False is returned.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, _
                                             ByRef sFiscalYear As String, _
@@ -266,6 +270,7 @@ Public Class clsTrxARPaymentCurrentTax
         Dim sSQL As String
         Dim ds As DataSet
         Try
+            gf_RetrieveExistingCode = True
             ds = New DataSet
             sSQL = "SELECT FiscalYear, FiscalMonth, Code, Description FROM Trx_AR_PaymentCurrentTax A WITH (NOLOCK) INNER JOIN M_AR_BizSource B WITH (NOLOCK) ON " + _
                    "     A.Fin_AR_BizSource_Code = B.Fin_AR_BizSource_Code WHERE A.CompanyID = '" & Replace(gCompanyID, "'", "''") & "' AND Fin_AR_PaymentCurrentTax_Code = '" & Replace(sFinCode, "'", "''") & "'"
@@ -285,6 +290,8 @@ Public Class clsTrxARPaymentCurrentTax
                 End If
             End With
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
+            gf_RetrieveExistingCode = False
         End Try
     End Function
 
