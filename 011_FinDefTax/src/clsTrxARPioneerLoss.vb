@@ -147,7 +147,7 @@ Public Class clsTrxARPioneerLoss
             txtBalanceBF.Text = FormatNumber(spParam_BalanceBF.Value, False)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -257,7 +257,9 @@ Public Class clsTrxARPioneerLoss
             spParam_Code.Value = sFinCode
 
             '*** Field Value Recording Before Updated ***
-            gf_RetrieveExistingCode(sFinCode, sYear, sMonth, sBusinessSource, sCode)
+            If gf_RetrieveExistingCode(sFinCode, sYear, sMonth, sBusinessSource, sCode) = False Then
+                gf_DeleteRecord = False : Exit Function
+            End If
 
             '*** Insert Audit Trial ***
             If gf_AuditTrialInsert(sFormName, "", "", "", "", "", sBusinessSource, sCode, "", "", _
@@ -374,9 +376,11 @@ Public Class clsTrxARPioneerLoss
                 End If
             End With
 
+            gf_RetrieveExistingCode = True
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
+            gf_RetrieveExistingCode = False
         End Try
     End Function
 
