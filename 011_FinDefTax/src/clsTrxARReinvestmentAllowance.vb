@@ -140,7 +140,7 @@ Public Class clsTrxARReinvestmentAllowance
                             txtCurrent.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0).Item("CurrentYear")), False)
                             txtCurrentAmtForfeited.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0).Item("AmountForfeithed")), False)
                             txtUtilised.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0).Item("Utilised")), False)
-                            txtRemarks.Text = .Rows(0).Item("Description")
+                            txtRemarks.Text = clsExtended.IsDBStrNull(.Rows(0).Item("Description"))
                         Else
                             txtRemarks.Text = ""
                         End If
@@ -171,7 +171,7 @@ Public Class clsTrxARReinvestmentAllowance
                 End If
             End With
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -276,7 +276,10 @@ Public Class clsTrxARReinvestmentAllowance
             ' The year, month, code and description are read before the delete because the row is
             ' gone afterwards. If no row is found, the audit entry gets the empty strings set
             ' above.
-            Call gf_RetrieveExistingCode(sFinCode, sFiscalYear, sFiscalMonth, sCode, sDescription)
+            If gf_RetrieveExistingCode(sFinCode, sFiscalYear, sFiscalMonth, sCode, sDescription) = False Then
+                gf_DeleteRecord = False
+                Exit Function
+            End If
             ' The audit entry is written first. If it fails, the function returns False and the
             ' delete procedure is never called.
             If clsExtended.gf_AuditTrialInsert(sFormName, "", "", "", "", "", sCode, sDescription, "", "", sFiscalYear, sFiscalMonth, "", "Delete", False) = False Then
@@ -417,7 +420,10 @@ Public Class clsTrxARReinvestmentAllowance
                     End With
                 End If
             End With
+            gf_RetrieveExistingCode = True
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
+            gf_RetrieveExistingCode = False
         End Try
     End Function
 
