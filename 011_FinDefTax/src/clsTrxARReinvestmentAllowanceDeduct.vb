@@ -139,7 +139,7 @@ Public Class clsTrxARReinvestmentAllowanceDeduct : Inherits clsData
                             txtCurrent.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0).Item("CurrentYear")), False)
                             txtCurrentAmtForfeited.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0).Item("AmountForfeithed")), False)
                             txtUtilised.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0).Item("Utilised")), False)
-                            txtRemarks.Text = .Rows(0).Item("Description")
+                            txtRemarks.Text = clsExtended.IsDBStrNull(.Rows(0).Item("Description"))
                         Else
                             txtRemarks.Text = ""
                         End If
@@ -173,7 +173,7 @@ Public Class clsTrxARReinvestmentAllowanceDeduct : Inherits clsData
             End With
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
