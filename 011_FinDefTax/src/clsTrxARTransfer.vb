@@ -168,7 +168,9 @@ Public Class clsTrxARTransfer
                 End If
             End With
         Catch ex As Exception
-
+            sTypeOFFinance = ""
+            txtTypeFinance.Text = ""
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Function
 
@@ -952,7 +954,7 @@ Public Class clsTrxARTransfer
             dTotalExpenditureCarryForward = dTransferredToExpenditureCarryForward - dTransferredFromExpenditureCarryForward
             dTotalResidualCarryForward = dTransferredToSalvageCarryForward - dTransferredFromSalvageCarryForward
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -1249,7 +1251,7 @@ Public Class clsTrxARTransfer
                 End If
             End With
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
