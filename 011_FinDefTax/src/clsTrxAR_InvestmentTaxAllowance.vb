@@ -209,7 +209,7 @@ Public Class clsTrxAR_InvestmentTaxAllowance
             End With
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
@@ -492,7 +492,7 @@ Public Class clsTrxAR_InvestmentTaxAllowance
                 End If
             End With
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
