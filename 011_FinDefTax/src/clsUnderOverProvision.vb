@@ -98,6 +98,7 @@ Public Class clsUnderOverProvision
             End If
 
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, strProcedure, ParamCompanyId, ParamFiscalYear, ParamFiscalMonth, ParamCode)
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -119,25 +120,6 @@ Public Class clsUnderOverProvision
             strSql = ""
             sType = ""
 
-
-            'delete previous data if annual
-            If gTransactionYearType = "YEAR" Then
-                strSql = "SELECT * FROM Trx_GeneralValue WITH (NOLOCK) WHERE CompanyID = '" & gCompanyID _
-                             & "' AND Code = 'UNDEROVER' AND       FiscalYear = '" & sYear & "' AND FiscalMonth <> '99' AND FiscalMonth <> '12'"
-                ObjDs = gf_ExecuteDataset(strSql)
-                With ObjDs
-                    If .Tables.Count > 0 Then
-                        With .Tables(0)
-                            If .Rows.Count > 0 Then
-                                strSql = "DELETE FROM Trx_GeneralValue WHERE CompanyID = '" & gCompanyID _
-                                    & "' AND Code = 'UNDEROVER' AND       FiscalYear = '" & sYear & "' AND FiscalMonth <> '99'"
-                                gf_ExecuteDataset(strSql)
-                            End If
-                        End With
-                    End If
-                End With
-            End If
-
             ParamCompanyId = New SqlParameter("@CompanyID", SqlDbType.NVarChar, 20)
             ParamFiscalYear = New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
             ParamFiscalMonth = New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
@@ -157,7 +139,7 @@ Public Class clsUnderOverProvision
                 sType = "Update"
             Else
                 strProcedure = "Finproc_Trx_GeneralValueInsert"
-                ParamFiscalYear.Value = gCurrentYear
+                ParamFiscalYear.Value = sYear
                 sType = "Insert"
             End If
 
@@ -174,9 +156,28 @@ Public Class clsUnderOverProvision
                 Return False
             End If
 
+            'delete previous data if annual
+            If gTransactionYearType = "YEAR" Then
+                strSql = "SELECT * FROM Trx_GeneralValue WITH (NOLOCK) WHERE CompanyID = '" & gCompanyID _
+                             & "' AND Code = 'UNDEROVER' AND       FiscalYear = '" & sYear & "' AND FiscalMonth <> '99' AND FiscalMonth <> '12'"
+                ObjDs = gf_ExecuteDataset(strSql)
+                With ObjDs
+                    If .Tables.Count > 0 Then
+                        With .Tables(0)
+                            If .Rows.Count > 0 Then
+                                strSql = "DELETE FROM Trx_GeneralValue WHERE CompanyID = '" & gCompanyID _
+                                    & "' AND Code = 'UNDEROVER' AND       FiscalYear = '" & sYear & "' AND FiscalMonth <> '99' AND FiscalMonth <> '12'"
+                                gf_ExecuteDataset(strSql)
+                            End If
+                        End With
+                    End If
+                End With
+            End If
+
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, strProcedure, ParamCompanyId _
                                           , ParamFiscalYear, ParamFiscalMonth, ParamCode _
                                           , ParamDescription, ParamAmount, Nothing)
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
