@@ -226,6 +226,8 @@ Public Class clsUnderOverProvisionTaxation
 
             End With
 
+            Return True
+
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -268,6 +270,8 @@ Public Class clsUnderOverProvisionTaxation
                 gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sStoreProc, pTransID, pCompanyID, pFiscalYear, pFiscalMonth)
 
             End With
+
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -334,7 +338,7 @@ Public Class clsUnderOverProvisionTaxation
             strSQL = "SELECT MAX(CAST(FiscalMonth AS int)) As MaxMonth " & _
                      "FROM Trx_UnderOverProvision " & _
                      "WHERE CompanyID ='" & Replace(gCompanyID, "'", "''") & "' " & _
-                     "AND FiscalYear ='" & Replace(gCurrentYear, "'", "''") & "' " & _
+                     "AND FiscalYear ='" & Replace(inform.cmbYear.Text, "'", "''") & "' " & _
                      "AND GroupType='PROVISIONTAXATION' "
 
             ds = gf_ExecuteDataset(strSQL)
@@ -377,7 +381,7 @@ Public Class clsUnderOverProvisionTaxation
                                 "FROM Trx_UnderOverProvision " & _
                                 "WITH (NOLOCK) " & _
                                 "WHERE CompanyID ='" & Replace(gCompanyID, "'", "''") & "' " & _
-                                "AND       FiscalYear ='" & Replace(gCurrentYear, "'", "''") & "' " & _
+                                "AND       FiscalYear ='" & Replace(inForm.cmbYear.Text, "'", "''") & "' " & _
                                 "AND       CAST(FiscalMonth as int)='" & Replace(sMonth, "'", "''") & "' " & _
                                 "AND GroupType='PROVISIONTAXATION' "
 
