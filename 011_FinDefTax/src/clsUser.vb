@@ -256,6 +256,7 @@ Public Class clsUser
             Exit Function
 
         Catch ex As Exception
+            gf_Validate = False
             gclsError.gf_ErrorHandler(ex, False)
         End Try
 
@@ -332,7 +333,9 @@ Public Class clsUser
 
 
             If dtsCheck.Tables(0).Rows.Count > 0 Then
-                gf_RetrieveRecord(MUserId, sKey, strUserName)
+                If Not gf_RetrieveRecord(MUserId, sKey, strUserName) Then
+                    Exit Function
+                End If
 
                 ' Audit Trail
                 If strUserName <> txtUserName.Text Then
@@ -528,7 +531,11 @@ Public Class clsUser
                 End If
             End With
 
+            gf_RetrieveRecord = True
+
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, False)
+            gf_RetrieveRecord = False
         End Try
     End Function
 
@@ -564,7 +571,10 @@ Public Class clsUser
                     Dim sUserLogin As String = ""
                     Dim sUserName As String = ""
 
-                    gf_RetrieveRecord(sMUserId, sUserLogin, sUserName)
+                    If Not gf_RetrieveRecord(sMUserId, sUserLogin, sUserName) Then
+                        gf_DeleteRecord = False
+                        Exit Function
+                    End If
 
                     ' Audit Trail
                     If Not clsExtended.gf_AuditTrialInsert(sFormName, sUserLogin, "", "", "", "", "", sUserName, _
@@ -582,9 +592,14 @@ Public Class clsUser
                     dts = clsConnection.gf_ExecuteDataset("DELETE FROM M_UserGroup_Access " _
                                                             & "WHERE LoginId='" & sMUserId & "'")
 
+                Else
+                    gf_DeleteRecord = False
+                    Exit Function
                 End If
             Else
                 gclsError.gf_ErrorHandler("UserGroupDelete", MessageBoxButtons.OK, MessageBoxIcon.Error, True)
+                gf_DeleteRecord = False
+                Exit Function
             End If
 
             gf_DeleteRecord = True
