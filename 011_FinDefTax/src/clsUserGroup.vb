@@ -380,6 +380,7 @@ Public Class clsUserGroup
                     'Delete User Group Security from M_New_GroupAccess
                     sProcName = "Finproc_M_New_GroupAccessDelete"
                     clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sProcName, scCode)
+                    gf_DeleteRecord = True
 
                 End If
             Else
