@@ -120,7 +120,7 @@ Public Class clsUserLoginTool
                 ' company, showing '-' instead. CompanyID is cast to text so the '-' placeholder
                 ' fits the same column.
                 strSQL = "SELECT" _
-                         & " ISNULL(B.LoginId,0) AS LoginId," _
+                         & " ISNULL(A.LoginId,0) AS LoginId," _
                          & " ISNULL(LogInKey,'') AS LogInKey," _
                          & " ISNULL(B.UserLogin,'-') AS UserLogin," _
                          & "        ISNULL(B.UserName,'-') AS UserName," _
@@ -196,8 +196,11 @@ Public Class clsUserLoginTool
                         & "       ISNULL(LogInKey,'') = '" & strLoginKey & "'"
 
             clsConnection.gf_ExecuteDataset(strSQL)
+            Return True
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
+            Return False
         End Try
 
     End Function

@@ -39,6 +39,23 @@ Public Class UserAdminTests
         End Using
     End Sub
 
+    ''' <summary>The session of a user deleted since is listed with its own login id, so Kick Out removes it.</summary>
+    <Fact>
+    Public Sub UserLoginTool_SessionOfADeletedUser_IsKickedOut()
+        dbMasters.Database.Query("INSERT INTO M_SystemNetwork (LogInKey, LoginId, CompanyID) VALUES ('OTHER-PC', 9999, " & dbMasters.CompanyID & ")")
+        Try
+            Using scr As New Screen(New FinDefTax.M_UserLoginTool)
+                Dim rowSession As DataGridViewRow = scr.Field(Of DataGridView)("dgvUserLoginTool").Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("LogInKey").Value) = "OTHER-PC")
+                Assert.Equal("9999", CStr(rowSession.Cells("LoginId").Value))
+                Dim clsTool As FinDefTax.clsUserLoginTool = CType(scr.Form.GetType.GetField("pclsUserLoginTool", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(scr.Form), FinDefTax.clsUserLoginTool)
+                scr.Messages.Run(Sub() clsTool.gf_DeleteRecord(CStr(rowSession.Cells("LoginId").Value), CStr(rowSession.Cells("CompanyID").Value), CStr(rowSession.Cells("LogInKey").Value)))
+            End Using
+            Assert.Equal(0, dbMasters.Database.Query("SELECT * FROM M_SystemNetwork WHERE LogInKey = 'OTHER-PC'").Rows.Count)
+        Finally
+            dbMasters.Database.Query("DELETE FROM M_SystemNetwork WHERE LogInKey = 'OTHER-PC'")
+        End Try
+    End Sub
+
     Private Function AddGroup(ByVal sName As String) As Integer
         dbMasters.Database.Query("INSERT INTO M_New_UserGroup (GroupName, Description) VALUES ('" & sName & "', '" & sName & "')")
         Return CInt(dbMasters.Database.Query("SELECT Fin_UserGroupCode FROM M_New_UserGroup WHERE GroupName = '" & sName & "'").Rows(0)(0))
