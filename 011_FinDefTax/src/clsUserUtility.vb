@@ -109,6 +109,9 @@ Public Class clsUserUtility
                 .ValueType = GetType(Boolean)
             End With
             dgUserUtility.Columns.Add(dcSelect)
+            For Each dcColumn As DataGridViewColumn In dgUserUtility.Columns
+                dcColumn.SortMode = DataGridViewColumnSortMode.NotSortable
+            Next
 
 
             dgUserUtility.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect
@@ -259,9 +262,9 @@ Public Class clsUserUtility
                                 End If
                             End If
                         Else
-                            ' Deletes by the group currently in the cell, for this company only. A
+                            ' Deletes by the group loaded for the row, for this company only. A
                             ' row that never had access matches nothing.
-                            sSQLCmd = "DELETE FROM M_UserGroup_Access WHERE GroupId='" & clsExtended.IsDBNumberNull(.Rows(iRow).Cells("Group").Value) & "'AND CompanyId='" & gCompanyID & "' AND LoginId='" & clsExtended.IsDBNumberNull(.Rows(iRow).Cells("LoginId").Value) & "' "
+                            sSQLCmd = "DELETE FROM M_UserGroup_Access WHERE GroupId='" & arrUser(iRow) & "'AND CompanyId='" & gCompanyID & "' AND LoginId='" & clsExtended.IsDBNumberNull(.Rows(iRow).Cells("LoginId").Value) & "' "
                             dsTemp = clsConnection.gf_ExecuteDataset(sSQLCmd)
                         End If
                     Next

@@ -209,4 +209,29 @@ Public Class UserAdminTests
             RemoveGroup(iGroup)
         End Try
     End Sub
+
+    ''' <summary>A user moved to another group on M_UserUtility and unticked there loses the company.</summary>
+    <Fact>
+    Public Sub UserUtility_UserUntickedAfterHisGroupIsChanged_LosesTheCompany()
+        Dim iGroup As Integer = AddGroup("Readers")
+        Dim iOther As Integer = AddGroup("Writers")
+        dbMasters.Database.Query("INSERT INTO M_User (UserLogin, UserPassword, UserName, GroupId) VALUES ('READ1', 'pw', 'Reader One', " & iGroup & ")")
+        Dim sLoginId As String = CStr(dbMasters.Database.Query("SELECT LoginId FROM M_User WHERE UserLogin = 'READ1'").Rows(0)(0))
+        dbMasters.Database.Query("INSERT INTO M_UserGroup_Access (GroupId, CompanyId, LoginId) VALUES (" & iGroup & ", " & dbMasters.CompanyID & ", " & sLoginId & ")")
+        Try
+            Using scr As New Screen(New FinDefTax.M_UserUtility)
+                Dim dgUsers As DataGridView = scr.Field(Of DataGridView)("dgUserUtility")
+                Dim rowUser As DataGridViewRow = dgUsers.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("UserLogin").Value) = "READ1")
+                rowUser.Cells("Group").Value = iOther
+                rowUser.Cells("Select").Value = False
+                Dim clsUtility As FinDefTax.clsUserUtility = CType(scr.Form.GetType.GetField("pclsUserUtility", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(scr.Form), FinDefTax.clsUserUtility)
+                scr.Messages.Run(Sub() Assert.True(clsUtility.gf_SaveRecord(dgUsers, "M_UserUtility")))
+            End Using
+            Assert.Equal(0, dbMasters.Database.Query("SELECT * FROM M_UserGroup_Access WHERE LoginId = " & sLoginId).Rows.Count)
+        Finally
+            dbMasters.Database.Query("DELETE FROM M_User WHERE UserLogin = 'READ1'")
+            RemoveGroup(iGroup)
+            RemoveGroup(iOther)
+        End Try
+    End Sub
 End Class
