@@ -159,6 +159,7 @@ Public Class clsYearEnd
             End If
 
             gclsError.gf_ErrorHandler("ProcessSuccess", MessageBoxButtons.OK, MessageBoxIcon.Information, True)
+            Return True
         Catch ex
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -205,6 +206,8 @@ Public Class clsYearEnd
             End If
 
         Catch ex
+            gclsError.gf_ErrorHandler(ex, True)
+            gf_Validate = False
         End Try
 
     End Function
