@@ -104,7 +104,7 @@ Public Class mdiMain
             selectedNode = selectedTreeview.SelectedNode
 
             ' Only leaf nodes whose Tag is "True" open a form and add a tab named after the node.
-            ' Any exception is ignored.
+            ' Any exception goes to the error handler.
             If selectedNode.GetNodeCount(False) = 0 Then
                 If selectedNode.Tag = "True" Then
                     pclsMain.ShowForm(selectedNode.Name, Me, "", "", Nothing)
@@ -112,7 +112,7 @@ Public Class mdiMain
                 End If
             End If
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -147,12 +147,15 @@ Public Class mdiMain
             ' The counter was already advanced above, so this tests where the new tab would start.
             ' With a button width of 104, the third tab sits at x = 2 * 107 + 1 = 215 plus
             ' DisplayRectangle.X. Once that position reaches within 200 pixels of the form's right
-            ' edge, the counter is set to 0 and the tab's top becomes one button height.
+            ' edge, the counter is set to 1 and the tab starts a new row one button height lower.
+            ' The row is the last tab's; plntab's own scroll bar (its first control) is no tab.
+            iVar = 1
+            If plntab.Controls.Count > 0 AndAlso TypeOf plntab.Controls(plntab.Controls.Count - 1) Is RadioButton Then
+                iVar = plntab.Controls(plntab.Controls.Count - 1).Top
+            End If
             If (iCounter - 1) * (rbMainMenu.Width + 3) + 1 + plntab.DisplayRectangle.X >= Me.Width - 200 Then
-                iCounter = 0
-                iVar = rbMainMenu.Height
-            Else
-                iVar = 1
+                iCounter = 1
+                iVar = iVar + rbMainMenu.Height
             End If
 
             rbMainMenu.Location = New System.Drawing.Point((iCounter - 1) * (rbMainMenu.Width + 3) + 1 + plntab.DisplayRectangle.X, iVar)
@@ -322,6 +325,7 @@ Public Class mdiMain
         M_CompanySelection = New M_CompanySelection()
         ' This is modal, so M_Menu stays hidden until the dialog closes, whatever its result.
         M_CompanySelection.ShowDialog()
+        M_CompanySelection.Dispose()
 
         For Each ChildForm In Me.MdiChildren
             If ChildForm.Name = "M_Menu" Then
@@ -382,6 +386,7 @@ Public Class mdiMain
             MessageBox.Show("There is an instance of this application running.", "FinDeferTax")
             Me.Close()
             Application.Exit()
+            End
         Else
             Me.Show()
         End If
@@ -415,6 +420,7 @@ Public Class mdiMain
         ' obj is declared As Object, so ShowDialog below is a late-bound call.
         obj = New FMergeUtilities.U_FormatImportXML(gclsConnection, gclsError)
         obj.ShowDialog()
+        obj.Dispose()
         For Each ChildForm In Me.MdiChildren
             If ChildForm.Name = "M_Menu" Then
                 FinDeferHelp.SetHelpKeyword(Me, "Welcome to FindeferTax Expenditures")
