@@ -504,9 +504,12 @@ Public Class clsExtended
         Try
             Dim xlProcess As Process
             Dim pid As IntPtr
-            xlWorkBook.Close()
-            Marshal.ReleaseComObject(xlWorkBook)
-            xlWorkBook = Nothing
+            ' A workbook that never opened is Nothing: Excel is still quit.
+            If xlWorkBook IsNot Nothing Then
+                xlWorkBook.Close()
+                Marshal.ReleaseComObject(xlWorkBook)
+                xlWorkBook = Nothing
+            End If
             xlApp.Quit()
             GetWindowThreadProcessId(xlApp.Hwnd, pid)
             xlProcess = Process.GetProcessById(pid.ToInt32)
