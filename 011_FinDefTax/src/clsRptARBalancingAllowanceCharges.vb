@@ -43,10 +43,10 @@ Public Class clsRptARBalancingAllowanceCharges
             paramFiscalPeriod.Value = inForm.cboPeriod.Text("FiscalMonth")
             paramCompanyID.Value = gCompanyID
 
-            ' All passes fixed bounds: "1" and twenty "z" characters, which fill the whole
+            ' All passes fixed bounds: an empty string and twenty "z" characters, which fill the whole
             ' 20-character parameter.
             If inForm.rdnAll.Checked = True Then
-                paramFromItemCode.Value = "1"
+                paramFromItemCode.Value = ""
                 paramToItemCode.Value = "zzzzzzzzzzzzzzzzzzzz"
             ElseIf inForm.rdnrange.Checked = True Then
                 paramFromItemCode.Value = inForm.cboFromAssetItem.Text("Code")
