@@ -2368,10 +2368,9 @@ Public Class clsTARAutomationAREntry
             Else
                 strTempFileName = txtFileName.Text.Trim
                 ' .xlsx is stripped before .xls, because the other order would leave a trailing
-                ' "x". The dot in each pattern matches any character, and the match is not tied to
-                ' the end, so the text is removed wherever it appears.
-                strTempFileName = System.Text.RegularExpressions.Regex.Replace(strTempFileName, ".xlsx", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-                strTempFileName = System.Text.RegularExpressions.Regex.Replace(strTempFileName, ".xls", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                ' "x". Only an extension at the end of the name is removed.
+                strTempFileName = System.Text.RegularExpressions.Regex.Replace(strTempFileName, "\.xlsx$", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                strTempFileName = System.Text.RegularExpressions.Regex.Replace(strTempFileName, "\.xls$", "", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
                 strFileName = strTempFileName
             End If
 
@@ -2412,7 +2411,10 @@ Public Class clsTARAutomationAREntry
                 Call gf_ClearDatatable()
 
                 'Call Function to get the portion of the Asset Item Entry entry template
-                Call gf_InitializeExportDataTable(strFiscalMonth, chkIncludeData, chkExcludeDisposal)
+                If Not gf_InitializeExportDataTable(strFiscalMonth, chkIncludeData, chkExcludeDisposal) Then
+                    gf_ExportTemplate = False
+                    Exit Function
+                End If
 
                 strTitle = ""
 
