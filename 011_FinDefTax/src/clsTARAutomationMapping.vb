@@ -1576,7 +1576,10 @@ Public Class clsTARAutomationMapping
             ' The export tables are module-level and keep rows from a previous export on the same
             ' instance. They are cleared and rebuilt before being filled again.
             gf_ClearDatatable()
-            gf_InitializeExportDataTable()
+            If gf_InitializeExportDataTable() = False Then
+                gf_ExportTemplate = False
+                Exit Function
+            End If
 
             sMessage = ""
 
@@ -1587,7 +1590,10 @@ Public Class clsTARAutomationMapping
                                    strReportName, strFileName, "ABC", sMessage, strExportPath, "")
             ' Runs after the report has written the file, because it opens that file by path and
             ' expects sheets named Sheet1 to Sheet8.
-            gf_ChangeWorksheetName(strExportPath, strFileName)
+            If gf_ChangeWorksheetName(strExportPath, strFileName) = False Then
+                gf_ExportTemplate = False
+                Exit Function
+            End If
 
             If clsExtended.gf_AuditTrialInsert(sFormName, strExportPath & "\" & strFileName, "", "", "", "", "", "", "", "", "", "", "", "Export", False) = False Then
                 gf_ExportTemplate = False
@@ -2017,6 +2023,7 @@ Public Class clsTARAutomationMapping
             ' Alerts are turned off so Save cannot stop on a prompt in the hidden instance.
             xlsExcel.DisplayAlerts = False
             xlsWorkBook.Save()
+            gf_ChangeWorksheetName = True
 
             clsExtended.gf_KillExcelProcess(xlsExcel, xlsWorkBook)
 
@@ -2025,6 +2032,7 @@ Public Class clsTARAutomationMapping
             ' with the file open.
             xlsExcel.DisplayAlerts = False
             clsExtended.gf_KillExcelProcess(xlsExcel, xlsWorkBook)
+            gclsError.gf_ErrorHandler(ex, False)
         End Try
     End Function
 
