@@ -459,6 +459,7 @@ Public Class clsTrxARIndustrialAdjAllowanceDeduct
 
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
