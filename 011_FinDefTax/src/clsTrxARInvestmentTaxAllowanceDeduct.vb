@@ -474,7 +474,7 @@ Public Class clsTrxARInvestmentTaxAllowanceDeduct
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
