@@ -565,6 +565,7 @@ Public Class clsTrxARNonBusinessIncome
             End With
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
