@@ -577,7 +577,7 @@ Public Class clsTrxARNonDeductExpensesPD
     End Function
 
     ''' <summary>
-    ''' Errors here are swallowed, so a failed lookup only leaves the audit fields empty.
+    ''' Errors go up to gf_DeleteRecord, which reports them and does not delete.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, _
            ByRef sFiscalYear As String, _
@@ -623,7 +623,7 @@ Public Class clsTrxARNonDeductExpensesPD
                 End If
             End With
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
