@@ -424,7 +424,7 @@ Public Class clsTrxARNonDeductExpensesTD
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
     ''' <summary>
