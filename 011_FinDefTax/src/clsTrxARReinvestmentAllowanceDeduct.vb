@@ -419,7 +419,7 @@ Public Class clsTrxARReinvestmentAllowanceDeduct : Inherits clsData
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
