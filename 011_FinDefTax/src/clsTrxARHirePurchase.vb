@@ -598,6 +598,7 @@ Public Class clsTrxARHirePurchase : Inherits clsData
                 End If
             End With
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
