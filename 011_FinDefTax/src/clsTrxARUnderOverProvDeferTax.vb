@@ -284,8 +284,7 @@ Public Class clsTrxARUnderOverProvDeferTax
 
     ''' <summary>
     ''' Fills the output arguments from the record with this code in the current company. If no row
-    ''' is found or an error occurs, the arguments keep the values the caller passed in, because
-    ''' exceptions are swallowed here.
+    ''' is found, the arguments keep the values the caller passed in. Errors go up to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, _
                                              ByRef sFiscalYear As String, _
@@ -320,6 +319,7 @@ Public Class clsTrxARUnderOverProvDeferTax
             End With
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Function
