@@ -462,8 +462,8 @@ Public Class clsTrxARUtilisationCA
     End Function
 
     ''' <summary>
-    ''' Looks up the year, period and business source of a record for the audit trail. Errors are
-    ''' swallowed. If no row is found, the ByRef outputs keep their values, which the callers set to
+    ''' Looks up the year, period and business source of a record for the audit trail. Errors go up to
+    ''' the caller. If no row is found, the ByRef outputs keep their values, which the callers set to
     ''' empty.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, ByRef sFiscalYear As String, _
@@ -496,7 +496,7 @@ Public Class clsTrxARUtilisationCA
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
