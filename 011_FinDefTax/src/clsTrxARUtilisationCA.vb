@@ -91,8 +91,8 @@ Public Class clsTrxARUtilisationCA
 
     ''' <summary>
     ''' Fills the brought-forward and allowance boxes for one business source and period, then
-    ''' recomputes net adjusted income. Any error is swallowed, so the boxes keep whatever they
-    ''' showed before.
+    ''' recomputes net adjusted income. An error is reported; the boxes not yet filled keep whatever
+    ''' they showed before.
     ''' </summary>
     Public Sub gs_RetrieveRecordIncludeBalBF(ByRef cboBizSource As DrateTix.FMerge_LookUp, _
                                              ByRef sFiscalMonth As String, _
@@ -178,13 +178,13 @@ Public Class clsTrxARUtilisationCA
             Call getNetAdjustedIncome(sFiscalMonth, cboBizSource, txtNetAdjIncome)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex)
         End Try
     End Sub
 
     ''' <summary>
     ''' Asks the computation procedure for net adjusted income of one business source and period.
-    ''' Errors are swallowed and the box is left unchanged.
+    ''' An error is reported and the box is left unchanged.
     ''' </summary>
     Private Sub getNetAdjustedIncome(ByRef sFiscalMonth As String, ByRef cboBizSource As DrateTix.FMerge_LookUp, ByRef txtNetAdjIncome As DrateTix.FMerge_NumberBox)
         '-------------------------------------------------------------------------------
@@ -225,7 +225,7 @@ Public Class clsTrxARUtilisationCA
             txtNetAdjIncome.Text = FormatNumber(IsDBNumberNull(sParam5.Value), False)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex)
         End Try
     End Sub
 
