@@ -722,7 +722,7 @@ Public Class clsTrxARNonDeductExpensesPD
                             cboBizSource.ReturnID(clsExtended.IsDBStrNull(.Rows(0)("Fin_AR_BizSource_Code")), "Fin_AR_BizSource_Code")
                             cboLocation.ReturnID(clsExtended.IsDBStrNull(.Rows(0)("Fin_AR_Location_Code")), "Fin_AR_Location_Code")
                             cboDepartment.ReturnID(clsExtended.IsDBStrNull(.Rows(0)("Fin_AR_Department_Code")), "Fin_AR_Department_Code")
-                            txtAmt.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0)("Amount")), False)
+                            txtAmt.Text = clsExtended.FormatNumber(clsExtended.IsDBNumberNull(.Rows(0)("Amount")))
 
                             ' Offset is shown ticked only when a non-zero offset account was
                             ' saved, matching the zero written when Offset is off.

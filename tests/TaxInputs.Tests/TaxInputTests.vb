@@ -99,6 +99,23 @@ Public Class IncomeExpenditureTests
             Assert.Equal(2500D, scr.Amount("txtCurrent"))
         End Using
     End Sub
+
+    <Theory>
+    <InlineData("Trx_AR_NonBusinessIncome", "Trx_AR_NonBusinessIncome", "IncomeCurrentYear", "txtCurrent", AccountNonBusinessIncome)>
+    <InlineData("Trx_AR_NonDeductExpensesPD", "Trx_AR_NonDeductableExpensesPD", "Amount", "txtAmt", AccountNonDeductPD)>
+    <InlineData("Trx_AR_DoubleDeductNonTaxPD", "Trx_AR_DoubleDeductNonTaxPD", "Amount", "txtAmt", AccountDoubleDeduct)>
+    Public Sub AnAmountWithCents_AsTheTrialBalanceImportWritesIt_IsShownAndSavedBackWhole(ByVal sScreen As String, ByVal sTable As String, ByVal sColumn As String, ByVal sBox As String, ByVal sItem As String)
+        db.Execute("INSERT INTO " & sTable & " (CompanyID, FiscalYear, FiscalMonth, Fin_AR_AccCode, Fin_AR_BizSource_Code, Fin_AR_Location_Code, Fin_AR_Department_Code, " & sColumn & ") VALUES (1, '2026', '9', @p0, 1, 1, 1, 1234.56)", sItem)
+        Using scr As New Screen(CType(Activator.CreateInstance(GetType(FinDefTax.bsForm).Assembly.GetType("FinDefTax." & sScreen)), Windows.Forms.Form))
+            Choose(scr, "9", "1", sItem, True)
+            Assert.Equal(1234.56D, scr.Amount(sBox))
+            SaveNew(scr)
+            Assert.True(scr.Messages.Count = 0, String.Join(" | ", scr.Messages))
+        End Using
+        Assert.Equal(1234.56D, CDec(db.Query("SELECT " & sColumn & " FROM " & sTable & " WHERE FiscalMonth = '9'").Rows(0)(0)))
+        ' The other tests of the class count the rows of the year.
+        db.Execute("DELETE FROM " & sTable & " WHERE FiscalMonth = '9'")
+    End Sub
 End Class
 
 ''' <summary>Business and pioneer losses and exempt pioneer income, saved for two periods and read back.</summary>
