@@ -258,7 +258,7 @@ Public Class clsExpendituresUnrealisedGain
             prmAccCode.Value = CInt(AccCode)
         End If
         prmCID.Value = gCompanyID
-        prmFiscalYear.Value = gCurrentYear
+        prmFiscalYear.Value = inForm.cmbFinancialYear.SelectedValue
         prmFiscalMonth.Value = inForm.cmbPeriod.SelectedValue
         prmHistoricalAdj.Value = clsExtended.IsDBNumberNull(inForm.txtHistoricalAdj.Text)
         prmClosingBal.Value = clsExtended.IsDBNumberNull(inForm.txtClosingBalance.Text)
