@@ -283,7 +283,7 @@ Public Class clsNonDeductibleExpensesTD
 
 
         ParamCompanyID.Value = gCompanyID
-        ParamFiscalYear.Value = gCurrentYear
+        ParamFiscalYear.Value = inForm.cmbYear.SelectedValue
         ParamFiscalMonth.Value = inForm.cmbPeriod.SelectedValue
         ParamHistoricalAdj.Value = clsExtended.IsDBNumberNull(inForm.txtHistoricalAdj.Text)
         ParamEndBalance.Value = clsExtended.IsDBNumberNull(inForm.txtClosing.Text)
