@@ -718,6 +718,7 @@ Public Class clsBalancingAllowanceCharges
 
                 ' The movement recalculation uses the combo's period, not sFPeriod.
                 UpdateQualifyingAndNon(gCompanyID, sSubCategory, gCurrentYear, inform.cmbPeriod.SelectedValue)
+                gf_DeleteRecord = True
             End If
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -882,6 +883,7 @@ Public Class clsBalancingAllowanceCharges
 
             ' Recomputes the qualifying and non-qualifying movement after the details change.
             UpdateQualifyingAndNon(gCompanyID, inForm.cmbCatOfAsset.SelectedValue, gCurrentYear, inForm.cmbPeriod.SelectedValue)
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
