@@ -118,6 +118,7 @@ Public Class clsCurrentTaxLiabilities
             ' Only the rows under Code TAXLIABILITIES for this company, year and period are sent
             ' to the delete procedure.
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, prmYear, prmPeriod, prmCode, prmCompanyID)
+            gf_DeleteRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -177,6 +178,7 @@ Public Class clsCurrentTaxLiabilities
             End If
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, prmCompanyID, prmYear, prmPeriod, prmCode, prmDesc, prmAmt, Nothing)
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
