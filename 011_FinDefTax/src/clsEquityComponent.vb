@@ -282,6 +282,7 @@ Public Class clsEquityComponent
 
             sSPName = "Finproc_Trx_EquityComponents_MainDelete"
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, sCompanyID, sFiscalYear, sFiscalMonth, sItemDescription)
+            gf_DeleteRecord = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -394,6 +395,7 @@ Public Class clsEquityComponent
                 clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, SparCompanyID, SparFiscalYear, SparFiscalMonth, _
                                           SparItemDescription, SparCodeType, SparTaxBase, SparTaxRate, SParCarryAmount, Nothing)
             Next
+            gf_SaveRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
