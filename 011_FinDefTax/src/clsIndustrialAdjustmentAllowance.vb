@@ -271,6 +271,7 @@ Public Class clsIndustrialAdjustmentAllowance
             gf_SaveRecord = False
         Else
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPNAme, sCompanyID, sFiscalYear, sFiscalMonth, sHistoricalAdj, sCurrentYearAdj, sAmtForfeithted, sOtherAdj, sUtilised, sDesc, Nothing)
+            gf_SaveRecord = True
         End If
 
     End Function
@@ -293,6 +294,7 @@ Public Class clsIndustrialAdjustmentAllowance
             gf_DeleteRecord = False
         Else
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPNAme, sCompanyID, sFiscalYear, sFiscalMonth)
+            gf_DeleteRecord = True
         End If
     End Function
 
