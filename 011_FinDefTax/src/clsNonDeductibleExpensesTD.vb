@@ -288,6 +288,7 @@ Public Class clsNonDeductibleExpensesTD
         ParamHistoricalAdj.Value = clsExtended.IsDBNumberNull(inForm.txtHistoricalAdj.Text)
         ParamEndBalance.Value = clsExtended.IsDBNumberNull(inForm.txtClosing.Text)
         clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, SQLcmd, New SqlClient.SqlParameter() {ParamCompanyID, ParamFiscalYear, ParamFiscalMonth, ParamAccCode, ParamHistoricalAdj, ParamEndBalance, Nothing})
+        gf_SaveRecord = True
     End Function
 
     Public Overloads Function gf_DeleteRecord(ByRef inForm As Object) As Boolean
@@ -316,6 +317,7 @@ Public Class clsNonDeductibleExpensesTD
             End If
 
             clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, SQLcmd, New SqlClient.SqlParameter() {ParamCompanyID, ParamFiscalYear, ParamFiscalMonth, ParamAccCode})
+            gf_DeleteRecord = True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
