@@ -188,6 +188,7 @@ Public Class clsPaymentRecoveryTax
             End If
             Dim myParam() As SqlParameter = New SqlParameter() {piTransID, piCompanyID, piFiscalYear, piFiscalMonth, piGroupType, piAmount, piDescription, Nothing}
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, myParam)
+            Return True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
@@ -225,6 +226,7 @@ Public Class clsPaymentRecoveryTax
             End If
             Dim myParam() As SqlParameter = New SqlParameter() {piTransID, piCompanyID, piFiscalyear, piFiscalMonth}
             gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSPName, myParam)
+            Return True
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
