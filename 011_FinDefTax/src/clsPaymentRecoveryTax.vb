@@ -289,7 +289,7 @@ Public Class clsPaymentRecoveryTax
             sMaxPeriod = clsExtended.retrieveMaxPeriod("")
 
             Dim sSQLStr = ("SELECT MAX(CAST(FiscalMonth AS int)) As MaxMonth FROM Trx_UnderOverProvision WHERE " & _
-                           "CompanyID ='" & SqlStr(gCompanyID) & "' AND FiscalYear ='" & SqlStr(gCurrentYear) & "' " & _
+                           "CompanyID ='" & SqlStr(gCompanyID) & "' AND FiscalYear ='" & SqlStr(inform.cmbYear.Text) & "' " & _
                            "AND GroupType='PAYMENTRECOVERY'")
             objLRds = gf_ExecuteDataset(sSQLStr)
 
