@@ -167,7 +167,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
 
 
             sSQL = "SELECT Description FROM Trx_InvestmentTaxAllowance_Deductible WITH (NOLOCK) WHERE CompanyID ='" & gCompanyID & "'" & _
-                   " AND FiscalYear ='" & gCurrentYear & "'" & _
+                   " AND FiscalYear ='" & inForm.cmbYear.SelectedValue & "'" & _
                    " AND       CAST(FiscalMonth as int)='" & sMonthID & "'"
 
             ds = gf_ExecuteDataset(sSQL)
