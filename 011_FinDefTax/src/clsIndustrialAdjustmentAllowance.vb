@@ -187,7 +187,7 @@ Public Class clsIndustrialAdjustmentAllowance
 
             'Remarks
             sSQL = "SELECT Description FROM Trx_IndustrialAdjustmentAllowance " & _
-                    "Where CompanyID ='" & gCompanyID & "' AND FiscalYear ='" & gCurrentYear & "' " & _
+                    "Where CompanyID ='" & gCompanyID & "' AND FiscalYear ='" & inForm.cmbYear.SelectedValue & "' " & _
                     "AND CAST(FiscalMonth as int)='" & sMonthID & "' "
             Dim ds As DataSet = gf_ExecuteDataset(sSQL)
             Dim dtTable As DataTable = ds.Tables(0)
