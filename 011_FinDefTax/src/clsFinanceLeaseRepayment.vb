@@ -237,6 +237,7 @@ Public Class clsFinanceLeaseRepayment
             ' period, item and payment type), not from the arguments. The form must still display
             ' the deleted record when this runs.
             UpdateFinanceLeaseCreditor(Inform)
+            gf_DeleteRecord = True
 
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
