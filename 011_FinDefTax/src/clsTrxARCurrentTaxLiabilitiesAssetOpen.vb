@@ -181,6 +181,7 @@ Public Class clsTrxARCurrentTaxLiabilitiesAssetOpen
             txtTaxDeducted.Text = clsExtended.FormatNumber(IsDBNumberNull(parTaxAtSource.Value), False)
             txtPaymentRecovery.Text = clsExtended.FormatNumber(IsDBNumberNull(parPaymentRecovery.Value), False)
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -414,7 +415,7 @@ Public Class clsTrxARCurrentTaxLiabilitiesAssetOpen
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
