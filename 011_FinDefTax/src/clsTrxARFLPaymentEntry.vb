@@ -350,8 +350,8 @@ Public Class clsTrxARFLPaymentEntry : Inherits clsData
     End Function
 
     ''' <summary>
-    ''' Fills the ByRef outputs from the main row for audit use. When no row is found, or any
-    ''' error occurs, the outputs keep the values passed in and the error is swallowed.
+    ''' Fills the ByRef outputs from the main row for audit use. When no row is found, the
+    ''' outputs keep the values passed in; an error is passed on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, ByRef sFiscalYear As String, ByRef sFiscalMonth As String, _
                                                                         ByRef sCode As String, ByRef sDescription As String, ByRef sTypeofPayment As String) As Boolean
@@ -387,7 +387,7 @@ Public Class clsTrxARFLPaymentEntry : Inherits clsData
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
