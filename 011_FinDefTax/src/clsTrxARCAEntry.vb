@@ -123,7 +123,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
 
     ''' <summary>
     ''' Loads the rate class and the initial and annual rates of the selected CA item. If no row
-    ''' matches, the controls keep their values, and errors are ignored.
+    ''' matches, the controls keep their values; errors are reported.
     ''' </summary>
     Public Overloads Function gf_IntializeForm(ByRef cboCAItem As DrateTix.FMerge_LookUp, ByRef txtCAClass As DrateTix.FMerge_TextBox, ByRef txtIA As DrateTix.FMerge_NumberBox, ByRef txtAA As DrateTix.FMerge_NumberBox, ByRef chkAARateFactor As CheckBox) As Boolean
         Dim sSql As String
@@ -154,6 +154,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
             End With
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Function
 
@@ -312,7 +313,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
             End With
 
             ' All six boxes are written only after the four queries succeed. Any failure is
-            ' swallowed and leaves every box unchanged.
+            ' reported and leaves every box unchanged.
             txtCAExpenditureHPInstall.Text = clsExtended.FormatNumber(numTempPrincipleAmt, False)
             txtCAResidualHPInstall.Text = clsExtended.FormatNumber(numTempPrincipleAmt, False)
             txtCAExpenditureTransfer.Text = clsExtended.FormatNumber(numTempTransferCostAmt, False)
@@ -321,7 +322,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
             txtCAResidualDisp.Text = clsExtended.FormatNumber(numTempTWDV, False)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -772,6 +773,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
             End With
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
@@ -832,7 +834,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
 
     ''' <summary>
     ''' Only periods strictly before sFiscalMonth are summed. The sign is flipped as in the
-    ''' current-period disposal query, and the result is 0 on no rows or on error.
+    ''' current-period disposal query, and the result is 0 on no rows or on a reported error.
     ''' </summary>
     Public Sub gs_RetrieveDispCurrentYearToDateUntilPrevPeriod(ByRef sFin_AR_CAItem_Code As String, ByRef sFiscalMonth As String, ByRef numCurrentYrToDateUntilPrevPeriod As Double)
         Dim dsTemp As DataSet
@@ -861,7 +863,7 @@ Public Class clsTrxARCAEntry : Inherits clsData
             End With
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
