@@ -340,8 +340,8 @@ Public Class clsTrxARDefferedTaxAssetsNotRecog
 
     ''' <summary>
     ''' This fills the year, period, business source code and description for one record of the
-    ''' current company. When no row is found, or an error occurs, the outputs keep the values they
-    ''' had on entry.
+    ''' current company. When no row is found, the outputs keep the values they had on entry; an
+    ''' error is passed on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, _
                                     ByRef sFiscalYear As String, ByRef sFiscalMonth As String, _
@@ -377,6 +377,7 @@ Public Class clsTrxARDefferedTaxAssetsNotRecog
             End With
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
