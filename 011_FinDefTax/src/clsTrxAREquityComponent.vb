@@ -194,7 +194,7 @@ Public Class clsTrxAREquityComponent
     ''' <summary>
     ''' Loads the stored figures for the selected item and period, plus the brought-forward values.
     ''' Each box is written only when its query returns a row, so a box with no data keeps its
-    ''' previous text. Any error stops the load silently and leaves the boxes filled so far.
+    ''' previous text. Any error stops the load, is reported, and leaves the boxes filled so far.
     ''' </summary>
     Public Sub gs_RetrieveRecordIncludeBalBF(ByRef cboAssetItem As FMerge_LookUp, ByRef sFiscalMonth As String, _
                                              ByRef txtPrevTaxRate As FMerge_NumberBox, ByRef txtCurrentTaxRate As FMerge_NumberBox, _
@@ -314,7 +314,7 @@ Public Class clsTrxAREquityComponent
             txtBFCarryingAmount.Text = FormatNumber(objSqlParamBFCarryAmount.Value, False)
 
         Catch ex As Exception
-
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -663,8 +663,8 @@ Public Class clsTrxAREquityComponent
     End Function
 
     ''' <summary>
-    ''' Fills the audit fields for a record. If no row is found or an error occurs, the outputs keep
-    ''' the values the caller gave them; gf_DeleteRecord passes empty strings.
+    ''' Fills the audit fields for a record. If no row is found, the outputs keep the values the
+    ''' caller gave them (gf_DeleteRecord passes empty strings); an error is passed on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, _
                                              ByRef sFiscalYear As String, _
@@ -699,7 +699,7 @@ Public Class clsTrxAREquityComponent
             End With
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
