@@ -330,8 +330,8 @@ Public Class clsTrxARExpenditureUnrealizedGain
     End Function
     ''' <summary>
     ''' Reads the year, period and display names of one record for the audit trail. On a missing row
-    ''' or any error the ByRef arguments keep their incoming values, and the function result is
-    ''' never set.
+    ''' the ByRef arguments keep their incoming values; an error is passed on to the caller. The
+    ''' function result is never set.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String, ByRef sFiscalYear As String, ByRef sFiscalMonth As String, ByRef sCode As String, ByRef sDescription As String, ByRef sBizSource As String, ByRef sLocation As String, ByRef sDepartment As String) As Boolean
         Dim dsData As DataSet
@@ -351,8 +351,8 @@ Public Class clsTrxARExpenditureUnrealizedGain
                 If .Tables.Count > 0 Then
                     With .Tables(0)
                         If .Rows.Count > 0 Then
-                            ' A NULL in any column fails its assignment. Fields assigned before it
-                            ' keep the new values and the rest keep the old ones.
+                            ' A NULL in any column fails its assignment, and the error goes to
+                            ' the caller.
                             sFiscalYear = .Rows(0).Item("FiscalYear")
                             sFiscalMonth = .Rows(0).Item("FiscalMonth")
                             sCode = .Rows(0).Item("Code")
@@ -365,6 +365,7 @@ Public Class clsTrxARExpenditureUnrealizedGain
                 End If
             End With
         Catch ex As Exception
+            Throw
         End Try
     End Function
     ''' <summary>
