@@ -115,7 +115,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
     ''' <summary>
     ''' When chkFilterOption is checked, selects the asset type, main category and subcategory that
     ''' belong to the chosen asset item, in the same cascade order as gf_RetrieveRecord. Errors are
-    ''' swallowed.
+    ''' reported.
     ''' </summary>
     Public Overloads Function gf_IntializeForm(ByRef cboAssetItem As DrateTix.FMerge_LookUp, ByRef chkFilterOption As System.Windows.Forms.CheckBox, _
                                      ByRef cboAssetType As DrateTix.FMerge_LookUp, ByRef cboMainCat As DrateTix.FMerge_LookUp, _
@@ -153,6 +153,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
             End With
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Function
@@ -160,7 +161,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
     ''' <summary>
     ''' Fills the four balance b/f boxes for one asset item as at sFiscalMonth. Lease rentals and
     ''' disposals reduce the balance; historical adjustments and additions increase it. Errors are
-    ''' swallowed. The boxes are written only after every query has run, so after a failure they
+    ''' reported. The boxes are written only after every query has run, so after a failure they
     ''' keep their earlier text.
     ''' </summary>
     Public Sub gs_RetrieveBalBF(ByRef sFin_AR_Item_Code As String, ByRef sFiscalMonth As String, _
@@ -307,6 +308,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
             txtInterestNonQualifingBalBF.Text = clsExtended.FormatNumber(numCurRepaymentInterestNonQualifying + numCurSettlementInterestNonQualifying + numBFInterestNonQualifying, False)
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
     End Sub
 
@@ -544,6 +546,7 @@ Public Class clsTrxARFLEntry : Inherits clsData
             txtInterestNonQualifyingSettlement.Text = clsExtended.FormatNumber(numSettlementInterestNonQualifying, False)
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Sub
