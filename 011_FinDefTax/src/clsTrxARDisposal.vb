@@ -186,6 +186,7 @@ Partial Public Class clsTrxARDisposal
             End With
 
         Catch ex As Exception
+            gclsError.gf_ErrorHandler(ex, True)
         End Try
 
     End Function
