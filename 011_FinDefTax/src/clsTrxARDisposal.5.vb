@@ -332,6 +332,7 @@ Partial Public Class clsTrxARDisposal
             dTotalQualiCostAmt = dTotalPrevPrinAmt + dTotalPrevYrDisposalCostAmt + dTotalPrevYrTransferCostAmt + dTotalPrevYrQualiCostAmt + dTotalQualiAccCostAmt - dTotalCurrentYrDepreciationAmt
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, False)
+            Throw
         End Try
     End Sub
 End Class
