@@ -406,9 +406,10 @@ Partial Public Class clsTrxARDisposal
             dTotalQualiADAmt = dAmtTransferBelowCurr + dAmtTransferBelowExclCurr + dAmtTransferAboveCurr + dOpBalanceAboveZero - dOpBalancebelowZero
 
         Catch ex As Exception
-            ' The exception is handled here and not rethrown, so callers cannot tell a failed
+            ' The exception is handled here and then rethrown, so callers can tell a failed
             ' lookup from a total of 0.
             gclsError.gf_ErrorHandler(ex, False)
+            Throw
         End Try
     End Sub
 
