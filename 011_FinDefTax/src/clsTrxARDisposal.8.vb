@@ -425,8 +425,9 @@ Partial Public Class clsTrxARDisposal
                                     dsDispQuali
 
         Catch ex As Exception
-            ' Errors are not rethrown, so the output parameter gives no sign that a query failed.
+            ' Errors are rethrown, so a failed query does not pass for a real total.
             gclsError.gf_ErrorHandler(ex, False)
+            Throw
         End Try
     End Sub
 #End Region
