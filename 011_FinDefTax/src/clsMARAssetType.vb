@@ -42,6 +42,7 @@ Public Class clsMARAssetType
                 .Columns("Description").HeaderText = "Asset Type Description"
                 .Columns("Description").Width = 350
             End With
+            gf_IntializeForm = True
         Catch ex As System.Exception
             gclsError.gf_ErrorHandler(ex, True)
         End Try
@@ -131,6 +132,7 @@ Public Class clsMARAssetType
 
         Catch ex As System.Exception
             gclsError.gf_ErrorHandler(ex)
+            gf_Validate = False
         End Try
     End Function
 
