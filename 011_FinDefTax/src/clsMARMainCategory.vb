@@ -157,6 +157,7 @@ Public Class clsMARMainCategory
             Return gf_Validate
         Catch ex As System.Exception
             gclsError.gf_ErrorHandler(ex, False)
+            Return False
         End Try
 
     End Function
