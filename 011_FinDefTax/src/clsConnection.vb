@@ -28,6 +28,10 @@ Public Class clsConnection
             objSQLTransaction.Dispose()
         Catch ex As Exception
             gclsError.gf_ErrorHandler(ex, True)
+        Finally
+            If Not objSQLConnection Is Nothing Then
+                objSQLConnection.Close()
+            End If
         End Try
     End Sub
 
@@ -348,6 +352,8 @@ Public Class clsConnection
         Catch ex As SqlException
             MessageBox.Show(ex.Message.ToString)
             Return False
+        Finally
+            objConn.Close()
         End Try
     End Function
     Public Shared Function gf_NewExecuteDataset(ByVal commandText As String) As DataSet
