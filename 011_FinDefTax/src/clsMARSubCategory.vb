@@ -239,7 +239,9 @@ Public Class clsMARSubCategory
             Dim iCountValidated As Integer = 0
             '--------------------------------------------------------------
             'Delete Validate here
-            gf_Validate(sFinSubCategoryCode, iCountValidated)
+            If Not gf_Validate(sFinSubCategoryCode, iCountValidated) Then
+                Return False
+            End If
             If iCountValidated > 0 Then
                 gclsError.gf_ErrorHandler("MainCategoryUsed", MessageBoxButtons.OK, MessageBoxIcon.Error, True)
                 Return False
