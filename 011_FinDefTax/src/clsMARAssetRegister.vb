@@ -520,9 +520,11 @@ Public Class clsMARAssetRegister
 
             ' Check whether the Type have been referenced in Asset Registration
             iCountValidated = 0
-            ' Only the reference count is read, not the Boolean result. If the inner call fails,
-            ' the count keeps the 0 set above.
-            gf_Validate(sFinCode, iCountValidated)
+            ' If the inner call fails, the check fails.
+            If Not gf_Validate(sFinCode, iCountValidated) Then
+                gf_Validate = False
+                Exit Function
+            End If
 
             ' Any reference to the item blocks deletion with the MainCategoryUsed message.
             If iCountValidated > 0 Then
