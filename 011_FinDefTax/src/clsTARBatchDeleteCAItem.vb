@@ -213,7 +213,10 @@ Public Class clsTARBatchDeleteCAItem
                 iExist = 0
                 ' A count above zero means the item is in use. The row turns yellow and nothing is
                 ' deleted.
-                Call pclsMARCAItem.gf_Validate(strCADItemCode, iExist)
+                If Not pclsMARCAItem.gf_Validate(strCADItemCode, iExist) Then
+                    gf_DeleteRecord = False
+                    Exit Function
+                End If
                 If iExist > 0 Then
                     .Rows(iRowIndex).Cells("Status").Value = clsError.resourcesError.GetString("SubCatUsed")
                     .Rows(iRowIndex).Cells("Status").Style.BackColor = System.Drawing.Color.LightGoldenrodYellow
