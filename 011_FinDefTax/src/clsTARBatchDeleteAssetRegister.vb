@@ -215,7 +215,10 @@ Public Class clsTARBatchDeleteAssetRegister
                 iExist = 0
                 ' Any count above zero leaves the item in place, marks the row yellow and returns
                 ' False.
-                Call pclsMARAssetRegister.gf_Validate(strAssetRegisterCode, iExist)
+                If Not pclsMARAssetRegister.gf_Validate(strAssetRegisterCode, iExist) Then
+                    gf_DeleteRecord = False
+                    Exit Function
+                End If
                 If iExist > 0 Then
                     .Rows(iRowIndex).Cells("Status").Value = clsError.resourcesError.GetString("SubCatUsed")
                     .Rows(iRowIndex).Cells("Status").Style.BackColor = System.Drawing.Color.LightGoldenrodYellow
