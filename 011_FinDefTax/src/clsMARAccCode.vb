@@ -506,8 +506,9 @@ ProcessExit:
             End With
 
         Catch ex As Exception
-            ' Any error yields an empty string. The audit entry then records an empty old code.
+            ' An error is passed on, so no audit entry is written with an empty old code.
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
     End Function
 
