@@ -808,6 +808,7 @@ Public Class clsMARAssetRegister
 
         Catch ex As Exception
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
 
     End Function
