@@ -216,8 +216,7 @@ Public Class clsMARAssetType
     End Function
 
     ''' <summary>
-    ''' Returns an empty string when no row matches or the lookup throws, so an audit entry can
-    ''' carry an empty code.
+    ''' Returns an empty string when no row matches. A failed lookup is passed on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String) As String
         Try
@@ -236,6 +235,7 @@ Public Class clsMARAssetType
             End With
         Catch ex As Exception
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
     End Function
 
