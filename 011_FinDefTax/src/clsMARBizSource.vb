@@ -315,7 +315,8 @@ Public Class clsMARBizSource
     End Function
 
     ''' <summary>
-    ''' Returns the current Code of the record, or "" when no row matches or the query fails.
+    ''' Returns the current Code of the record, or "" when no row matches. A failed query is passed
+    ''' on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String) As String
 
@@ -340,6 +341,7 @@ Public Class clsMARBizSource
             End With
         Catch ex As Exception
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
     End Function
 
