@@ -358,7 +358,7 @@ Public Class clsMARDepartment
     End Function
 
     ''' <summary>
-    ''' Returns an empty string when no row matches or the query fails.
+    ''' Returns an empty string when no row matches. A failed query is passed on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String) As String
         Dim sSQLCommand As String
@@ -382,6 +382,7 @@ Public Class clsMARDepartment
 
         Catch ex As Exception
             gf_RetrieveExistingCode = ""
+            Throw
 
         End Try
 
