@@ -321,8 +321,7 @@ Public Class clsMARLocation : Inherits clsData
 
 #Region "gf_RetrieveExistingCode"
     ''' <summary>
-    ''' Returns "" when no row matches and also when any error occurs. Errors here are not reported
-    ''' to the user.
+    ''' Returns "" when no row matches. An error is passed on to the caller, which reports it.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String) As String
         Dim dsResult As DataSet
@@ -347,6 +346,7 @@ Public Class clsMARLocation : Inherits clsData
             dsResult = Nothing
         Catch ex As Exception
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
     End Function
 #End Region
