@@ -256,8 +256,7 @@ Public Class clsMARMainCategory
     End Function
 
     ''' <summary>
-    ''' This returns "" both when no row matches and on any error, so callers cannot tell the two
-    ''' cases apart.
+    ''' This returns "" when no row matches. An error is passed on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String) As String
         Dim dsTemp As DataSet
@@ -280,6 +279,7 @@ Public Class clsMARMainCategory
             End With
         Catch ex As System.Exception
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
     End Function
 
