@@ -377,7 +377,8 @@ Public Class clsMARSubCategory
     End Function
 
     ''' <summary>
-    ''' Returns the stored code for the key, or "" when no row is found or the query fails.
+    ''' Returns the stored code for the key, or "" when no row is found. A failed query is passed
+    ''' on to the caller.
     ''' </summary>
     Private Function gf_RetrieveExistingCode(ByRef sFinCode As String) As String
         Try
@@ -397,6 +398,7 @@ Public Class clsMARSubCategory
             End With
         Catch ex As Exception
             gf_RetrieveExistingCode = ""
+            Throw
         End Try
     End Function
 
