@@ -272,8 +272,8 @@ Public Class clsUserGroup
     End Function
 
     ''' <summary>
-    ''' Returns an empty string when no row is found or any error occurs. Errors here are not
-    ''' reported.
+    ''' Returns an empty string when no row is found. An error is passed on to the caller, which
+    ''' reports it.
     ''' </summary>
     Private Function gf_RetrieveGroupName(ByRef sFinCode As String) As String
 
@@ -297,6 +297,7 @@ Public Class clsUserGroup
 
         Catch ex As Exception
             gf_RetrieveGroupName = ""
+            Throw
         End Try
 
     End Function
