@@ -970,7 +970,7 @@ Public Class FMerge_DataGridViewEntry
             With dgContextMenu
                 For iColCount = 0 To .Rows.Count - 1
                     iNullCount = 0
-                    For iColSnc = 0 To CType(dgContextMenu, DataGridView).Columns.Count - 1
+                    For iColSnc = 0 To dgContextMenu.Columns.Count - 1
                         If Not (dgContextMenu.Rows(iColCount).Cells(iColSnc).Value Is Nothing) Then
                             If dgContextMenu.Rows(iColCount).Cells(iColSnc).Value IsNot DBNull.Value Then
                                 If CStr(dgContextMenu.Rows(iColCount).Cells(iColSnc).Value) = "" Then
@@ -983,11 +983,11 @@ Public Class FMerge_DataGridViewEntry
                             iNullCount = iNullCount + 1
                         End If
                     Next
-                    If Not iNullCount = CType(dgContextMenu, DataGridView).Columns.Count Then
+                    If Not iNullCount = dgContextMenu.Columns.Count Then
                         CurrentRow.Cells(0).Selected = True
-                        For iColSnc = 0 To CType(dgContextMenu, DataGridView).Columns.Count - 1
+                        For iColSnc = 0 To dgContextMenu.Columns.Count - 1
                             If CurrentRow.Cells(iColSnc).Selected = True Then
-                                If iColSnc < CType(dgContextMenu, DataGridView).Columns.Count - 1 Then
+                                If iColSnc < dgContextMenu.Columns.Count - 1 Then
                                     CurrentRow.Cells(iColSnc + 1).Selected = True
                                 Else
                                     CurrentRow.Cells(iColSnc - 1).Selected = True
@@ -995,15 +995,15 @@ Public Class FMerge_DataGridViewEntry
                             End If
                             ' Matching by index relies on pgInitializeContextMenuDGV building the
                             ' buffer columns in the grid's column order.
-                            CurrentRow.Cells(iColSnc).Value = CType(dgContextMenu, DataGridView).Rows(iColCount).Cells(iColSnc).Value
+                            CurrentRow.Cells(iColSnc).Value = dgContextMenu.Rows(iColCount).Cells(iColSnc).Value
                             Try
-                                If CStr(CType(dgContextMenu, DataGridView).Columns(iColSnc).Tag).Length > 0 Then
-                                    CurrentRow.Cells(iColSnc).Tag = CType(dgContextMenu, DataGridView).Rows(iColCount).Cells(iColSnc).Tag
+                                If CStr(dgContextMenu.Columns(iColSnc).Tag).Length > 0 Then
+                                    CurrentRow.Cells(iColSnc).Tag = dgContextMenu.Rows(iColCount).Cells(iColSnc).Tag
                                 End If
                             Catch ex As Exception
                             End Try
                             CurrentRow.Cells(iColSnc).Selected = True
-                            If iColSnc < CType(dgContextMenu, DataGridView).Columns.Count - 1 Then
+                            If iColSnc < dgContextMenu.Columns.Count - 1 Then
                                 CurrentRow.Cells(iColSnc + 1).Selected = True
                             Else
                                 CurrentRow.Cells(iColSnc - 1).Selected = True
@@ -1093,16 +1093,16 @@ Public Class FMerge_DataGridViewEntry
                     ' through DataSource.Rows.Add(), looping 0 to Count - 2.
                     Rows.Add(.Rows.Count - 1)
                 Else
-                    For iColCount = 0 To CType(dgContextMenu, DataGridView).Rows.Count - 2
+                    For iColCount = 0 To dgContextMenu.Rows.Count - 2
                         DataSource.Rows.Add()
                     Next
                 End If
                 For iColCount = 0 To .Rows.Count - 1
                     iNullCount = 0
                     For iColSnc = 0 To .Columns.Count - 1
-                        If Not CType(dgContextMenu, DataGridView).Rows.Item(iColCount).Cells(iColSnc).Value Is Nothing Then
-                            If CType(dgContextMenu, DataGridView).Rows.Item(iColCount).Cells(iColSnc).Value IsNot DBNull.Value Then
-                                If CStr(CType(dgContextMenu, DataGridView).Rows.Item(iColCount).Cells(iColSnc).Value) = "" Then
+                        If Not dgContextMenu.Rows.Item(iColCount).Cells(iColSnc).Value Is Nothing Then
+                            If dgContextMenu.Rows.Item(iColCount).Cells(iColSnc).Value IsNot DBNull.Value Then
+                                If CStr(dgContextMenu.Rows.Item(iColCount).Cells(iColSnc).Value) = "" Then
                                     iNullCount = iNullCount + 1
                                 End If
                             Else
@@ -1112,25 +1112,25 @@ Public Class FMerge_DataGridViewEntry
                             iNullCount = iNullCount + 1
                         End If
                     Next
-                    If Not iNullCount = CType(dgContextMenu, DataGridView).Columns.Count Then
+                    If Not iNullCount = dgContextMenu.Columns.Count Then
                         Rows(iRow + iColCount).Cells(0).Selected = True
-                        For iColSnc = 0 To CType(dgContextMenu, DataGridView).Columns.Count - 1
+                        For iColSnc = 0 To dgContextMenu.Columns.Count - 1
                             If Rows(iRow + iColCount).Cells(iColSnc).Selected = True Then
-                                If iColSnc < CType(dgContextMenu, DataGridView).Columns.Count - 1 Then
+                                If iColSnc < dgContextMenu.Columns.Count - 1 Then
                                     Rows.Item(iRow + iColCount).Cells(iColSnc + 1).Selected = True
                                 Else
                                     Rows.Item(iRow + iColCount).Cells(iColSnc - 1).Selected = True
                                 End If
                             End If
-                            Rows(iRow + iColCount).Cells(iColSnc).Value = CType(dgContextMenu, DataGridView).Rows(iColCount).Cells(iColSnc).Value
+                            Rows(iRow + iColCount).Cells(iColSnc).Value = dgContextMenu.Rows(iColCount).Cells(iColSnc).Value
                             Try
-                                If CStr(CType(dgContextMenu, DataGridView).Columns(iColSnc).Tag).Length > 0 Then
-                                    Rows(iRow + iColCount).Cells(iColSnc).Tag = CType(dgContextMenu, DataGridView).Rows(iColCount).Cells(iColSnc).Tag
+                                If CStr(dgContextMenu.Columns(iColSnc).Tag).Length > 0 Then
+                                    Rows(iRow + iColCount).Cells(iColSnc).Tag = dgContextMenu.Rows(iColCount).Cells(iColSnc).Tag
                                 End If
                             Catch ex As Exception
                             End Try
                             Rows(iRow + iColCount).Cells(iColSnc).Selected = True
-                            If iColSnc < CType(dgContextMenu, DataGridView).Columns.Count - 1 Then
+                            If iColSnc < dgContextMenu.Columns.Count - 1 Then
                                 Rows.Item(iRow + iColCount).Cells(iColSnc + 1).Selected = True
                             Else
                                 Rows.Item(iRow + iColCount).Cells(iColSnc - 1).Selected = True
