@@ -1342,7 +1342,7 @@ Public Class FMerge_DataGridViewEntry
                                 ElseIf Me.Text = Me.dataGridView.CurrentCell.Value And Not Me.Text(stucLookup.columnName) = Me.dataGridView.CurrentCell.Tag Then
                                     Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.dataGridView.CurrentCell.Tag), stucLookup.columnName)
                                 Else
-                                    Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.Text(stucLookup.columnName)), stucLookup.columnName)
+                                    Me.dataGridView.CurrentCell.Value = ReturnID(Me.Text(stucLookup.columnName), stucLookup.columnName)
                                 End If
                             End If
                         End Try
@@ -1387,7 +1387,7 @@ Public Class FMerge_DataGridViewEntry
                                 ElseIf Me.Text = Me.dataGridView.CurrentCell.Value And Not Me.Text(stucLookup.columnName) = Me.dataGridView.CurrentCell.Tag Then
                                     Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.dataGridView.CurrentCell.Tag), stucLookup.columnName)
                                 Else
-                                    Me.dataGridView.CurrentCell.Value = ReturnID(CStr(Me.Text(stucLookup.columnName)), stucLookup.columnName)
+                                    Me.dataGridView.CurrentCell.Value = ReturnID(Me.Text(stucLookup.columnName), stucLookup.columnName)
                                 End If
                             End If
                         End Try
