@@ -6,11 +6,10 @@ Imports System.ComponentModel
 Public Class FMerge_ComboBoxThm
     Inherits FMerge_ThmBase
 
-    ' The same values as ComboBoxStyle.
     Public Enum DropDwonStyle
-        Simple = 0
-        DropDown = 1
-        DropDownList = 2
+        Simple = ComboBoxStyle.Simple
+        DropDown = ComboBoxStyle.DropDown
+        DropDownList = ComboBoxStyle.DropDownList
     End Enum
 
     Private WithEvents cmbThm As ComboBox
