@@ -562,7 +562,7 @@ Public Class FMerge_LookUp
         .dsetQuerry = New DataSet("Querry")
 
         ' Routine to populate dataset
-        If intQuerry = 0 Then
+        If intQuerry = intQuerryType.Querry Then
           .dsetQuerry = gf_ExecuteDataset(strConnStr, strSetQuerry, strWhereClause, strOrderBy)
         Else
           .dsetQuerry = StoreProcs(strConnStr, CommandType.StoredProcedure, strSetQuerry, Param)
@@ -918,7 +918,7 @@ Public Class FMerge_LookUp
           Exit Sub
         End If
       End If
-      If intData = 2 Then
+      If intData = intDataType.Decimal Then
         ' For Decimal, a second point is refused. A point typed into an empty box becomes "0."
         ' with the caret after it.
         If e.KeyChar = "." AndAlso Me.txtLookUp.Text.IndexOf(".") > -1 Then
@@ -943,7 +943,7 @@ Public Class FMerge_LookUp
         Else
           e.Handled = True
         End If
-      ElseIf intData = 1 Then
+      ElseIf intData = intDataType.Integer Then
         ' Integer accepts digits only; String has no filter.
         If Char.IsDigit(e.KeyChar) = False Then
           e.Handled = True
