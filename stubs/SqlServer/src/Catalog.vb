@@ -192,7 +192,7 @@ Public Class Catalog
         Using cmd As New NpgsqlCommand(sql, conn)
             Using r = cmd.ExecuteReader()
                 While r.Read()
-                    Dim oid = CUInt(r.GetFieldValue(Of UInteger)(0))
+                    Dim oid = r.GetFieldValue(Of UInteger)(0)
                     Dim t As TableInfo = Nothing
                     If Not oids.TryGetValue(oid, t) Then
                         t = New TableInfo With {.Oid = oid, .PgName = r.GetString(1), .Name = r.GetString(2), .IsView = r.GetBoolean(3)}
