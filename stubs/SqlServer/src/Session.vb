@@ -243,9 +243,7 @@ Partial Public Class Engine
                 Case "42601" : number = 102 : msg = "Incorrect syntax: " & ex.MessageText
                 Case "42883" : number = 195 : msg = ex.MessageText
             End Select
-            Dim t As New TsqlException(number, 16, msg)
-            t.State = 1
-            Return t
+            Return New TsqlException(number, 16, msg)
         End Function
 
         Private Shared Function QuotedName(ByVal pgMessage As String) As String
