@@ -429,7 +429,6 @@ Partial Public Class Engine
         End If
     End Sub
 
-    ''' <summary>Inserts rows by position into the given columns (bulk copy, INSERT ... EXEC).</summary>
     ''' <summary>Columns of a table (also a temp table or table variable) that an insert without a column list fills.</summary>
     Public Shared Function PgColumns(ByVal s As Session, ByVal pgTable As String) As List(Of String)
         Dim r As New List(Of String)
@@ -444,6 +443,7 @@ Partial Public Class Engine
         Return r
     End Function
 
+    ''' <summary>Inserts rows by position into the given columns (bulk copy, INSERT ... EXEC).</summary>
     Public Shared Function InsertRows(ByVal s As Session, ByVal pgTable As String, ByVal cols As List(Of String), ByVal rows As List(Of Object())) As Integer
         If rows.Count = 0 Then Return 0
         Dim total = 0
