@@ -161,9 +161,7 @@ Partial Public Class Engine
 
     Private Shared Function LocalPath(ByVal file As String) As String
         If IO.File.Exists(file) Then Return file
-        Dim p = file.Replace("\"c, "/"c)
-        If IO.File.Exists(p) Then Return p
-        Return p
+        Return file.Replace("\"c, "/"c)
     End Function
 
     Public Shared Sub AttachDatabase(ByVal s As Session, ByVal name As String, ByVal file As String)
