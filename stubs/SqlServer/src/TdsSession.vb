@@ -203,9 +203,9 @@ Public Class TdsSession
             p.Value = r.ReadValue(ti)
             prms.Add(p)
         End While
-        Dim status2 = session.RunRpc(procName, prms)
-        If status2.HasValue Then
-            w.B(&H79) : w.I32(status2.Value)
+        Dim returnStatus = session.RunRpc(procName, prms)
+        If returnStatus.HasValue Then
+            w.B(&H79) : w.I32(returnStatus.Value)
         End If
         Dim ordinal = 0
         For Each p In prms
