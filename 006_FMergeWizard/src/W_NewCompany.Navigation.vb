@@ -59,7 +59,7 @@ Partial Public Class W_NewCompany
         ' Routing is by the sender's Name through a late-bound call, which needs Option Strict
         ' Off. Renaming a button in the designer makes its click match no Case, and the click then
         ' does nothing.
-        Select Case CType(sender, Object).name
+        Select Case sender.name
 
             Case "btnWelcomeNext"
                 ' Go on page for Group of Buttons for page welcome -> rest false except page company info visibility true
@@ -224,7 +224,7 @@ Partial Public Class W_NewCompany
     btnPrevTaxRateBack.Click, btnNonDeductPDBack.Click, btnNonDeductTDBack.Click, btnDeferredIncomeBack.Click, btnDoubleNonTaxBack.Click, btnDeferredExpenditureback.Click _
     , btnNonBusinessIncomeBack.Click, btnProgressBack.Click, btnServerBack.Click, btnTaxRateBack.Click, btnTaxIncentiveBack.Click
 
-        Select Case CType(sender, Object).name
+        Select Case sender.name
 
             Case "btnWelcomeCancel"
                 ' Cancel on the welcome page closes the form before any save is reached.
@@ -366,7 +366,7 @@ Partial Public Class W_NewCompany
     ''' following entry. Validated fires only when focus leaves the box and validation succeeds.
     ''' </summary>
     Private Sub Field_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrevToCI.Validated, txtToCI.Validated
-        Select Case CType(sender, Object).name
+        Select Case sender.name
             Case "txtToCI"
                 txtAboveCI.Text = txtToCI.Text
 
