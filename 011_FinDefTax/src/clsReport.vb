@@ -90,20 +90,20 @@ Public Class clsReport
         Dim sReportName As String = ""
         Dim sReportPath As String = ""
         Dim Params As New List(Of SqlParameter)
-        Dim sYear As SqlParameter
-        Dim sPeriod As SqlParameter
-        Dim sCompanyID As SqlParameter
+        Dim prmYear As SqlParameter
+        Dim prmPeriod As SqlParameter
+        Dim prmCompanyID As SqlParameter
 
         Try
-            sYear = New SqlParameter("@sYear", SqlDbType.NVarChar, 20)
-            sPeriod = New SqlParameter("@sPeriod", SqlDbType.NVarChar, 20)
-            sCompanyID = New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
-            sYear.Value = gCurrentYear
-            sPeriod.Value = inForm.Controls.Find("cmbFromPeriod", True)(0).Text
-            sCompanyID.Value = gCompanyID
-            Params.Add(sYear)
-            Params.Add(sPeriod)
-            Params.Add(sCompanyID)
+            prmYear = New SqlParameter("@sYear", SqlDbType.NVarChar, 20)
+            prmPeriod = New SqlParameter("@sPeriod", SqlDbType.NVarChar, 20)
+            prmCompanyID = New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
+            prmYear.Value = gCurrentYear
+            prmPeriod.Value = inForm.Controls.Find("cmbFromPeriod", True)(0).Text
+            prmCompanyID.Value = gCompanyID
+            Params.Add(prmYear)
+            Params.Add(prmPeriod)
+            Params.Add(prmCompanyID)
 
             Select Case inForm.Name
                 Case "Rpt_CapitalAllowance"
