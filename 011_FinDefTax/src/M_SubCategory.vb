@@ -36,7 +36,7 @@ Public Class M_SubCategory
     End Sub
 
     Private Sub ShowList()
-        dgvSubCategory.DataSource = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.StoredProcedure, "Finproc_M_SubCategoryReport", New SqlParameter("@CompanyID", CStr(gCompanyID))).Tables(0)
+        dgvSubCategory.DataSource = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.StoredProcedure, "Finproc_M_SubCategoryReport", New SqlParameter("@CompanyID", gCompanyID)).Tables(0)
         dgvSubCategory.Columns("SubCategoryID").Visible = False
         dgvSubCategory.Columns("MainCategory").HeaderText = "Main Category"
         dgvSubCategory.Columns("SubCategory").HeaderText = "Sub Category"

@@ -87,7 +87,7 @@ Public Class T_ImportQualifyingAndNon
                 For Each sCodeType As String In New String() {"CSR", "AP"}
                     For Each sDataType As String In New String() {"QUALIFYING", "NONQUALIFYING"}
                         clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, If(CInt(dtKept.Rows(0)(0)) = 0, "Finproc_M_QualifyingAndNon_MainInsert", "Finproc_M_QualifyingAndNon_MainUpdate"),
-                            New SqlParameter("@CompanyID", CStr(gCompanyID)), New SqlParameter("@FiscalYear", CStr(gCurrentYear)), New SqlParameter("@FiscalMonth", sPeriod),
+                            New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@FiscalMonth", sPeriod),
                             New SqlParameter("@SubCategoryID", CStr(oRow(0))), New SqlParameter("@DataType", sDataType), New SqlParameter("@CodeType", sCodeType),
                             New SqlParameter("@HistoricalAdjustment", oRow(iValue)), New SqlParameter("@Addition", oRow(iValue + 1)),
                             New SqlParameter("@Disposal", oRow(iValue + 2)), New SqlParameter("@FinanceType", IsDBStrNull(oRow(1))))

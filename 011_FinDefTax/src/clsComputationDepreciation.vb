@@ -14,7 +14,7 @@ Public Class clsComputationDepreciation
         Dim objDS As DataSet
         Try
             objDS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select * From M_SubCategory Where CompanyID = @CompanyID AND SubCategoryID = @SubCategoryID",
-                                                                New SqlClient.SqlParameter("@CompanyID", gCompanyID), New SqlClient.SqlParameter("@SubCategoryID", Convert.ToString(sSubCatId)))
+                                                                New SqlClient.SqlParameter("@CompanyID", gCompanyID), New SqlClient.SqlParameter("@SubCategoryID", sSubCatId))
             If objDS.Tables(0).Rows.Count > 0 Then
                 With objDS.Tables(0).Rows(0)
                     bUseThreshold = clsExtended.IsDBBitNull(.Item("UseThreshold"))
@@ -40,7 +40,7 @@ Public Class clsComputationDepreciation
             dRestricAmt = 0
             objDS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT NetBookValueRestriction, NetBookValueRestrictionType, NetBookValueRestrictionAmt FROM M_SubCategory WITH (NOLOCK) " & _
                                                     "WHERE CompanyID = @CompanyID AND SubCategoryID = @SubCategoryID",
-                                                    New SqlClient.SqlParameter("@CompanyID", gCompanyID), New SqlClient.SqlParameter("@SubCategoryID", Convert.ToString(sSubCatId)))
+                                                    New SqlClient.SqlParameter("@CompanyID", gCompanyID), New SqlClient.SqlParameter("@SubCategoryID", sSubCatId))
             If objDS.Tables(0).Rows.Count > 0 Then
                 With objDS.Tables(0).Rows(0)
                     If clsExtended.IsDBBitNull(.Item("NetBookValueRestriction")) Then

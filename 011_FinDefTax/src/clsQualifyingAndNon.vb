@@ -153,7 +153,7 @@ Public Class clsQualifyingAndNon
 
                 If iClick = 0 Then
                     DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select CategoryID, TypeOfFinancingCode From M_SubCategory Where SubCategoryID = @SubCategoryID",
-                                                                        New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
+                                                                        New SqlParameter("@SubCategoryID", sSubCat))
                     If DS.Tables(0).Rows.Count > 0 Then
                         .cmbMainCat.SelectedValue = DS.Tables(0).Rows(0)("CategoryID")
                         gf_RetrieveRecord(inForm, , , 1, "SubCategory")
@@ -162,7 +162,7 @@ Public Class clsQualifyingAndNon
                 End If
                 If sRetType = "NextPeriod" Then
                     DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select MAX(CAST(FiscalMonth AS int)) From M_QualifyingAndNon_Main Where CompanyID = @CompanyID AND FiscalYear = @FiscalYear AND SubCategoryID = @SubCategoryID",
-                                                                        New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
+                                                                        New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@SubCategoryID", sSubCat))
                     sPeriod = If(gTransactionYearType = "YEAR", clsExtended.retrieveMaxPeriod(""), "1")
                     If Not IsDBNull(DS.Tables(0).Rows(0)(0)) Then sPeriod = CStr(Math.Min(CInt(DS.Tables(0).Rows(0)(0)) + 1, CInt(clsExtended.retrieveMaxPeriod(""))))
                 End If
@@ -170,7 +170,7 @@ Public Class clsQualifyingAndNon
                 sPeriod = CStr(.cmbPeriod.SelectedValue)
 
                 DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "Select TypeOfFinancingCode From M_SubCategory Where SubCategoryID = @SubCategoryID",
-                                                                    New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
+                                                                    New SqlParameter("@SubCategoryID", sSubCat))
                 If DS.Tables(0).Rows.Count > 0 Then .cmbType.SelectedValue = IsDBStrNull(DS.Tables(0).Rows(0)(0))
 
                 For Each sDataType As String In New String() {"QUALIFYING", "NONQUALIFYING"}
@@ -196,13 +196,13 @@ Public Class clsQualifyingAndNon
         sKey = "CompanyID = @CompanyID AND SubCategoryID = @SubCategoryID AND DataType = @DataType AND CodeType = @CodeType"
         DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT ISNULL(SUM(HistoricalAdjustment), 0) + ISNULL(SUM(Addition), 0) - ISNULL(SUM(Disposal), 0) FROM Select_QualifyingandNon WHERE " & sKey &
                                              " AND (FiscalYear < @FiscalYear OR (FiscalYear = @FiscalYear AND CAST(FiscalMonth AS int) < @Period))",
-                                             New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)), New SqlParameter("@DataType", sDataType),
+                                             New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@SubCategoryID", sSubCat), New SqlParameter("@DataType", sDataType),
                                              New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@Period", CObj(CInt(Val(sPeriod)))))
         dBF = IsDBNumberNull(DS.Tables(0).Rows(0)(0))
         DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT HistoricalAdjustment, Addition, Disposal FROM M_QualifyingAndNon_Main WHERE " & sKey &
                                              " AND FiscalYear = @FiscalYear AND FiscalMonth = @FiscalMonth",
-                                             New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)), New SqlParameter("@DataType", sDataType),
-                                             New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@FiscalMonth", Convert.ToString(sPeriod)))
+                                             New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@SubCategoryID", sSubCat), New SqlParameter("@DataType", sDataType),
+                                             New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@FiscalMonth", sPeriod))
         If DS.Tables(0).Rows.Count > 0 Then
             dHist = IsDBNumberNull(DS.Tables(0).Rows(0)("HistoricalAdjustment"))
             dAdd = IsDBNumberNull(DS.Tables(0).Rows(0)("Addition"))
@@ -211,8 +211,8 @@ Public Class clsQualifyingAndNon
         DS = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT ISNULL(SUM(CASE WHEN ToSubCategoryID = @SubCategoryID AND ToType = @DataType THEN Amount ELSE 0 END), 0) - " &
                                              "ISNULL(SUM(CASE WHEN FromSubCategoryID = @SubCategoryID AND FromType = @DataType THEN Amount ELSE 0 END), 0) " &
                                              "FROM M_QualifyingAndNon_Details WHERE CompanyID = @CompanyID AND CodeType = @CodeType AND FiscalYear = @FiscalYear AND FiscalMonth = @FiscalMonth",
-                                             New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)), New SqlParameter("@DataType", sDataType), New SqlParameter("@CompanyID", gCompanyID),
-                                             New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@FiscalMonth", Convert.ToString(sPeriod)))
+                                             New SqlParameter("@SubCategoryID", sSubCat), New SqlParameter("@DataType", sDataType), New SqlParameter("@CompanyID", gCompanyID),
+                                             New SqlParameter("@CodeType", sCodeType), New SqlParameter("@FiscalYear", gCurrentYear), New SqlParameter("@FiscalMonth", sPeriod))
         dTransfer = IsDBNumberNull(DS.Tables(0).Rows(0)(0))
 
         txtBoxes(0).Text = clsExtended.FormatNumber(dBF, False)
@@ -248,7 +248,7 @@ Public Class clsQualifyingAndNon
                 For Each sCodeType As String In New String() {"CSR", "AP"}
                     txtBoxes = Boxes(inForm, sDataType, sCodeType)
                     clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, sSqlCmd,
-                        New SqlParameter("@CompanyID", CStr(gCompanyID)), New SqlParameter("@FiscalYear", CStr(gCurrentYear)),
+                        New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear),
                         New SqlParameter("@FiscalMonth", sPeriod), New SqlParameter("@SubCategoryID", sSubCat),
                         New SqlParameter("@DataType", sDataType), New SqlParameter("@CodeType", sCodeType),
                         New SqlParameter("@HistoricalAdjustment", IsDBNumberNull(txtBoxes(1).Text)), New SqlParameter("@Addition", IsDBNumberNull(txtBoxes(2).Text)),
@@ -265,7 +265,7 @@ Public Class clsQualifyingAndNon
         Dim DS As DataSet = clsConnection.gf_ExecuteStoredProcedureDataSet(CommandType.Text, "SELECT COUNT(*) FROM M_QualifyingAndNon_Main WHERE CompanyID = @CompanyID AND FiscalYear = @FiscalYear " &
                                                           "AND FiscalMonth = @FiscalMonth AND SubCategoryID = @SubCategoryID",
                                                           New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear),
-                                                          New SqlParameter("@FiscalMonth", Convert.ToString(sPeriod)), New SqlParameter("@SubCategoryID", Convert.ToString(sSubCat)))
+                                                          New SqlParameter("@FiscalMonth", sPeriod), New SqlParameter("@SubCategoryID", sSubCat))
         Return CInt(DS.Tables(0).Rows(0)(0))
     End Function
 
@@ -273,7 +273,7 @@ Public Class clsQualifyingAndNon
         Try
             If clsExtended.gf_AuditTrialInsert(sFormName, "", "", "", "", "", "", sSubCat, "", "", gCurrentYear, sPeriod, "", "Delete", False) = False Then Return False
             clsConnection.gf_ExecuteStoredProcedure(CommandType.Text, "DELETE FROM M_QualifyingAndNon_Main WHERE CompanyID = @CompanyID AND FiscalYear = @FiscalYear AND FiscalMonth = @FiscalMonth AND SubCategoryID = @SubCategoryID",
-                New SqlParameter("@CompanyID", CStr(gCompanyID)), New SqlParameter("@FiscalYear", CStr(gCurrentYear)),
+                New SqlParameter("@CompanyID", gCompanyID), New SqlParameter("@FiscalYear", gCurrentYear),
                 New SqlParameter("@FiscalMonth", sPeriod), New SqlParameter("@SubCategoryID", sSubCat))
             gf_DeleteRecord = True
         Catch ex As Exception
