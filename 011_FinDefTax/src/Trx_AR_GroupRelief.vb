@@ -24,7 +24,6 @@ Public Class Trx_AR_GroupRelief
     ''' True during RetrieveFormData, so gs_RefreshForm leaves blnFormLoad alone.
     ''' </summary>
     Dim blnDoubleClick As Boolean = True
-    Dim dsData As New DataGridView
     Dim lFilter As String
     Dim dtTable As DataTable
 

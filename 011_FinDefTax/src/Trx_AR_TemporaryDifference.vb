@@ -47,7 +47,6 @@ Public Class Trx_AR_TemporaryDifference
     ''' </summary>
     Dim blnFormLoad As Boolean = True
     Dim blnDoubleClick As Boolean = True
-    Dim dsData As New System.Windows.Forms.DataGridView
     ''' <summary>
     ''' The last summary filter text, reapplied on return to the summary tab.
     ''' </summary>
