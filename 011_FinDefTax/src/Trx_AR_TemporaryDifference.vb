@@ -90,7 +90,7 @@ Public Class Trx_AR_TemporaryDifference
 
     Private Sub Trx_AR_TemporaryDifference_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         With pclsTrxARTemporaryDifference
-            .gf_SetMaxlengthVer2(CType(Me, System.Windows.Forms.Form), sTableName, Nothing)
+            .gf_SetMaxlengthVer2(Me, sTableName, Nothing)
             .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
         End With
         If gTransactionYearType = "YEAR" Then
@@ -251,7 +251,7 @@ Public Class Trx_AR_TemporaryDifference
     Private Sub dgvSummary_labelAdd() Handles dgvSummary.labelAdd_Click
         blnFormLoad = True
         With pclsTrxARTemporaryDifference
-            .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
+            .gf_ClearFormVer2(Me)
             gs_ClearForm()
             .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
         End With
@@ -302,7 +302,7 @@ Public Class Trx_AR_TemporaryDifference
                 tlbBsForm_ToolBarbtnSaveNNew_Click()
             ElseIf dlgResult <> System.Windows.Forms.DialogResult.Cancel Then
                 With pclsTrxARTemporaryDifference
-                    .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
+                    .gf_ClearFormVer2(Me)
                     gs_ClearForm()
                     .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
                 End With
@@ -319,7 +319,7 @@ Public Class Trx_AR_TemporaryDifference
             End If
             blnFormLoad = True
             With pclsTrxARTemporaryDifference
-                .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
+                .gf_ClearFormVer2(Me)
                 gs_ClearForm()
                 .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
             End With
@@ -384,7 +384,7 @@ Public Class Trx_AR_TemporaryDifference
             If .gf_ValidateUserSecurities(True) Then
                 If .gf_Validate(mdiMain.ErrorProvider, sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment) Then
                     If .gf_SaveRecord(sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment, txtHistoricalAdjustment, txtClosingBalance, Me.Name) Then
-                        .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
+                        .gf_ClearFormVer2(Me)
                         gs_ClearForm()
                         .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
                         mblnDirty = clsData.Modified.Clean
@@ -407,7 +407,7 @@ Public Class Trx_AR_TemporaryDifference
                 ' the summary tab.
                 If clsData.gf_DeleteInfo(iDeleteDirty, False) = System.Windows.Forms.DialogResult.Yes Then
                     If .gf_DeleteRecord(sFinCode, Me.Name) Then
-                        .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
+                        .gf_ClearFormVer2(Me)
                         gs_ClearForm()
                         .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
                         mblnDirty = clsData.Modified.Clean
@@ -444,7 +444,7 @@ Public Class Trx_AR_TemporaryDifference
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment) Then
                         If .gf_SaveRecord(sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment, txtHistoricalAdjustment, txtClosingBalance, Me.Name) Then
-                            .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
+                            .gf_ClearFormVer2(Me)
                             gs_ClearForm()
                             .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
                             NavigateDown()
@@ -473,7 +473,7 @@ Public Class Trx_AR_TemporaryDifference
                 If .gf_ValidateUserSecurities(True) Then
                     If .gf_Validate(mdiMain.ErrorProvider, sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment) Then
                         If .gf_SaveRecord(sFinCode, cboPeriod, cboItem, cboBizSource, cboLocation, cboDepartment, txtHistoricalAdjustment, txtClosingBalance, Me.Name) Then
-                            .gf_ClearFormVer2(CType(Me, System.Windows.Forms.Form))
+                            .gf_ClearFormVer2(Me)
                             gs_ClearForm()
                             .gf_IntializeForm(dgvSummary, txtYear, cboPeriod, lblPeriod, cboItem, cboBizSource, cboLocation, cboDepartment)
                             NavigateUp()
