@@ -35,7 +35,7 @@ Public Class Rpt_ExpendituresUnrealisedGain
             ' loads; IsBackground lets the application exit without waiting for it.
             thrGetInstance.Start()
             'Check currently running year end process before proceeding further
-            Select Case CType(sender, Object).name
+            Select Case sender.name
                 Case "ProcessStripButton"
                     If clsExtended.gf_CheckYearEndNotInProgress() = True Then
                         pclsReport.gf_LoadReport(Me)
