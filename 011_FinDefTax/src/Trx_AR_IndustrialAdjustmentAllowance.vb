@@ -637,27 +637,27 @@ Public Class Trx_AR_IndustrialAdjustmentAllowance
         Dim dAmt As Double
 
         'Total Allowable Item
-        dAmt = CDbl(IsDBNumberNull(txtHistoricalAdjustment.Text)) + CDbl(IsDBNumberNull(txtBalanceBF.Text))
+        dAmt = IsDBNumberNull(txtHistoricalAdjustment.Text) + IsDBNumberNull(txtBalanceBF.Text)
         txtTotal.Text = clsExtended.FormatNumber(dAmt, False)
 
         'Current Year IAA on qualifying Purchases
-        dAmt = CDbl(IsDBNumberNull(txtBFCurrent.Text)) + CDbl(IsDBNumberNull(txtCurrent.Text))
+        dAmt = IsDBNumberNull(txtBFCurrent.Text) + IsDBNumberNull(txtCurrent.Text)
         txtCurrentTotal.Text = clsExtended.FormatNumber(dAmt, False)
 
         'Less : Amount Forfeited
-        dAmt = CDbl(IsDBNumberNull(txtBFAmtForfeited.Text)) + CDbl(IsDBNumberNull(txtCurrentAmtForfeited.Text))
+        dAmt = IsDBNumberNull(txtBFAmtForfeited.Text) + IsDBNumberNull(txtCurrentAmtForfeited.Text)
         txtTotalAmtForfeited.Text = clsExtended.FormatNumber(dAmt, False)
 
         'Total Income Qualifying For IAA utilised for qualifying purchase
-        dAmt = CDbl(IsDBNumberNull(txtCurrentTotal.Text)) - CDbl(IsDBNumberNull(txtTotalAmtForfeited.Text))
+        dAmt = IsDBNumberNull(txtCurrentTotal.Text) - IsDBNumberNull(txtTotalAmtForfeited.Text)
         txtTotal2.Text = clsExtended.FormatNumber(dAmt, False)
 
         'IAA Utilised
-        dAmt = CDbl(IsDBNumberNull(txtBFUtilised.Text)) + CDbl(IsDBNumberNull(txtUtilised.Text))
+        dAmt = IsDBNumberNull(txtBFUtilised.Text) + IsDBNumberNull(txtUtilised.Text)
         txtTotalUtilised.Text = clsExtended.FormatNumber(dAmt, False)
 
         'Balance CF
-        dAmt = CDbl(IsDBNumberNull(txtTotal.Text)) + CDbl(IsDBNumberNull(txtTotal2.Text)) - CDbl(IsDBNumberNull(txtTotalUtilised.Text))
+        dAmt = IsDBNumberNull(txtTotal.Text) + IsDBNumberNull(txtTotal2.Text) - IsDBNumberNull(txtTotalUtilised.Text)
         txtBalanceCF.Text = clsExtended.FormatNumber(dAmt, False)
     End Sub
 
