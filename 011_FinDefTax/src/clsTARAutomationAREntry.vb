@@ -223,7 +223,7 @@ Public Class clsTARAutomationAREntry
             objExcel.DisplayAlerts = False
             objExcel.IgnoreRemoteRequests = True
 
-            objWorkBook = objExcel.Workbooks.Open(CStr(strExcelFileName))
+            objWorkBook = objExcel.Workbooks.Open(strExcelFileName)
 
             ' Sheet names are compared case-insensitively. On a match, objWorkSheet still refers
             ' to that sheet after Exit For and is passed to gf_FindLastRow.
@@ -265,7 +265,7 @@ Public Class clsTARAutomationAREntry
             Application.DoEvents()
 
             'Read Data From Excel
-            If pclsTARAutomationARItem.gf_ExcelConnection(strExcelFileName, CStr(strAREntryWsName & "$"), lDS, intLastRow, "V") = True Then
+            If pclsTARAutomationARItem.gf_ExcelConnection(strExcelFileName, strAREntryWsName & "$", lDS, intLastRow, "V") = True Then
                 'Component the Excel with Profile
                 If Not gf_ValidateExcelColumnName(lDS) Then
                     gclsError.gf_ErrorHandler("InvalidIncorrectFile", MessageBoxButtons.OK, MessageBoxIcon.Error, True)
