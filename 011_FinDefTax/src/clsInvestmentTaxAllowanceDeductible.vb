@@ -65,7 +65,7 @@ Public Class clsInvestmentTaxAllowanceDeductible
         inForm.cmbYear.DataSource = ds.Tables(0)
         inForm.cmbYear.DisplayMember = ds.Tables(0).Columns(0).ToString
         inForm.cmbYear.ValueMember = ds.Tables(0).Columns(0).ToString
-        inForm.cmbYear.SelectedValue = CStr(gCurrentYear)
+        inForm.cmbYear.SelectedValue = gCurrentYear
         ds.Dispose()
 
 
