@@ -12,7 +12,7 @@ Imports FMergeControl.FMerge_Spread.SharedSheetFunctions.RowInfo
 Partial Public Class M_QualifyingAndNon
     Inherits System.Windows.Forms.Form
 
-    Private Sub Trx_QualifyingAndNon_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub M_QualifyingAndNon_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         mblnInitialize = clsData.FormInitialize.InitializeStart
         mblnInitialize = clsData.FormInitialize.InitializeStart
         ' WHERE 1=2 returns no rows, so only the column schema of the two tables is available to

@@ -68,7 +68,7 @@ Public Class Rpt_ChargeableIncome
 
 #Region "Form and Controls Events"
 
-    Private Sub Rpt_QualifyingAndNon_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Rpt_ChargeableIncome_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Initialize the form
         pclsReport.gf_IntializeForm(Me)
         pclsReport.gf_SetMaxlength(Me, "", Nothing)

@@ -60,7 +60,7 @@ Public Class Rpt_NonBizIncET
 
 #Region " Form Functions "
 
-    Private Sub Rpt_JStatutoryIncET_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Rpt_NonBizIncET_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'Initialize Form
         pclsRptJStatutoryIncET.gf_IntializeForm(Me)

@@ -19,7 +19,7 @@ Public Class Rpt_Reports_AuditTrial
         pclsRptAuditTrial.gf_IntializeForm(cboUser, cboFormDesc)
     End Sub
 
-    Private Sub Rpt_Reports_NonCash_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub Rpt_Reports_AuditTrial_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' Checked on Shown, after Load has filled both lookups, so a group without view rights
         ' sees the screen open and close at once.
         If gf_ValidateAllowViewForm("AuditTrialDetail", UserGroupId, False) = False Then

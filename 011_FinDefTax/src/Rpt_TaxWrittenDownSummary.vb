@@ -6,7 +6,7 @@ Public Class Rpt_TaxWrittenDownSummary
         pclsReport.gf_IntializeForm(Me)
         pclsReport.gf_SetMaxlength(Me, "", Nothing)
     End Sub
-    Private Sub Rpt_ReinvestmentAllowanceDeductibleSummary_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+    Private Sub Rpt_TaxWrittenDownSummary_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Dim bln_InValidForm As Boolean
         bln_InValidForm = clsData.gf_ValidateAllowViewForm("SingleReport", clsData.UserGroupId, True)
         ' A failed rights check closes the form as unmodified.

@@ -35,7 +35,7 @@ Public Class Trx_AR_ExemPioneerIn
 
 #Region "Form Events"
 
-    Private Sub Trx_AR_PioneerLoss_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Trx_AR_ExemPioneerIn_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim bValid As Boolean
         ' While iClickTime is 1, tabpDetails_Leave skips its own save prompt. Each path that keeps
         ' the form open sets it back to 0.

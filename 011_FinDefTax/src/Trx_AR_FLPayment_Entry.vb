@@ -41,7 +41,7 @@ Public Class Trx_AR_FLPayment_Entry
     ''' Offers to save pending changes. A failed security check, validation or save cancels the
     ''' close so the entry stays on screen. No closes without saving.
     ''' </summary>
-    Private Sub Trx_AR_Transfer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Trx_AR_FLPayment_Entry_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         iClickTime = 1
         Select Case gf_CloseForm2(Me, mblnDirty)
             Case Windows.Forms.DialogResult.Yes

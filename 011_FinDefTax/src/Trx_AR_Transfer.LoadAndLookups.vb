@@ -62,7 +62,7 @@ Partial Public Class Trx_AR_Transfer
         ' selection.
         pnlData.Visible = False
     End Sub
-    Private Sub Trx_AR_CAEntry_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub Trx_AR_Transfer_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' If the user group may not view this form, it is closed as soon as it is shown, and that
         ' close goes through FormClosing.
         If Not gf_ValidateAllowViewForm("MultiTranx", UserGroupId, False) Then
