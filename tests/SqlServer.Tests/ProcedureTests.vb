@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Issue 5: stored procedures kept in the database and run by the stand-in, attach/detach, bulk copy.
+''' <summary>Stored procedures kept in the database and run by the stand-in, attach/detach, bulk copy.
 ''' The procedures here are the tests' own; they follow the call sites of the program.</summary>
 Public Class ProcedureTests
     Implements IClassFixture(Of ProcedureTests.Db)
@@ -201,7 +201,7 @@ END CATCH")
     End Sub
 End Class
 
-''' <summary>Issue 5: the network upgrade attaches the database file (a T-SQL script); detach writes it back.</summary>
+''' <summary>The network upgrade attaches the database file (a T-SQL script); detach writes it back.</summary>
 Public Class AttachTests
 
     <Fact>

@@ -1,8 +1,8 @@
 Imports Xunit
 
 ''' <summary>
-''' The screens whose form was written for this issue: the three temporary-difference screens, group
-''' relief, the two batch deletes and the user login tool, used as a user uses them.
+''' The screens whose form the first commit lacked and was written anew: the three temporary-difference
+''' screens, group relief, the two batch deletes and the user login tool, used as a user uses them.
 ''' </summary>
 Public Class NewScreenTests
     Implements IClassFixture(Of TaxDatabaseFixture)
