@@ -156,7 +156,6 @@ Public Class NewScreenTests
 
         Using scr As New Screen(New FinDefTax.T_AR_BatchDeleteCAItem)
             Dim dgv = CType(scr.Control("dgvDetails"), Windows.Forms.DataGridView)
-            Dim iBefore As Integer = dgv.Rows.Count
             For Each dgvRow As Windows.Forms.DataGridViewRow In dgv.Rows
                 dgvRow.Cells("Select").Value = CStr(dgvRow.Cells("Code").Value).StartsWith("CA-PC-")
             Next
