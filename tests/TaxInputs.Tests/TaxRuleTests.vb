@@ -175,7 +175,7 @@ Public Class TaxRuleTests
 
         ' The report for period 1, all business sources, with the parameters its screen passes.
         Dim dtComputation As DataTable = FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
-            New SqlClient.SqlParameter("@sYear", "2026"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
+            New SqlClient.SqlParameter("@sYear", TaxDatabase.FiscalYear), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", CStr(TaxDatabase.CompanyID)),
             New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
         Dim fnLine = Function(sDescription As String, sColumn As String) CDec(dtComputation.Select("Description = '" & sDescription & "'").Single()(sColumn))
         ' Statutory income: 500,000 less the non-business income in it, 40,000.
@@ -226,7 +226,7 @@ Public Class TaxRuleTests
             TaxDatabase.ProgramGlobal("gCurrentYear") = TaxDatabase.FiscalYear
         End Try
         Dim dtComputation As DataTable = FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
-            New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "3"), New SqlClient.SqlParameter("@sCompanyID", "1"),
+            New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "3"), New SqlClient.SqlParameter("@sCompanyID", CStr(TaxDatabase.CompanyID)),
             New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 2), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
         Dim fnLine = Function(sDescription As String, sColumn As String) CDec(dtComputation.Select("Description = '" & sDescription & "'").Single()(sColumn))
         ' Year to date: -30,000 + 100,000 = 70,000, period 2's loss already netted in it; no losses come from an

@@ -52,7 +52,7 @@ Public Class YearEndCarryForwardTests
     ''' <summary>The computation of chargeable income of 2027 period 1, every business source, as its report calls it.</summary>
     Private Shared Function Computation() As DataTable
         Return FinDefTax.clsConnection.gf_ExecuteStoredProcedureDataSet(Data.CommandType.StoredProcedure, "Finproc_Rpt_AR_ComputationIncome",
-            New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", "1"),
+            New SqlClient.SqlParameter("@sYear", "2027"), New SqlClient.SqlParameter("@sPeriod", "1"), New SqlClient.SqlParameter("@sCompanyID", CStr(TaxDatabase.CompanyID)),
             New SqlClient.SqlParameter("@Fin_AR_BizSource_Code", 0), New SqlClient.SqlParameter("@bReturnResult", True)).Tables(0)
     End Function
 
@@ -92,7 +92,7 @@ Public Class YearEndCarryForwardTests
             TaxDatabase.ProgramGlobal("gTransactionYearType") = "MONTH"
 
             ' Back in 2026, a changed closing balance, and the year's Year End run again with the same parameters.
-            TaxDatabase.ProgramGlobal("gCurrentYear") = "2026"
+            TaxDatabase.ProgramGlobal("gCurrentYear") = TaxDatabase.FiscalYear
             Using scr As New Screen(New FinDefTax.Trx_AR_DeferredIncomeTD)
                 ' The closed year's list shows its three entries, not its period-99 rows.
                 Assert.Equal(3, scr.SummaryRows)
