@@ -87,7 +87,7 @@ Public Class UpgradeExportFileTests
         doc.Load(sFile)
         Assert.Equal("EncryptedData", doc.DocumentElement.LocalName)
         ' Upgrading again with the password finds every column present.
-        Dim ds As New DataSet
+        Dim ds As DataSet
         Dim cls As New clsUFormatImportXML
         cls.gclsError = New RecordingError
         GetType(clsUFormatImportXML).GetMethod("Decrypt", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cls, New Object() {sFile, "pass1"})
