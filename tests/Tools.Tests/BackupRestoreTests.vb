@@ -18,7 +18,7 @@ Public Class BackupRestoreTests
     ''' <summary>The file a backup of the current company writes to a new folder, with a password when one is given.</summary>
     Private Function Backup(ByVal sPassword As String) As String
         Dim sFolder As String = Path.Combine(dbTools.Folder, Guid.NewGuid.ToString("N"))
-        Using scrExport As New ScreenSteps(New FinDefTax.T_Export)
+        Using scrExport As New ToolWindow(New FinDefTax.T_Export)
             scrExport.Type("txtLocation", sFolder)
             If sPassword <> "" Then
                 scrExport.Field(Of CheckBox)("chkSetPassword").Checked = True
@@ -35,7 +35,7 @@ Public Class BackupRestoreTests
     ''' <summary>The backup read back: as a new company (company selection) or over the current company (the menu).</summary>
     Private Function Restore(ByVal sFile As String, ByVal sPassword As String, Optional ByVal bNewCompany As Boolean = True) As String()
         FinDefTax.T_Import.CreateNewCo = bNewCompany
-        Using scrImport As New ScreenSteps(New FinDefTax.T_Import)
+        Using scrImport As New ToolWindow(New FinDefTax.T_Import)
             scrImport.Type("txtLocation", sFile)
             scrImport.Type("txtPassword", sPassword)
             scrImport.Click("btnRestore")

@@ -27,7 +27,7 @@ Public Class TemplateTests
                 Directory.CreateDirectory(Path.GetDirectoryName(sTemplate))
                 File.Copy(sShipped, sTemplate)
             End If
-            Using scrTemplate As New ScreenSteps(New FinDefTax.T_GenerateTemplate)
+            Using scrTemplate As New ToolWindow(New FinDefTax.T_GenerateTemplate)
                 scrTemplate.Field(Of RadioButton)("rdbtnCAD").Checked = True
                 scrTemplate.Type("txtLocation", sFolder)
                 scrTemplate.Type("txtFileName", "CA detail")

@@ -23,7 +23,7 @@ Public Class YearEndTests
         Dim frmMain As FinDefTax.mdiMain = CType(oForms.GetType.GetProperty("mdiMain").GetValue(oForms), FinDefTax.mdiMain)
         frmMain.AddPanel("Home", "Home")
         frmMain.AddPanel("T_YearEnd", "T_YearEnd")
-        Using scrYearEnd As New ScreenSteps(New FinDefTax.T_YearEnd)
+        Using scrYearEnd As New ToolWindow(New FinDefTax.T_YearEnd)
             Assert.Equal("2027", scrYearEnd.Field(Of Control)("txtFiscalYear").Text)
             scrYearEnd.Click("btnWelcomeNext")
             scrYearEnd.Field(Of CheckBox)("chkBackup").Checked = True
@@ -57,7 +57,7 @@ Public Class YearEndTests
 
     <Fact>
     Public Sub YearEndRefusesAYearThatHasPeriods()
-        Using scrYearEnd As New ScreenSteps(New FinDefTax.T_YearEnd)
+        Using scrYearEnd As New ToolWindow(New FinDefTax.T_YearEnd)
             scrYearEnd.Click("btnWelcomeNext")
             scrYearEnd.Type("txtFiscalYear", "2026")
             scrYearEnd.Click("btnPeriodSelNext")

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 ''' A tool's window as the user works it: its fields by name, its buttons, the message boxes it shows read
 ''' and closed (a question answered with the given button).
 ''' </summary>
-Public Class ScreenSteps
+Public Class ToolWindow
     Implements IDisposable
 
     Public ReadOnly Form As Form
