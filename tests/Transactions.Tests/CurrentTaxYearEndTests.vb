@@ -29,7 +29,7 @@ Public Class CurrentTaxYearEndTests
     ''' <summary>The screen's balance brought forward and carried forward in period 12, and the report's beginning and end of the year.</summary>
     Private Function Balances() As Decimal()
         Dim decScreen() As Decimal
-        Using scr As Screen = Choose(New FinDefTax.Trx_AR_CurrentTax_LiabilitiesAsset_Open)
+        Using scr As Screen = OpenThroughAdd(New FinDefTax.Trx_AR_CurrentTax_LiabilitiesAsset_Open)
             decScreen = {scr.Amount("txtBF"), scr.Amount("txtBalCF")}
         End Using
         ' As the report screen (clsRptARCurrentTaxationLiabilities) calls it: every business source.
@@ -38,7 +38,7 @@ Public Class CurrentTaxYearEndTests
     End Function
 
     ''' <summary>Opens a current tax screen through its Add: a yearly company's period 12, the system source the screen keeps (Combine).</summary>
-    Private Function Choose(ByVal frmScreen As Windows.Forms.Form) As Screen
+    Private Function OpenThroughAdd(ByVal frmScreen As Windows.Forms.Form) As Screen
         Dim scr As New Screen(frmScreen)
         scr.Press("dgvSummary_labelAdd")
         Return scr
@@ -46,7 +46,7 @@ Public Class CurrentTaxYearEndTests
 
     ''' <summary>Saves amounts on a current tax screen with Save and Close (a yearly company's screens have no Save and New).</summary>
     Private Sub Save(ByVal frmScreen As Windows.Forms.Form, ByVal ParamArray sBoxValues() As String)
-        Using scr As Screen = Choose(frmScreen)
+        Using scr As Screen = OpenThroughAdd(frmScreen)
             For i As Integer = 0 To sBoxValues.Length - 1 Step 2
                 scr.Type(sBoxValues(i), sBoxValues(i + 1))
             Next
