@@ -434,9 +434,12 @@ Public Class clsUFormatImportXML
             If sPassStatus = True Then
                 If Decrypt(sImportLocation, sPassword) = True Then
                     fsReadXml = New System.IO.FileStream(sImportLocation, IO.FileMode.Open)
-                    lDataset.ReadXml(fsReadXml)
-                    fsReadXml.Close()
-                    Encrypt(sImportLocation, sPassword)
+                    Try
+                        lDataset.ReadXml(fsReadXml)
+                    Finally
+                        fsReadXml.Close()
+                        Encrypt(sImportLocation, sPassword)
+                    End Try
                 End If
             Else
                 fsReadXml = New System.IO.FileStream(sImportLocation, IO.FileMode.Open)

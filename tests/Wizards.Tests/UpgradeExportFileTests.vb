@@ -108,6 +108,20 @@ Public Class UpgradeExportFileTests
     End Sub
 
     <Fact>
+    Public Sub EncryptedFileThatFailsToReadIsLeftEncrypted()
+        WriteOldExport()
+        File.WriteAllText(sFile, File.ReadAllText(sFile).Replace("<CompanyID>7</CompanyID>", "<CompanyID>seven</CompanyID>"))
+        EncryptFile("pass1")
+
+        Dim err As RecordingError = RunUpgrade("pass1")
+
+        Assert.Equal({"InvalidImportPassword", "XMLUpgradeFailed"}, err.Keys.ToArray)
+        Dim doc As New XmlDocument
+        doc.Load(sFile)
+        Assert.Equal("EncryptedData", doc.DocumentElement.LocalName)
+    End Sub
+
+    <Fact>
     Public Sub MissingFileGivesInvalidFile()
         Dim err As RecordingError = RunUpgrade(Nothing)
 
