@@ -193,6 +193,7 @@ Public Class clsExport
             End With
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 

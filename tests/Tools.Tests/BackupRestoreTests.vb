@@ -122,6 +122,24 @@ Public Class BackupRestoreTests
     End Sub
 
     <Fact>
+    Public Sub BackupThatFailsToReadATableReportsTheErrorAndWritesNoFile()
+        ' A table of the database without a CompanyID column: its query fails.
+        dbTools.Database.Query("CREATE TABLE Tmp_Notes (Note nvarchar(50) NULL)")
+        Try
+            Dim sFolder As String = Path.Combine(dbTools.Folder, Guid.NewGuid.ToString("N"))
+            Using scrExport As New ToolWindow(New FinDefTax.T_Export)
+                scrExport.Type("txtLocation", sFolder)
+                scrExport.Run(Sub() Call New FinDefTax.clsExport().ExportData(CType(scrExport.Form, FinDefTax.T_Export)))
+                Assert.NotEmpty(scrExport.Messages)
+                Assert.DoesNotContain("The export has been completed.", scrExport.Messages)
+            End Using
+            Assert.Empty(Directory.GetFiles(sFolder, "*.xml"))
+        Finally
+            dbTools.Database.Query("DROP TABLE Tmp_Notes")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EncryptedBackupRefusesAWrongPassword()
         Dim sFile As String = Backup("secret")
         Assert.DoesNotContain("Tools Co", File.ReadAllText(sFile))
