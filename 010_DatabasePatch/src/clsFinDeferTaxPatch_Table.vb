@@ -16,244 +16,244 @@ Public Class clsFinDeferTaxPatch_Table
         Try
             ' i and j are used only by the rate-seeding loops below.
             Dim i, j As Integer
-            ' The result starts as True and only the Catch sets it to False, so any exception
-            ' skips every table after it in this method. The Boolean returned by gf_ExecuteSQL is
-            ' not checked here.
+            ' The result starts as True. A statement that fails (gf_ExecuteSQL shows its error and
+            ' returns False) or an exception ends the method with False and skips every table
+            ' after it.
             gf_CreateNewTable = True
             Dim SqlStr As String = ""
             'M_AR_AssetItem
             If clsExtended.CheckIsNewTableExits("M_AR_AssetItem") = False Then
                 SqlStr = My.Resources.M_AR_AssetItem
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_AssetsType
             If clsExtended.CheckIsNewTableExits("M_AR_AssetsType") = False Then
                 SqlStr = My.Resources.M_AR_AssetsType
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_BizSource
             If clsExtended.CheckIsNewTableExits("M_AR_BizSource") = False Then
                 SqlStr = My.Resources.M_AR_BizSource
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_Department
             If clsExtended.CheckIsNewTableExits("M_AR_Department") = False Then
                 SqlStr = My.Resources.M_AR_Department
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_Location
             If clsExtended.CheckIsNewTableExits("M_AR_Location") = False Then
                 SqlStr = My.Resources.M_AR_Location
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_MainCategory
             If clsExtended.CheckIsNewTableExits("M_AR_MainCategory") = False Then
                 SqlStr = My.Resources.M_AR_MainCategory
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_Profile
             If clsExtended.CheckIsNewTableExits("M_AR_Profile") = False Then
                 SqlStr = My.Resources.M_AR_Profile
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_RateOfCapitalAllowance
             If clsExtended.CheckIsNewTableExits("M_AR_RateOfCapitalAllowance") = False Then
                 SqlStr = My.Resources.M_AR_RateOfCapitalAllowance
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             'M_AR_SubCategory
             If clsExtended.CheckIsNewTableExits("M_AR_SubCategory") = False Then
                 SqlStr = My.Resources.M_AR_SubCategory
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("M_AR_CAItem") = False Then
                 SqlStr = My.Resources.M_AR_CAItem
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_CAEntry_Detail") = False Then
                 SqlStr = My.Resources.Trx_AR_CAEntry_Detail
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_CAEntry_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_CAEntry_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_Disposal_Detail") = False Then
                 SqlStr = My.Resources.Trx_AR_Disposal_Detail
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_Disposal_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_Disposal_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_Entry_Detail") = False Then
                 SqlStr = My.Resources.Trx_AR_Entry_Detail
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_Entry_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_Entry_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_HPEntry_Detail") = False Then
                 SqlStr = My.Resources.Trx_AR_HPEntry_Detail
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_HPEntry_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_HPEntry_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_Transfer_Detail") = False Then
                 SqlStr = My.Resources.Trx_AR_Transfer_Detail
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_Transfer_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_Transfer_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
 
             If clsExtended.CheckIsNewTableExits("M_SystemAccCode") = False Then
                 SqlStr = My.Resources.M_SystemAccCode
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("M_AR_AccCode") = False Then
                 SqlStr = My.Resources.M_AR_AccCode
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_PLBeforeTax") = False Then
                 SqlStr = My.Resources.Trx_AR_PLBeforeTax
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_NonDeductableExpensesPD") = False Then
                 SqlStr = My.Resources.Trx_AR_NonDeductableExpensesPD
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_NonDeductableExpensesTD") = False Then
                 SqlStr = My.Resources.Trx_AR_NonDeductableExpensesTD
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_DeferredIncomeTD") = False Then
                 SqlStr = My.Resources.Trx_AR_DeferredIncomeTD
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_DoubleDeductNonTaxPD") = False Then
                 SqlStr = My.Resources.Trx_AR_DoubleDeductNonTaxPD
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_ExpenditureUnrealizedGain") = False Then
                 SqlStr = My.Resources.Trx_AR_ExpenditureUnrealizedGain
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_NonBusinessIncome") = False Then
                 SqlStr = My.Resources.Trx_AR_NonBusinessIncome
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_BusinessLoss") = False Then
                 SqlStr = My.Resources.Trx_AR_BusinessLoss
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_UtilisationCA") = False Then
                 SqlStr = My.Resources.Trx_AR_UtilisationCA
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_TBImport") = False Then
                 SqlStr = My.Resources.Trx_AR_TBImport
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_COAMapping") = False Then
                 SqlStr = My.Resources.Trx_AR_COAMapping
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_DefferedTaxAssetsNotRecog") = False Then
                 SqlStr = My.Resources.Trx_AR_DefferedTaxAssetsNotRecog
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_GroupRelief") = False Then
                 SqlStr = My.Resources.Trx_AR_GroupRelief
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_IndustrialAdjAllowance_Deduct") = False Then
                 SqlStr = My.Resources.Trx_AR_IndustrialAdjAllowance_Deduct
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_IndustrialAdjustmentAllowance") = False Then
                 SqlStr = My.Resources.Trx_AR_IndustrialAdjustmentAllowance
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_InvestmentTaxAllowance") = False Then
                 SqlStr = My.Resources.Trx_AR_InvestmentTaxAllowance
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_InvestmentTaxAllowance_Deduct") = False Then
                 SqlStr = My.Resources.Trx_AR_InvestmentTaxAllowance_Deduct
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_ReinvestmentAllowance") = False Then
                 SqlStr = My.Resources.Trx_AR_ReinvestmentAllowance
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_ReinvestmentAllowance_Deduct") = False Then
                 SqlStr = My.Resources.Trx_AR_ReinvestmentAllowance_Deduct
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_UnderOverProvCurrentTax") = False Then
                 SqlStr = My.Resources.Trx_AR_UnderOverProvCurrentTax
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_UnderOverProvDeferTax") = False Then
                 SqlStr = My.Resources.Trx_AR_UnderOverProvDeferTax
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_PaymentCurrentTax") = False Then
                 SqlStr = My.Resources.Trx_AR_PaymentCurrentTax
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_CurrentTax_LiabilitiesAsset_Open") = False Then
                 SqlStr = My.Resources.Trx_AR_CurrentTax_LiabilitiesAsset_Open
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
             ' Midway progress step. DoEvents lets the form repaint and handle input while the
             ' CREATE statements keep running on the UI thread. With the step at the end, a full
@@ -264,69 +264,69 @@ Public Class clsFinDeferTaxPatch_Table
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_EquityComponents_Details") = False Then
                 SqlStr = My.Resources.Trx_AR_EquityComponents_Details
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_EquityComponents_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_EquityComponents_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_FLEntry_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_FLEntry_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
             If clsExtended.CheckIsNewTableExits("Trx_AR_FLEntry_Detail") = False Then
                 SqlStr = My.Resources.Trx_AR_FLEntry_Detail
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_FLPayment_Entry_Main") = False Then
                 SqlStr = My.Resources.Trx_AR_FLPayment_Entry_Main
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
             If clsExtended.CheckIsNewTableExits("Trx_AR_FLPayment_Entry_Detail") = False Then
                 SqlStr = My.Resources.Trx_AR_FLPayment_Entry_Detail
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_PioneerLoss") = False Then
                 SqlStr = My.Resources.Trx_AR_PioneerLoss
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
 
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_ExemptedPioneerIncome") = False Then
                 SqlStr = My.Resources.Trx_AR_ExemptedPioneerIncome
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
 
             End If
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_TransferCA") = False Then
                 SqlStr = My.Resources.Trx_AR_TransferCA
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
 
             End If
 
             If clsExtended.CheckIsNewTableExits("Sys_SystemPatch") = False Then
                 SqlStr = My.Resources.Sys_SystemPatch
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
 
                 ' This insert happens only in the creation branch, so reruns never add a second
                 ' row to Sys_SystemPatch.
                 SqlStr = "INSERT INTO Sys_SystemPatch(UserSecurities) SELECT 0"
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
 
             If clsExtended.CheckIsNewTableExits("Sys_Audit_Trial") = False Then
                 SqlStr = My.Resources.Sys_Audit_Trial
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
 
             End If
 
             If clsExtended.CheckIsNewTableExits("Sys_AuditTrial_GroupFile") = False Then
                 SqlStr = My.Resources.Sys_AuditTrial_GroupFile
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
 
             End If
 
@@ -337,7 +337,7 @@ Public Class clsFinDeferTaxPatch_Table
             ' method, plus M_CompanyProfile and M_Year.
             If clsExtended.CheckIsNewTableExits("Trx_AR_RateOfCapitalAllowance") = False Then
                 SqlStr = My.Resources.Trx_AR_RateOfCapitalAllowance
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
 
                 Dim dsListOfCompanies As New DataSet
                 Dim ds_Item, ds_Year As New DataSet
@@ -402,7 +402,7 @@ Public Class clsFinDeferTaxPatch_Table
                                                                          "       AnnualAllowanceRate FROM M_AR_CAItem A WITH (NOLOCK) INNER JOIN " & _
                                                                          "     M_AR_RateOfCapitalAllowance B WITH (NOLOCK) ON A.Fin_Class_Code = B.Fin_Class_Code " & _
                                                                          "WHERE A.CompanyID = '" & Replace(CompID, "'", "''") & "'"
-                                                        clsConnection.gf_ExecuteSQL(SqlStr)
+                                                        If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
                                                     Next
                                                 End If
                                             End With
@@ -417,7 +417,7 @@ Public Class clsFinDeferTaxPatch_Table
 
             If clsExtended.CheckIsNewTableExits("Trx_AR_FormatExcel_Batch") = False Then
                 SqlStr = My.Resources.Trx_AR_FormatExcel_Batch
-                clsConnection.gf_ExecuteSQL(SqlStr)
+                If clsConnection.gf_ExecuteSQL(SqlStr) = False Then Return False
             End If
         Catch ex As Exception
             gf_CreateNewTable = False

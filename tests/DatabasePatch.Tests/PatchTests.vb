@@ -64,6 +64,22 @@ Public Class PatchTests
     End Sub
 
     <Fact>
+    Public Sub PatchButton_TableThatCannotBeCreated_ReportsTheFailure()
+        Using prg As New PatchProgram
+            prg.WriteTheme(True)
+            prg.AttachBaseDatabase()
+            WriteTrialLicence(prg.Folder, Date.Today)
+            ' A view holds the name of a table the patch creates, so its CREATE TABLE fails.
+            prg.Query("CREATE VIEW Trx_AR_FormatExcel_Batch AS SELECT 1 AS BatchNo")
+
+            prg.PressPatch(prg.Folder)
+
+            Assert.Contains("Patch query failed", prg.Messages)
+            Assert.DoesNotContain("Patch query success", prg.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PatchButton_FolderWithoutTheProgram_ReportsInvalidLocation()
         Using prg As New PatchProgram
             File.Delete(Path.Combine(prg.Folder, "FinDefTax.exe"))
