@@ -133,6 +133,10 @@ Public Class clsLoadTheme
         Catch ex As Exception
         End Try
 
+        If Not IsNothing(pnlMain) Then
+            pnlMain.Visible = True
+        End If
+
     End Sub
     ''' <summary>
     ''' Unlike the Form overload, this sets PanelColor on every tab page and does not refresh
