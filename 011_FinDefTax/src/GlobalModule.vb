@@ -70,6 +70,16 @@ Module globalModule
 
         End Try
     End Sub
+    ''' <summary>
+    ''' Called right after a BackgroundProcessBar thread starts: waits until that thread's splash is
+    ''' up, so that the caller's AnimatedSplashFrom.LoadingCircle1.Active = False stops this splash and
+    ''' not an unset or older one. It returns at once when the thread has ended.
+    ''' </summary>
+    Public Sub WaitForProcessBar(ByVal lThread As System.Threading.Thread)
+        Do While lThread.IsAlive AndAlso (AnimatedSplashFrom Is Nothing OrElse Not AnimatedSplashFrom.LoadingCircle1.Active)
+            System.Threading.Thread.Sleep(10)
+        Loop
+    End Sub
 
     Public Structure ServerInfo
         Public IsNetwork As Boolean

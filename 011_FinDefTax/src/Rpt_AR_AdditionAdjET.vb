@@ -58,6 +58,7 @@ Public Class Rpt_AR_AdditionAdjET
             ' A background thread does not keep the process alive after the main window exits.
             TProcessBar.IsBackground = True
             TProcessBar.Start()
+            WaitForProcessBar(TProcessBar)
             ' Nothing is validated or generated while year-end processing runs.
             If clsExtended.gf_CheckYearEndNotInProgress() Then
                 If pclsRptARCapitalAllowance.gf_Validate(mdiMain.ErrorProvider, Me.cboPeriod) Then

@@ -90,6 +90,7 @@ Public Class Rpt_AR_BalancingAllowanceCharges
             ' thread ends.
             ThdProfessionalTaxBackup.IsBackground = True
             ThdProfessionalTaxBackup.Start()
+            WaitForProcessBar(ThdProfessionalTaxBackup)
 
             '// Checks whether begin year-end process does not running
             If clsExtended.gf_CheckYearEndNotInProgress() = True Then

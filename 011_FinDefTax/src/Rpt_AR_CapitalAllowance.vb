@@ -105,6 +105,7 @@ Public Class Rpt_AR_CapitalAllowance
             ' program exits first.
             ThrInfoBox.IsBackground = True
             ThrInfoBox.Start()
+            WaitForProcessBar(ThrInfoBox)
             '''End Message.
 
             '''first Check Year End is performing

@@ -58,6 +58,7 @@ Public Class Rpt_AR_ChargeableIncome
             thread.Priority = System.Threading.ThreadPriority.Highest
             thread.IsBackground = True
             thread.Start()
+            WaitForProcessBar(thread)
             ' While year-end closing runs, nothing is validated or produced.
             If gf_CheckYearEndNotInProgress() Then
                 With pclsRptARChargeableIncome

@@ -56,6 +56,7 @@ Public Class Rpt_AR_CurrentTaxationLiabilities
             ' A background thread cannot keep the application alive after the form closes.
             Thread.IsBackground = True
             Thread.Start()
+            WaitForProcessBar(Thread)
 
             ' The year-end check comes first, so the period is not validated and no report runs
             ' while a close is in progress.

@@ -54,6 +54,7 @@ Public Class Rpt_AR_DeferredTaxationSum
             Thread.Priority = Threading.ThreadPriority.Highest
             Thread.IsBackground = True
             Thread.Start()
+            WaitForProcessBar(Thread)
             ' The busy indicator is already running here, so it shows during these checks too.
             If clsExtended.gf_CheckYearEndNotInProgress = True Then
                 If pclsRptARSchedule0.gf_Validate(mdiMain.ErrorProvider, cboPeriod) = True Then

@@ -55,6 +55,7 @@ Public Class Rpt_AR_DepnETReport
             processThread.Priority = System.Threading.ThreadPriority.Highest
             processThread.IsBackground = True
             processThread.Start()
+            WaitForProcessBar(processThread)
             If gf_CheckYearEndNotInProgress() = True Then
                 If pclsRptARCapitalAllowance.gf_Validate(mdiMain.ErrorProvider, cboPeriod) = True Then
                     pclsRptARDepnETReport.gf_ProcessReport(Me)

@@ -39,6 +39,7 @@ Public Class Rpt_AR_EquityMovement
             processThread.Priority = System.Threading.ThreadPriority.Highest
             processThread.IsBackground = True
             processThread.Start()
+            WaitForProcessBar(processThread)
             ' The report runs only when year-end closing is idle and the chosen period passes
             ' validation; either failure just resets the cursor and stops the animation.
             If gf_CheckYearEndNotInProgress() = True Then

@@ -47,6 +47,7 @@ Public Class Rpt_AR_EquityMovementDetailsSummary
             ' starts before the checks, so it shows even when they fail.
             thread.IsBackground = True
             thread.Start()
+            WaitForProcessBar(thread)
 
             ' The report runs only when year-end is not in progress and the period validates.
             If gf_CheckYearEndNotInProgress() Then

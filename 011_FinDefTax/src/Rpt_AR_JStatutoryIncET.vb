@@ -59,6 +59,7 @@ Public Class Rpt_AR_JStatutoryIncET
             pthrThreadBar.Priority = System.Threading.ThreadPriority.Highest
             pthrThreadBar.IsBackground = True
             pthrThreadBar.Start()
+            WaitForProcessBar(pthrThreadBar)
             ' Year-end status is checked before the period; the report runs only when both pass.
             If clsExtended.gf_CheckYearEndNotInProgress() = True Then
                 If pclsRptARCapitalAllowance.gf_Validate(mdiMain.ErrorProvider, Me.cboPeriod) = True Then

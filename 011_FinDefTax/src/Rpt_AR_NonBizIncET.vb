@@ -58,6 +58,7 @@ Public Class Rpt_AR_NonBizIncET
             pthrThreadBar.Priority = System.Threading.ThreadPriority.Highest
             pthrThreadBar.IsBackground = True
             pthrThreadBar.Start()
+            WaitForProcessBar(pthrThreadBar)
             ' The report runs only if no year-end is in progress and the period validates.
             If clsExtended.gf_CheckYearEndNotInProgress() = True Then
                 If pclsRptARCapitalAllowance.gf_Validate(mdiMain.ErrorProvider, Me.cboPeriod) = True Then

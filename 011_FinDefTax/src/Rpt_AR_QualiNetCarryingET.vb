@@ -49,6 +49,7 @@ Public Class Rpt_AR_QualiNetCarryingET
             ' A background thread cannot keep the process alive after the forms close.
             oWorkerThread.IsBackground = True
             oWorkerThread.Start()
+            WaitForProcessBar(oWorkerThread)
 
             ' The report runs only when no year-end is in progress and the period passes
             ' validation.

@@ -43,6 +43,7 @@ Public Class Rpt_AR_Schedule0
             oWorkerThread.Priority = ThreadPriority.Highest
             oWorkerThread.IsBackground = True
             oWorkerThread.Start()
+            WaitForProcessBar(oWorkerThread)
 
             ' Nothing is generated while year-end is in progress or when the period fails
             ' validation; validation errors go to mdiMain's error provider.

@@ -55,6 +55,7 @@ Public Class Rpt_AR_TransferCA
             cThreadWaiting.Priority = Threading.ThreadPriority.Highest
             cThreadWaiting.IsBackground = True
             cThreadWaiting.Start()
+            WaitForProcessBar(cThreadWaiting)
 
             With pclsRptARTransferCA
                 ' When a year-end close is in progress the report is skipped, but the indicator

@@ -21,6 +21,7 @@ Public Class Rpt_CapitalAllowance
             threadSplash.Priority = Threading.ThreadPriority.Highest
             threadSplash.IsBackground = True
             threadSplash.Start()
+            WaitForProcessBar(threadSplash)
 
             ' Dispatch is by the buttons' Name strings, so renaming a button in the designer makes
             ' its click do nothing.

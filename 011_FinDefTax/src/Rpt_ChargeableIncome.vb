@@ -26,6 +26,7 @@ Public Class Rpt_ChargeableIncome
             ' program closes.
             lclsThread.IsBackground = True
             lclsThread.Start()
+            WaitForProcessBar(lclsThread)
             'Select control and assign event code
             With sender
                 ' Branches on the clicked button's Name through late-bound sender, so renaming a

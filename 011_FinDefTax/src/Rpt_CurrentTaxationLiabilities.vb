@@ -16,6 +16,7 @@ Public Class Rpt_CurrentTaxationLiabilities
             thrdOpening.Priority = Threading.ThreadPriority.Highest
             thrdOpening.IsBackground = True
             thrdOpening.Start()
+            WaitForProcessBar(thrdOpening)
             With sender
                 ' The branch is chosen by the button's Name string through late binding, so
                 ' renaming a button in the designer makes its click silently do nothing.

@@ -62,6 +62,7 @@ Public Class Rpt_DeferredIncome
             ' closes.
             thrd.IsBackground = True
             thrd.Start()
+            WaitForProcessBar(thrd)
             ' Branches on the button's Name string through late binding, so renaming a toolbar
             ' button in the designer leaves its click doing nothing.
             Select Case sender.name

@@ -22,6 +22,7 @@ Public Class Rpt_DeferredTaxationSum
             ' The progress thread starts before the report work on this thread, and IsBackground
             ' lets the application exit without waiting for it.
             objThread.Start()
+            WaitForProcessBar(objThread)
 
             ' Dispatch goes by each button's Name as set in the designer, so renaming a button
             ' silently stops its branch from running.

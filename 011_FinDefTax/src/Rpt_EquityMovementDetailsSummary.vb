@@ -31,6 +31,7 @@ Public Class Rpt_EquityMovementDetailsSummary
             ' As a background thread, the indicator never keeps the process alive on exit.
             BgThread.IsBackground = True
             BgThread.Start()
+            WaitForProcessBar(BgThread)
             '================================================================='
             ' Invoke services based on what button was clicked.'
             '-----------------------------------------------------------------'

@@ -34,6 +34,7 @@ Public Class Rpt_ExpendituresUnrealisedGain
             ' The indicator thread starts before the year-end check so it runs while the report
             ' loads; IsBackground lets the application exit without waiting for it.
             thrGetInstance.Start()
+            WaitForProcessBar(thrGetInstance)
             'Check currently running year end process before proceeding further
             Select Case sender.name
                 Case "ProcessStripButton"

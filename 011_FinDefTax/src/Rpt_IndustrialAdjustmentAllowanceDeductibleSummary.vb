@@ -32,6 +32,7 @@ Public Class Rpt_IndustrialAdjustmentAllowanceDeductibleSummary
             ' The busy indicator runs on its own thread so it keeps animating while the report
             ' loads here; as a background thread it won't keep the app alive.
             objThread.Start()
+            WaitForProcessBar(objThread)
 
             ' Branching is on the button's Name, so these strings must match the designer names; a
             ' renamed button falls through and does nothing.

@@ -36,6 +36,7 @@ Public Class Rpt_InvestmentTaxAllowanceDeductibleSummary
             ' A background thread does not keep the process running once the main thread ends.
             threadProgressBar.IsBackground = True
             Call threadProgressBar.Start()
+            WaitForProcessBar(threadProgressBar)
 
             ' Dispatch uses the control's Name string, late bound, so renaming a button in the
             ' designer leaves its click doing nothing.

@@ -36,6 +36,7 @@ Public Class Rpt_InvestmentTaxAllowanceSummary
             ' Starts the busy indicator before the work below; as a background thread it cannot
             ' keep the application alive.
             thProBar.Start()
+            WaitForProcessBar(thProBar)
             ' Dispatch relies on late binding to the button's Name set in the designer, so
             ' renaming a button stops its case from matching.
             Select Case sender.name

@@ -26,6 +26,7 @@ Public Class Rpt_JStatutoryIncET
             lThread.Priority = ThreadPriority.Highest
             lThread.IsBackground = True
             lThread.Start()
+            WaitForProcessBar(lThread)
 
             With Me
                 ' Dispatch is by the button's Name string, so renaming a button in the designer

@@ -26,6 +26,7 @@ Public Class Rpt_NonBizIncET
             hThread.IsBackground = True 'To Close the thread automatic
             ' The indicator thread starts before the report work, which runs on this thread.
             hThread.Start() 'Start
+            WaitForProcessBar(hThread)
 
             ' Dispatch is by the designer Name string, so renaming a button silently skips its
             ' case. Process and Print both run the same load.

@@ -34,6 +34,7 @@ Public Class Rpt_NonBusinessIncome
             ' The progress thread starts before the report loads so it can run while this thread
             ' is busy.
             ptd.Start()
+            WaitForProcessBar(ptd)
             ' Dispatch goes by the control Name through late binding, so renaming a button in the
             ' designer leaves its click doing nothing.
             Select Case sender.name

@@ -38,6 +38,7 @@ Public Class Rpt_ReinvestmentAllowanceDeductibleSummary
             ' after the form closes.
             ioStartProcess.IsBackground = True
             ioStartProcess.Start()
+            WaitForProcessBar(ioStartProcess)
 
             ' Dispatch matches the buttons' Name strings through a late-bound call, so renaming a
             ' button in the designer leaves its click doing nothing but show the busy indicator.

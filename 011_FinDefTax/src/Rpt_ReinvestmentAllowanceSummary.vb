@@ -29,6 +29,7 @@ Public Class Rpt_ReinvestmentAllowanceSummary
             ' indicator runs.
             objThread.IsBackground = True
             objThread.Start()
+            WaitForProcessBar(objThread)
             ' Dispatch matches the button Name strings set in the designer, so renaming a button
             ' makes its click do nothing.
             Select Case sender.name

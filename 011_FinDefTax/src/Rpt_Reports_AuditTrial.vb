@@ -80,6 +80,7 @@ Public Class Rpt_Reports_AuditTrial
             tdProgress.Priority = Threading.ThreadPriority.Highest
             tdProgress.IsBackground = True
             tdProgress.Start()
+            WaitForProcessBar(tdProgress)
 
             pclsRptAuditTrial.gf_ProcessReport(mdiMain.ErrorProvider, mdiMain, cboUser, cboFormDesc)
 

@@ -85,6 +85,7 @@ Public Class Rpt_Reports_AuditTrial_GroupFile
             ' alive once the application exits.
             newthread1.IsBackground = True
             newthread1.Start()
+            WaitForProcessBar(newthread1)
 
             ' The report runs on the UI thread and blocks it until it returns, so only the thread
             ' started above can animate in the meantime.

@@ -14,6 +14,7 @@ Public Class Rpt_Schedule0
             ' A background thread does not keep the application alive if the form closes mid-run.
             bgdAnimate.IsBackground = True
             bgdAnimate.Start()
+            WaitForProcessBar(bgdAnimate)
 
             ' Matches on the designer Name strings, so renaming a button makes its click do
             ' nothing here.

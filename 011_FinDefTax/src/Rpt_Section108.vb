@@ -30,6 +30,7 @@ Public Class Rpt_Section108
             ' The busy indicator thread starts before the work so it runs while the report loads.
             ' As a background thread it won't keep the app alive.
             mthrdWorker.Start()
+            WaitForProcessBar(mthrdWorker)
             ' Buttons are routed by their designer Name, so renaming one silently drops its click.
             ' Process and Print both run the same report load.
             Select Case sender.name

@@ -24,6 +24,7 @@ Public Class Rpt_TaxWrittenDownSummary
             LodingThread.IsBackground = True
             ' IsBackground keeps the loader thread from holding the process open on exit.
             LodingThread.Start()
+            WaitForProcessBar(LodingThread)
             ' Dispatch uses the control's Name, so renaming a toolbar button in the designer stops
             ' its case from matching.
             Select Case sender.name

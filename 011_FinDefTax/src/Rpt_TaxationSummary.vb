@@ -28,6 +28,7 @@ Public Class Rpt_TaxationSummary
             ' closes.
             ThrdVariance.IsBackground = True
             ThrdVariance.Start()
+            WaitForProcessBar(ThrdVariance)
             ' The case labels must match the button Name values set in the designer; a renamed
             ' button falls through every case and does nothing.
             Select Case sender.name

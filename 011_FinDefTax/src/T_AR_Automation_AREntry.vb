@@ -109,6 +109,7 @@ Public Class T_AR_Automation_AREntry
         tempthread.Priority = Threading.ThreadPriority.Highest
         tempthread.IsBackground = True
         tempthread.Start()
+        WaitForProcessBar(tempthread)
         Try
 
             ' Export needs only process permission, while import also needs save permission below.

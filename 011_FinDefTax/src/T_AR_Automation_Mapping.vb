@@ -49,6 +49,7 @@ Public Class T_AR_Automation_Mapping
         ' exits.
         animThread.IsBackground = True
         animThread.Start()
+        WaitForProcessBar(animThread)
 
         Try
             With pclsTARAutomationMapping

@@ -70,6 +70,7 @@ Public Class T_AR_Automation_TBImport
         ' As a background thread, it does not keep the process alive if the form closes mid-run.
         LoadForm.IsBackground = True
         LoadForm.Start()
+        WaitForProcessBar(LoadForm)
 
         Try
             With pclsTARAutomationTBImport

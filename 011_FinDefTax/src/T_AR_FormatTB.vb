@@ -84,6 +84,7 @@ Public Class T_AR_FormatTB
         BackgroundProgressBar.Priority = Threading.ThreadPriority.Highest
         BackgroundProgressBar.IsBackground = True
         BackgroundProgressBar.Start()
+        WaitForProcessBar(BackgroundProgressBar)
 
         Try
             With pclsTARFormatTB
@@ -197,6 +198,7 @@ Public Class T_AR_FormatTB
             BackgroundProgressBar.Priority = Threading.ThreadPriority.Highest
             BackgroundProgressBar.IsBackground = True
             BackgroundProgressBar.Start()
+            WaitForProcessBar(BackgroundProgressBar)
             Try
                 dgResult.Rows.Clear()
                 dgResult.Rows.Clear()

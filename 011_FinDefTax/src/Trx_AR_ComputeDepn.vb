@@ -275,6 +275,7 @@ Public Class Trx_AR_ComputeDepn
             ' while it is running.
             thdBackgrdLoading.IsBackground = True
             thdBackgrdLoading.Start()
+            WaitForProcessBar(thdBackgrdLoading)
 
             ' The checks run in this order: year-end not in progress, process right, save right,
             ' then full validation. If any one fails, nothing is computed.

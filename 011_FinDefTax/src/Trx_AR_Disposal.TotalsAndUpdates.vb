@@ -111,6 +111,7 @@ Partial Public Class Trx_AR_Disposal
 				' application exits.
 				clsThread.IsBackground = True
 				clsThread.Start()
+				WaitForProcessBar(clsThread)
 
 				Try
 					'Change the dirty flag
@@ -197,6 +198,7 @@ Partial Public Class Trx_AR_Disposal
 				clsThread.Priority = ThreadPriority.Highest
 				clsThread.IsBackground = True
 				clsThread.Start()
+				WaitForProcessBar(clsThread)
 
 				Try
 					'Change the dirty flag
@@ -279,6 +281,7 @@ Partial Public Class Trx_AR_Disposal
 				clsThread.Priority = ThreadPriority.Highest
 				clsThread.IsBackground = True
 				clsThread.Start()
+				WaitForProcessBar(clsThread)
 
 				Try
 					'Change the dirty flag
@@ -361,6 +364,7 @@ Partial Public Class Trx_AR_Disposal
 				clsThread.Priority = ThreadPriority.Highest
 				clsThread.IsBackground = True
 				clsThread.Start()
+				WaitForProcessBar(clsThread)
 
 				Try
 					'Change the dirty flag
@@ -444,6 +448,7 @@ Partial Public Class Trx_AR_Disposal
 				clsThread.Priority = ThreadPriority.Highest
 				clsThread.IsBackground = True
 				clsThread.Start()
+				WaitForProcessBar(clsThread)
 				Dim ldbTempTotal As Double
 				Dim ldbBalanceAmt As Double
 
@@ -539,6 +544,7 @@ Partial Public Class Trx_AR_Disposal
 				clsThread.Priority = ThreadPriority.Highest
 				clsThread.IsBackground = True
 				clsThread.Start()
+				WaitForProcessBar(clsThread)
 				Dim dblTempTotal2 As Double
 				Dim dblTempTotal As Double
 				Dim dblTempTotal1 As Double

@@ -788,6 +788,7 @@ Public Class Trx_AR_UtilisationCA
                 newThread1.Priority = System.Threading.ThreadPriority.Highest
                 newThread1.IsBackground = True
                 newThread1.Start()
+                WaitForProcessBar(newThread1)
 
                 With pclsRptARTransferCA
                     ' The report runs only when no year-end is in progress; the cursor and spinner

@@ -198,6 +198,22 @@ Public Class ARReportTests
         Assert.Equal(0D, Line(dtComputation, "Tax charge for the year", "Total"))
     End Sub
 
+    ''' <summary>A report screen closed at once: its Close starts the progress window too, and the screen stops it.</summary>
+    <Fact>
+    Public Sub ReportScreenClosedAtOnceLeavesNoProgressWindowSpinning()
+        For iTry As Integer = 1 To 3
+            Using rsScreen As New ReportScreen(New FinDefTax.Rpt_JStatutoryIncET)
+                CType(rsScreen.Form.GetType.GetProperty("CloseStripButton", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(rsScreen.Form), ToolStripItem).PerformClick()
+            End Using
+            Dim dtEnd As Date = Now.AddMilliseconds(500)
+            Do While Now < dtEnd
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Assert.Empty(Application.OpenForms.OfType(Of FinDefTax.Animated).Where(Function(f) f.Visible))
+        Next
+    End Sub
+
     ''' <summary>The other report screens: each opens, runs its procedure and shows its report, or says there is nothing to list.</summary>
     <Theory>
     <InlineData("Rpt_AR_AdditionAdjET", 0)>
