@@ -163,9 +163,9 @@ Public Class clsTrxARBusinessLoss
             ParamSqlCompID = New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
             ParamSqlPeriod = New SqlParameter("@sPeriod", SqlDbType.NVarChar, 20)
             ParamSqlBizSourceID = New SqlParameter("@Fin_AR_BizSource_Code", SqlDbType.Int)
-            ParamSqlAggrLoss = New SqlParameter("@nAggregate", SqlDbType.Decimal)
-            ParamSqlChargeable = New SqlParameter("@nChargeable", SqlDbType.Decimal)
-            ParamSqlBalBF = New SqlParameter("@nBalanceBF", SqlDbType.Decimal)
+            ParamSqlAggrLoss = New SqlParameter("@nAggregate", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            ParamSqlChargeable = New SqlParameter("@nChargeable", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            ParamSqlBalBF = New SqlParameter("@nBalanceBF", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
 
             ParamSqlYear.Value = gCurrentYear
             ParamSqlCompID.Value = gCompanyID

@@ -467,13 +467,13 @@ Public Class clsTrxARComputeDepn
             Dim sqlFinARItemCode As New SqlParameter("@Fin_AR_Item_Code", SqlDbType.Int)
             Dim sqlTypeMode As New SqlParameter("@sDataType", SqlDbType.NVarChar, 20)
             Dim sqlCodeType As New SqlParameter("@sCodeType", SqlDbType.NVarChar, 20)
-            Dim sqlHistoricalAdjustment As New SqlParameter("@nHistoricalAdjustment", SqlDbType.Decimal)
-            Dim sqlBroughtForward As New SqlParameter("@nBroughtForward", SqlDbType.Decimal)
-            Dim sqlAddition As New SqlParameter("@nAddition", SqlDbType.Decimal)
-            Dim sqlHP As New SqlParameter("@nHP", SqlDbType.Decimal)
-            Dim sqlTransfer As New SqlParameter("@nTransfer", SqlDbType.Decimal)
-            Dim sqlDisposal As New SqlParameter("@nDisposal", SqlDbType.Decimal)
-            Dim sqlAdj As New SqlParameter("@nAdj", SqlDbType.Decimal)
+            Dim sqlHistoricalAdjustment As New SqlParameter("@nHistoricalAdjustment", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            Dim sqlBroughtForward As New SqlParameter("@nBroughtForward", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            Dim sqlAddition As New SqlParameter("@nAddition", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            Dim sqlHP As New SqlParameter("@nHP", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            Dim sqlTransfer As New SqlParameter("@nTransfer", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            Dim sqlDisposal As New SqlParameter("@nDisposal", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            Dim sqlAdj As New SqlParameter("@nAdj", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
 
             sqlCurrentYear.Value = gCurrentYear
             sqlFiscalPeroid.Value = sFiscalPeriod

@@ -154,11 +154,11 @@ Public Class clsTrxARCurrentTaxLiabilitiesAssetOpen
             parCoyID = New SqlParameter("@sCompanyID", SqlDbType.NVarChar, 20)
             parPeriod = New SqlParameter("@sPeriod", SqlDbType.NVarChar, 20)
             parBusSource = New SqlParameter("@Fin_AR_BizSource_Code", SqlDbType.Int)
-            parCurrentProvision = New SqlParameter("@nCurrentProvision", SqlDbType.Decimal)
-            parTaxAtSource = New SqlParameter("@nTaxAtSource", SqlDbType.Decimal)
-            parPaymentRecovery = New SqlParameter("@nPaymentRecovery", SqlDbType.Decimal)
-            parUnderOver = New SqlParameter("@nUnderOver", SqlDbType.Decimal)
-            parBalBF = New SqlParameter("@nBalanceBF", SqlDbType.Decimal)
+            parCurrentProvision = New SqlParameter("@nCurrentProvision", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            parTaxAtSource = New SqlParameter("@nTaxAtSource", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            parPaymentRecovery = New SqlParameter("@nPaymentRecovery", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            parUnderOver = New SqlParameter("@nUnderOver", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            parBalBF = New SqlParameter("@nBalanceBF", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
 
             parYear.Value = gCurrentYear
             parCoyID.Value = gCompanyID

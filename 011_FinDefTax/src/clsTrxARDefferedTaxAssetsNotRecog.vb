@@ -284,7 +284,7 @@ Public Class clsTrxARDefferedTaxAssetsNotRecog
             oParamYear = New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
             oParamPeriod = New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
             oParamBizSourceCode = New SqlParameter("@Fin_AR_BizSource_Code", SqlDbType.Int)
-            oParamHistoricalAdjustment = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal)
+            oParamHistoricalAdjustment = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
             oParamCurrentAmount = New SqlParameter("@CurrentAmount", SqlDbType.Decimal)
             oParamFinCode = New SqlParameter("@Fin_AR_Trx_ReturnCode", SqlDbType.Int)
 

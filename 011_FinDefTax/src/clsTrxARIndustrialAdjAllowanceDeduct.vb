@@ -368,10 +368,10 @@ Public Class clsTrxARIndustrialAdjAllowanceDeduct
             paraYear = New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
             paraPeriod = New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
             paraBizSource = New SqlParameter("@Fin_AR_BizSource_Code", SqlDbType.Int)
-            paraCurrAllowanceAdjusted = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal)
-            paraCurrAllowance = New SqlParameter("@CurrentYear", SqlDbType.Decimal)
-            paraAmtForfeitedAdjusted = New SqlParameter("@AmountForfeithed", SqlDbType.Decimal)
-            paraUtilised = New SqlParameter("@Utilised", SqlDbType.Decimal)
+            paraCurrAllowanceAdjusted = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            paraCurrAllowance = New SqlParameter("@CurrentYear", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            paraAmtForfeitedAdjusted = New SqlParameter("@AmountForfeithed", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            paraUtilised = New SqlParameter("@Utilised", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
             paraDescription = New SqlParameter("@Description", SqlDbType.NVarChar, 100)
             paraFinCode = New SqlParameter("@Fin_AR_Trx_ReturnCode", SqlDbType.Int)
 

@@ -364,10 +364,10 @@ Public Class clsTrxARInvestmentTaxAllowanceDeduct
             param1 = New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
             param2 = New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
             param3 = New SqlParameter("@Fin_AR_BizSource_Code", SqlDbType.Int)
-            param4 = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal)
-            param5 = New SqlParameter("@CurrentYear", SqlDbType.Decimal)
-            param6 = New SqlParameter("@AmountForfeithed", SqlDbType.Decimal)
-            param7 = New SqlParameter("@Utilised", SqlDbType.Decimal)
+            param4 = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            param5 = New SqlParameter("@CurrentYear", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            param6 = New SqlParameter("@AmountForfeithed", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
+            param7 = New SqlParameter("@Utilised", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
             param8 = New SqlParameter("@Description", SqlDbType.NVarChar, 100)
             param9 = New SqlParameter("@Fin_AR_Trx_ReturnCode", SqlDbType.Int)
 

@@ -392,7 +392,7 @@ Public Class clsTrxARUtilisationCA
             sParam2 = New SqlParameter("@FiscalYear", SqlDbType.NVarChar, 20)
             sParam3 = New SqlParameter("@FiscalMonth", SqlDbType.NVarChar, 20)
             sParam4 = New SqlParameter("@Fin_AR_BizSource_Code", SqlDbType.Int)
-            sParam5 = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal)
+            sParam5 = New SqlParameter("@HistoricalAdjustment", SqlDbType.Decimal) With {.Precision = 22, .Scale = 7}
             sParam6 = New SqlParameter("@NetBalancingAllowance", SqlDbType.Decimal)
             sParam7 = New SqlParameter("@InitialAllowance", SqlDbType.Decimal)
             sParam8 = New SqlParameter("@AnnualAllowance", SqlDbType.Decimal)

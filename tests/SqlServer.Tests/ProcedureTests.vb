@@ -99,7 +99,7 @@ END CATCH")
         Dim sqlTypeMode As New SqlParameter("@sDataType", SqlDbType.NVarChar, 20) With {.Value = "QUALIFYING"}
         Dim sqlCodeType As New SqlParameter("@sCodeType", SqlDbType.NVarChar, 20) With {.Value = "CSR"}
         Dim outs = {"@nHistoricalAdjustment", "@nBroughtForward", "@nAddition", "@nHP", "@nTransfer", "@nDisposal", "@nAdj"}.
-            Select(Function(n) New SqlParameter(n, SqlDbType.Decimal) With {.Direction = ParameterDirection.Output}).ToArray()
+            Select(Function(n) New SqlParameter(n, SqlDbType.Decimal) With {.Direction = ParameterDirection.Output, .Precision = 22, .Scale = 7}).ToArray()
         Dim all = New SqlParameter() {sqlCurrentYear, sqlFiscalPeroid, sqlCompanyId, sqlFinARItemCode, sqlTypeMode, sqlCodeType}.Concat(outs).ToArray()
         clsConnection.gf_ExecuteStoredProcedure(CommandType.StoredProcedure, "Movement_Test_ComputationDepreciation_Select", all)
         Assert.Equal(1000D, CDec(outs(1).Value))

@@ -245,6 +245,26 @@ Public Class DepreciationTests
     End Sub
 
     ''' <summary>
+    ''' The movements of an earlier period, as the rate dialog reads them back, keep their cents: a cost
+    ''' held as 50,000.60 (an imported entry) is not rounded to 50,001.
+    ''' </summary>
+    <Fact>
+    Public Sub MovementsReadBackForTheRateDialogKeepTheirCents()
+        Dim intLathe As Integer = db.AddItem("LATHE", "FINTYPE2", 10, 1, 0)
+        Using scr As Screen = OpenEntry("1", intLathe)
+            scr.Type("txtACVQualifyingAddition", "50000")
+            scr.Press("tlbBsForm_ToolBarbtnSaveNNew_Click")
+        End Using
+        db.Execute("UPDATE Trx_AR_Entry_Detail SET Addition = 50000.6 WHERE CodeType = 'CSR' AND DataType = 'QUALIFYING' AND " &
+                   "Fin_AR_Entry_Code IN (SELECT Fin_AR_Entry_Code FROM Trx_AR_Entry_Main WHERE Fin_AR_Item_Code = @p0)", intLathe)
+        Dim dblHistAdj, dblBF, dblAddition, dblHP, dblTransfer, dblDisposal, dblAdj, dblBalance As Double
+        Call New FinDefTax.clsTrxARComputeDepn().ps_RetrieveQualinNonQualiAmt("1", CStr(intLathe), "QUALIFYING", "CSR", dblHistAdj, dblBF, dblAddition,
+                                                                               dblHP, dblTransfer, dblDisposal, dblAdj, dblBalance)
+        Assert.Equal(50000.6, dblAddition)
+        Assert.Equal(50000.6, dblBalance)
+    End Sub
+
+    ''' <summary>
     ''' Every batch of a run goes in one transaction: an item whose rate of depreciation is beyond what
     ''' the register holds (1E+30 %) fails the computation, and the charges already posted for the
     ''' items before it in the run are taken back.

@@ -212,7 +212,8 @@ Public Class TdsSession
             If p.IsOutput Then
                 w.B(&HAC) : w.U16(ordinal) : w.BVarChar(If(p.Name.StartsWith("@"), p.Name, "@" & p.Name)) : w.B(1)
                 w.I32(0) : w.U16(1)
-                Dim ct = If(p.OutType, Engine.ColTypeOf(p.SqlType))
+                ' A decimal comes back in the precision and scale that the caller declared, as SQL Server returns it.
+                Dim ct = If(p.SqlType.StartsWith("decimal"), Engine.ColTypeOf(p.SqlType), If(p.OutType, Engine.ColTypeOf(p.SqlType)))
                 w.TypeInfo(ct) : w.Value(ct, Engine.ConvertTo(p.Value, ct))
             End If
             ordinal += 1
