@@ -1046,9 +1046,8 @@ Public Class FMerge_DataGridViewEntry
                     If .Rows.Item(iRow).Cells(p).Selected = True Then
                         blnSel = True
                         If DataSource Is Nothing Then
-                            ' Rows.Add(n) adds n rows, here one fewer than the current count. With
-                            ' 3 rows, 2 are added and iRow becomes 4.
-                            .Rows.Add(.Rows.Count - 1)
+                            ' One row is added, as DataSource.Rows.Add() adds one to a bound grid.
+                            .Rows.Add()
                         Else
                             DataSource.Rows.Add()
                         End If
@@ -1061,7 +1060,7 @@ Public Class FMerge_DataGridViewEntry
                         If Not .Rows.Item(iRow).Cells(p).Value Is Nothing Then
                             If CStr(.Rows.Item(iRow).Cells(p).Value) <> "" Then
                                 If DataSource Is Nothing Then
-                                    .Rows.Add(.Rows.Count - 1)
+                                    .Rows.Add()
                                 Else
                                     DataSource.Rows.Add()
                                 End If
