@@ -1422,7 +1422,7 @@ Public Class FMerge_DataGridViewEntry
                         End If
                     End With
                 Catch ex As Exception
-                    MsgBox(ex.InnerException.ToString, MsgBoxStyle.Critical)
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
                 End Try
             End Sub
 

@@ -101,7 +101,7 @@ Public Class LookUpTests
     End Sub
 
     Private Sub LookupColumn()
-        Using frm As New Form()
+        Using frm As New Form(), tmrWindows As New Timer With {.Interval = 100}
             Dim grid As New DrateTix.FMerge_DataGridViewEntry()
             grid.Dock = DockStyle.Fill
             grid.Columns.Add(New DrateTix.FMerge_DataGridViewEntry.LookupColumn() With {.Name = "Item"})
@@ -115,6 +115,25 @@ Public Class LookUpTests
             Dim ctl = Assert.IsType(Of DrateTix.FMerge_DataGridViewEntry.LookupCell.LookupEditingControl)(grid.EditingControl)
             Assert.Equal("Motor vehicle", ctl.Text)
             Assert.Equal("A002", ctl.Text("Code"))
+
+            ' A key that the query does not select: the list, which hides the key column when it binds,
+            ' reports it in a message box and opens all the same.
+            Assert.True(grid.EndEdit())
+            grid.AddLookupData("ItemKey", strConnection, "SELECT Code, Description FROM M_Item", "", "Description")
+            Assert.True(grid.BeginEdit(True))
+            Dim lstWindows As New List(Of String)
+            AddHandler tmrWindows.Tick, Sub()
+                                            For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+                                                If frmOpen IsNot frm AndAlso frmOpen.Visible Then
+                                                    lstWindows.Add(frmOpen.GetType.Name)
+                                                    frmOpen.Close()
+                                                End If
+                                            Next
+                                        End Sub
+            tmrWindows.Start()
+            CType(grid.EditingControl, DrateTix.FMerge_DataGridViewEntry.LookupCell.LookupEditingControl).btnLookUp_Click(Nothing, EventArgs.Empty)
+            tmrWindows.Stop()
+            Assert.Equal({"MessageBoxForm", "FMerge_LookUpDGV"}, lstWindows)
         End Using
     End Sub
 
