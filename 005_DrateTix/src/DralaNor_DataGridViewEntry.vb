@@ -1576,7 +1576,7 @@ Public Class FMerge_DataGridViewEntry
                     CType(Me.DataGridView.EditingControl, CalendarEditingControl)
             ' An empty cell is set to the current date and time as soon as editing starts, so just
             ' entering the cell fills it.
-            If Me.Value Is Nothing Then
+            If Me.Value Is Nothing OrElse IsDBNull(Me.Value) Then
                 Me.Value = Now
             End If
             ctl.Value = CDate(Me.Value)
